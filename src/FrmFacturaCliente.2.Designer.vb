@@ -1,0 +1,53 @@
+Partial Class FrmFacturaCliente
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents gbxLineas As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvLineas As System.Windows.Forms.DataGridView
+    Friend WithEvents btnBuscarProducto As System.Windows.Forms.Button
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txtCodigoProducto As System.Windows.Forms.TextBox
+    Friend WithEvents gbxProdPed As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cbxTipo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblSuc As System.Windows.Forms.Label
+    Friend WithEvents txtNroFact As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents gbxDatosFactura As System.Windows.Forms.GroupBox
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnSalir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents PrincipalPanel As System.Windows.Forms.Panel
+    Friend WithEvents lblTotalFactura As System.Windows.Forms.Label
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents cmsLinea As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnEliminarLinea As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dtpFecha As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtObservacion As System.Windows.Forms.TextBox
+    Friend WithEvents gbxPagos As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvPago As System.Windows.Forms.DataGridView
+    Friend WithEvents lblDiferencia As System.Windows.Forms.Label
+    Friend WithEvents lblTotalPago As System.Windows.Forms.Label
+    Friend WithEvents cmsPagos As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnAgregarPago As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnModificarPago As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnEliminarPago As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents erpError As System.Windows.Forms.ErrorProvider
+    Friend WithEvents btnPromociones As System.Windows.Forms.Button
+    Friend WithEvents btnPromoProducto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblPromocion As System.Windows.Forms.Label
+    Friend WithEvents lblTitulo As System.Windows.Forms.Label
+    Friend WithEvents btnGuardar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnAgregarDesc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbxVendedor As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents btnVuelto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblFinanciacion As System.Windows.Forms.Label
+    Friend WithEvents btnAnularCupon As ToolStripMenuItem
+    Friend WithEvents btnBuscarServicio As Button
+    Friend WithEvents btnBuscarAnticipo As ToolStripMenuItem
+    Friend WithEvents foto As PictureBox
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmGestionCliente
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnModificarCuotasPrueba As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnModificarTipoFactura As ToolStripMenuItem
+    Friend WithEvents cmsFacturaLineas As ContextMenuStrip
+    Friend WithEvents btnFLVerAgrupacion As ToolStripMenuItem
+    Friend WithEvents cmsPrefacturaLinea As ContextMenuStrip
+    Friend WithEvents btnPrefLinVerAgrupacion As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents btnFLCambiarIDProdStk As ToolStripMenuItem
+    Friend WithEvents btnImprimirRemitoFactura As ToolStripMenuItem
+    Friend WithEvents ModificarVendedorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents btnExportarExcelRecibos As Button
+    Friend WithEvents btnExportarExcelFacturas As Button
+    Friend WithEvents cbxTipoEstdoCuenta As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents MostrarLosMesesSiguientesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents btnVerCuentaComprobantesN As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents btnImprimirRemitoPF As ToolStripMenuItem
+    Friend WithEvents btnImprimirRemitoSVPF As ToolStripMenuItem
+    Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn9 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn10 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn11 As DataGridViewTextBoxColumn
+    Friend WithEvents colSucursal As DataGridViewTextBoxColumn
+    Friend WithEvents ColTotal As DataGridViewTextBoxColumn
+    Friend WithEvents colRegistro As DataGridViewTextBoxColumn
+    Friend WithEvents colPrefModificaciones As DataGridViewTextBoxColumn
+    Friend WithEvents colPagoPrefactura As DataGridViewTextBoxColumn
+    Friend WithEvents colTarea As DataGridViewTextBoxColumn
+    Friend WithEvents ColConciliado As DataGridViewCheckBoxColumn
+    Friend WithEvents colObservaciones As DataGridViewTextBoxColumn
+    Friend WithEvents colRemitoImpreso As DataGridViewTextBoxColumn
+    Friend WithEvents btnImprimirRemitoPrefacturaModificaciones As ToolStripMenuItem
+    Friend WithEvents btnAnularPrefactura As ToolStripMenuItem
+    Friend WithEvents chkPrefacturaAnuladas As CheckBox
+    Friend WithEvents DataGridViewTextBoxColumn3 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn12 As DataGridViewTextBoxColumn
+    Friend WithEvents colPrefLinProdStkIds As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As DataGridViewTextBoxColumn
+    Friend WithEvents deposito As DataGridViewTextBoxColumn
+    Friend WithEvents colDepositoOriginal As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn14 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn24 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn16 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn22 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn25 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn26 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn27 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn28 As DataGridViewTextBoxColumn
+    Friend WithEvents colEsComboPreFactura As DataGridViewCheckBoxColumn
+    Friend WithEvents ModificarNumeroDeFacturaToolStripMenuItem As ToolStripMenuItem
+End Class

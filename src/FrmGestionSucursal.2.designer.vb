@@ -1,0 +1,59 @@
+Partial Class FrmGestionSucursal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnReposicionLineaImprimirEtiquetaID As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnReposicionImprimirEtiquetas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnReposicionLineaImprimirEtiqueta As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents cmsRemitoRepoMovimientos As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnRemitoRepoMovimientosImprimirIDS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnRemitoRepoMovimientosImprimirEtiqueta As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tabHojaRuta As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvHojaRuta As System.Windows.Forms.DataGridView
+    Friend WithEvents colHRSeleccionada As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewTbxColFecha As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn12 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colVehiculo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn15 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colHrEstado As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents usuarioHojaRutaCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents splitHRComprobantesDetalle As System.Windows.Forms.SplitContainer
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvComprobantesHoja As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCliente As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents destinoComprobanteCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn8 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvHRcomprobantesDetalle As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn9 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn14 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents picHRLiquidadas As System.Windows.Forms.PictureBox
+    Friend WithEvents lklTodas As System.Windows.Forms.LinkLabel
+    Friend WithEvents picHRDespachadas As System.Windows.Forms.PictureBox
+    Friend WithEvents picHRLibres As System.Windows.Forms.PictureBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents lklDespachadas As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklLibres As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklLiquidadas As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnNuevaHojaRuta As System.Windows.Forms.Button
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents btnBuscarHoja As System.Windows.Forms.Button
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents dtpHastaHoja As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpDesdeHoja As System.Windows.Forms.DateTimePicker
+    Friend WithEvents tabRemitos As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents gbxRemitos As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvRemitos As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn23 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDestino As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colClienteSuc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colOrigen As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn24 As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

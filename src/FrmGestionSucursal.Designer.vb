@@ -1,0 +1,53 @@
+Partial Class FrmGestionSucursal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmsRemitos As ContextMenuStrip
+    Friend WithEvents btnGenerarRemitoInterno As ToolStripMenuItem
+    Friend WithEvents cmsOrdenEntrega As ContextMenuStrip
+    Friend WithEvents btnEntregarRemito As ToolStripMenuItem
+    Friend WithEvents btnModificarHoja As ToolStripMenuItem
+    Friend WithEvents cmsHojaRuta As ContextMenuStrip
+    Friend WithEvents btnLiquidarHoja As ToolStripMenuItem
+    Friend WithEvents btnDespachar As ToolStripMenuItem
+    Friend WithEvents btnHojaCarga As ToolStripMenuItem
+    Friend WithEvents btnEntregarCompleta As ToolStripMenuItem
+    Friend WithEvents btnImprimirOrden As ToolStripMenuItem
+    Friend WithEvents btnRemitoEntregado As ToolStripMenuItem
+    Friend WithEvents btnRemReimprimir As ToolStripMenuItem
+    Friend WithEvents btnModificarOrden As ToolStripMenuItem
+    Friend WithEvents btnAnularRemito As ToolStripMenuItem
+    Friend WithEvents btnEliminarRemito As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents btnExportarOE As ToolStripMenuItem
+    Friend WithEvents btnImprimirRemitos As ToolStripMenuItem
+    Friend WithEvents btnHojaDeComprobantes As ToolStripMenuItem
+    Friend WithEvents btnDeshacerCambios As ToolStripMenuItem
+    Friend WithEvents btnImprimirLiquidacion As ToolStripMenuItem
+    Friend WithEvents btnEliminarHojaDeRuta As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents cmsPedidos As ContextMenuStrip
+    Friend WithEvents btnCambiarEstado As ToolStripMenuItem
+    Friend WithEvents btnPedidoARemio As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents btnSIUT As ToolStripMenuItem
+    Friend WithEvents btnGenerarPtodInteres As ToolStripMenuItem
+    Friend WithEvents btnGenerarHojasRuta As ToolStripMenuItem
+    Friend WithEvents cmsReposiciones As ContextMenuStrip
+    Friend WithEvents btnReimprimirRepo As ToolStripMenuItem
+    Friend WithEvents btnAnularRepo As ToolStripMenuItem
+    Friend WithEvents cmdRepoLineas As ContextMenuStrip
+    Friend WithEvents btnExportar As ToolStripMenuItem
+    Friend WithEvents cmsRemitoLinea As ContextMenuStrip
+    Friend WithEvents btnExportarRemitoLn As ToolStripMenuItem
+    Friend WithEvents ToolStripContainer1 As ToolStripContainer
+    Friend WithEvents btnRepoLinVerAgrupacion As ToolStripMenuItem
+    Friend WithEvents ObservacionesCargarModficarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ObservacionesCargarModificarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents btnReposicionImprimirEtiquetasIDs As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+End Class
