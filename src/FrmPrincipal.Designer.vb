@@ -1,0 +1,68 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class FrmPrincipal
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.msMenu = New System.Windows.Forms.MenuStrip()
+        Me.ssEstado = New System.Windows.Forms.StatusStrip()
+        Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.ssEstado.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'msMenu
+        '
+        Me.msMenu.Location = New System.Drawing.Point(0, 0)
+        Me.msMenu.Name = "msMenu"
+        Me.msMenu.Size = New System.Drawing.Size(1024, 24)
+        Me.msMenu.TabIndex = 0
+        '
+        'ssEstado
+        '
+        Me.ssEstado.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblSesion})
+        Me.ssEstado.Location = New System.Drawing.Point(0, 706)
+        Me.ssEstado.Name = "ssEstado"
+        Me.ssEstado.Size = New System.Drawing.Size(1024, 22)
+        Me.ssEstado.TabIndex = 1
+        '
+        'lblSesion
+        '
+        Me.lblSesion.Name = "lblSesion"
+        Me.lblSesion.Size = New System.Drawing.Size(0, 17)
+        '
+        'FrmPrincipal
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1024, 728)
+        Me.Controls.Add(Me.ssEstado)
+        Me.Controls.Add(Me.msMenu)
+        Me.IsMdiContainer = True
+        Me.MainMenuStrip = Me.msMenu
+        Me.Name = "FrmPrincipal"
+        Me.Text = "Enterprise"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.ssEstado.ResumeLayout(False)
+        Me.ssEstado.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents msMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
+End Class

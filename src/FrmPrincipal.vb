@@ -1,0 +1,22 @@
+Imports modEntities
+Imports modPermisos
+
+''' <summary>
+''' La ventana principal: contiene las pantallas y abre desde su menu las que ninguna otra
+''' pantalla abre.
+''' </summary>
+Public Class FrmPrincipal
+
+    Private Sub FrmPrincipal_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        With ClsVariablesSesion.Instancia
+            Me.Text = "Enterprise - " & .Empresa.razonsocial & " - " & .Sucursal.nombre
+            lblSesion.Text = "Usuario: " & .Usuario.ApeyNom & "   Sucursal: " & .Sucursal.nombre
+        End With
+    End Sub
+
+    ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
+    Private Sub Abrir(frm As Form)
+        ClsPermisos.loadForm(frm, False).Show()
+    End Sub
+
+End Class

@@ -1,0 +1,38 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>Base de las clases de negocio: conexion, transaccion y fecha de la sesion.</summary>
+    Public Class ClsMain
+
+        Public ReadOnly Property getConn As MySqlConnection
+            Get
+                Return ClsVariablesSesion.Instancia.getConn
+            End Get
+        End Property
+
+        Public ReadOnly Property gettrn As MySqlTransaction
+            Get
+                Return ClsVariablesSesion.Instancia.getTrn
+            End Get
+        End Property
+
+        Public Sub IniciarTrn()
+            ClsVariablesSesion.Instancia.IniciarTrn()
+        End Sub
+
+        Public Shared ReadOnly Property FechaHoy As Date
+            Get
+                Return ClsVariablesSesion.Instancia.FechaHoy
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property FechaHora As DateTime
+            Get
+                Return ClsVariablesSesion.Instancia.FechaHora
+            End Get
+        End Property
+
+    End Class
+
+End Namespace

@@ -1,0 +1,17 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    Public Class empresa
+        Public Property id As Integer
+        Public Property razonsocial As String
+        Public Property cuit As String
+        Public Property marca As String
+        Public Property condicion_iva As String
+
+        Public Sub FillByempresa(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM empresa WHERE id = @p0", conn, id)
+        End Sub
+    End Class
+
+End Namespace

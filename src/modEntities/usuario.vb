@@ -1,0 +1,25 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    Public Class usuario
+        Public Property id As Integer
+        Public Property entidad_id As Integer
+        Public Property usuario As String
+        Public Property nombre As String
+        Public Property apellido As String
+        Public Property activo As Boolean
+        Public Property superusuario As Boolean
+
+        Public ReadOnly Property ApeyNom As String
+            Get
+                Return apellido & ", " & nombre
+            End Get
+        End Property
+
+        Public Sub FillByusuario(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM usuario WHERE id = @p0", conn, id)
+        End Sub
+    End Class
+
+End Namespace
