@@ -61,3 +61,136 @@ CREATE TABLE rol_permiso (
   rol_id INT NOT NULL,
   permiso_id INT NOT NULL
 );
+
+CREATE TABLE entidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  apellido VARCHAR(100) NOT NULL DEFAULT '',
+  nombre VARCHAR(100) NOT NULL DEFAULT '',
+  tipo_documento VARCHAR(10) NOT NULL DEFAULT 'DNI',
+  nro_documento VARCHAR(20) NOT NULL DEFAULT '',
+  cuil VARCHAR(20) NOT NULL DEFAULT '',
+  domicilio VARCHAR(200) NOT NULL DEFAULT '',
+  baja TINYINT(1) NOT NULL DEFAULT 0,
+  KEY ix_entidad_doc (nro_documento),
+  KEY ix_entidad_cuil (cuil)
+);
+
+CREATE TABLE cliente (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL UNIQUE
+);
+
+CREATE TABLE entidad_cuenta (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  cbu VARCHAR(22) NOT NULL,
+  tipo VARCHAR(20) NOT NULL DEFAULT '',
+  descripcion VARCHAR(100) NOT NULL DEFAULT '',
+  cuit VARCHAR(20) NOT NULL DEFAULT '',
+  KEY ix_entidad_cuenta_cbu (cbu)
+);
+
+CREATE TABLE telefono (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  cod_area VARCHAR(10) NOT NULL DEFAULT '',
+  numero VARCHAR(30) NOT NULL DEFAULT '',
+  tipo VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE moneda (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(50) NOT NULL,
+  simbolo VARCHAR(5) NOT NULL
+);
+
+-- An account's id is its code; madre_id groups the child accounts; cta_cte is the current
+-- account that holds its instalments (its own id, for a current account).
+CREATE TABLE cuenta (
+  id INT PRIMARY KEY,
+  codigo VARCHAR(20) NOT NULL,
+  descripcion VARCHAR(150) NOT NULL,
+  madre_id INT NOT NULL DEFAULT 0,
+  cta_cte INT NOT NULL DEFAULT 0,
+  moneda_id INT NOT NULL DEFAULT 1
+);
+
+CREATE TABLE forma_pago (
+  id INT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  tipo VARCHAR(30) NOT NULL DEFAULT '',
+  cuenta_id INT NOT NULL DEFAULT 0,
+  moneda_id INT NOT NULL DEFAULT 1,
+  proceso_subgrupo_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE factura (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_factura VARCHAR(20) NOT NULL DEFAULT '',
+  tipo VARCHAR(5) NOT NULL DEFAULT '',
+  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'FACTURA',
+  fecha DATE,
+  entidad_id INT NOT NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  pto_vta_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 0,
+  anulado TINYINT(1) NOT NULL DEFAULT 0,
+  KEY ix_factura_nro (nro_factura)
+);
+
+CREATE TABLE pago (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  factura_id INT NOT NULL,
+  forma_pago_id INT NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE proceso (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  operacion VARCHAR(60) NOT NULL,
+  comprobante VARCHAR(30) NOT NULL DEFAULT '',
+  fecha_operacion DATE,
+  observacion VARCHAR(500) NOT NULL DEFAULT '',
+  fechahora DATETIME NOT NULL,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0
+);
+
+-- A ledger line. A sale's instalments are debe lines on the agreement's current account, with
+-- the voucher number and instalment; their payments are haber lines with the same ones.
+CREATE TABLE libro_diario (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  proceso_id INT NOT NULL DEFAULT 0,
+  entidad_id INT NOT NULL DEFAULT 0,
+  cuenta_id INT NOT NULL,
+  debe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  haber DECIMAL(14,2) NOT NULL DEFAULT 0,
+  comprobante VARCHAR(30) NOT NULL DEFAULT '',
+  cuota INT NOT NULL DEFAULT 0,
+  cuotas INT NOT NULL DEFAULT 0,
+  vencimiento DATE,
+  moneda_id INT NOT NULL DEFAULT 1,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 0,
+  reg_real INT NOT NULL DEFAULT 0,
+  factura_id INT NOT NULL DEFAULT 0,
+  forma_pago_id INT NOT NULL DEFAULT 0,
+  KEY ix_libro_diario_entidad (entidad_id, cuenta_id, comprobante, cuota),
+  KEY ix_libro_diario_cuenta (cuenta_id, vencimiento)
+);
+
+CREATE TABLE rendicion_proceso (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  proceso_id INT NOT NULL,
+  factura_id INT NOT NULL DEFAULT 0,
+  entidad_id INT NOT NULL DEFAULT 0,
+  cuenta_id INT NOT NULL DEFAULT 0,
+  fecha_hora DATETIME,
+  fecha_rendicion DATETIME,
+  respuesta VARCHAR(255) NOT NULL DEFAULT '',
+  cbu VARCHAR(30) NOT NULL DEFAULT '',
+  nro_tarjeta VARCHAR(30) NOT NULL DEFAULT '',
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  adicionales TEXT
+);

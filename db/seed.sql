@@ -5,8 +5,11 @@
 INSERT INTO empresa (id, razonsocial, cuit, marca, condicion_iva) VALUES
   (1, 'MUTUAL EJEMPLO', '30-71234567-8', 'EJEMPLO', 'EXENTO');
 
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (1, 'MUTUAL EJEMPLO', 'CASA CENTRAL', '', '30712345678');
+
 INSERT INTO sucursal (id, nombre, nro, entidad_id, empresa_id) VALUES
-  (1, 'CASA CENTRAL', 1, NULL, 1);
+  (1, 'CASA CENTRAL', 1, 1, 1);
 
 INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido, activo, superusuario) VALUES
   (1, NULL, 'admin', 'Ana', 'Administradora', 1, 0);
@@ -73,6 +76,95 @@ INSERT INTO permiso (nombre, descripcion, grupo) VALUES
   ('FrmNotaCD', '', 'FORMULARIOS'),
   ('FrmPago', '', 'FORMULARIOS'),
   ('FrmServicios', '', 'FORMULARIOS'),
-  ('FrmCobranzas', '', 'FORMULARIOS');
+  ('FrmCobranzas', '', 'FORMULARIOS'),
+  ('FrmProcesoEcom', '', 'FORMULARIOS');
 
 INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso;
+
+INSERT INTO moneda (id, nombre, simbolo) VALUES (1, 'PESOS', '$');
+
+-- The chart of accounts: an account's id is its code. The agreements' current accounts hang
+-- from 11410000; the 112... accounts are the banks where the settlements are credited.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
+  (11410000, '11410000', 'CUENTAS CORRIENTES CONVENIOS', 0, 0),
+  (11410001, '11410001', 'CONVENIO BCO CORRIENTES DEBITO AUTOMATICO', 11410000, 11410001),
+  (11410002, '11410002', 'CONVENIO BCO CORRIENTES DEBITO DIRECTO', 11410000, 11410002),
+  (11410003, '11410003', 'CONVENIO NUEVO BANCO DEL CHACO', 11410000, 11410003),
+  (11410014, '11410014', 'CONVENIO SRL CHACO', 11410000, 11410014),
+  (11410015, '11410015', 'CONVENIO BCO NACION DEBITO DIRECTO', 11410000, 11410015),
+  (11410016, '11410016', 'CONVENIO BCO NACION DEBITO INTELIGENTE', 11410000, 11410016),
+  (11410020, '11410020', 'CONVENIO BCO PATAGONIA', 11410000, 11410020),
+  (11410025, '11410025', 'CONVENIO BCO RIO DEBITO DIRECTO', 11410000, 11410025),
+  (11410028, '11410028', 'CONVENIO BCO MACRO', 11410000, 11410028),
+  (11410029, '11410029', 'CONVENIO NARANJA DEBITO', 11410000, 11410029),
+  (11410036, '11410036', 'CONVENIO BCO SUPERVIELLE', 11410000, 11410036),
+  (11410037, '11410037', 'CONVENIO BCO ENTRE RIOS', 11410000, 11410037),
+  (11410040, '11410040', 'CONVENIO TARJETA TUYA NBCH', 11410000, 11410040),
+  (11410041, '11410041', 'CONVENIO COMPANIA FINANCIERA', 11410000, 11410041),
+  (11410042, '11410042', 'CONVENIO BANCO COLUMBIA', 11410000, 11410042),
+  (11410043, '11410043', 'CONVENIO TARJETA CABAL', 11410000, 11410043),
+  (11210001, '11210001', 'NUEVO BANCO DEL CHACO', 0, 0),
+  (11210002, '11210002', 'BANCO DE CORRIENTES', 0, 0),
+  (11210003, '11210003', 'BANCO NACION', 0, 0),
+  (11210020, '11210020', 'BANCO PATAGONIA', 0, 0),
+  (11210025, '11210025', 'BANCO RIO', 0, 0),
+  (11210028, '11210028', 'BANCO MACRO', 0, 0),
+  (11210029, '11210029', 'NARANJA', 0, 0),
+  (11210030, '11210030', 'COMPANIA FINANCIERA', 0, 0),
+  (11210031, '11210031', 'BANCO COLUMBIA', 0, 0),
+  (11210032, '11210032', 'TARJETA TUYA NBCH', 0, 0),
+  (11210033, '11210033', 'TARJETA CABAL', 0, 0),
+  (11210037, '11210037', 'BANCO ENTRE RIOS', 0, 0),
+  (11430201, '11430201', 'DESCUENTOS DE HABERES ECOM', 0, 0);
+
+-- An agreement's payment method has the id of its current account: the settlements compare
+-- the two.
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, proceso_subgrupo_id) VALUES
+  (1, 'EFECTIVO', 'EFECTIVO', 0, 0),
+  (11410001, 'BCO CORRIENTES DEBITO AUTOMATICO', 'CTA CTE', 11410001, 0),
+  (11410002, 'BCO CORRIENTES DEBITO DIRECTO', 'CTA CTE', 11410002, 0),
+  (11410003, 'NBCH', 'CTA CTE', 11410003, 0),
+  (11410014, 'SRL CHACO', 'CTA CTE', 11410014, 0),
+  (11410015, 'BCO NACION DEBITO DIRECTO', 'CTA CTE', 11410015, 0),
+  (11410016, 'BCO NACION DEBITO INTELIGENTE', 'CTA CTE', 11410016, 0),
+  (11410020, 'BCO PATAGONIA', 'CTA CTE', 11410020, 1),
+  (11410025, 'BCO RIO DEBITO DIRECTO', 'CTA CTE', 11410025, 0),
+  (11410028, 'MACRO', 'CTA CTE', 11410028, 0),
+  (11410029, 'NARANJA DEBITO', 'CTA CTE', 11410029, 0),
+  (11410036, 'BCO SUPERVIELLE', 'CTA CTE', 11410036, 0),
+  (11410037, 'BCO ENTRE RIOS', 'CTA CTE', 11410037, 0),
+  (11410040, 'TARJETA TUYA NBCH', 'CTA CTE', 11410040, 0),
+  (11410041, 'COMPANIA FINANCIERA', 'CTA CTE', 11410041, 0),
+  (11410042, 'BANCO COLUMBIA', 'CTA CTE', 11410042, 0),
+  (11410043, 'TARJETA CABAL', 'CTA CTE', 11410043, 0);
+
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('NUMERO_COMERCIO_TARJETA_CREDITO_NBCH', '0001234567', 'NUMERO DE COMERCIO DE LA TARJETA DE CREDITO TUYA DEL NBCH');
+
+-- Members who owe instalments: each bought on an agreement, in three monthly instalments.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (2, 'PEREZ', 'JUAN', '20111222', '20201112223'),
+  (3, 'GOMEZ', 'MARIA', '27333444', '27273334441'),
+  (4, 'LOPEZ', 'CARLOS', '23555666', '20235556669'),
+  (5, 'DIAZ', 'ANA', '30777888', '27307778885');
+INSERT INTO cliente (entidad_id) VALUES (2), (3), (4), (5);
+INSERT INTO entidad_cuenta (entidad_id, cbu, tipo) VALUES
+  (2, '3110001811000001234567', 'CA'),
+  (3, '3110001811000007654321', 'CA'),
+  (4, '0720001788000012345678', 'CA'),
+  (5, '3890001788000098765432', 'CA');
+INSERT INTO telefono (entidad_id, cod_area, numero) VALUES (2, '362', '4400001'), (3, '362', '4400002');
+
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id) VALUES
+  (1, '0001-00000001', 'B', '2026-10-01', 2, 1, 1),
+  (2, '0001-00000002', 'B', '2026-10-01', 3, 1, 1),
+  (3, '0001-00000003', 'B', '2026-10-01', 4, 1, 1),
+  (4, '0001-00000004', 'B', '2026-10-01', 5, 1, 1);
+INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES
+  (1, 11410003, 3000), (2, 11410040, 3000), (3, 11410041, 3000), (4, 11410042, 3000);
+
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (1, 'FACTURACION VENTA', '', 'Ventas de ejemplo', '2026-10-01 10:00:00', 1, 1);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
+SELECT 1, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
+FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;

@@ -1,4 +1,4 @@
-Imports base.modEntities
+Imports modEntities
 Class ArchivoRespTarjetaCabal
     Property IdentificacionSocio As String = ""
     Property NroTarjeta As String = ""

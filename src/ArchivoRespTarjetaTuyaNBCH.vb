@@ -1,4 +1,4 @@
-Imports base.modEntities
+Imports modEntities
 
 ''' <summary>
 ''' Raw response fields are kept as text; only Importe is numeric.

@@ -104,7 +104,7 @@ Partial Class ClsRendiciones
                         dni = linea.Substring(21, 11).Trim()
                         ' A line's id may hold either a CUIT/CUIL or a DNI, so both fields are
                         ' compared.
-                        Dim EntidadCliente = entidades.Find(Function(x) x.cui_nro = dni OrElse x.dni = dni)
+                        Dim EntidadCliente = entidades.Find(Function(x) x.cuil = dni OrElse x.nro_documento = dni)
                         .Entidad = EntidadCliente
 
                         If IsNothing(.Entidad) OrElse .Entidad.id = 0 Then

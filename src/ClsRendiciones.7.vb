@@ -365,7 +365,7 @@ Partial Friend Class ClsRendiciones : Inherits ClsMain
                     .FacturaId = facturaId
 
                     ' La referencia informada por el banco no corresponde a una factura del sistema
-                    If Not lstFacturas.Exists(Function(i) i.factura_id = facturaId) Then
+                    If Not lstFacturas.Exists(Function(i) i.id = facturaId) Then
                         .ErrorEntidad = "SI"
                         .Confirmado = "NO"
                         .CodigoConfirmacion = "R999"
@@ -375,7 +375,7 @@ Partial Friend Class ClsRendiciones : Inherits ClsMain
                         lstArchivoRespBco.Add(nRendicion)
                         Continue For
                     End If
-                    .Factura = lstFacturas.Find(Function(i) i.factura_id = facturaId)
+                    .Factura = lstFacturas.Find(Function(i) i.id = facturaId)
                     .Entidad.FillByEntidad(.Factura.entidad_id, ClsVariablesSesion.Instancia.getConn)
 
                     ' Cuenta del convenio, tomada de la forma de pago registrada para la factura

@@ -22,7 +22,7 @@ Partial Friend Class ClsRendiciones
                 Dim lstArchPorRendic = (From l In lstArchivoRespBco Order By (l.FechaRendicion) Select l.FechaRendicion Distinct).ToList
                 For Each fechaRendic In lstArchPorRendic
                     Dim lstListado = New List(Of ArchivoRespBco)
-                    lstListado = lstArchivoRespBco.Where(Function(l) l.FechaRendicion = fechaRendic).ToList
+                    lstListado = lstArchivoRespBco.Where(Function(l) l.FechaRendicion = fechaRendic AndAlso l.CuentaConvenio = strCuentaConvenio).ToList
                     If lstListado.Count <> 0 Then
                         'Inserto los proceso
                         Dim Proc As New proceso("LIQUIDACION BANCARIA", "", Nothing, "")

@@ -18,6 +18,9 @@ Partial Class FrmPrincipal
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.msMenu = New System.Windows.Forms.MenuStrip()
+        Me.mnuCobranzas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRendiciones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProcesoEcom = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -25,10 +28,27 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
         Me.msMenu.TabIndex = 0
+        '
+        'mnuCobranzas
+        '
+        Me.mnuCobranzas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRendiciones, Me.mnuProcesoEcom})
+        Me.mnuCobranzas.Name = "mnuCobranzas"
+        Me.mnuCobranzas.Text = "&Cobranzas"
+        '
+        'mnuRendiciones
+        '
+        Me.mnuRendiciones.Name = "mnuRendiciones"
+        Me.mnuRendiciones.Text = "&Rendiciones bancarias"
+        '
+        'mnuProcesoEcom
+        '
+        Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
+        Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
         '
         'ssEstado
         '
@@ -63,6 +83,9 @@ Partial Class FrmPrincipal
     End Sub
 
     Friend WithEvents msMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

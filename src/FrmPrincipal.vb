@@ -14,6 +14,14 @@ Public Class FrmPrincipal
         End With
     End Sub
 
+    Private Sub mnuRendiciones_Click(sender As Object, e As EventArgs) Handles mnuRendiciones.Click
+        Abrir(New FrmRendiciones)
+    End Sub
+
+    Private Sub mnuProcesoEcom_Click(sender As Object, e As EventArgs) Handles mnuProcesoEcom.Click
+        Abrir(New FrmProcesoEcom)
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

@@ -1,4 +1,4 @@
-Imports base.modEntities
+Imports modEntities
 
 ''' <summary>
 ''' Generador de archivos de cobro masivo para Banco Patagonia.

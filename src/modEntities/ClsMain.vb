@@ -33,6 +33,13 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ''' <summary>El texto como entero; 0 si no es un numero.</summary>
+        Public Shared Function toInt(valor As Object) As Integer
+            Dim n As Integer
+            Integer.TryParse(CStr(valor), n)
+            Return n
+        End Function
+
     End Class
 
 End Namespace

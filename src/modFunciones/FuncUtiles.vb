@@ -17,15 +17,20 @@ Namespace Global.modFunciones
             Return Left(cadena.PadRight(largo, c), largo)
         End Function
 
-        ''' <summary>Arma una ventana con la barra y la etiqueta dadas; quien llama la muestra y avanza.</summary>
+        ''' <summary>
+        ''' Arma una ventana con la barra (en cero) y la etiqueta dadas; quien llama la muestra y
+        ''' avanza. Al cerrarse la ventana las suelta, asi se pueden usar en otra.
+        ''' </summary>
         Public Function FormularioProgreso(barra As ProgressBar, etiqueta As Label) As Form
             Dim frm As New Form With {.Text = "Procesando...", .FormBorderStyle = FormBorderStyle.FixedToolWindow, .ControlBox = False,
                                       .StartPosition = FormStartPosition.CenterScreen, .Size = New Size(420, 110), .TopMost = True}
             etiqueta.Dock = DockStyle.Top
             etiqueta.Height = 30
             barra.Dock = DockStyle.Top
+            barra.Value = barra.Minimum
             frm.Controls.Add(barra)
             frm.Controls.Add(etiqueta)
+            AddHandler frm.FormClosing, Sub() frm.Controls.Clear()
             Return frm
         End Function
 
@@ -39,6 +44,62 @@ Namespace Global.modFunciones
 
         Public Sub CerrarBarraDeProgreso(frm As Form)
             If frm IsNot Nothing AndAlso Not frm.IsDisposed Then frm.Close()
+        End Sub
+
+        ''' <summary>
+        ''' Exporta las columnas visibles de la grilla a un libro de Excel en el Escritorio,
+        ''' nombrado por la grilla y la hora; devuelve True al guardarlo.
+        ''' </summary>
+        Public Function DataGridView2Excel(dgv As DataGridView) As Boolean
+            Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
+            Using pkg As New OfficeOpenXml.ExcelPackage
+                Dim hoja = pkg.Workbook.Worksheets.Add("Hoja1")
+                For i = 0 To cols.Count - 1
+                    hoja.Cells(1, i + 1).Value = cols(i).HeaderText
+                    hoja.Cells(1, i + 1).Style.Font.Bold = True
+                Next
+                For r = 0 To dgv.Rows.Count - 1
+                    For i = 0 To cols.Count - 1
+                        Dim valor = dgv.Rows(r).Cells(cols(i).Index).Value
+                        hoja.Cells(r + 2, i + 1).Value = If(TypeOf valor Is String OrElse TypeOf valor Is Date OrElse IsNumeric(valor), valor, dgv.Rows(r).Cells(cols(i).Index).FormattedValue)
+                    Next
+                Next
+                pkg.SaveAs(New IO.FileInfo(IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop,
+                                                           dgv.Name & "_" & Date.Now.ToString("yyyyMMdd_HHmmss") & ".xlsx")))
+            End Using
+            Return True
+        End Function
+
+        ''' <summary>Exporta las columnas visibles de la grilla a nombreArchivo.csv en el Escritorio (separado por ";").</summary>
+        Public Function ExportDataGridViewToCSV(dgv As DataGridView, nombreArchivo As String) As Boolean
+            Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
+            Dim campo = Function(t As String) """" & If(t, "").Replace("""", """""") & """"
+            Dim sb As New Text.StringBuilder
+            sb.AppendLine(String.Join(";", cols.Select(Function(c) campo(c.HeaderText))))
+            For Each fila As DataGridViewRow In dgv.Rows
+                sb.AppendLine(String.Join(";", cols.Select(Function(c) campo(CStr(fila.Cells(c.Index).FormattedValue)))))
+            Next
+            IO.File.WriteAllText(IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop, nombreArchivo & ".csv"), sb.ToString, Text.Encoding.UTF8)
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Escribe el texto en la ruta con ese nombre y extension, agregando al final o
+        ''' reemplazando; con mostrarDialogo pide antes la ruta (filtro del dialogo), con abrir lo
+        ''' abre al terminar y con un mensaje lo avisa.
+        ''' </summary>
+        Public Sub CrearArchivoTxt(mostrarDialogo As Boolean, filtro As String, ruta As String, texto As String, nombreArchivo As String, extension As String,
+                                   codificacion As Text.Encoding, abrir As Boolean, agregar As Boolean, mensaje As String)
+            Dim archivo = IO.Path.Combine(ruta, If(nombreArchivo.EndsWith(extension), nombreArchivo, nombreArchivo & extension))
+            If mostrarDialogo Then
+                Using dlg As New SaveFileDialog With {.Filter = If(filtro = "", "Texto|*" & extension, filtro), .InitialDirectory = ruta, .FileName = IO.Path.GetFileName(archivo)}
+                    If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
+                    archivo = dlg.FileName
+                End Using
+            End If
+            Global.base.My.Computer.FileSystem.WriteAllText(archivo, texto, agregar, If(codificacion, Text.Encoding.Default))
+            If abrir Then Process.Start(archivo)
+            If mensaje <> "" Then MessageBox.Show(mensaje)
         End Sub
 
     End Module

@@ -1,0 +1,50 @@
+Namespace Global.modEntities
+
+    ''' <summary>Parametros de configuracion con nombre propio, leidos de la tabla parametro.</summary>
+    Public Class cfg_Configuracion
+
+        Public Shared ReadOnly Property Param_NUMERO_COMERCIO_TARJETA_CREDITO_NBCH As String
+            Get
+                Return parametro.GetValor("NUMERO_COMERCIO_TARJETA_CREDITO_NBCH", "0000000000", "NUMERO DE COMERCIO DE LA TARJETA DE CREDITO TUYA DEL NBCH")
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CTA_CREDITO_TARJETA_TUYA_NBCH As Integer
+            Get
+                Return CInt(parametro.GetValor("CTA_CREDITO_TARJETA_TUYA_NBCH", "11210032", "CUENTA CREDITO DONDE SE DEPOSITAN LAS RENDICIONES DE LA TARJETA TUYA DEL NBCH"))
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CTA_CREDITO_CABAL As Integer
+            Get
+                Return CInt(parametro.GetValor("CTA_CREDITO_CABAL", "11210033", "CUENTA CREDITO DONDE SE DEPOSITAN LAS RENDICIONES DE CABAL"))
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_NRO_COMERCIO_CONVENIO As String
+            Get
+                Return parametro.GetValor("NRO_COMERCIO_CONVENIO", "0000000", "NUMERO DE COMERCIO DEL CONVENIO CABAL")
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CODIGO_SERVICIO_DD_NBCH As String
+            Get
+                Return parametro.GetValor("CODIGO_SERVICIO_DD_NBCH", "0000", "CODIGO DE SERVICIO DEL DEBITO DIRECTO DEL NBCH")
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CTA_CREDITO_COMPANIA_FINANCIERA As Integer
+            Get
+                Return CInt(parametro.GetValor("CTA_CREDITO_COMPANIA_FINANCIERA", "11210030", "CUENTA CREDITO DONDE SE DEPOSITAN LAS RENDICIONES DE LA COMPANIA FINANCIERA"))
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CTA_CREDITO_BANCO_COLUMBIA As Integer
+            Get
+                Return CInt(parametro.GetValor("CTA_CREDITO_BANCO_COLUMBIA", "11210031", "CUENTA CREDITO DONDE SE DEPOSITAN LAS RENDICIONES DEL BANCO COLUMBIA"))
+            End Get
+        End Property
+
+    End Class
+
+End Namespace

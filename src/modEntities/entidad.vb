@@ -1,0 +1,87 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>Una persona o empresa: cliente, proveedor, usuario o sucursal.</summary>
+    Public Class entidad
+        Public Property id As Integer
+        Public Property apellido As String = ""
+        Public Property nombre As String = ""
+        Public Property tipo_documento As String = ""
+        Public Property nro_documento As String = ""
+        Public Property cuil As String = ""
+        Public Property domicilio As String = ""
+        Public Property baja As Boolean
+
+        Public ReadOnly Property AyN As String
+            Get
+                Return apellido & ", " & nombre
+            End Get
+        End Property
+
+        Private _lstEntidadCuenta As List(Of entidad_cuenta)
+        ''' <summary>Las cuentas bancarias de la entidad, leidas al primer uso.</summary>
+        Public ReadOnly Property lstEntidadCuenta As List(Of entidad_cuenta)
+            Get
+                If _lstEntidadCuenta Is Nothing Then
+                    _lstEntidadCuenta = ClsDatos.Lista(Of entidad_cuenta)("SELECT * FROM entidad_cuenta WHERE entidad_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lstEntidadCuenta
+            End Get
+        End Property
+
+        ''' <summary>Los telefonos de la entidad en una linea.</summary>
+        Public ReadOnly Property v_telefonosLinea As String
+            Get
+                Return CStr(ClsDatos.Escalar("SELECT IFNULL(GROUP_CONCAT(CONCAT_WS('-', cod_area, numero) SEPARATOR ' / '), '') FROM telefono WHERE entidad_id = @p0",
+                                             ClsVariablesSesion.Instancia.getConn, id))
+            End Get
+        End Property
+
+        Public Sub FillByEntidad(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM entidad WHERE id = @p0", conn, id)
+        End Sub
+
+        ''' <summary>
+        ''' Busca por apellido, nombre, documento y CUIL (los vacios no filtran); tipo "TODOS" o
+        ''' "CLIENTE"; las dadas de baja solo con incluirBajas.
+        ''' </summary>
+        Public Shared Function FillListByFilter(conn As MySqlConnection, apellido As String, nombre As String, nro_documento As String, cuil As String,
+                                                tipo As String, incluirBajas As Boolean, localidad As String) As List(Of entidad)
+            Dim sql = "SELECT e.* FROM entidad e WHERE (@p0 = '' OR e.apellido LIKE CONCAT(@p0, '%')) AND (@p1 = '' OR e.nombre LIKE CONCAT(@p1, '%'))" &
+                      " AND (@p2 = '' OR e.nro_documento = @p2) AND (@p3 = '' OR e.cuil = @p3) AND (@p4 OR NOT e.baja)" &
+                      " AND (@p5 <> 'CLIENTE' OR EXISTS (SELECT 1 FROM cliente c WHERE c.entidad_id = e.id)) ORDER BY e.apellido, e.nombre"
+            Return ClsDatos.Lista(Of entidad)(sql, conn, If(apellido, ""), If(nombre, ""), If(nro_documento, "").Trim, If(cuil, "").Trim, incluirBajas, If(tipo, "TODOS"))
+        End Function
+
+        ''' <summary>Las entidades con una cuenta de ese CBU.</summary>
+        Public Shared Function FillListByCBU(cbu As String, conn As MySqlConnection, incluirBajas As Boolean) As List(Of entidad)
+            Return ClsDatos.Lista(Of entidad)("SELECT DISTINCT e.* FROM entidad e JOIN entidad_cuenta ec ON ec.entidad_id = e.id WHERE ec.cbu = @p0 AND (@p1 OR NOT e.baja)",
+                                              conn, cbu.Trim, incluirBajas)
+        End Function
+
+        ''' <summary>Por las partes del CBU: banco (3), sucursal (4) y cuenta (13).</summary>
+        Public Shared Function FillListByCBUSeparado(banco As String, sucursal As String, cuenta As String) As List(Of entidad)
+            Return ClsDatos.Lista(Of entidad)("SELECT DISTINCT e.* FROM entidad e JOIN entidad_cuenta ec ON ec.entidad_id = e.id " &
+                                              "WHERE SUBSTRING(ec.cbu, 1, 3) = @p0 AND SUBSTRING(ec.cbu, 4, 4) = @p1 AND SUBSTRING(ec.cbu, 9, 13) = @p2",
+                                              ClsVariablesSesion.Instancia.getConn, banco, sucursal, cuenta)
+        End Function
+
+        ''' <summary>La entidad con ese CUIL o documento; una vacia si no hay.</summary>
+        Public Shared Function FillByCUIDNI(nro As String, incluirBajas As Boolean) As entidad
+            Dim ent As New entidad
+            ClsDatos.Llenar(ent, "SELECT * FROM entidad WHERE (cuil = @p0 OR nro_documento = @p0) AND (@p1 OR NOT baja) ORDER BY id", ClsVariablesSesion.Instancia.getConn, nro.Trim, incluirBajas)
+            Return ent
+        End Function
+
+        Public Shared Function FillByLstCuilOrDni(nros As List(Of String), incluirBajas As Boolean) As List(Of entidad)
+            If nros.Count = 0 Then Return New List(Of entidad)
+            Dim marcas = String.Join(", ", nros.Select(Function(n, i) "@p" & (i + 1)))
+            Dim valores As New List(Of Object) From {incluirBajas}
+            valores.AddRange(nros)
+            Return ClsDatos.Lista(Of entidad)("SELECT * FROM entidad WHERE (cuil IN (" & marcas & ") OR nro_documento IN (" & marcas & ")) AND (@p0 OR NOT baja)",
+                                              ClsVariablesSesion.Instancia.getConn, valores.ToArray)
+        End Function
+    End Class
+
+End Namespace

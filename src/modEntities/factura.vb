@@ -1,0 +1,88 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>Un comprobante de venta (factura, nota de credito, prefactura) de una entidad.</summary>
+    Public Class factura
+        Public Property id As Integer
+        Public Property nro_factura As String = ""
+        Public Property tipo As String = ""
+        Public Property tipo_factura As String = ""
+        Public Property fecha As Date
+        Public Property entidad_id As Integer
+        Public Property usuario_id As Integer
+        Public Property sucursal_id As Integer
+        Public Property pto_vta_id As Integer
+        Public Property conciliado As Boolean
+        Public Property anulado As Boolean
+
+        Private _Entidad As entidad
+        Public Property Entidad As entidad
+            Get
+                If _Entidad Is Nothing Then
+                    _Entidad = New entidad
+                    _Entidad.FillByEntidad(entidad_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Entidad
+            End Get
+            Set(value As entidad)
+                _Entidad = value
+            End Set
+        End Property
+
+        Private _lst_Pago As List(Of pago)
+        Public Property lst_Pago As List(Of pago)
+            Get
+                If _lst_Pago Is Nothing Then
+                    _lst_Pago = ClsDatos.Lista(Of pago)("SELECT * FROM pago WHERE factura_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_Pago
+            End Get
+            Set(value As List(Of pago))
+                _lst_Pago = value
+            End Set
+        End Property
+
+        ''' <summary>El vendedor: el usuario que registro el comprobante.</summary>
+        Public ReadOnly Property UsuarioNombre As String
+            Get
+                Dim u As New usuario
+                u.FillByusuario(usuario_id, ClsVariablesSesion.Instancia.getConn)
+                Return u.ApeyNom
+            End Get
+        End Property
+
+        Public Sub FillByfactura(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM factura WHERE id = @p0", conn, id)
+        End Sub
+
+        Public Shared Function FillListByIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of factura)
+            If ids Is Nothing OrElse ids.Count = 0 Then Return New List(Of factura)
+            Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
+                                              conn, ids.Select(Function(x) CObj(x)).ToArray)
+        End Function
+
+        ''' <summary>
+        ''' Comprobantes por numero (exacto o que contiene), fechas (MinValue o Nothing no filtran),
+        ''' entidad, tipo de entidad ("CLIENTE"), usuario, y conciliado ("AMBOS" no filtra; si no,
+        ''' el indicado). Los demas filtros de la firma no se usan aqui.
+        ''' </summary>
+        Public Shared Function FillListByParameters(conn As MySqlConnection, Optional nro_factura As String = "", Optional desde As Date = Nothing, Optional hasta As Date = Nothing,
+                                                    Optional entidad_id As Integer = 0, Optional conciliado As Boolean = False, Optional tipoEntidad As String = "",
+                                                    Optional usuario_id As Integer = 0, Optional conciliacion As String = "", Optional nroExacto As Boolean = False,
+                                                    Optional pventa_id As Integer = 0, Optional p12 As Object = Nothing, Optional p13 As Object = Nothing,
+                                                    Optional p14 As Object = Nothing, Optional p15 As Object = Nothing, Optional p16 As Object = Nothing,
+                                                    Optional p17 As Object = Nothing, Optional p18 As Object = Nothing, Optional p19 As Object = Nothing,
+                                                    Optional p20 As Object = Nothing, Optional p21 As Object = Nothing, Optional p22 As Object = Nothing,
+                                                    Optional p23 As Object = Nothing, Optional p24 As Object = Nothing, Optional p25 As Object = Nothing,
+                                                    Optional p26 As Object = Nothing, Optional p27 As Object = Nothing, Optional p28 As Object = Nothing) As List(Of factura)
+            Dim sql = "SELECT f.* FROM factura f WHERE (@p0 = '' OR (@p1 AND f.nro_factura = @p0) OR (NOT @p1 AND f.nro_factura LIKE CONCAT('%', @p0, '%')))" &
+                      " AND (@p2 IS NULL OR f.fecha >= @p2) AND (@p3 IS NULL OR f.fecha <= @p3) AND (@p4 = 0 OR f.entidad_id = @p4)" &
+                      " AND (@p5 <> 'CLIENTE' OR EXISTS (SELECT 1 FROM cliente c WHERE c.entidad_id = f.entidad_id))" &
+                      " AND (@p6 = 0 OR f.usuario_id = @p6) AND (@p7 = 'AMBOS' OR f.conciliado = @p8) AND (@p9 = 0 OR f.pto_vta_id = @p9) ORDER BY f.fecha, f.id"
+            Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
+                                              entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
+        End Function
+    End Class
+
+End Namespace

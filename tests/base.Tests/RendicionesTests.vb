@@ -1,0 +1,70 @@
+Imports modEntities
+
+Public Class RendicionesTests
+
+    Private Shared ReadOnly Vencimiento As New Date(2026, 12, 10)
+
+    Public Sub New()
+        BD.Iniciar()
+    End Sub
+
+    ''' <summary>A folder with a NBCH text file, a TUYA card file, a spreadsheet and a CSV.</summary>
+    Private Shared Function CarpetaConRespuestas(nombre As String) As String
+        Dim ruta = Rendicion.Carpeta(nombre)
+        File.WriteAllLines(Path.Combine(ruta, "nbch.txt"), {LineaNbch("20111222", 150000, Vencimiento, "P"), LineaNbch("99999999", 10000, Vencimiento, "P")})
+        File.WriteAllLines(Path.Combine(ruta, "D1234567.20261210"), {LineaTuya(2, 1000, "00"), LineaTuya(9999, 1000, "00")})
+        ExcelCompaniaFinanciera(Path.Combine(ruta, "compania_financiera.xlsx"), {3, 1000, "SI", "DEBITADO"})
+        CsvColumbia(Path.Combine(ruta, "columbia.csv"), "4;A1;3890001788000098765432;COBRADO;R00;1000;1000")
+        Return ruta
+    End Function
+
+    Private Shared Function Filas(frm As FrmRendiciones) As List(Of ArchivoRespBco)
+        Return frm.dgvConvenio.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, ArchivoRespBco)).ToList
+    End Function
+
+    <Fact>
+    Public Sub SeleccionarArchivoLeeCadaFormatoDeLaCarpeta()
+        CarpetaConRespuestas("rend_lectura")
+        Using frm As New FrmRendiciones, dlg As New Dialogos("rend_lectura")
+            frm.Show()
+            frm.btnSeleArchivo.PerformClick()
+            Dim lst = Filas(frm)
+            Assert.Equal(5, lst.Count)
+            Dim nbch = lst.Single(Function(x) x.vNDoc = "20111222")
+            Assert.Equal(1500D, nbch.Importe)
+            Assert.Equal("SI", nbch.Confirmado)
+            Assert.Equal("11410003", nbch.CuentaConvenio)
+            Assert.Equal({"DIAZ, ANA", "GOMEZ, MARIA", "LOPEZ, CARLOS"}, lst.Where(Function(x) x.Confirmado = "SI" AndAlso x IsNot nbch).Select(Function(x) x.vAyN).OrderBy(Function(x) x))
+            ' The TUYA line whose invoice is unknown stays, not confirmed, by the code's own check.
+            Dim desconocida = lst.Single(Function(x) x.FacturaId = "9999")
+            Assert.Equal("NO", desconocida.Confirmado)
+            Assert.Equal(String.Format("Total Rendiciones: {0:c}", 4500D), frm.lblTotalConfir.Text)
+            Assert.Equal("Cantidad de Confirmados: 4", frm.LblCantConfir.Text)
+            Assert.Equal("No Confirmados: 1 Cliente", frm.lblError.Text)
+            Assert.True(frm.btnConfirmar.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConfirmarAsientaLaLiquidacionYRenombraLosArchivos()
+        Dim ruta = CarpetaConRespuestas("rend_confirmar")
+        Dim procesosAntes = CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'"))
+        ' The folder, the TUYA errors notice, then: sure? yes; done; export now? no.
+        Using frm As New FrmRendiciones, dlg As New Dialogos("rend_confirmar", DialogResult.OK, DialogResult.Yes, DialogResult.OK, DialogResult.No)
+            frm.Show()
+            frm.btnSeleArchivo.PerformClick()
+            frm.btnConfirmar.PerformClick()
+            Assert.False(frm.btnConfirmar.Enabled)
+            Assert.Equal(String.Format("Total Rendiciones: {0:c}", 4500D), frm.lblTotalCobrados.Text)
+        End Using
+        ' One settlement for each agreement account and date.
+        Assert.Equal(procesosAntes + 4, CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'")))
+        ' 1500 pays the first instalment and half the second.
+        Assert.Equal("1:1000.00,2:500.00", BD.Escalar("SELECT GROUP_CONCAT(cuota, ':', haber ORDER BY cuota) FROM libro_diario WHERE entidad_id = 2 AND haber > 0 AND cuenta_id = 11410003"))
+        Assert.Equal(1500D, CDec(BD.Escalar("SELECT SUM(debe) FROM libro_diario WHERE cuenta_id = 11210001")))
+        Assert.Equal(4, CInt(BD.Escalar("SELECT COUNT(*) FROM rendicion_proceso WHERE importe > 0")))
+        Assert.Equal(0D, CDec(BD.Escalar("SELECT SUM(l.debe - l.haber) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id WHERE p.operacion = 'LIQUIDACION BANCARIA'")))
+        Assert.All(Directory.GetFiles(ruta), Sub(f) Assert.Contains("_procesado", f))
+    End Sub
+
+End Class
