@@ -13,8 +13,9 @@ Namespace Global.modEntities
         Public Sub New()
         End Sub
 
-        Public Sub New(lista As IEnumerable(Of T))
-            MyBase.New(lista.ToList)
+        ''' <summary>Sobre la lista dada, sin copiarla.</summary>
+        Public Sub New(lista As List(Of T))
+            MyBase.New(lista)
         End Sub
 
         Protected Overrides ReadOnly Property SupportsSortingCore As Boolean

@@ -48,7 +48,7 @@ Namespace Global.modFunciones
 
         ''' <summary>
         ''' Exporta las columnas visibles de la grilla a un libro de Excel en el Escritorio,
-        ''' nombrado por la grilla y la hora; devuelve True al guardarlo.
+        ''' nombrado por la grilla y la hora (con un numero si ya existe); devuelve True al guardarlo.
         ''' </summary>
         Public Function DataGridView2Excel(dgv As DataGridView) As Boolean
             Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
@@ -64,8 +64,12 @@ Namespace Global.modFunciones
                         hoja.Cells(r + 2, i + 1).Value = If(TypeOf valor Is String OrElse TypeOf valor Is Date OrElse IsNumeric(valor), valor, dgv.Rows(r).Cells(cols(i).Index).FormattedValue)
                     Next
                 Next
-                pkg.SaveAs(New IO.FileInfo(IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop,
-                                                           dgv.Name & "_" & Date.Now.ToString("yyyyMMdd_HHmmss") & ".xlsx")))
+                Dim nombre = IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop, dgv.Name & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"))
+                Dim n = 1
+                While IO.File.Exists(nombre & If(n = 1, "", "_" & n) & ".xlsx")
+                    n += 1
+                End While
+                pkg.SaveAs(New IO.FileInfo(nombre & If(n = 1, "", "_" & n) & ".xlsx"))
             End Using
             Return True
         End Function

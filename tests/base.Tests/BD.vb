@@ -35,4 +35,20 @@ Public Module BD
         End Using
     End Function
 
+    ''' <summary>
+    ''' A new member who bought on the agreement account (invoice "0009-dni", paid with the
+    ''' agreement's payment method): n monthly instalments of importe from 2026-10-10.
+    ''' </summary>
+    Public Function ClienteConCuotas(dni As String, cuenta As Integer, cuotas As Integer, importe As Decimal) As Integer
+        Dim id = CInt(Escalar("INSERT INTO entidad (apellido, nombre, nro_documento) VALUES ('SOCIO', @p0, @p0); SELECT LAST_INSERT_ID()", dni))
+        Escalar("INSERT INTO cliente (entidad_id) VALUES (@p0)", id)
+        Dim factura = Escalar("INSERT INTO factura (nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id) VALUES (@p0, 'B', '2026-10-01', @p1, 1, 1); SELECT LAST_INSERT_ID()", "0009-" & dni, id)
+        Escalar("INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES (@p0, @p1, @p2)", factura, cuenta, cuotas * importe)
+        For c = 1 To cuotas
+            Escalar("INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id) " &
+                    "VALUES (1, @p0, @p1, @p2, @p3, @p4, @p5, @p6, 1, @p1)", id, cuenta, importe, "0009-" & dni, c, cuotas, New Date(2026, 10, 10).AddMonths(c - 1))
+        Next
+        Return id
+    End Function
+
 End Module

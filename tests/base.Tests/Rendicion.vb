@@ -48,4 +48,9 @@ Public Module Rendicion
         File.WriteAllLines(ruta, {"ID OPERACION;ID SECUNDARIO;CBU;RESULTADO;CODIGO RESULTADO;ENVIADO;IMPORTE COBRADO"}.Concat(filas))
     End Sub
 
+    ''' <summary>A Macro reversal line: CUIL or DNI, invoice id, date, and the amount in cents.</summary>
+    Public Function LineaReversionMacro(cuil As String, facturaId As Integer, fecha As Date, centavos As Long) As String
+        Return New String(" "c, 44) & cuil.PadRight(22) & facturaId.ToString.PadRight(15) & New String(" "c, 6) & fecha.ToString("yyyyMMdd") & "   " & centavos.ToString.PadLeft(13, "0"c)
+    End Function
+
 End Module

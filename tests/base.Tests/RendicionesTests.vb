@@ -49,6 +49,8 @@ Public Class RendicionesTests
     Public Sub ConfirmarAsientaLaLiquidacionYRenombraLosArchivos()
         Dim ruta = CarpetaConRespuestas("rend_confirmar")
         Dim procesosAntes = CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'"))
+        Dim rendicionesAntes = CInt(BD.Escalar("SELECT COUNT(*) FROM rendicion_proceso"))
+        Dim ultimoProceso = CInt(BD.Escalar("SELECT MAX(id) FROM proceso"))
         ' The folder, the TUYA errors notice, then: sure? yes; done; export now? no.
         Using frm As New FrmRendiciones, dlg As New Dialogos("rend_confirmar", DialogResult.OK, DialogResult.Yes, DialogResult.OK, DialogResult.No)
             frm.Show()
@@ -61,10 +63,36 @@ Public Class RendicionesTests
         Assert.Equal(procesosAntes + 4, CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'")))
         ' 1500 pays the first instalment and half the second.
         Assert.Equal("1:1000.00,2:500.00", BD.Escalar("SELECT GROUP_CONCAT(cuota, ':', haber ORDER BY cuota) FROM libro_diario WHERE entidad_id = 2 AND haber > 0 AND cuenta_id = 11410003"))
-        Assert.Equal(1500D, CDec(BD.Escalar("SELECT SUM(debe) FROM libro_diario WHERE cuenta_id = 11210001")))
-        Assert.Equal(4, CInt(BD.Escalar("SELECT COUNT(*) FROM rendicion_proceso WHERE importe > 0")))
-        Assert.Equal(0D, CDec(BD.Escalar("SELECT SUM(l.debe - l.haber) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id WHERE p.operacion = 'LIQUIDACION BANCARIA'")))
+        Assert.Equal(1500D, CDec(BD.Escalar("SELECT SUM(debe) FROM libro_diario WHERE cuenta_id = 11210001 AND proceso_id = " &
+                                            "(SELECT MAX(proceso_id) FROM libro_diario WHERE entidad_id = 2 AND cuenta_id = 11410003 AND haber > 0)")))
+        Assert.Equal(rendicionesAntes + 4, CInt(BD.Escalar("SELECT COUNT(*) FROM rendicion_proceso")))
+        ' Each entry balances.
+        Assert.Equal(0D, CDec(BD.Escalar("SELECT SUM(debe - haber) FROM libro_diario WHERE proceso_id > @p0", ultimoProceso)))
         Assert.All(Directory.GetFiles(ruta), Sub(f) Assert.Contains("_procesado", f))
+    End Sub
+
+    <Fact>
+    Public Sub BuscarDuplicadosQuitaUnaFilaYExportarEscribeLosNoConfirmados()
+        Dim ruta = Rendicion.Carpeta("rend_duplicados")
+        File.WriteAllLines(Path.Combine(ruta, "nbch.txt"), {LineaNbch("20111222", 100000, Vencimiento, "P"), LineaNbch("20111222", 100000, Vencimiento, "P"),
+                                                              LineaNbch("20111222", 20000, Vencimiento, "R")})
+        ' The folder; remove the duplicates? yes; done; then the two exports' notices.
+        Dim libros = Directory.GetFiles(Rendicion.Escritorio, "*.xlsx").Length
+        Using frm As New FrmRendiciones, dlg As New Dialogos("rend_duplicados", DialogResult.Yes, DialogResult.OK)
+            frm.Show()
+            frm.btnSeleArchivo.PerformClick()
+            Assert.Equal(3, Filas(frm).Count)
+            frm.btnBuscarDuplicado.PerformClick()
+            Assert.Equal("Cantidad de Registros: 2", frm.lblRegistros.Text)
+            frm.mnuNoConfCsv.PerformClick()
+            frm.mnuNoConfExcel.PerformClick()
+            Assert.Equal(2, Filas(frm).Count)
+        End Using
+        ' The rejected line, and the confirmed one that carries a message.
+        Dim csv = File.ReadAllLines(Path.Combine(Rendicion.Escritorio, "ResultadosRendicion.csv"))
+        Assert.Equal(3, csv.Length)
+        Assert.Contains(csv, Function(l) l.Contains("""NO"""))
+        Assert.Equal(libros + 1, Directory.GetFiles(Rendicion.Escritorio, "*.xlsx").Length)
     End Sub
 
 End Class

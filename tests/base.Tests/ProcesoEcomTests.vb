@@ -1,0 +1,26 @@
+Public Class ProcesoEcomTests
+
+    Public Sub New()
+        BD.Iniciar()
+    End Sub
+
+    <Fact>
+    Public Sub ProcesarCobraLasCuotasDelArchivoDeDescuentos()
+        Dim id = BD.ClienteConCuotas("31000111", 11410001, 3, 1000D)
+        ' jurisdiccion, clave, nombre, tipo doc, documento, cuota social and service amount in cents, ...
+        Dim archivo = Path.Combine(Rendicion.Carpeta("ecom"), "descuentos.txt")
+        File.WriteAllText(archivo, "01" & "0000000000001" & "SOCIO 31000111".PadRight(23) & "1" & "31000111" & "00010000" & "1" & "00140000" & "001" & New String(" "c, 11) & "N" & vbCrLf)
+        Using frm As New FrmProcesoEcom, dlg As New Dialogos(archivo, DialogResult.OK)
+            frm.Show()
+            frm.btnImportar.PerformClick()
+            Assert.Equal(1, frm.dgvArchivo.Rows.Count)
+            frm.dtpVencimiento.Value = New Date(2026, 12, 31)
+            frm.btnProcesar.PerformClick()
+        End Using
+        ' 100 + 1400 pay the first instalment and half the second; the total goes to the ECOM account.
+        Assert.Equal("1:1000.00,2:500.00", BD.Escalar("SELECT GROUP_CONCAT(cuota, ':', haber ORDER BY cuota) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id " &
+                                                       "WHERE p.operacion = 'DESCUENTO ECOM' AND l.entidad_id = @p0", id))
+        Assert.Equal(1500D, CDec(BD.Escalar("SELECT debe FROM libro_diario WHERE cuenta_id = 11430201 ORDER BY id DESC LIMIT 1")))
+    End Sub
+
+End Class

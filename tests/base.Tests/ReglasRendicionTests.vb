@@ -1,0 +1,50 @@
+''' <summary>The rules that posting a settlement rests on: credit balances and reversals.</summary>
+Public Class ReglasRendicionTests
+
+    Public Sub New()
+        BD.Iniciar()
+    End Sub
+
+    Private Shared Sub Procesar(carpeta As String, ParamArray respuestas() As Object)
+        Using frm As New FrmRendiciones, dlg As New Dialogos({CObj(carpeta)}.Concat(respuestas).ToArray)
+            frm.Show()
+            frm.btnSeleArchivo.PerformClick()
+            frm.btnConfirmar.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoQueSobraDeLaDeudaQuedaComoSaldoAFavorYSeExporta()
+        Dim id = BD.ClienteConCuotas("32000222", 11410003, 1, 1000D)
+        Dim ruta = Rendicion.Carpeta("rend_saldo")
+        File.WriteAllLines(Path.Combine(ruta, "nbch.txt"), {LineaNbch("32000222", 150000, New Date(2026, 12, 10), "P")})
+        Dim libros = Directory.GetFiles(Rendicion.Escritorio, "*.xlsx").Length
+        ' sure? yes; done; export now? yes: the lines with a message, and the credit balances.
+        Procesar("rend_saldo", DialogResult.Yes, DialogResult.OK, DialogResult.Yes)
+        Assert.Equal("1:1000.00,0:500.00", BD.Escalar("SELECT GROUP_CONCAT(cuota, ':', haber ORDER BY id) FROM libro_diario WHERE entidad_id = @p0 AND haber > 0", id))
+        Assert.Equal(libros + 2, Directory.GetFiles(Rendicion.Escritorio, "*.xlsx").Length)
+    End Sub
+
+    <Fact>
+    Public Sub UnaReversionDevuelveElCobroYSinCobroQuedaRegistrada()
+        Dim id = BD.ClienteConCuotas("33000333", 11410028, 2, 800D)
+        Dim factura = CInt(BD.Escalar("SELECT id FROM factura WHERE entidad_id = @p0", id))
+        ' An earlier bank settlement paid the first instalment.
+        Dim proc = BD.Escalar("INSERT INTO proceso (operacion, fechahora) VALUES ('LIQUIDACION BANCARIA', '2026-10-05'); SELECT LAST_INSERT_ID()")
+        BD.Escalar("INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id) " &
+                   "VALUES (@p0, @p1, 11410028, 800, '0009-33000333', 1, 2, '2026-10-10', 1)", proc, id)
+        Dim otro = BD.ClienteConCuotas("33000444", 11410028, 1, 800D)
+        Dim facturaOtro = CInt(BD.Escalar("SELECT id FROM factura WHERE entidad_id = @p0", otro))
+        Dim ruta = Rendicion.Carpeta("rend_reversion")
+        File.WriteAllLines(Path.Combine(ruta, "rev_macro.lis"), {"CABECERA", LineaReversionMacro("33000333", factura, New Date(2026, 10, 6), 80000),
+                                                                 LineaReversionMacro("33000444", facturaOtro, New Date(2026, 10, 6), 80000)})
+        ' sure? yes; done; then the notice of the reversal that could not be made.
+        Procesar("rend_reversion", DialogResult.Yes, DialogResult.OK, DialogResult.OK)
+        Assert.Equal(800D, CDec(BD.Escalar("SELECT SUM(debe) FROM libro_diario WHERE entidad_id = @p0 AND proceso_id <> 1 AND cuota = 1", id)))
+        Assert.Equal(800D, CDec(BD.Escalar("SELECT haber FROM libro_diario WHERE cuenta_id = 11210028 ORDER BY id DESC LIMIT 1")))
+        Assert.Equal(0, CInt(BD.Escalar("SELECT COUNT(*) FROM libro_diario WHERE entidad_id = @p0 AND proceso_id <> 1", otro)))
+        Dim log = Directory.GetFiles(Rendicion.Escritorio, "*REVERSIONES_NO_REALIZADAS.txt").Single
+        Assert.Contains("(Id. Fac.: " & facturaOtro & ")", File.ReadAllText(log))
+    End Sub
+
+End Class
