@@ -15,7 +15,7 @@ Namespace Global.modEntities
 
         Public ReadOnly Property AyN As String
             Get
-                Return apellido & ", " & nombre
+                Return String.Join(", ", {apellido, nombre}.Where(Function(x) Not String.IsNullOrEmpty(x)))
             End Get
         End Property
 
