@@ -71,6 +71,7 @@ CREATE TABLE entidad (
   cuil VARCHAR(20) NOT NULL DEFAULT '',
   domicilio VARCHAR(200) NOT NULL DEFAULT '',
   baja TINYINT(1) NOT NULL DEFAULT 0,
+  localidad_id INT NOT NULL DEFAULT 0,
   KEY ix_entidad_doc (nro_documento),
   KEY ix_entidad_cuil (cuil)
 );
@@ -80,6 +81,39 @@ CREATE TABLE cliente (
   entidad_id INT NOT NULL UNIQUE
 );
 
+-- A client category: its name (categoria) and the code that an agreement knows it by
+-- (descripcion). A client's id is its entity's id (cliente_id = entidad.id).
+CREATE TABLE cliente_categoria (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  categoria VARCHAR(100) NOT NULL,
+  descripcion VARCHAR(100) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE cliente_cliente_cat (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  cliente_id INT NOT NULL,
+  cliente_categoria_id INT NOT NULL
+);
+
+CREATE TABLE provincia (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE localidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  cp VARCHAR(10) NOT NULL DEFAULT '',
+  provincia_id INT NOT NULL DEFAULT 0
+);
+
+-- A bank; codigo is its number in the CBU (the first three digits).
+CREATE TABLE banco (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  codigo VARCHAR(3) NOT NULL,
+  nombre VARCHAR(100) NOT NULL
+);
+
 CREATE TABLE entidad_cuenta (
   id INT AUTO_INCREMENT PRIMARY KEY,
   entidad_id INT NOT NULL,
@@ -87,6 +121,7 @@ CREATE TABLE entidad_cuenta (
   tipo VARCHAR(20) NOT NULL DEFAULT '',
   descripcion VARCHAR(100) NOT NULL DEFAULT '',
   cuit VARCHAR(20) NOT NULL DEFAULT '',
+  banco_id INT NOT NULL DEFAULT 0,
   KEY ix_entidad_cuenta_cbu (cbu)
 );
 
@@ -96,6 +131,12 @@ CREATE TABLE telefono (
   cod_area VARCHAR(10) NOT NULL DEFAULT '',
   numero VARCHAR(30) NOT NULL DEFAULT '',
   tipo VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE mail (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  mail VARCHAR(150) NOT NULL
 );
 
 CREATE TABLE moneda (
@@ -121,7 +162,8 @@ CREATE TABLE forma_pago (
   tipo VARCHAR(30) NOT NULL DEFAULT '',
   cuenta_id INT NOT NULL DEFAULT 0,
   moneda_id INT NOT NULL DEFAULT 1,
-  proceso_subgrupo_id INT NOT NULL DEFAULT 0
+  proceso_subgrupo_id INT NOT NULL DEFAULT 0,
+  adicionales TEXT
 );
 
 CREATE TABLE factura (
@@ -134,6 +176,7 @@ CREATE TABLE factura (
   usuario_id INT NOT NULL DEFAULT 0,
   sucursal_id INT NOT NULL DEFAULT 0,
   pto_vta_id INT NOT NULL DEFAULT 0,
+  proceso_id INT NOT NULL DEFAULT 0,
   conciliado TINYINT(1) NOT NULL DEFAULT 0,
   anulado TINYINT(1) NOT NULL DEFAULT 0,
   KEY ix_factura_nro (nro_factura)
@@ -144,6 +187,15 @@ CREATE TABLE pago (
   factura_id INT NOT NULL,
   forma_pago_id INT NOT NULL,
   importe DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+-- A payment on an agreement's current account: the sale's process and the payment medium's
+-- number (the card number, on a card agreement).
+CREATE TABLE pago_ctacte (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  pago_id INT NOT NULL,
+  proceso_id INT NOT NULL DEFAULT 0,
+  comprobante VARCHAR(30) NOT NULL DEFAULT ''
 );
 
 CREATE TABLE proceso (

@@ -33,6 +33,12 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ''' <summary>El primer dia del mes de la fecha; sin fecha, el del mes de hoy.</summary>
+        Public Function FirstDay(Optional fecha As Date = Nothing) As Date
+            If fecha = Date.MinValue Then fecha = FechaHoy
+            Return New Date(fecha.Year, fecha.Month, 1)
+        End Function
+
         ''' <summary>El texto como entero; 0 si no es un numero.</summary>
         Public Shared Function toInt(valor As Object) As Integer
             Dim n As Integer

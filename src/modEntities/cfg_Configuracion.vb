@@ -45,6 +45,30 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        Public Shared ReadOnly Property Param_DENOMINACION_COMERCIO_TARJETA_CREDITO_NBCH As String
+            Get
+                Return parametro.GetValor("DENOMINACION_COMERCIO_TARJETA_CREDITO_NBCH", "", "DENOMINACION DEL COMERCIO EN EL ARCHIVO DE LA TARJETA DE CREDITO TUYA DEL NBCH")
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CODIGO_BANCO_CBU_BANCO_COLUMBIA As String
+            Get
+                Return parametro.GetValor("CODIGO_BANCO_CBU_BANCO_COLUMBIA", "389", "CODIGO DE BANCO (TRES DIGITOS DEL CBU) DEL BANCO COLUMBIA")
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_SOLO_CBU_BANCO_COLUMBIA As Boolean
+            Get
+                Return parametro.GetValor("SOLO_CBU_BANCO_COLUMBIA", "1", "EL DEBITO DIRECTO DEL BANCO COLUMBIA SOLO A CUENTAS DEL BANCO (1) O A CUALQUIER CBU (0)") = "1"
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_CONCEPTO_DEBITO_DIRECTO_BANCO_COLUMBIA As String
+            Get
+                Return parametro.GetValor("CONCEPTO_DEBITO_DIRECTO_BANCO_COLUMBIA", "CUOTA", "CONCEPTO DEL DEBITO DIRECTO DEL BANCO COLUMBIA")
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -12,6 +12,7 @@ Namespace Global.modEntities
         Public Property cuil As String = ""
         Public Property domicilio As String = ""
         Public Property baja As Boolean
+        Public Property localidad_id As Integer
 
         Public ReadOnly Property AyN As String
             Get
@@ -19,14 +20,88 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ''' <summary>Apellido y nombre, como AyN.</summary>
+        Public ReadOnly Property ApeyNom As String
+            Get
+                Return AyN
+            End Get
+        End Property
+
+        ''' <summary>El CUIT/CUIL si lo tiene; si no, el documento.</summary>
+        Public ReadOnly Property cuitOdni As String
+            Get
+                Return If(cuil <> "", cuil, nro_documento)
+            End Get
+        End Property
+
+        ''' <summary>Solo los digitos de un CUIT/CUIL o documento ("20-11122233-3" da "20111222333").</summary>
+        Public Shared Function LimpiarCuitODni(valor As String) As String
+            Return New String(If(valor, "").Where(Function(c) Char.IsDigit(c)).ToArray)
+        End Function
+
         Private _lstEntidadCuenta As List(Of entidad_cuenta)
         ''' <summary>Las cuentas bancarias de la entidad, leidas al primer uso.</summary>
-        Public ReadOnly Property lstEntidadCuenta As List(Of entidad_cuenta)
+        Public Property lstEntidadCuenta As List(Of entidad_cuenta)
             Get
                 If _lstEntidadCuenta Is Nothing Then
                     _lstEntidadCuenta = ClsDatos.Lista(Of entidad_cuenta)("SELECT * FROM entidad_cuenta WHERE entidad_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
                 End If
                 Return _lstEntidadCuenta
+            End Get
+            Set(value As List(Of entidad_cuenta))
+                _lstEntidadCuenta = value
+            End Set
+        End Property
+
+        Private _Cliente As cliente
+        ''' <summary>La entidad como cliente (vacio si no lo es).</summary>
+        Public Property Cliente As cliente
+            Get
+                If _Cliente Is Nothing Then
+                    _Cliente = If(Global.modEntities.cliente.FillListByClienteIds(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn).FirstOrDefault, New cliente)
+                End If
+                Return _Cliente
+            End Get
+            Set(value As cliente)
+                _Cliente = value
+            End Set
+        End Property
+
+        Private _Localidad As localidad
+        Public ReadOnly Property Localidad As localidad
+            Get
+                If _Localidad Is Nothing Then
+                    _Localidad = New localidad
+                    _Localidad.FillBylocalidad(localidad_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Localidad
+            End Get
+        End Property
+
+        Public ReadOnly Property vLocalidad As String
+            Get
+                Return Localidad.nombre
+            End Get
+        End Property
+
+        Public ReadOnly Property vProvincia As String
+            Get
+                Return CStr(If(ClsDatos.Escalar("SELECT nombre FROM provincia WHERE id = @p0", ClsVariablesSesion.Instancia.getConn, Localidad.provincia_id), ""))
+            End Get
+        End Property
+
+        ''' <summary>El primer correo de la entidad; vacio si no tiene.</summary>
+        Public ReadOnly Property v_FirstMail As String
+            Get
+                Return CStr(If(ClsDatos.Escalar("SELECT mail FROM mail WHERE entidad_id = @p0 ORDER BY id LIMIT 1", ClsVariablesSesion.Instancia.getConn, id), ""))
+            End Get
+        End Property
+
+        ''' <summary>El primer telefono de la entidad (area-numero); vacio si no tiene.</summary>
+        Public ReadOnly Property v_FirstTelefono As String
+            Get
+                Return CStr(If(ClsDatos.Escalar("SELECT CONCAT_WS('-', cod_area, numero) FROM telefono WHERE entidad_id = @p0 ORDER BY id LIMIT 1",
+                                                ClsVariablesSesion.Instancia.getConn, id), ""))
             End Get
         End Property
 
@@ -41,6 +116,12 @@ Namespace Global.modEntities
         Public Sub FillByEntidad(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM entidad WHERE id = @p0", conn, id)
         End Sub
+
+        Public Shared Function FillListByEntidadIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of entidad)
+            If ids.Count = 0 Then Return New List(Of entidad)
+            Return ClsDatos.Lista(Of entidad)("SELECT * FROM entidad WHERE id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
+                                              conn, ids.Cast(Of Object).ToArray)
+        End Function
 
         ''' <summary>
         ''' Busca por apellido, nombre, documento y CUIL (los vacios no filtran); tipo "TODOS" o

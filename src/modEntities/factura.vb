@@ -13,6 +13,8 @@ Namespace Global.modEntities
         Public Property usuario_id As Integer
         Public Property sucursal_id As Integer
         Public Property pto_vta_id As Integer
+        ''' <summary>El proceso que asento el comprobante.</summary>
+        Public Property proceso_id As Integer
         Public Property conciliado As Boolean
         Public Property anulado As Boolean
 
@@ -55,6 +57,17 @@ Namespace Global.modEntities
         Public Sub FillByfactura(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM factura WHERE id = @p0", conn, id)
         End Sub
+
+        ''' <summary>Llena con el comprobante que asento el proceso.</summary>
+        Public Sub FillFacturaByProceso(proceso_id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM factura WHERE proceso_id = @p0 ORDER BY id", conn, proceso_id)
+        End Sub
+
+        Public Shared Function FillListByProcesoIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of factura)
+            If ids.Count = 0 Then Return New List(Of factura)
+            Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE proceso_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
+                                              conn, ids.Cast(Of Object).ToArray)
+        End Function
 
         Public Shared Function FillListByIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of factura)
             If ids Is Nothing OrElse ids.Count = 0 Then Return New List(Of factura)

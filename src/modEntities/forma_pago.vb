@@ -11,6 +11,21 @@ Namespace Global.modEntities
         Public Property cuenta_id As Integer
         Public Property moneda_id As Integer
         Public Property proceso_subgrupo_id As Integer
+        ''' <summary>Datos adicionales, como "nombre=valor" por linea (FORMATO_BANCO, GENERA_ARCHIVO_POR_LOTES...).</summary>
+        Public Property adicionales As String = ""
+
+        ''' <summary>El valor del dato adicional; vacio si no lo tiene.</summary>
+        Public Function getAdicional(nombre As String) As String
+            For Each linea In If(adicionales, "").Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Reverse
+                If linea.StartsWith(nombre & "=") Then Return linea.Substring(nombre.Length + 1)
+            Next
+            Return ""
+        End Function
+
+        ''' <summary>True si el dato adicional tiene ese valor, solo o entre otros separados por comas.</summary>
+        Public Function hasAdicional(nombre As String, valor As Object) As Boolean
+            Return getAdicional(nombre).Split(","c).Any(Function(v) v.Trim = CStr(valor))
+        End Function
 
         ''' <summary>Los subgrupos de proceso que distinguen a ciertas formas de pago.</summary>
         Public Enum TIPO_MEDIO_PAGO

@@ -29,6 +29,86 @@ Namespace Global.modEntities
         ''' <summary>En las cuotas: la fecha en que quedo cancelada; Nothing si debe.</summary>
         Public Property Fecha_pago As Date?
 
+        ''' <summary>Lo que queda por cobrar de la linea (o de la cuota, en las leidas por saldo).</summary>
+        Public ReadOnly Property v_Importe As Decimal
+            Get
+                Return debe - haber
+            End Get
+        End Property
+
+        Public ReadOnly Property cuota_cuotas As String
+            Get
+                Return cuota & "/" & cuotas
+            End Get
+        End Property
+
+        Private _Entidad As entidad
+        Public Property Entidad As entidad
+            Get
+                If _Entidad Is Nothing Then
+                    _Entidad = New entidad
+                    _Entidad.FillByEntidad(entidad_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Entidad
+            End Get
+            Set(value As entidad)
+                _Entidad = value
+            End Set
+        End Property
+
+        Private _Proceso As proceso
+        Public Property Proceso As proceso
+            Get
+                If _Proceso Is Nothing Then
+                    _Proceso = New proceso
+                    _Proceso.FillByproceso(proceso_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Proceso
+            End Get
+            Set(value As proceso)
+                _Proceso = value
+            End Set
+        End Property
+
+        Public ReadOnly Property vClienteAyN As String
+            Get
+                Return Entidad.AyN
+            End Get
+        End Property
+
+        Public ReadOnly Property vLocalidad As String
+            Get
+                Return Entidad.vLocalidad
+            End Get
+        End Property
+
+        ''' <summary>La primera categoria del cliente; vacio si no tiene.</summary>
+        Public ReadOnly Property v_PrimerCategoriaCliente As String
+            Get
+                Dim cat = Entidad.Cliente.lst_ClienteClienteCat.FirstOrDefault
+                Return If(cat Is Nothing, "", cat.Cliente_categoria.categoria)
+            End Get
+        End Property
+
+        Public ReadOnly Property Cuenta_Descripcion As String
+            Get
+                Return Cuenta.descripcion
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' La fecha del ultimo cobro del comprobante (lineas al haber de sus cuotas); 1/1/1900
+        ''' si nunca se cobro.
+        ''' </summary>
+        Public ReadOnly Property vUltCobro As Date
+            Get
+                Dim f = ClsDatos.Escalar("SELECT MAX(p.fechahora) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id" &
+                                         " WHERE l.entidad_id = @p0 AND l.comprobante = @p1 AND l.cuota > 0 AND l.haber > 0",
+                                         ClsVariablesSesion.Instancia.getConn, entidad_id, comprobante)
+                Return If(IsDBNull(f), #1/1/1900#, CDate(f).Date)
+            End Get
+        End Property
+
         Private _Cuenta As cuenta
         Public Property Cuenta As cuenta
             Get
@@ -42,6 +122,10 @@ Namespace Global.modEntities
                 _Cuenta = value
             End Set
         End Property
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "libro_diario", conn, trn)
+        End Sub
 
         ''' <summary>Inserta las lineas de un asiento.</summary>
         Public Shared Sub AsientoContable(lineas As List(Of libro_diario), conn As MySqlConnection, trn As MySqlTransaction)
@@ -107,6 +191,66 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of libro_diario)("SELECT l.* FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id WHERE p.operacion = 'LIQUIDACION BANCARIA'" &
                                                    " AND l.haber > 0 AND l.cuota > 0 AND l.entidad_id = @p0 AND l.cuenta_id = @p1 AND l.comprobante = @p2 AND l.vencimiento BETWEEN @p3 AND @p4 ORDER BY l.vencimiento, l.cuota",
                                                    conn, entidad_id, CInt(cuentaConvenio), comprobante, desde.Date, hasta.Date)
+        End Function
+
+        ''' <summary>
+        ''' Las cuotas de las cuentas dadas ("id" o "id,id,..."): una fila por entidad, cuenta,
+        ''' comprobante y cuota, con lo cargado al debe, lo cobrado al haber y el vencimiento y el
+        ''' proceso de la linea que la origino. soloAdeudadas deja las que tienen saldo,
+        ''' soloVencidas las que vencen hasta la fecha; sucursales y categorias de cliente
+        ''' (Nothing = todas) filtran; las entidades dadas de baja, solo con incluirBajas.
+        ''' </summary>
+        Public Shared Function FillSaldoEnFechaCuentas(fecha As Date, cuentas As String, soloAdeudadas As Boolean, soloVencidas As Boolean,
+                                                       sucursales As List(Of sucursal), incluirBajas As Boolean, categorias As List(Of Integer)) As List(Of libro_diario)
+            Return SaldoCuotas(fecha, cuentas, soloAdeudadas, soloVencidas, sucursales, incluirBajas, categorias, False)
+        End Function
+
+        ''' <summary>
+        ''' Las cuotas vencidas que se adeudaban en la fecha: como FillSaldoEnFechaCuentas,
+        ''' contando solo las lineas de procesos hasta esa fecha.
+        ''' </summary>
+        Public Shared Function FillSaldoAFechaCuentaFechaProceso(fecha As Date, cuentas As String, incluirBajas As Boolean, categorias As List(Of Integer)) As List(Of libro_diario)
+            Return SaldoCuotas(fecha, cuentas, True, True, Nothing, incluirBajas, categorias, True)
+        End Function
+
+        Private Shared Function SaldoCuotas(fecha As Date, cuentas As String, soloAdeudadas As Boolean, soloVencidas As Boolean, sucursales As List(Of sucursal),
+                                            incluirBajas As Boolean, categorias As List(Of Integer), hastaFechaProceso As Boolean) As List(Of libro_diario)
+            Dim valores As New List(Of Object) From {fecha.Date, incluirBajas}
+            Dim marcas = Function(lst As List(Of Object)) As String
+                             Dim desde = valores.Count
+                             valores.AddRange(lst)
+                             Return String.Join(", ", lst.Select(Function(x, i) "@p" & (desde + i)))
+                         End Function
+            Dim sql = "SELECT l.entidad_id, l.cuenta_id, l.comprobante, l.cuota, MAX(l.cuotas) AS cuotas, MIN(IF(l.debe > 0, l.vencimiento, NULL)) AS vencimiento," &
+                      " SUM(l.debe) AS debe, SUM(l.haber) AS haber, SUM(l.debe - l.haber) AS saldo, MIN(IF(l.debe > 0, l.proceso_id, NULL)) AS proceso_id," &
+                      " MAX(l.moneda_id) AS moneda_id, MAX(l.sucursal_id) AS sucursal_id, MAX(l.conciliado) AS conciliado, MAX(l.factura_id) AS factura_id," &
+                      " MAX(l.forma_pago_id) AS forma_pago_id FROM libro_diario l JOIN entidad e ON e.id = l.entidad_id JOIN proceso p ON p.id = l.proceso_id" &
+                      " WHERE l.cuota > 0 AND (@p1 OR NOT e.baja) AND l.cuenta_id IN (" & marcas(cuentas.Split(","c).Select(Function(c) CObj(CInt(c))).ToList) & ")"
+            If hastaFechaProceso Then sql &= " AND IFNULL(p.fecha_operacion, DATE(p.fechahora)) <= @p0"
+            If sucursales IsNot Nothing AndAlso sucursales.Count > 0 Then sql &= " AND l.sucursal_id IN (" & marcas(sucursales.Select(Function(s) CObj(s.id)).ToList) & ")"
+            If categorias IsNot Nothing AndAlso categorias.Count > 0 Then
+                sql &= " AND EXISTS (SELECT 1 FROM cliente_cliente_cat cc WHERE cc.cliente_id = l.entidad_id AND cc.cliente_categoria_id IN (" & marcas(categorias.Cast(Of Object).ToList) & "))"
+            End If
+            sql &= " GROUP BY l.entidad_id, l.cuenta_id, l.comprobante, l.cuota HAVING TRUE"
+            If soloAdeudadas Then sql &= " AND saldo > 0"
+            If soloVencidas Then sql &= " AND MIN(IF(l.debe > 0, l.vencimiento, NULL)) <= @p0"
+            Return ClsDatos.Lista(Of libro_diario)(sql & " ORDER BY l.entidad_id, vencimiento, l.cuota", ClsVariablesSesion.Instancia.getConn, valores.ToArray)
+        End Function
+
+        ''' <summary>
+        ''' Las lineas de esas cuentas, de la entidad (0 = todas) y del comprobante (vacio = todos;
+        ''' exacto, o que lo contenga). Los demas filtros de la firma no se usan aqui.
+        ''' </summary>
+        Public Shared Function FillListGenerico(conn As MySqlConnection, cuentas As List(Of Integer), p3 As Object, p4 As Object, entidad_id As Integer,
+                                                p6 As Object, p7 As Object, p8 As Object, p9 As Object, p10 As Object, p11 As Object, p12 As Object,
+                                                p13 As Object, comprobante As String, comprobanteExacto As Boolean, p16 As Object, p17 As Object, p18 As Object) As List(Of libro_diario)
+            If cuentas Is Nothing OrElse cuentas.Count = 0 Then Return New List(Of libro_diario)
+            Dim valores As New List(Of Object) From {entidad_id, If(comprobante, ""), comprobanteExacto}
+            valores.AddRange(cuentas.Cast(Of Object))
+            Dim sql = "SELECT * FROM libro_diario WHERE (@p0 = 0 OR entidad_id = @p0)" &
+                      " AND (@p1 = '' OR (@p2 AND comprobante = @p1) OR (NOT @p2 AND comprobante LIKE CONCAT('%', @p1, '%')))" &
+                      " AND cuenta_id IN (" & String.Join(", ", cuentas.Select(Function(c, i) "@p" & (i + 3))) & ") ORDER BY id"
+            Return ClsDatos.Lista(Of libro_diario)(sql, conn, valores.ToArray)
         End Function
 
         ''' <summary>Las lineas de la cuenta con ese vencimiento.</summary>

@@ -1,3 +1,5 @@
+Imports MySql.Data.MySqlClient
+
 Namespace Global.modEntities
 
     ''' <summary>Un pago de un comprobante con una forma de pago.</summary>
@@ -12,6 +14,26 @@ Namespace Global.modEntities
                 Return ClsEnumerados.Instancia.Formas_Pago.Find(Function(f) f.id = forma_pago_id)
             End Get
         End Property
+
+        Private _PagoCtaCte As pago_ctacte
+        ''' <summary>Los datos del pago en cuenta corriente (convenio); Nothing si no los tiene.</summary>
+        Public Property PagoCtaCte As pago_ctacte
+            Get
+                If _PagoCtaCte Is Nothing Then
+                    _PagoCtaCte = ClsDatos.Lista(Of pago_ctacte)("SELECT * FROM pago_ctacte WHERE pago_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id).FirstOrDefault
+                End If
+                Return _PagoCtaCte
+            End Get
+            Set(value As pago_ctacte)
+                _PagoCtaCte = value
+            End Set
+        End Property
+
+        Public Shared Function FillListByFacturaIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of pago)
+            If ids.Count = 0 Then Return New List(Of pago)
+            Return ClsDatos.Lista(Of pago)("SELECT * FROM pago WHERE factura_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
+                                           conn, ids.Cast(Of Object).ToArray)
+        End Function
     End Class
 
 End Namespace

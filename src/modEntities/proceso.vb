@@ -13,6 +13,21 @@ Namespace Global.modEntities
         Public Property sucursal_id As Integer
         Public Property usuario_id As Integer
 
+        Private _Factura As factura
+        ''' <summary>El comprobante que genero el proceso.</summary>
+        Public Property Factura As factura
+            Get
+                If _Factura Is Nothing Then
+                    _Factura = New factura
+                    _Factura.FillFacturaByProceso(id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Factura
+            End Get
+            Set(value As factura)
+                _Factura = value
+            End Set
+        End Property
+
         Public Sub New()
         End Sub
 
@@ -22,6 +37,16 @@ Namespace Global.modEntities
             Me.fecha_operacion = fecha_operacion
             Me.observacion = observacion
         End Sub
+
+        Public Sub FillByproceso(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM proceso WHERE id = @p0", conn, id)
+        End Sub
+
+        Public Shared Function FillListByProcesoIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of proceso)
+            If ids.Count = 0 Then Return New List(Of proceso)
+            Return ClsDatos.Lista(Of proceso)("SELECT * FROM proceso WHERE id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
+                                              conn, ids.Cast(Of Object).ToArray)
+        End Function
 
         ''' <summary>Inserta el proceso con la fecha y hora del servidor.</summary>
         Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)

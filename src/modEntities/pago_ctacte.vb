@@ -1,0 +1,22 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>
+    ''' Un pago en cuenta corriente de un convenio: el proceso de la venta y el comprobante del
+    ''' medio (el numero de tarjeta en los convenios de tarjeta).
+    ''' </summary>
+    Public Class pago_ctacte
+        Public Property id As Integer
+        Public Property pago_id As Integer
+        Public Property proceso_id As Integer
+        Public Property comprobante As String = ""
+
+        Public Shared Function FillListByPagoIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of pago_ctacte)
+            If ids.Count = 0 Then Return New List(Of pago_ctacte)
+            Return ClsDatos.Lista(Of pago_ctacte)("SELECT * FROM pago_ctacte WHERE pago_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
+                                                  conn, ids.Cast(Of Object).ToArray)
+        End Function
+    End Class
+
+End Namespace
