@@ -102,6 +102,46 @@ Namespace Global.modFunciones
             If mensaje <> "" Then MessageBox.Show(mensaje)
         End Sub
 
+        ''' <summary>
+        ''' Escribe las celdas como CSV, una linea por fila y en cada una las columnas en su orden,
+        ''' unidas por el separador; con encabezado, la primera linea lleva los nombres de las
+        ''' columnas. Con mostrarDialogo pide la ruta (con ese titulo); si no, va al Escritorio.
+        ''' </summary>
+        Public Sub CrearArchivoCsv(filas As List(Of Global.base.ObjetoFilaCsv), separador As String, mostrarDialogo As Boolean, titulo As String, nombreArchivo As String,
+                                   Optional encabezado As Boolean = True, Optional extension As String = ".csv")
+            Dim columnas = filas.GroupBy(Function(f) f.columnaOrden).OrderBy(Function(g) g.Key).Select(Function(g) g.First.columnaNombre).ToList
+            Dim lineas = filas.GroupBy(Function(f) f.filaOrden).OrderBy(Function(g) g.Key).
+                         Select(Function(g) String.Join(separador, g.OrderBy(Function(c) c.columnaOrden).Select(Function(c) c.valor))).ToList
+            EscribirCsv(If(encabezado, {String.Join(separador, columnas)}.Concat(lineas), lineas), mostrarDialogo, titulo, nombreArchivo, extension)
+        End Sub
+
+        ''' <summary>Como la de celdas, con las columnas visibles de la grilla (en el orden en que se ven) y sus filas.</summary>
+        Public Sub CrearArchivoCsv(dgv As DataGridView, separador As String, mostrarDialogo As Boolean, titulo As String, nombreArchivo As String,
+                                   Optional encabezado As Boolean = True, Optional extension As String = ".csv")
+            Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
+            Dim lineas = dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).
+                         Select(Function(r) String.Join(separador, cols.Select(Function(c) CStr(r.Cells(c.Index).FormattedValue)))).ToList
+            EscribirCsv(If(encabezado, {String.Join(separador, cols.Select(Function(c) c.HeaderText))}.Concat(lineas), lineas), mostrarDialogo, titulo, nombreArchivo, extension)
+        End Sub
+
+        Private Sub EscribirCsv(lineas As IEnumerable(Of String), mostrarDialogo As Boolean, titulo As String, nombreArchivo As String, extension As String)
+            Dim archivo = IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop, nombreArchivo & extension)
+            If mostrarDialogo Then
+                Using dlg As New SaveFileDialog With {.Title = titulo, .Filter = "Archivos " & extension & "|*" & extension, .InitialDirectory = IO.Path.GetDirectoryName(archivo),
+                                                      .FileName = IO.Path.GetFileName(archivo)}
+                    If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
+                    archivo = dlg.FileName
+                End Using
+            End If
+            IO.File.WriteAllText(archivo, String.Join(Environment.NewLine, lineas) & Environment.NewLine, New Text.UTF8Encoding(False))
+        End Sub
+
+        ''' <summary>El texto sin acentos ni dieresis ni tildes: las letras quedan sin sus marcas (Ñ da N).</summary>
+        Public Function SinCaracteresEspeciales(texto As String) As String
+            Dim descompuesto = If(texto, "").Normalize(Text.NormalizationForm.FormD)
+            Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
+        End Function
+
     End Module
 
 End Namespace
