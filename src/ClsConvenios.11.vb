@@ -6,7 +6,7 @@ Partial Public Class ClsConvenios
     Inherits ClsMain
 
     ''' <summary>
-    ''' With no explicit values, the members are numbered 0 to 3 in declaration order, so reordering
+    ''' With no explicit values, the members are numbered 0 to 4 in declaration order, so reordering
     ''' them changes any stored integer value.
     ''' </summary>
     Public Enum CategoriaNBCH
@@ -14,6 +14,7 @@ Partial Public Class ClsConvenios
         ACTIVO_AP
         PASIVO
         SC
+        ACTIVO_PP
     End Enum
 
     ''' <summary>

@@ -17,10 +17,6 @@ Partial Public Class ClsConvenios
     ''' <summary>
     ''' The generators below append to lstLibroDiarioErrores and never clear it.
     ''' </summary>
-    Public Property lstLibroDiarioErrores As List(Of libro_diario)
-    Public Property lstLibroDiario As List(Of libro_diario)
-    Public Property Factura As factura
-    Public Property lstArchTarjCredito As List(Of ArchTarjCredito)
 #End Region
 
     ''' <summary>

@@ -195,8 +195,6 @@ Partial Public Class ClsConvenios
         ' tal cual y avisamos al usuario.
         Dim tempXlsx As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, Guid.NewGuid().ToString & ".xlsx")
         Try
-            ' EPPlus requires the license context to be set before a package is created.
-            OfficeOpenXml.ExcelPackage.LicenseContext = OfficeOpenXml.LicenseContext.Commercial
             Using package As New OfficeOpenXml.ExcelPackage(New System.IO.FileInfo(tempXlsx))
                 Dim hoja As OfficeOpenXml.ExcelWorksheet = package.Workbook.Worksheets.Add("Hoja1")
                 Dim encabezados() As String = {"ID OPERACION", "APELLIDO", "NOMBRE", "DNI", "CBU (FORMATO TEXTO)", "IMPORTE CON .", "dd/mm/yyyy", "CONCEPTO", "CIUDAD", "ID SECUNDARIO", "ENTIDAD"}
