@@ -3,7 +3,7 @@
 -- jobs ask for. Each screen's permission is named as its class.
 
 INSERT INTO empresa (id, razonsocial, cuit, marca, condicion_iva) VALUES
-  (1, 'MUTUAL EJEMPLO', '30-71234567-8', 'EJEMPLO', 'EXENTO');
+  (1, 'MUTUAL EJEMPLO', '30712345678', 'EJEMPLO', 'EXENTO');
 
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
   (1, 'MUTUAL EJEMPLO', 'CASA CENTRAL', '', '30712345678');
@@ -97,6 +97,9 @@ INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
   (11410025, '11410025', 'CONVENIO BCO RIO DEBITO DIRECTO', 11410000, 11410025),
   (11410028, '11410028', 'CONVENIO BCO MACRO', 11410000, 11410028),
   (11410029, '11410029', 'CONVENIO NARANJA DEBITO', 11410000, 11410029),
+  (11410033, '11410033', 'CONVENIO BCO GALICIA', 11410000, 11410033),
+  (11410034, '11410034', 'CONVENIO COMAFI', 11410000, 11410034),
+  (11410035, '11410035', 'CONVENIO COMAFI II', 11410000, 11410035),
   (11410036, '11410036', 'CONVENIO BCO SUPERVIELLE', 11410000, 11410036),
   (11410037, '11410037', 'CONVENIO BCO ENTRE RIOS', 11410000, 11410037),
   (11410040, '11410040', 'CONVENIO TARJETA TUYA NBCH', 11410000, 11410040),
@@ -131,12 +134,30 @@ INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, proceso_subgrupo_id) VALUES
   (11410025, 'BCO RIO DEBITO DIRECTO', 'CTA CTE', 11410025, 0),
   (11410028, 'MACRO', 'CTA CTE', 11410028, 0),
   (11410029, 'NARANJA DEBITO', 'CTA CTE', 11410029, 0),
+  (11410033, 'BCO GALICIA', 'CTA CTE', 11410033, 0),
+  (11410034, 'COMAFI', 'CTA CTE', 11410034, 0),
+  (11410035, 'COMAFI II', 'CTA CTE', 11410035, 0),
   (11410036, 'BCO SUPERVIELLE', 'CTA CTE', 11410036, 0),
   (11410037, 'BCO ENTRE RIOS', 'CTA CTE', 11410037, 0),
   (11410040, 'TARJETA TUYA NBCH', 'CTA CTE', 11410040, 0),
   (11410041, 'COMPANIA FINANCIERA', 'CTA CTE', 11410041, 0),
   (11410042, 'BANCO COLUMBIA', 'CTA CTE', 11410042, 0),
   (11410043, 'TARJETA CABAL', 'CTA CTE', 11410043, 0);
+
+-- FORMATO_BANCO names the file format where the payment method's own name does not (a name,
+-- or a number standing for an account); GENERA_ARCHIVO_POR_LOTES=1 lets the debit file be
+-- split into lots.
+UPDATE forma_pago SET adicionales = CASE id
+  WHEN 11410001 THEN 'FORMATO_BANCO=BCO CTES DA'
+  WHEN 11410002 THEN 'FORMATO_BANCO=DEBITO DIRECTO BCO CTES'
+  WHEN 11410003 THEN 'FORMATO_BANCO=N.B.CH.'
+  WHEN 11410015 THEN 'FORMATO_BANCO=BCO. NACION DIRECTO'
+  WHEN 11410016 THEN 'FORMATO_BANCO=BCO. NACION INTELIGENTE'
+  WHEN 11410020 THEN 'GENERA_ARCHIVO_POR_LOTES=1'
+  WHEN 11410040 THEN 'FORMATO_BANCO=TUYA CREDITO DEBITO'
+  WHEN 11410041 THEN 'FORMATO_BANCO=11410031'
+  WHEN 11410043 THEN 'FORMATO_BANCO=CABAL CREDITO DEBITO'
+  ELSE '' END;
 
 INSERT INTO parametro (nombre, valor, descripcion) VALUES
   ('NUMERO_COMERCIO_TARJETA_CREDITO_NBCH', '0001234567', 'NUMERO DE COMERCIO DE LA TARJETA DE CREDITO TUYA DEL NBCH');
@@ -155,16 +176,64 @@ INSERT INTO entidad_cuenta (entidad_id, cbu, tipo) VALUES
   (5, '3890001788000098765432', 'CA');
 INSERT INTO telefono (entidad_id, cod_area, numero) VALUES (2, '362', '4400001'), (3, '362', '4400002');
 
-INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id) VALUES
-  (1, '0001-00000001', 'B', '2026-10-01', 2, 1, 1),
-  (2, '0001-00000002', 'B', '2026-10-01', 3, 1, 1),
-  (3, '0001-00000003', 'B', '2026-10-01', 4, 1, 1),
-  (4, '0001-00000004', 'B', '2026-10-01', 5, 1, 1);
+INSERT INTO provincia (id, nombre) VALUES (1, 'CHACO'), (2, 'CORRIENTES');
+INSERT INTO localidad (id, nombre, cp, provincia_id) VALUES (1, 'RESISTENCIA', '3500', 1), (2, 'CORRIENTES', '3400', 2);
+INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES
+  (1, 'SECTOR PRIVADO ACTIVO', 'PR'), (2, 'ADM. PUBLICA', 'AP'), (3, 'SECTOR PRIVADO PASIVO', 'PA');
+
+-- Members for the debit files: with a CBU at a bank (6 Corrientes, 8 Nacion, 9 Macro,
+-- 10 Patagonia, 11 Nuevo Banco del Chaco and a card), and one without (7).
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil, domicilio, localidad_id) VALUES
+  (6, 'RUIZ', 'PEDRO', '25111222', '20251112223', 'JUNIN 120', 2),
+  (7, 'SOSA', 'LAURA', '26222333', '27262223334', 'SALTA 45', 1),
+  (8, 'ACOSTA', 'JORGE', '28333444', '20283334449', 'MITRE 300', 1),
+  (9, 'BENITEZ', 'ROSA', '29444555', '27294445552', 'LAPRIDA 77', 2),
+  (10, 'ROMERO', 'LUIS', '31555666', '20315556661', 'PELLEGRINI 900', 1),
+  (11, 'MEDINA', 'SILVIA', '32666777', '27326667776', 'BELGRANO 15', 1);
+INSERT INTO cliente (entidad_id) VALUES (6), (7), (8), (9), (10), (11);
+INSERT INTO entidad_cuenta (entidad_id, cbu, tipo) VALUES
+  (6, '0940099310000012345671', 'CA'),
+  (8, '0110599520000012345678', 'CA'),
+  (9, '2850590940090418135201', 'CUENTA CORRIENTE'),
+  (10, '0340123400012345678904', 'CA'),
+  (11, '3110002811000055555553', 'CA');
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (10, 2), (11, 1);
+INSERT INTO telefono (entidad_id, cod_area, numero) VALUES (11, '362', '4400011');
+INSERT INTO mail (entidad_id, mail) VALUES (11, 'silvia.medina@example.com');
+
+INSERT INTO banco (codigo, nombre) VALUES
+  ('007', 'BANCO DE GALICIA'), ('011', 'BANCO DE LA NACION ARGENTINA'), ('034', 'BANCO PATAGONIA'),
+  ('072', 'BANCO SANTANDER RIO'), ('094', 'BANCO DE CORRIENTES'), ('285', 'BANCO MACRO'),
+  ('311', 'NUEVO BANCO DEL CHACO'), ('386', 'NUEVO BANCO DE ENTRE RIOS'), ('389', 'BANCO COLUMBIA');
+UPDATE entidad_cuenta ec JOIN banco b ON b.codigo = LEFT(ec.cbu, 3) SET ec.banco_id = b.id;
+
+-- The sales: each invoice recorded by its own process, paid on an agreement (two on 21).
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id)
+SELECT n, 'FACTURACION VENTA', '', 'Ventas de ejemplo', '2026-10-01 10:00:00', 1, 1
+FROM (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3 UNION SELECT 4 UNION SELECT 5 UNION SELECT 6 UNION SELECT 7 UNION SELECT 8
+      UNION SELECT 9 UNION SELECT 10 UNION SELECT 11 UNION SELECT 12 UNION SELECT 13 UNION SELECT 14 UNION SELECT 15 UNION SELECT 16
+      UNION SELECT 17 UNION SELECT 18 UNION SELECT 19 UNION SELECT 20 UNION SELECT 21 UNION SELECT 22) v;
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id, proceso_id) VALUES
+  (1, '0001-00000001', 'B', '2026-10-01', 2, 1, 1, 1),
+  (2, '0001-00000002', 'B', '2026-10-01', 3, 1, 1, 2),
+  (3, '0001-00000003', 'B', '2026-10-01', 4, 1, 1, 3),
+  (4, '0001-00000004', 'B', '2026-10-01', 5, 1, 1, 4);
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id, proceso_id)
+SELECT id, CONCAT('0001-', LPAD(id, 8, '0')), 'B', '2026-10-01', entidad_id, 1, 1, id
+FROM (SELECT 5 AS id, 6 AS entidad_id UNION SELECT 6, 6 UNION SELECT 7, 8 UNION SELECT 8, 8 UNION SELECT 9, 8 UNION SELECT 10, 10
+      UNION SELECT 11, 9 UNION SELECT 12, 9 UNION SELECT 13, 11 UNION SELECT 14, 11 UNION SELECT 15, 11 UNION SELECT 16, 10
+      UNION SELECT 17, 7 UNION SELECT 18, 11 UNION SELECT 19, 7 UNION SELECT 20, 7 UNION SELECT 21, 6 UNION SELECT 22, 8) v;
 INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES
   (1, 11410003, 3000), (2, 11410040, 3000), (3, 11410041, 3000), (4, 11410042, 3000);
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES
+  (5, 5, 11410001, 3000), (6, 6, 11410002, 3000), (7, 7, 11410015, 3000), (8, 8, 11410016, 3000), (9, 9, 11410025, 3000),
+  (10, 10, 11410037, 3000), (11, 11, 11410028, 3000), (12, 12, 11410033, 3000), (13, 13, 11410029, 3000), (14, 14, 11410034, 3000),
+  (15, 15, 11410043, 3000), (16, 16, 11410020, 3000), (17, 17, 11410020, 3000), (18, 18, 11410014, 3000), (19, 19, 11410014, 3000),
+  (20, 20, 11410025, 3000), (21, 21, 11410035, 3000), (22, 21, 11410036, 3000), (23, 22, 11410020, 3000);
+-- The card number of a card agreement's payment.
+INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
+  (2, 2, '5046200011112222'), (13, 13, '5895620000001234'), (15, 15, '6042010000005678');
 
-INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
-  (1, 'FACTURACION VENTA', '', 'Ventas de ejemplo', '2026-10-01 10:00:00', 1, 1);
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
-SELECT 1, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
+SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
