@@ -224,7 +224,7 @@ Namespace Global.modEntities
             Dim sql = "SELECT l.entidad_id, l.cuenta_id, l.comprobante, l.cuota, MAX(l.cuotas) AS cuotas, MIN(IF(l.debe > 0, l.vencimiento, NULL)) AS vencimiento," &
                       " SUM(l.debe) AS debe, SUM(l.haber) AS haber, SUM(l.debe - l.haber) AS saldo, MIN(IF(l.debe > 0, l.proceso_id, NULL)) AS proceso_id," &
                       " MAX(l.moneda_id) AS moneda_id, MAX(l.sucursal_id) AS sucursal_id, MAX(l.conciliado) AS conciliado, MAX(l.factura_id) AS factura_id," &
-                      " MAX(l.forma_pago_id) AS forma_pago_id FROM libro_diario l JOIN entidad e ON e.id = l.entidad_id JOIN proceso p ON p.id = l.proceso_id" &
+                      " MAX(l.forma_pago_id) AS forma_pago_id FROM libro_diario l JOIN entidad e ON e.id = l.entidad_id LEFT JOIN proceso p ON p.id = l.proceso_id" &
                       " WHERE l.cuota > 0 AND (@p1 OR NOT e.baja) AND l.cuenta_id IN (" & marcas(cuentas.Split(","c).Select(Function(c) CObj(CInt(c))).ToList) & ")"
             If hastaFechaProceso Then sql &= " AND IFNULL(p.fecha_operacion, DATE(p.fechahora)) <= @p0"
             If sucursales IsNot Nothing AndAlso sucursales.Count > 0 Then sql &= " AND l.sucursal_id IN (" & marcas(sucursales.Select(Function(s) CObj(s.id)).ToList) & ")"
