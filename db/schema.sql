@@ -178,7 +178,9 @@ CREATE TABLE factura (
   pto_vta_id INT NOT NULL DEFAULT 0,
   proceso_id INT NOT NULL DEFAULT 0,
   conciliado TINYINT(1) NOT NULL DEFAULT 0,
-  anulado TINYINT(1) NOT NULL DEFAULT 0,
+  -- NULL while the invoice stands: the card-migration query asks ISNULL(f.anulado).
+  anulado TINYINT(1) NULL DEFAULT NULL,
+  ticket_proforma VARCHAR(30),
   KEY ix_factura_nro (nro_factura)
 );
 
@@ -245,4 +247,21 @@ CREATE TABLE rendicion_proceso (
   nro_tarjeta VARCHAR(30) NOT NULL DEFAULT '',
   importe DECIMAL(14,2) NOT NULL DEFAULT 0,
   adicionales TEXT
+);
+
+-- The card processor's settlement table and its card holders, read by
+-- ClsRendiciones.CargarTablaMigracion.
+CREATE TABLE tarjetaclientes (
+  DNI VARCHAR(20) NOT NULL,
+  Folio VARCHAR(30) NOT NULL
+);
+
+CREATE TABLE tarjetavisa (
+  IDUSER VARCHAR(30) NOT NULL,
+  DatoOpcional VARCHAR(50),
+  DatoOpcional2 INT,
+  NroTarjeta VARCHAR(20),
+  Importe DECIMAL(14,2),
+  Aplicado VARCHAR(10),
+  Observaciones VARCHAR(255)
 );

@@ -83,7 +83,7 @@ Partial Class ClsRendiciones
                             ' default "NO".
                             .Confirmado = ""
                         End If
-                        .Entidad.FillByEntidad(.Factura.entidad_id, ClsVariablesSesion.Instancia.getConn)
+                        .Entidad.FillByEntidad(vFactu.entidad_id, ClsVariablesSesion.Instancia.getConn)
 
 
                     End With

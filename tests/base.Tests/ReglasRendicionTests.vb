@@ -47,4 +47,23 @@ Public Class ReglasRendicionTests
         Assert.Contains("(Id. Fac.: " & facturaOtro & ")", File.ReadAllText(log))
     End Sub
 
+    <Fact>
+    Public Sub LosAyudantesLeenLaMigracionDeTarjetasYSabenSiUnaCuentaYaSeProceso()
+        Dim id = BD.ClienteConCuotas("34000555", 11410044, 1, 900D)
+        Dim pago = BD.Escalar("SELECT p.id FROM pago p JOIN factura f ON f.id = p.factura_id WHERE f.entidad_id = @p0", id)
+        BD.Escalar("UPDATE pago SET forma_pago_id = 10 WHERE id = @p0", pago)
+        BD.Escalar("INSERT INTO pago_ctacte (pago_id) VALUES (@p0)", pago)
+        BD.Escalar("INSERT INTO tarjetaclientes (DNI, Folio) VALUES ('34000555', 'F34')")
+        BD.Escalar("INSERT INTO tarjetavisa VALUES ('F34', 'A', 1, '4509000011112222', 900, 'Yes', 'APLICADO')")
+        Dim cls As New ClsRendiciones
+        cls.CargarTablaMigracion()
+        Dim fila = cls.lstArchivoRespBco.Single(Function(x) x.NroTarjeta = "4509000011112222")
+        Assert.Equal("SI", fila.Confirmado)
+        Assert.Equal("11410044", fila.CuentaConvenio)
+        Assert.Equal("34000555", fila.vNDoc)
+        ' A bank account has been processed for a date when it has ledger lines due that day.
+        Assert.True(cls.Arch_procesado(New Date(2026, 10, 10), "11410044"))
+        Assert.False(cls.Arch_procesado(New Date(2026, 10, 11), "11410044"))
+    End Sub
+
 End Class
