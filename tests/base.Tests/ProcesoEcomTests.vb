@@ -6,7 +6,7 @@ Public Class ProcesoEcomTests
 
     <Fact>
     Public Sub ProcesarCobraLasCuotasDelArchivoDeDescuentos()
-        Dim id = BD.ClienteConCuotas("31000111", 11410001, 3, 1000D)
+        Dim id = BD.ClienteConCuotas("31000111", 11410035, 3, 1000D)
         ' jurisdiccion, clave, nombre, tipo doc, documento, cuota social and service amount in cents, ...
         Dim archivo = Path.Combine(Rendicion.Carpeta("ecom"), "descuentos.txt")
         File.WriteAllText(archivo, "01" & "0000000000001" & "SOCIO 31000111".PadRight(23) & "1" & "31000111" & "00010000" & "1" & "00140000" & "001" & New String(" "c, 11) & "N" & vbCrLf)

@@ -45,6 +45,8 @@ Public Class ReglasRendicionTests
         Assert.Equal(0, CInt(BD.Escalar("SELECT COUNT(*) FROM libro_diario WHERE entidad_id = @p0 AND proceso_id <> 1", otro)))
         Dim log = Directory.GetFiles(Rendicion.Escritorio, "*REVERSIONES_NO_REALIZADAS.txt").Single
         Assert.Contains("(Id. Fac.: " & facturaOtro & ")", File.ReadAllText(log))
+        ' The Macro debit file of ConveniosTests must not find these members' instalments.
+        BD.Escalar("DELETE FROM libro_diario WHERE entidad_id IN (@p0, @p1)", id, otro)
     End Sub
 
     <Fact>
