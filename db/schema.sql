@@ -265,3 +265,41 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 7: accruals and Cuenta Digital payments
+-- An account's income account (where what is charged on it is credited) and its receivable
+-- account (a tax's, or the commissions of a Cuenta Digital account).
+ALTER TABLE cuenta ADD COLUMN ingreso INT NOT NULL DEFAULT 0, ADD COLUMN acobrar INT NOT NULL DEFAULT 0;
+ALTER TABLE sucursal ADD COLUMN pic_icon BLOB NULL;
+
+CREATE TABLE impuesto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(50) NOT NULL,
+  tipo VARCHAR(20) NOT NULL DEFAULT '',
+  valor DECIMAL(8,2) NOT NULL DEFAULT 0,
+  cuenta_id INT NOT NULL DEFAULT 0
+);
+
+-- A Cuenta Digital account: its payments page is url followed by the date (yyyyMMdd).
+CREATE TABLE cuenta_digital (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  numero_cuenta VARCHAR(30) NOT NULL,
+  descripcion VARCHAR(100) NOT NULL DEFAULT '',
+  url VARCHAR(255) NOT NULL DEFAULT '',
+  entidad_id INT NOT NULL DEFAULT 0,
+  cuenta_id INT NOT NULL DEFAULT 0,
+  fecha_alta DATE
+);
+
+-- A coupon issued for a payment; cheksum is set when the payment is registered.
+CREATE TABLE pago_digital (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  pago_id INT NOT NULL,
+  cuenta_digital_id INT NOT NULL,
+  nro_cupon VARCHAR(30) NOT NULL,
+  fecha_pago DATE,
+  importe_bruto DECIMAL(14,2) NOT NULL DEFAULT 0,
+  importe_comision DECIMAL(14,2) NOT NULL DEFAULT 0,
+  cheksum VARCHAR(64) NOT NULL DEFAULT '',
+  KEY ix_pago_digital_cupon (nro_cupon)
+);

@@ -239,3 +239,57 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 7: accruals and Cuenta Digital payments
+-- The accounts: what is charged to clients (with the income account it is credited to), the
+-- loans' capital that the late-payment interest is computed on, the IVA DEBITO tax's account
+-- (with the receivable it is charged to clients on), and Cuenta Digital's coupons, funds and
+-- commissions.
+INSERT INTO cuenta (id, codigo, descripcion, ingreso, acobrar) VALUES
+  (7001, '7001', 'CUOTA SOCIAL A COBRAR', 7002, 0),
+  (7002, '7002', 'INGRESOS POR CUOTA SOCIAL', 0, 0),
+  (7003, '7003', 'INTERESES PUNITORIOS A COBRAR', 7004, 0),
+  (7004, '7004', 'INTERESES PUNITORIOS GANADOS', 0, 0),
+  (7005, '7005', 'IVA A COBRAR ASOCIADOS', 7006, 0),
+  (7006, '7006', 'IVA DEBITO FISCAL', 0, 7005),
+  (7007, '7007', 'PRESTAMOS A ASOCIADOS - CAPITAL', 0, 0),
+  (7008, '7008', 'CUPONES CUENTA DIGITAL A COBRAR', 0, 0),
+  (7009, '7009', 'CUENTA DIGITAL - FONDOS A ACREDITAR', 0, 7010),
+  (7010, '7010', 'COMISIONES CUENTA DIGITAL', 0, 0);
+INSERT INTO impuesto (id, nombre, tipo, valor, cuenta_id) VALUES (7001, 'IVA', 'DEBITO', 21, 7006);
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('CUOTA SOCIAL', '1500', 'IMPORTE DE LA CUOTA SOCIAL MENSUAL'),
+  ('CUENTA CUOTA SOCIAL', '7001', 'CUENTA DONDE SE DEVENGA LA CUOTA SOCIAL'),
+  ('INTERES PUNITORIO', '3', 'PORCENTAJE MENSUAL DE INTERES PUNITORIO'),
+  ('CUENTA INTERES PUNITORIO', '7003', 'CUENTA DONDE SE DEVENGAN LOS INTERESES PUNITORIOS'),
+  ('CUENTAS CAPITAL CALCULO PUNITORIO', '7007', 'CUENTAS (SEPARADAS POR COMA) CUYO SALDO VENCIDO GENERA PUNITORIOS');
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id) VALUES (7001, 'CUENTA DIGITAL', 'CUENTA DIGITAL', 7008);
+
+-- Cuenta Digital (the service, 7000) and three members: their loans' instalments on the capital
+-- account (7001 owes two, 7002 paid 400 of one, 7003's falls due in December) and a coupon each
+-- for a payment; 7003's coupon is already registered.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (7000, 'CUENTA DIGITAL', 'SERVICIO DE COBRANZA', '', '30700070007'),
+  (7001, 'ALVAREZ', 'MARTA', '70000001', '27700000011'),
+  (7002, 'BRITEZ', 'RAUL', '70000002', '20700000022'),
+  (7003, 'CABRERA', 'INES', '70000003', '27700000033');
+INSERT INTO cliente (id, entidad_id) VALUES (7001, 7001), (7002, 7002), (7003, 7003);
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (7001, 'FACTURACION VENTA', '', 'Prestamos y pagos de ejemplo', '2026-10-01 10:00:00', 1, 1);
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id, proceso_id) VALUES
+  (7001, '0007-00007001', 'B', '2026-10-01', 7001, 1, 1, 7001),
+  (7002, '0007-00007002', 'B', '2026-10-01', 7002, 1, 1, 7001),
+  (7003, '0007-00007003', 'B', '2026-10-01', 7003, 1, 1, 7001);
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES (7001, 7001, 7001, 1000), (7002, 7002, 7001, 500), (7003, 7003, 7001, 800);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id) VALUES
+  (7001, 7001, 7007, 2000, 0, '0007-00007001', 1, 2, '2026-11-10', 1),
+  (7001, 7001, 7007, 2000, 0, '0007-00007001', 2, 2, '2026-12-10', 1),
+  (7001, 7002, 7007, 1000, 0, '0007-00007002', 1, 1, '2026-11-20', 1),
+  (7001, 7002, 7007, 0, 400, '0007-00007002', 1, 1, '2026-11-20', 1),
+  (7001, 7003, 7007, 1500, 0, '0007-00007003', 1, 1, '2026-12-10', 1);
+INSERT INTO cuenta_digital (id, numero_cuenta, descripcion, url, entidad_id, cuenta_id, fecha_alta) VALUES
+  (7001, '7001001', 'CUENTA DIGITAL COBRANZAS', 'http://127.0.0.1/cuentadigital/pagos.php?cuenta=7001001&fecha=', 7000, 7009, '2026-01-01');
+INSERT INTO pago_digital (id, pago_id, cuenta_digital_id, nro_cupon, fecha_pago, importe_bruto, importe_comision, cheksum) VALUES
+  (7001, 7001, 7001, '70010001', NULL, 1000, 0, ''),
+  (7002, 7002, 7001, '70010002', NULL, 500, 0, ''),
+  (7003, 7003, 7001, '70010003', '2026-10-05', 800, 24, '5f2b9c01');

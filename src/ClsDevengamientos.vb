@@ -23,13 +23,13 @@ Public Class ClsDevengamientos
     End Property
 
     Public Sub DevengarCuotaSocial()
-        Dim CuotaSocial As Decimal
+        Dim CuotaSocial As Object
         ' Starts from an empty list, so lines from an earlier accrual that was not posted are
         ' discarded.
         lstLibroDiario = Nothing
         CuotaSocial = parametro.GetValor("CUOTA SOCIAL")
 
-        Dim Cuenta_cuotaSocial As Integer
+        Dim Cuenta_cuotaSocial As Object
         Cuenta_cuotaSocial = parametro.GetValor("CUENTA CUOTA SOCIAL")
 
         If Not IsNumeric(Cuenta_cuotaSocial) Then
@@ -61,14 +61,14 @@ Public Class ClsDevengamientos
     End Sub
 
     Public Sub DevengarPunitorios(Periodo As Date)
-        Dim intPunitorio As Decimal
+        Dim intPunitorio As Decimal?
         lstLibroDiario = Nothing
 
         If IsNumeric(parametro.GetValor("INTERES PUNITORIO")) Then
             intPunitorio = parametro.GetValor("INTERES PUNITORIO")
         End If
 
-        Dim Cuenta_Interes_Punitorio As Integer
+        Dim Cuenta_Interes_Punitorio As Integer?
 
         If IsNumeric(parametro.GetValor("CUENTA INTERES PUNITORIO")) Then
             Cuenta_Interes_Punitorio = parametro.GetValor("CUENTA INTERES PUNITORIO")

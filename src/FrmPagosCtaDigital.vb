@@ -105,7 +105,7 @@ Public Class FrmPagosCtaDigital
 
             For Each linea As String In pagos
 
-                Dim datos = linea.Split(";")
+                Dim datos = linea.Split(";").ToList
 
 
                 If Array.IndexOf(pagos, linea) <> pagos.Count - 1 Then

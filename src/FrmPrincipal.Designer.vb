@@ -50,6 +50,12 @@ Partial Class FrmPrincipal
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
         '
+        'mnuDevengamientos, mnuPagosCtaDigital
+        '
+        Me.mnuDevengamientos = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuDevengamientos", .Text = "De&vengamientos"}
+        Me.mnuPagosCtaDigital = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuPagosCtaDigital", .Text = "Pagos &Cuenta Digital"}
+        Me.mnuCobranzas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuDevengamientos, Me.mnuPagosCtaDigital})
+        '
         'ssEstado
         '
         Me.ssEstado.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblSesion})
@@ -86,6 +92,8 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDevengamientos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPagosCtaDigital As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -22,6 +22,14 @@ Public Class FrmPrincipal
         Abrir(New FrmProcesoEcom)
     End Sub
 
+    Private Sub mnuDevengamientos_Click(sender As Object, e As EventArgs) Handles mnuDevengamientos.Click
+        Abrir(New FrmDevengamientos)
+    End Sub
+
+    Private Sub mnuPagosCtaDigital_Click(sender As Object, e As EventArgs) Handles mnuPagosCtaDigital.Click
+        Abrir(New FrmPagosCtaDigital)
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

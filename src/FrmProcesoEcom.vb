@@ -25,14 +25,18 @@ Public Class FrmProcesoEcom
     End Sub
 
     Private Sub btnImportar_Click(sender As Object, e As EventArgs) Handles btnImportar.Click, btnImportarBcoCtes.Click
-        Cls = New ClsProcesoEcom
-        If sender Is btnImportar Then
-            Cls.ImportarArchivo(pgbProgreso, lblProgreso)
-        Else
-            Cls.ImportarArchivoBcoCtes(pgbProgreso, lblProgreso)
-        End If
-        dgvArchivo.DataSource = Cls.lstArchivoEcom.Select(Function(a) New With {a.documento, .asociado = a.vAsociado, a.cuota_soc, a.importe_servicio}).ToList
-        btnProcesar.Enabled = Cls.lstArchivoEcom.Count > 0
+        Try
+            Cls = New ClsProcesoEcom
+            If sender Is btnImportar Then
+                Cls.ImportarArchivo(pgbProgreso, lblProgreso)
+            Else
+                Cls.ImportarArchivoBcoCtes(pgbProgreso, lblProgreso)
+            End If
+            dgvArchivo.DataSource = Cls.lstArchivoEcom.Select(Function(a) New With {a.documento, .asociado = a.vAsociado, a.cuota_soc, a.importe_servicio}).ToList
+            btnProcesar.Enabled = Cls.lstArchivoEcom.Count > 0
+        Catch ex As Exception
+            MessageBox.Show("Error en la importación" + vbCrLf + ex.Message, "Error Importar", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
 
     Private Sub btnProcesar_Click(sender As Object, e As EventArgs) Handles btnProcesar.Click

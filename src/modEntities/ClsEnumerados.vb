@@ -54,6 +54,23 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ' Issue 7: devengamientos y Cuenta Digital.
+        Private _lst_impuesto As List(Of impuesto)
+        Public ReadOnly Property lst_impuesto As List(Of impuesto)
+            Get
+                If _lst_impuesto Is Nothing Then _lst_impuesto = Leer(Of impuesto)("SELECT * FROM impuesto ORDER BY id")
+                Return _lst_impuesto
+            End Get
+        End Property
+
+        Private _lst_cuenta_digital As List(Of cuenta_digital)
+        Public ReadOnly Property lst_cuenta_digital As List(Of cuenta_digital)
+            Get
+                If _lst_cuenta_digital Is Nothing Then _lst_cuenta_digital = Leer(Of cuenta_digital)("SELECT * FROM cuenta_digital ORDER BY id")
+                Return _lst_cuenta_digital
+            End Get
+        End Property
+
         Private Shared Function Leer(Of T As New)(sql As String) As List(Of T)
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function

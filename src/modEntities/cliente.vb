@@ -35,6 +35,12 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
                                               conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Issue 7: devengamientos.
+        ''' <summary>Todos los clientes.</summary>
+        Public Shared Function FillList(conn As MySqlConnection) As List(Of cliente)
+            Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id FROM cliente c JOIN entidad e ON e.id = c.entidad_id ORDER BY e.apellido, e.nombre", conn)
+        End Function
     End Class
 
 End Namespace

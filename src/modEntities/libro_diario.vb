@@ -257,6 +257,19 @@ Namespace Global.modEntities
         Public Shared Function FillListByCuentaFecha(cuenta_id As Integer, fecha As Date) As List(Of libro_diario)
             Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE cuenta_id = @p0 AND vencimiento = @p1", ClsVariablesSesion.Instancia.getConn, cuenta_id, fecha.Date)
         End Function
+
+        ' Issue 7: devengamientos.
+        Public ReadOnly Property vEntidadAyN As String
+            Get
+                Return Entidad.AyN
+            End Get
+        End Property
+
+        Public ReadOnly Property vDocumento As String
+            Get
+                Return Entidad.nro_documento
+            End Get
+        End Property
     End Class
 
 End Namespace

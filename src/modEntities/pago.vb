@@ -34,6 +34,21 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of pago)("SELECT * FROM pago WHERE factura_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                            conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Issue 7: Cuenta Digital.
+        Private _Factura As factura
+        Public Property Factura As factura
+            Get
+                If _Factura Is Nothing Then
+                    _Factura = New factura
+                    _Factura.FillByfactura(factura_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Factura
+            End Get
+            Set(value As factura)
+                _Factura = value
+            End Set
+        End Property
     End Class
 
 End Namespace

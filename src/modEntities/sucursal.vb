@@ -12,6 +12,9 @@ Namespace Global.modEntities
         Public Sub FillBysucursal(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM sucursal WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 7: el icono de las pantallas de la sucursal.
+        Public Property pic_icon As Byte()
     End Class
 
 End Namespace

@@ -146,6 +146,13 @@ Namespace Global.modFunciones
             Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
         End Function
 
+        ' Issue 7: el icono de la sucursal en FrmPagosCtaDigital.
+        ''' <summary>El icono guardado en esos bytes; Nothing si no hay bytes.</summary>
+        Public Function Bytes2Icon(bytes As Byte()) As Icon
+            If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
+            Return New Icon(New IO.MemoryStream(bytes))
+        End Function
+
     End Module
 
 End Namespace
