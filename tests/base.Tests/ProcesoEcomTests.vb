@@ -23,4 +23,18 @@ Public Class ProcesoEcomTests
         Assert.Equal(1500D, CDec(BD.Escalar("SELECT debe FROM libro_diario WHERE cuenta_id = 11430201 ORDER BY id DESC LIMIT 1")))
     End Sub
 
+    <Fact>
+    Public Sub UnaLineaMalFormadaMuestraElErrorYLaPantallaSigueAbierta()
+        Dim archivo = Path.Combine(Rendicion.Carpeta("ecom_mal"), "descuentos.txt")
+        ' A letter in the document field.
+        File.WriteAllText(archivo, "01" & "0000000000001" & "SOCIO MAL".PadRight(23) & "1" & "3100A111" & "00010000" & "1" & "00140000" & "001" & New String(" "c, 11) & "N" & vbCrLf)
+        Using frm As New FrmProcesoEcom, dlg As New Dialogos(archivo, DialogResult.OK)
+            frm.Show()
+            frm.btnImportar.PerformClick()
+            Assert.Contains(dlg.Mensajes, Function(m) m.StartsWith("Error Importar: Error en la importación"))
+            Assert.True(frm.Visible)
+            Assert.False(frm.btnProcesar.Enabled)
+        End Using
+    End Sub
+
 End Class
