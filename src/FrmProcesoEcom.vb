@@ -35,6 +35,8 @@ Public Class FrmProcesoEcom
             dgvArchivo.DataSource = Cls.lstArchivoEcom.Select(Function(a) New With {a.documento, .asociado = a.vAsociado, a.cuota_soc, a.importe_servicio}).ToList
             btnProcesar.Enabled = Cls.lstArchivoEcom.Count > 0
         Catch ex As Exception
+            ' The file read only in part is not processed.
+            btnProcesar.Enabled = False
             MessageBox.Show("Error en la importación" + vbCrLf + ex.Message, "Error Importar", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub

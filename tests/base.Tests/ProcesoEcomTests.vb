@@ -24,12 +24,16 @@ Public Class ProcesoEcomTests
     End Sub
 
     <Fact>
-    Public Sub UnaLineaMalFormadaMuestraElErrorYLaPantallaSigueAbierta()
-        Dim archivo = Path.Combine(Rendicion.Carpeta("ecom_mal"), "descuentos.txt")
+    Public Sub UnaLineaMalFormadaMuestraElErrorYNoDejaProcesar()
+        Dim carpeta = Rendicion.Carpeta("ecom_mal")
+        Dim linea = Function(dni As String) "01" & "0000000000001" & "SOCIO MAL".PadRight(23) & "1" & dni & "00010000" & "1" & "00140000" & "001" & New String(" "c, 11) & "N" & vbCrLf
+        File.WriteAllText(Path.Combine(carpeta, "bien.txt"), linea("31000999"))
         ' A letter in the document field.
-        File.WriteAllText(archivo, "01" & "0000000000001" & "SOCIO MAL".PadRight(23) & "1" & "3100A111" & "00010000" & "1" & "00140000" & "001" & New String(" "c, 11) & "N" & vbCrLf)
-        Using frm As New FrmProcesoEcom, dlg As New Dialogos(archivo, DialogResult.OK)
+        File.WriteAllText(Path.Combine(carpeta, "mal.txt"), linea("31000999") & linea("3100A111"))
+        Using frm As New FrmProcesoEcom, dlg As New Dialogos(Path.Combine(carpeta, "bien.txt"), Path.Combine(carpeta, "mal.txt"), DialogResult.OK)
             frm.Show()
+            frm.btnImportar.PerformClick()
+            Assert.True(frm.btnProcesar.Enabled)
             frm.btnImportar.PerformClick()
             Assert.Contains(dlg.Mensajes, Function(m) m.StartsWith("Error Importar: Error en la importación"))
             Assert.True(frm.Visible)
