@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Builds the program and its tests, makes a fresh test database (enterprise_test), starts
+# Builds the program and its tests, makes a fresh test database (enterprise_test, and its
+# mobile-app database enterprise_test_movil: db/ensure.sh), starts
 # Xvfb where there is no display, and runs every test under Mono (ENTERPRISE_TEST_DB names
 # another test database).
 set -euo pipefail

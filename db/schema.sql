@@ -265,3 +265,31 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 9: notices and the mobile-app export
+-- A notice shows from fecha_inicio to fecha_fin ('1900-01-01': no end) to its recipients:
+-- users (usuario_id) and roles (rol_id), the other one left at 0.
+CREATE TABLE notificacion (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  mensaje TEXT NOT NULL,
+  fecha_inicio DATE NOT NULL,
+  fecha_fin DATE NOT NULL DEFAULT '1900-01-01'
+);
+
+CREATE TABLE notificacion_receptor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  notificacion_id INT NOT NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  rol_id INT NOT NULL DEFAULT 0,
+  KEY ix_notificacion_receptor (notificacion_id)
+);
+
+-- The users of a branch (the notice recipients offered); issue 8 owns this table.
+CREATE TABLE IF NOT EXISTS usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL,
+  sucursal_id INT NOT NULL
+);
+
+-- When a client last changed: the mobile export sends those changed since its last run.
+ALTER TABLE cliente ADD COLUMN IF NOT EXISTS fecha_actualizacion DATETIME NULL;

@@ -239,3 +239,30 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 9: notices and the mobile-app export
+-- Users of the branch (9004 a superuser, never offered as a recipient) and their roles.
+INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido, activo, superusuario) VALUES
+  (9001, NULL, 'bvera', 'Bruno', 'Vera', 1, 0),
+  (9002, NULL, 'cpaz', 'Carla', 'Paz', 1, 0),
+  (9003, NULL, 'dibarra', 'Dario', 'Ibarra', 1, 0),
+  (9004, NULL, 'soporte', 'Elena', 'Soporte', 1, 1);
+INSERT INTO rol (id, nombre) VALUES (9001, 'VENTAS'), (9002, 'COBRANZAS');
+INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (9001, 9001), (9002, 9002), (9003, 9002);
+INSERT INTO usuario_sucursal (id, usuario_id, sucursal_id) VALUES
+  (9001, 1, 1), (9002, 9001, 1), (9003, 9002, 1), (9004, 9003, 1), (9005, 9004, 1);
+-- Notices: two running (one without end), two ended; to users and to roles.
+INSERT INTO notificacion (id, mensaje, fecha_inicio, fecha_fin) VALUES
+  (9001, '<b>Bienvenidos</b> al tablero de avisos', '2026-01-01', '1900-01-01'),
+  (9002, 'Reunion de ventas los viernes a las 9', '2026-01-01', '2099-12-31'),
+  (9003, 'Cierre de caja anticipado por inventario', '2025-01-01', '2025-06-30'),
+  (9004, 'Nueva lista de precios de marzo', '2025-03-01', '2025-03-31');
+INSERT INTO notificacion_receptor (id, notificacion_id, usuario_id, rol_id) VALUES
+  (9001, 9001, 0, 1), (9002, 9002, 9001, 0), (9003, 9002, 9002, 0), (9004, 9002, 0, 9001),
+  (9005, 9003, 1, 0), (9006, 9004, 0, 9001);
+-- The mobile app's database: db/ensure.sh makes `<db>_movil` and points BD_MOVIL_NOMBRE at it.
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('BD_MOVIL_HOST', '127.0.0.1', 'Config. para la BD que sirve alimentar la App Movil'),
+  ('BD_MOVIL_NOMBRE', 'enterprise_movil', 'Config. para la BD que sirve alimentar la App Movil'),
+  ('BD_MOVIL_USUARIO', 'movil_ws', 'Config. para la BD que sirve alimentar la App Movil'),
+  ('BD_MOVIL_CLAVE', 'movil_clave', 'Config. para la BD que sirve alimentar la App Movil');

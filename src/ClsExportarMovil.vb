@@ -1,6 +1,6 @@
 Imports modEntities
 
-Public Class ClsExportarMovil
+Public Class ClsExportarMovil : Inherits ClsMain
 
     Sub ConectarBd()
         modEntities.Movil.BL.ClsVariablesSesion.DbDomain = parametro.GetValor("BD_MOVIL_HOST", "movil-db.example", "Config. para la BD que sirve alimentar la App Movil")
@@ -148,7 +148,7 @@ Public Class ClsExportarMovil
 
         For Each itemF As modEntities.factura In lstFactura
             itemF.Proceso = lstProeso.Find(Function(p) p.id = itemF.proceso_id)
-            itemF.lst_RendicionProceso = lstRendicionProceso.FindAll(Function(f) f.id = itemF.id)
+            itemF.lst_RendicionProceso = lstRendicionProceso.FindAll(Function(f) f.factura_id = itemF.id)
         Next
         Return lstFactura
     End Function

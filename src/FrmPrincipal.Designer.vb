@@ -21,6 +21,9 @@ Partial Class FrmPrincipal
         Me.mnuCobranzas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRendiciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcesoEcom = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHerramientas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuNotificaciones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuExportarDatosMovil = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -28,7 +31,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuHerramientas})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -49,6 +52,16 @@ Partial Class FrmPrincipal
         '
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
+        '
+        'mnuHerramientas
+        '
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuNotificaciones, Me.mnuExportarDatosMovil})
+        Me.mnuHerramientas.Name = "mnuHerramientas"
+        Me.mnuHerramientas.Text = "&Herramientas"
+        Me.mnuNotificaciones.Name = "mnuNotificaciones"
+        Me.mnuNotificaciones.Text = "&Notificaciones"
+        Me.mnuExportarDatosMovil.Name = "mnuExportarDatosMovil"
+        Me.mnuExportarDatosMovil.Text = "&Exportar datos a la aplicacion movil"
         '
         'ssEstado
         '
@@ -86,6 +99,9 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNotificaciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExportarDatosMovil As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -22,6 +22,14 @@ Public Class FrmPrincipal
         Abrir(New FrmProcesoEcom)
     End Sub
 
+    Private Sub mnuNotificaciones_Click(sender As Object, e As EventArgs) Handles mnuNotificaciones.Click
+        Abrir(New FrmNotificaciones)
+    End Sub
+
+    Private Sub mnuExportarDatosMovil_Click(sender As Object, e As EventArgs) Handles mnuExportarDatosMovil.Click
+        Abrir(New FrmExportarDatosMovil(ClsVariablesSesion.Instancia))
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

@@ -58,6 +58,27 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function
 
+        Private _Roles As List(Of rol)
+        Public ReadOnly Property Roles As List(Of rol)
+            Get
+                If _Roles Is Nothing Then _Roles = Leer(Of rol)("SELECT * FROM rol ORDER BY id")
+                Return _Roles
+            End Get
+        End Property
+
+        Private _lst_UsuariosSucursal As List(Of usuario)
+        ''' <summary>Los usuarios de la sucursal de la sesion.</summary>
+        Public ReadOnly Property lst_UsuariosSucursal As List(Of usuario)
+            Get
+                If _lst_UsuariosSucursal Is Nothing Then
+                    _lst_UsuariosSucursal = ClsDatos.Lista(Of usuario)("SELECT u.* FROM usuario u WHERE EXISTS (SELECT 1 FROM usuario_sucursal us" &
+                                                                        " WHERE us.usuario_id = u.id AND us.sucursal_id = @p0) ORDER BY u.id",
+                                                                        ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.Sucursal.id)
+                End If
+                Return _lst_UsuariosSucursal
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -35,6 +35,39 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
                                               conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Issue 9 (exportacion a la aplicacion movil).
+
+        ''' <summary>La ultima vez que se modifico el cliente.</summary>
+        Public Property fecha_actualizacion As DateTime
+
+        Private _lst_Telefono As List(Of telefono)
+        Public Property lst_Telefono As List(Of telefono)
+            Get
+                If _lst_Telefono Is Nothing Then _lst_Telefono = telefono.FillListByEntidadIds(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
+                Return _lst_Telefono
+            End Get
+            Set(value As List(Of telefono))
+                _lst_Telefono = value
+            End Set
+        End Property
+
+        ''' <summary>La primera categoria del cliente; Nothing si no tiene.</summary>
+        Public ReadOnly Property vPrimerCliCategoria As cliente_cliente_cat
+            Get
+                Return lst_ClienteClienteCat.FirstOrDefault
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Los clientes que no estan de baja modificados despues de la fecha (la ultima
+        ''' exportacion a la aplicacion movil); sin fecha (Nothing), todos.
+        ''' </summary>
+        Public Shared Function GetClientesParaBdMovil(fecha As DateTime) As List(Of cliente)
+            Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id, c.fecha_actualizacion FROM cliente c JOIN entidad e ON e.id = c.entidad_id" &
+                                              " WHERE NOT e.baja AND (@p0 IS NULL OR c.fecha_actualizacion > @p0) ORDER BY c.entidad_id",
+                                              ClsVariablesSesion.Instancia.getConn, If(fecha = Date.MinValue, Nothing, CObj(fecha)))
+        End Function
     End Class
 
 End Namespace

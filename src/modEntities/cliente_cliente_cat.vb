@@ -24,6 +24,16 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente_cliente_cat)("SELECT * FROM cliente_cliente_cat WHERE cliente_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                                           conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ''' <summary>La entidad del cliente (el id de un cliente es el de su entidad).</summary>
+        Public Property entidad_id As Integer
+            Get
+                Return cliente_id
+            End Get
+            Set(value As Integer)
+                cliente_id = value
+            End Set
+        End Property
     End Class
 
 End Namespace

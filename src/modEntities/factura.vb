@@ -96,6 +96,129 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
                                               entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
         End Function
+
+        ' Issue 9 (exportacion a la aplicacion movil): las cuotas del comprobante, su estado y sus cobros.
+
+        Private _Proceso As proceso
+        ''' <summary>El proceso que asento el comprobante.</summary>
+        Public Property Proceso As proceso
+            Get
+                If _Proceso Is Nothing Then
+                    _Proceso = New proceso
+                    _Proceso.FillByproceso(proceso_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Proceso
+            End Get
+            Set(value As proceso)
+                _Proceso = value
+            End Set
+        End Property
+
+        Private _lst_RendicionProceso As List(Of rendicion_proceso)
+        ''' <summary>Las respuestas de los bancos para el comprobante.</summary>
+        Public Property lst_RendicionProceso As List(Of rendicion_proceso)
+            Get
+                If _lst_RendicionProceso Is Nothing Then _lst_RendicionProceso = rendicion_proceso.FillListByProcesoIds(New List(Of Integer) From {id})
+                Return _lst_RendicionProceso
+            End Get
+            Set(value As List(Of rendicion_proceso))
+                _lst_RendicionProceso = value
+            End Set
+        End Property
+
+        ' Las cuotas del comprobante: sus lineas en el libro diario (entidad y numero de comprobante),
+        ' una fila por cuota con lo cargado, lo cobrado y el vencimiento.
+        Private Function Cuotas() As List(Of libro_diario)
+            Return ClsDatos.Lista(Of libro_diario)("SELECT cuota, MAX(cuotas) AS cuotas, SUM(debe) AS debe, SUM(haber) AS haber, SUM(debe - haber) AS saldo," &
+                                                   " MIN(IF(debe > 0, vencimiento, NULL)) AS vencimiento FROM libro_diario WHERE entidad_id = @p0 AND comprobante = @p1" &
+                                                   " AND cuota > 0 GROUP BY cuota ORDER BY cuota", ClsVariablesSesion.Instancia.getConn, entidad_id, nro_factura)
+        End Function
+
+        ''' <summary>Lo que el cliente aun debe del comprobante en su cuenta corriente.</summary>
+        Public ReadOnly Property VSaldoFacturaClienteCtaCte As Decimal
+            Get
+                Return Cuotas.Sum(Function(c) c.saldo)
+            End Get
+        End Property
+
+        ''' <summary>ANULADA; FINALIZADA (nada que cobrar); MOROSO (una cuota vencida impaga); si no, VIGENTE.</summary>
+        Public ReadOnly Property v_Estado As String
+            Get
+                If anulado Then Return "ANULADA"
+                Dim lst = Cuotas()
+                If lst.Sum(Function(c) c.saldo) <= 0 Then Return "FINALIZADA"
+                If lst.Any(Function(c) c.saldo > 0 AndAlso c.vencimiento < ClsMain.FechaHoy) Then Return "MOROSO"
+                Return "VIGENTE"
+            End Get
+        End Property
+
+        ''' <summary>La forma de pago del primer pago; vacio si no tiene.</summary>
+        Public ReadOnly Property v_NombreFormaPago As String
+            Get
+                Dim p = lst_Pago.FirstOrDefault
+                Return If(p Is Nothing OrElse p.Forma_pago Is Nothing, "", p.Forma_pago.nombre)
+            End Get
+        End Property
+
+        Public ReadOnly Property v_CantidadCuotasPagadas As Integer
+            Get
+                Return Cuotas.Where(Function(c) c.saldo <= 0).Count
+            End Get
+        End Property
+
+        Public ReadOnly Property v_NroCuotas As Integer
+            Get
+                Return Cuotas.Select(Function(c) c.cuotas).DefaultIfEmpty(0).Max
+            End Get
+        End Property
+
+        ''' <summary>El importe de una cuota (el de la primera).</summary>
+        Public ReadOnly Property v_CuotaImporte As Decimal
+            Get
+                Return Cuotas.Select(Function(c) c.debe).FirstOrDefault
+            End Get
+        End Property
+
+        ''' <summary>El ultimo cobro de una cuota (aaaa-mm-dd); "1900-01-01" si no hubo.</summary>
+        Public ReadOnly Property v_UltCobro As String
+            Get
+                Return New libro_diario With {.entidad_id = entidad_id, .comprobante = nro_factura}.vUltCobro.ToString("yyyy-MM-dd")
+            End Get
+        End Property
+
+        ''' <summary>La ultima liquidacion de un banco (aaaa-mm-dd); vacio si no hubo.</summary>
+        Public ReadOnly Property v_UltLiquidacion As String
+            Get
+                Dim r = lst_RendicionProceso.OrderBy(Function(x) x.fecha_rendicion).LastOrDefault
+                Return If(r Is Nothing, "", r.fecha_rendicion.ToString("yyyy-MM-dd"))
+            End Get
+        End Property
+
+        ''' <summary>La respuesta del banco en la ultima liquidacion; vacio si no hubo.</summary>
+        Public ReadOnly Property v_RendicionRespuesta As String
+            Get
+                Dim r = lst_RendicionProceso.OrderBy(Function(x) x.fecha_rendicion).ThenBy(Function(x) x.id).LastOrDefault
+                Return If(r Is Nothing, "", r.respuesta)
+            End Get
+        End Property
+
+        ''' <summary>El vendedor (el usuario que registro el comprobante).</summary>
+        Public ReadOnly Property v_ApeyNom As String
+            Get
+                Return UsuarioNombre
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Los comprobantes no anulados con saldo en cuenta corriente que no estan entre los dados
+        ''' (los que ya tiene la aplicacion movil).
+        ''' </summary>
+        Public Shared Function GetFacturasNotInBdMovil(ids As List(Of Integer)) As List(Of factura)
+            Dim sql = "SELECT f.* FROM factura f WHERE IFNULL(f.anulado, 0) = 0 AND (SELECT SUM(l.debe - l.haber) FROM libro_diario l" &
+                      " WHERE l.entidad_id = f.entidad_id AND l.comprobante = f.nro_factura AND l.cuota > 0) > 0"
+            If ids.Count > 0 Then sql &= " AND f.id NOT IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")"
+            Return ClsDatos.Lista(Of factura)(sql & " ORDER BY f.id", ClsVariablesSesion.Instancia.getConn, ids.Cast(Of Object).ToArray)
+        End Function
     End Class
 
 End Namespace

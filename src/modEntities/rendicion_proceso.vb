@@ -25,6 +25,16 @@ Namespace Global.modEntities
         Public Sub Insert(trn As MySqlTransaction)
             id = ClsDatos.Insertar(Me, "rendicion_proceso", trn.Connection, trn)
         End Sub
+
+        ''' <summary>
+        ''' Las respuestas de los bancos para los comprobantes con esos ids (ClsExportarMovil le da
+        ''' los ids de sus facturas, y las reparte por factura_id).
+        ''' </summary>
+        Public Shared Function FillListByProcesoIds(ids As List(Of Integer)) As List(Of rendicion_proceso)
+            If ids.Count = 0 Then Return New List(Of rendicion_proceso)
+            Return ClsDatos.Lista(Of rendicion_proceso)("SELECT * FROM rendicion_proceso WHERE factura_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
+                                                        ClsVariablesSesion.Instancia.getConn, ids.Cast(Of Object).ToArray)
+        End Function
     End Class
 
 End Namespace
