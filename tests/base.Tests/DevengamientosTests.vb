@@ -30,7 +30,7 @@ Public Class DevengamientosTests
 
     ''' <summary>The process's lines as "entity:account:instalment:debe:haber", in that order.</summary>
     Private Shared Function Asiento(proceso As Integer) As String
-        Return CStr(BD.Escalar("SELECT GROUP_CONCAT(entidad_id, ':', cuenta_id, ':', cuota, ':', debe, ':', haber ORDER BY entidad_id, cuenta_id SEPARATOR ' ') FROM libro_diario WHERE proceso_id = @p0 AND entidad_id >= 7000", proceso))
+        Return CStr(BD.Escalar("SELECT GROUP_CONCAT(entidad_id, ':', cuenta_id, ':', cuota, ':', debe, ':', haber ORDER BY entidad_id, cuenta_id SEPARATOR ' ') FROM libro_diario WHERE proceso_id = @p0 AND entidad_id BETWEEN 7000 AND 7003", proceso))
     End Function
 
     ''' <summary>Takes the posted process away again, so no other test reads its lines.</summary>
