@@ -265,3 +265,128 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 8: vendors and suppliers
+-- A supplier is an entity (a vendor paid commissions is one too); its current account is kept in
+-- libro_diario on the account that parametro CUENTA_PROVEEDORES names.
+CREATE TABLE proveedor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  razon_social VARCHAR(150) NOT NULL DEFAULT '',
+  legajo VARCHAR(30) NOT NULL DEFAULT '',
+  codigo VARCHAR(30) NOT NULL DEFAULT '',
+  KEY ix_proveedor_entidad (entidad_id)
+);
+
+CREATE TABLE usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL,
+  sucursal_id INT NOT NULL
+);
+
+-- Commission rules: a percentage for a period, by payment method or by product (combos).
+CREATE TABLE comision (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL DEFAULT '',
+  periodo VARCHAR(20) NOT NULL,
+  porcentaje DECIMAL(6,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE comision_forma_pago (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  comision_id INT NOT NULL,
+  forma_pago_id INT NOT NULL
+);
+
+CREATE TABLE comision_producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  comision_id INT NOT NULL,
+  producto_id INT NOT NULL
+);
+
+CREATE TABLE gasto_tipo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL,
+  pertenece VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS servicio (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  detalle VARCHAR(150) NOT NULL DEFAULT '',
+  tipo VARCHAR(50) NOT NULL DEFAULT '',
+  aplicable VARCHAR(50) NOT NULL DEFAULT '',
+  observacion VARCHAR(100) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  combo TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  factura_id INT NOT NULL,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  servicio_id INT NOT NULL DEFAULT 0,
+  gasto_tipo_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad INT NOT NULL DEFAULT 0,
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0,
+  KEY ix_factura_linea_factura (factura_id)
+);
+
+-- A vendor's mobile is a deposit shared by the vendor and the mobile's own seller entity.
+CREATE TABLE IF NOT EXISTS deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS deposito_entidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  deposito_id INT NOT NULL,
+  entidad_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS remito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  num_remito VARCHAR(20) NOT NULL DEFAULT '',
+  fechahora DATETIME,
+  entidad_origen_id INT NOT NULL DEFAULT 0,
+  entidad_destino_id INT NOT NULL DEFAULT 0,
+  observaciones VARCHAR(500) NOT NULL DEFAULT '',
+  anulado TINYINT(1) NOT NULL DEFAULT 0
+);
+
+-- A payment order: forma_pago_id is the method it was settled with (0 until it is).
+CREATE TABLE orden_pago (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_orden VARCHAR(20) NOT NULL,
+  proveedor_id INT NOT NULL,
+  fechahora DATETIME NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  proceso_id INT NOT NULL DEFAULT 0,
+  forma_pago_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE orden_compra (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_orden VARCHAR(20) NOT NULL,
+  proveedor_id INT NOT NULL,
+  fecha DATE NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  autorizada TINYINT(1) NOT NULL DEFAULT 0,
+  observacion VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE';
+ALTER TABLE pago_ctacte ADD COLUMN IF NOT EXISTS cuotas INT NOT NULL DEFAULT 0;
+-- An advance's ledger line is named "Anticipo por liquidacion de comisión".
+ALTER TABLE libro_diario MODIFY comprobante VARCHAR(100) NOT NULL DEFAULT '';

@@ -239,3 +239,116 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 8: vendors and suppliers
+-- Accounts: the suppliers' current account, their advances, purchases, payment orders waiting
+-- to be settled and the cash they are settled from.
+INSERT INTO cuenta (id, codigo, descripcion) VALUES
+  (8001, '21110001', 'PROVEEDORES CUENTA CORRIENTE'), (8002, '11510001', 'ANTICIPOS A PROVEEDORES'),
+  (8003, '51110001', 'COMISIONES Y GASTOS DE VENTA'), (8004, '21190001', 'ORDENES DE PAGO A LIQUIDAR'),
+  (8005, '11110002', 'CAJA PAGOS A PROVEEDORES');
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('CUENTA_PROVEEDORES', '8001', 'Cuenta corriente de los proveedores'),
+  ('CUENTA_COMPRAS', '8003', 'Cuenta al debe de las facturas de compra'),
+  ('CUENTA_ORDENES_PAGO', '8004', 'Cuenta de las ordenes de pago a liquidar');
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable) VALUES
+  (8001, 'ANTICIPO A PROVEEDOR', 'ANTICIPO', 8002, 'PROVEEDOR'),
+  (8002, 'CAJA PROVEEDORES', 'EFECTIVO', 8005, 'PROVEEDOR');
+
+INSERT IGNORE INTO permiso (nombre, descripcion, grupo) VALUES
+  ('FrmRemitosProveedor', '', 'FORMULARIOS'), ('FrmFacturasCompra', '', 'FORMULARIOS'),
+  ('FrmOrdenesDePago', '', 'FORMULARIOS'), ('FrmCuentaProveedor', '', 'FORMULARIOS'),
+  ('FrmAutorizarOrdenesCompraNuevo', '', 'FORMULARIOS'),
+  ('VER CTA CTE GESTION PROVEEDOR', '', 'PERMISOS'), ('VER ANTICIPO GESTION PROVEEDOR', '', 'PERMISOS');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre IN
+  ('FrmRemitosProveedor', 'FrmFacturasCompra', 'FrmOrdenesDePago', 'FrmCuentaProveedor', 'FrmAutorizarOrdenesCompraNuevo',
+   'VER CTA CTE GESTION PROVEEDOR', 'VER ANTICIPO GESTION PROVEEDOR');
+
+-- Vendors: users with the VENDEDOR role at branch 1 (a vendor's user id is its entity's id, the
+-- id its sales carry in factura.usuario_id). GARCIA is not a supplier yet; MORENO is, has a
+-- previous advance and shares the mobile deposit 8001 with MOVIL UNO, whose sales count toward
+-- her threshold.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (8001, 'GARCIA', 'PABLO', '30.111.222', '20301112223'), (8002, 'MORENO', 'LUCIA', '28999111', '27289991114'),
+  (8003, 'DISTRIBUIDORA NORTE SA', '', '', '30711111119'), (8004, 'DISTRIBUIDORA SUR SRL', '', '', '30722222228'),
+  (8101, 'TORRES', 'ELENA', '33111222', ''), (8102, 'VEGA', 'RAUL', '34222333', ''), (8103, 'RIOS', 'NORA', '35333444', ''),
+  (8104, 'MOVIL UNO', '', '', '');
+INSERT INTO cliente (id, entidad_id) VALUES (8101, 8101), (8102, 8102), (8103, 8103);
+INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido) VALUES
+  (8001, 8001, 'pgarcia', 'PABLO', 'GARCIA'), (8002, 8002, 'lmoreno', 'LUCIA', 'MORENO');
+INSERT INTO rol (id, nombre) VALUES (8001, 'VENDEDOR');
+INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (8001, 8001), (8002, 8001);
+INSERT INTO usuario_sucursal (usuario_id, sucursal_id) VALUES (8001, 1), (8002, 1);
+INSERT INTO deposito (id, nombre) VALUES (8001, 'MOVIL 1');
+INSERT INTO deposito_entidad (deposito_id, entidad_id) VALUES (8001, 8002), (8001, 8104);
+
+-- Weekly rules: cash 5%, VISA 8%, NBCH 9% (rule 3: 13% for 1 to 12 instalments), combo 6%.
+INSERT INTO comision (id, descripcion, periodo, porcentaje) VALUES
+  (1, 'CONTADO', 'SEMANAL', 5), (2, 'TARJETA', 'SEMANAL', 8), (3, 'CREDITO EN CUOTAS', 'SEMANAL', 9), (4, 'COMBOS', 'SEMANAL', 6);
+INSERT INTO comision_forma_pago (comision_id, forma_pago_id) VALUES (1, 1), (2, 10), (3, 11410003);
+INSERT INTO comision_producto (comision_id, producto_id) VALUES (4, 8002);
+INSERT INTO gasto_tipo (id, descripcion, pertenece) VALUES
+  (8001, 'COMBUSTIBLE', 'GASTOS VENTA'), (8002, 'VIATICOS', 'GASTOS VENTA'), (8003, 'TELEFONIA', 'GASTOS VENTA'),
+  (8004, 'LIBRERIA', 'GASTOS ADMINISTRACION');
+-- The commission invoice's services: combos, and one per payment method (its id in observacion).
+INSERT INTO servicio (id, descripcion, detalle, tipo, aplicable, observacion) VALUES
+  (8001, 'REFINANCIACION', 'REFINANCIACION DE DEUDA', 'REFINANCIACION', 'CLIENTE', ''),
+  (8002, 'COMISION COMBOS', 'COMISION POR COMBOS', 'FACTURA,COMISION', 'PROVEEDOR', ''),
+  (8003, 'COMISION EFECTIVO', 'COMISION EFECTIVO', 'COMISION', 'PROVEEDOR', '1'),
+  (8004, 'COMISION TARJETA', 'COMISION TARJETA VISA', 'COMISION', 'PROVEEDOR', '10'),
+  (8005, 'COMISION CREDITO', 'COMISION CREDITO NBCH', 'COMISION', 'PROVEEDOR', '11410003');
+INSERT INTO producto (id, descripcion, combo) VALUES (8001, 'HELADERA', 0), (8002, 'COMBO DORMITORIO', 1);
+INSERT INTO producto_stk (id, producto_id) VALUES (8001, 8001), (8002, 8002);
+
+-- Sales in the week of Sunday 2026-09-06: GARCIA's (18000 without the refinancing: past the
+-- weekly 15000), MORENO's (12000, plus 6000 of MOVIL UNO), and a MORENO sale later in September.
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id) VALUES
+  (8001, '0001-00008001', 'B', '2026-09-07', 8101, 8001, 1), (8002, '0001-00008002', 'B', '2026-09-08', 8102, 8001, 1),
+  (8003, '0001-00008003', 'B', '2026-09-09', 8103, 8001, 1), (8004, '0001-00008004', 'B', '2026-09-10', 8101, 8002, 1),
+  (8005, '0001-00008005', 'B', '2026-09-10', 8102, 8104, 1), (8006, '0001-00008006', 'B', '2026-09-12', 8103, 8002, 1),
+  (8007, '0001-00008007', 'B', '2026-09-20', 8101, 8002, 1);
+INSERT INTO factura_linea (factura_id, producto_stk_id, servicio_id, descripcion, cantidad, precio) VALUES
+  (8001, 8001, 0, 'HELADERA', 1, 8000), (8002, 8001, 0, 'HELADERA', 2, 3000), (8002, 0, 8001, 'REFINANCIACION DE DEUDA', 1, 1000),
+  (8003, 8002, 0, 'COMBO DORMITORIO', 1, 4000), (8004, 8001, 0, 'HELADERA', 1, 10000), (8005, 8001, 0, 'HELADERA', 1, 6000),
+  (8006, 8001, 0, 'HELADERA', 1, 2000), (8007, 8001, 0, 'HELADERA', 9, 10000);
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES
+  (8001, 8001, 1, 8000), (8002, 8002, 11410003, 7000), (8003, 8003, 10, 4000), (8004, 8004, 1, 10000),
+  (8005, 8005, 1, 6000), (8006, 8006, 11410003, 2000), (8007, 8007, 1, 90000);
+INSERT INTO pago_ctacte (pago_id, cuotas) VALUES (8001, 0), (8002, 6), (8003, 1), (8004, 0), (8005, 0), (8006, 18), (8007, 0);
+
+-- Suppliers: MORENO (the vendor), DISTRIBUIDORA NORTE with two purchase invoices, a delivery
+-- note, purchase orders and a payment order that paid one invoice and left a 500 advance, and
+-- DISTRIBUIDORA SUR. MORENO's earlier order left her a 300 advance.
+INSERT INTO proveedor (id, entidad_id, razon_social, legajo, codigo) VALUES
+  (8002, 8002, 'MORENO, LUCIA', '28999111', ''), (8003, 8003, 'DISTRIBUIDORA NORTE SA', 'P-001', '001'),
+  (8004, 8004, 'DISTRIBUIDORA SUR SRL', 'P-002', '002');
+INSERT INTO proceso (id, operacion, comprobante, fecha_operacion, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (8001, 'ORDEN DE PAGO', '00000001', CURDATE(), 'Orden de pago a MORENO, LUCIA', NOW(), 1, 1),
+  (8002, 'LIQUIDACION ORDEN DE PAGO', '00000001', CURDATE(), 'Liquidación de la orden de pago 00000001', NOW(), 1, 1),
+  (8003, 'FACTURA COMPRA', '0003-00000101', CURDATE(), 'Factura de compra A 0003-00000101', NOW(), 1, 1),
+  (8004, 'FACTURA COMPRA', '0003-00000102', CURDATE(), 'Factura de compra A 0003-00000102', NOW(), 1, 1),
+  (8005, 'ORDEN DE PAGO', '00000002', CURDATE(), 'Orden de pago a DISTRIBUIDORA NORTE SA', NOW(), 1, 1),
+  (8006, 'LIQUIDACION ORDEN DE PAGO', '00000002', CURDATE(), 'Liquidación de la orden de pago 00000002', NOW(), 1, 1);
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, sucursal_id, proceso_id, conciliado) VALUES
+  (8010, '0003-00000101', 'A', 'COMPRA', CURDATE(), 8003, 1, 8003, 1), (8011, '0003-00000102', 'A', 'COMPRA', CURDATE(), 8003, 1, 8004, 1);
+INSERT INTO factura_linea (factura_id, descripcion, cantidad, precio) VALUES (8010, 'MERCADERIA VARIA', 1, 5000), (8011, 'MERCADERIA VARIA', 1, 3000);
+INSERT INTO orden_pago (id, nro_orden, proveedor_id, fechahora, importe, proceso_id, forma_pago_id) VALUES
+  (8001, '00000001', 8002, NOW(), 300, 8001, 8002), (8002, '00000002', 8003, NOW(), 3500, 8005, 8002);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, conciliado, factura_id) VALUES
+  (8001, 8002, 8002, 300, 0, 'Anticipo por liquidacion de comisión', 0, 0, CURDATE(), 1, 1, 0),
+  (8001, 8002, 8004, 0, 300, '00000001', 0, 0, CURDATE(), 1, 1, 0),
+  (8002, 8002, 8004, 300, 0, '00000001', 0, 0, CURDATE(), 1, 1, 0),
+  (8002, 8002, 8005, 0, 300, '00000001', 0, 0, CURDATE(), 1, 1, 0),
+  (8003, 8003, 8003, 5000, 0, '0003-00000101', 0, 0, CURDATE(), 1, 1, 8010),
+  (8003, 8003, 8001, 0, 5000, '0003-00000101', 1, 1, CURDATE() + INTERVAL 30 DAY, 1, 1, 8010),
+  (8004, 8003, 8003, 3000, 0, '0003-00000102', 0, 0, CURDATE(), 1, 1, 8011),
+  (8004, 8003, 8001, 0, 3000, '0003-00000102', 1, 1, CURDATE(), 1, 1, 8011),
+  (8005, 8003, 8001, 3000, 0, '0003-00000102', 1, 1, CURDATE(), 1, 1, 8011),
+  (8005, 8003, 8002, 500, 0, 'Anticipo', 0, 0, CURDATE(), 1, 1, 0),
+  (8005, 8003, 8004, 0, 3500, '00000002', 0, 0, CURDATE(), 1, 1, 0),
+  (8006, 8003, 8004, 3500, 0, '00000002', 0, 0, CURDATE(), 1, 1, 0),
+  (8006, 8003, 8005, 0, 3500, '00000002', 0, 0, CURDATE(), 1, 1, 0);
+INSERT INTO remito (id, num_remito, fechahora, entidad_origen_id, entidad_destino_id, observaciones) VALUES
+  (8001, '0003-00000555', NOW(), 8003, 1, 'Mercaderia de la factura 0003-00000101');
+INSERT INTO orden_compra (id, nro_orden, proveedor_id, fecha, importe, autorizada, observacion) VALUES
+  (8001, '00000010', 8003, CURDATE(), 12000, 0, 'Reposicion de heladeras'), (8002, '00000009', 8003, CURDATE(), 4000, 1, 'Ya autorizada');

@@ -14,7 +14,7 @@ Partial Public Class DlgVendedor
 
     End Sub
 
-    Public Overrides Sub tsbBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbBuscar.Click
+    Public Overrides Sub tsbBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' The hidden file-number box is still passed to the search.
         Cls.BuscarProveedores(txtFiltro.Text.Trim, txtLegajo.Text.Trim)

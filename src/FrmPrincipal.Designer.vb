@@ -21,6 +21,10 @@ Partial Class FrmPrincipal
         Me.mnuCobranzas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRendiciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcesoEcom = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProveedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBuscarProveedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVendedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPagoComisiones = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -28,7 +32,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuProveedores})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -49,6 +53,18 @@ Partial Class FrmPrincipal
         '
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
+        '
+        'mnuProveedores
+        '
+        Me.mnuProveedores.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBuscarProveedores, Me.mnuVendedores, Me.mnuPagoComisiones})
+        Me.mnuProveedores.Name = "mnuProveedores"
+        Me.mnuProveedores.Text = "&Proveedores"
+        Me.mnuBuscarProveedores.Name = "mnuBuscarProveedores"
+        Me.mnuBuscarProveedores.Text = "&Proveedores"
+        Me.mnuVendedores.Name = "mnuVendedores"
+        Me.mnuVendedores.Text = "&Vendedores"
+        Me.mnuPagoComisiones.Name = "mnuPagoComisiones"
+        Me.mnuPagoComisiones.Text = "Pago de &comisiones"
         '
         'ssEstado
         '
@@ -86,6 +102,10 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProveedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBuscarProveedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVendedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPagoComisiones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

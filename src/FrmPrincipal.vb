@@ -22,6 +22,18 @@ Public Class FrmPrincipal
         Abrir(New FrmProcesoEcom)
     End Sub
 
+    Private Sub mnuBuscarProveedores_Click(sender As Object, e As EventArgs) Handles mnuBuscarProveedores.Click
+        Abrir(New DlgProveedor)
+    End Sub
+
+    Private Sub mnuVendedores_Click(sender As Object, e As EventArgs) Handles mnuVendedores.Click
+        Abrir(New DlgVendedor)
+    End Sub
+
+    Private Sub mnuPagoComisiones_Click(sender As Object, e As EventArgs) Handles mnuPagoComisiones.Click
+        Abrir(New FrmPagoComisiones)
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

@@ -58,6 +58,30 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function
 
+
+        ' Vendedores y proveedores
+        Private _lst_Gasto_tipo As List(Of gasto_tipo)
+        Public ReadOnly Property lst_Gasto_tipo As List(Of gasto_tipo)
+            Get
+                If _lst_Gasto_tipo Is Nothing Then _lst_Gasto_tipo = Leer(Of gasto_tipo)("SELECT * FROM gasto_tipo ORDER BY id")
+                Return _lst_Gasto_tipo
+            End Get
+        End Property
+
+        Private _lstServicio As List(Of servicio)
+        Public ReadOnly Property lstServicio As List(Of servicio)
+            Get
+                If _lstServicio Is Nothing Then _lstServicio = Leer(Of servicio)("SELECT * FROM servicio ORDER BY id")
+                Return _lstServicio
+            End Get
+        End Property
+
+        ''' <summary>Los periodos en que se liquidan las comisiones de los vendedores.</summary>
+        Public ReadOnly Property lstComisionPeriodo As List(Of String)
+            Get
+                Return New List(Of String) From {"SEMANAL", "MENSUAL", "ANUAL"}
+            End Get
+        End Property
     End Class
 
 End Namespace

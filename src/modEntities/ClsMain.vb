@@ -46,6 +46,11 @@ Namespace Global.modEntities
             Return n
         End Function
 
+
+        ''' <summary>El ultimo dia del mes de la fecha; sin fecha, el del mes de hoy.</summary>
+        Public Function LastDay(Optional fecha As Date = Nothing) As Date
+            Return FirstDay(fecha).AddMonths(1).AddDays(-1)
+        End Function
     End Class
 
 End Namespace

@@ -163,6 +163,35 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of entidad)("SELECT * FROM entidad WHERE (cuil IN (" & marcas & ") OR nro_documento IN (" & marcas & ")) AND (@p0 OR NOT baja)",
                                               ClsVariablesSesion.Instancia.getConn, valores.ToArray)
         End Function
+
+        ' Vendedores y proveedores
+        Private _lst_Proveedor As List(Of proveedor)
+        ''' <summary>La entidad como proveedor (vacia si no lo es).</summary>
+        Public Property lst_Proveedor As List(Of proveedor)
+            Get
+                If _lst_Proveedor Is Nothing Then
+                    _lst_Proveedor = ClsDatos.Lista(Of proveedor)("SELECT * FROM proveedor WHERE entidad_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_Proveedor
+            End Get
+            Set(value As List(Of proveedor))
+                _lst_Proveedor = value
+            End Set
+        End Property
+
+        Private _lst_DepositoEntidad As List(Of deposito_entidad)
+        ''' <summary>Los depositos que usa la entidad (el movil de un vendedor).</summary>
+        Public Property lst_DepositoEntidad As List(Of deposito_entidad)
+            Get
+                If _lst_DepositoEntidad Is Nothing Then
+                    _lst_DepositoEntidad = ClsDatos.Lista(Of deposito_entidad)("SELECT * FROM deposito_entidad WHERE entidad_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_DepositoEntidad
+            End Get
+            Set(value As List(Of deposito_entidad))
+                _lst_DepositoEntidad = value
+            End Set
+        End Property
     End Class
 
 End Namespace

@@ -96,6 +96,40 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
                                               entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
         End Function
+
+        ' Vendedores y proveedores
+        ''' <summary>"N" para un comprobante nuevo.</summary>
+        Public Property EstadoFila As String = ""
+
+        Private _lst_FacturaLinea As List(Of factura_linea)
+        Public Property lst_FacturaLinea As List(Of factura_linea)
+            Get
+                If _lst_FacturaLinea Is Nothing Then
+                    _lst_FacturaLinea = factura_linea.FillListByFacturaIDS(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _lst_FacturaLinea
+            End Get
+            Set(value As List(Of factura_linea))
+                _lst_FacturaLinea = value
+            End Set
+        End Property
+
+        ''' <summary>La suma de las lineas: cantidad por precio, menos la bonificacion.</summary>
+        Public ReadOnly Property v_TotalFactura As Decimal
+            Get
+                Return lst_FacturaLinea.Sum(Function(l) l.cantidad * l.precio - l.bonificacion)
+            End Get
+        End Property
+
+        ''' <summary>El numero que sigue al ultimo de los comprobantes de la entidad de este tipo (la parte tras el guion).</summary>
+        Public Function ReturnLastNroEntidad() As Integer
+            Return CInt(ClsDatos.Escalar("SELECT IFNULL(MAX(CAST(SUBSTRING_INDEX(nro_factura, '-', -1) AS UNSIGNED)), 0) + 1 FROM factura WHERE entidad_id = @p0 AND tipo_factura = @p1",
+                                         ClsVariablesSesion.Instancia.getConn, entidad_id, tipo_factura))
+        End Function
+
+        Public Shared Function FillListByEntidadTipoFactura(entidad_id As Integer, tipo_factura As String, conn As MySqlConnection) As List(Of factura)
+            Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0 AND tipo_factura = @p1 ORDER BY fecha DESC, id DESC", conn, entidad_id, tipo_factura)
+        End Function
     End Class
 
 End Namespace

@@ -31,6 +31,21 @@ Namespace Global.modEntities
         Public Enum TIPO_MEDIO_PAGO
             BCO_PATAGONIA_RECH_DEBITO = 1
         End Enum
+
+        ' Vendedores y proveedores
+        ''' <summary>A quien se aplica: CLIENTE, PROVEEDOR o los dos.</summary>
+        Public Property aplicable As String = ""
+
+        Private _Cuenta As cuenta
+        Public ReadOnly Property Cuenta As cuenta
+            Get
+                If _Cuenta Is Nothing Then
+                    _Cuenta = New cuenta
+                    _Cuenta.FillBycuenta(cuenta_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Cuenta
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -257,6 +257,14 @@ Namespace Global.modEntities
         Public Shared Function FillListByCuentaFecha(cuenta_id As Integer, fecha As Date) As List(Of libro_diario)
             Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE cuenta_id = @p0 AND vencimiento = @p1", ClsVariablesSesion.Instancia.getConn, cuenta_id, fecha.Date)
         End Function
+
+        ' Vendedores y proveedores
+        ''' <summary>Las lineas de la entidad en la cuenta de los procesos hasta la fecha, por fecha del proceso.</summary>
+        Public Shared Function FillListByEntidadCuentaHasta(entidad_id As Integer, cuenta_id As Integer, hasta As Date, conn As MySqlConnection) As List(Of libro_diario)
+            Return ClsDatos.Lista(Of libro_diario)("SELECT l.* FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id" &
+                                                   " WHERE l.entidad_id = @p0 AND l.cuenta_id = @p1 AND DATE(p.fechahora) <= @p2 ORDER BY p.fechahora, l.id",
+                                                   conn, entidad_id, cuenta_id, hasta)
+        End Function
     End Class
 
 End Namespace

@@ -34,6 +34,13 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of pago)("SELECT * FROM pago WHERE factura_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                            conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Vendedores y proveedores
+        Public ReadOnly Property NombreFormaPago As String
+            Get
+                Return Forma_pago.nombre
+            End Get
+        End Property
     End Class
 
 End Namespace

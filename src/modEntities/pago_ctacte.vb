@@ -17,6 +17,9 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of pago_ctacte)("SELECT * FROM pago_ctacte WHERE pago_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                                   conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Vendedores y proveedores
+        Public Property cuotas As Integer
     End Class
 
 End Namespace

@@ -12,6 +12,21 @@ Namespace Global.modEntities
         Public Sub FillBysucursal(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM sucursal WHERE id = @p0", conn, id)
         End Sub
+
+        ' Vendedores y proveedores
+        Private _lst_UsuarioSucursal As List(Of usuario_sucursal)
+        ''' <summary>Los usuarios que trabajan en la sucursal.</summary>
+        Public Property lst_UsuarioSucursal As List(Of usuario_sucursal)
+            Get
+                If _lst_UsuarioSucursal Is Nothing Then
+                    _lst_UsuarioSucursal = ClsDatos.Lista(Of usuario_sucursal)("SELECT * FROM usuario_sucursal WHERE sucursal_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_UsuarioSucursal
+            End Get
+            Set(value As List(Of usuario_sucursal))
+                _lst_UsuarioSucursal = value
+            End Set
+        End Property
     End Class
 
 End Namespace

@@ -146,6 +146,22 @@ Namespace Global.modFunciones
             Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
         End Function
 
+        ''' <summary>
+        ''' Filtra la tecla que se escribe en un importe: deja pasar las de control, los digitos (hasta
+        ''' los decimales pedidos), un separador decimal (punto o coma dan el de la cultura) y, si se
+        ''' admite, un signo menos al principio; las demas vuelven como Chr(0), que no escribe nada.
+        ''' </summary>
+        Public Function contDecimal(txt As TextBox, caracter As Char, negativo As Boolean, decimales As Integer) As Char
+            Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+            Dim resto = txt.Text.Remove(txt.SelectionStart, txt.SelectionLength)
+            If Char.IsControl(caracter) Then Return caracter
+            If caracter = "-"c Then Return If(negativo AndAlso txt.SelectionStart = 0 AndAlso Not resto.Contains("-"), caracter, Chr(0))
+            If caracter = "."c OrElse caracter = ","c Then Return If(decimales > 0 AndAlso Not resto.Contains(sep), sep(0), Chr(0))
+            If Not Char.IsDigit(caracter) Then Return Chr(0)
+            Dim pos = resto.IndexOf(sep)
+            Return If(pos >= 0 AndAlso txt.SelectionStart > pos AndAlso resto.Length - pos - 1 >= decimales, Chr(0), caracter)
+        End Function
+
     End Module
 
 End Namespace

@@ -1,0 +1,22 @@
+Namespace Global.modEntities
+
+    ''' <summary>Un deposito de mercaderia (el movil de un vendedor es uno), con las entidades que lo usan.</summary>
+    Public Class deposito
+        Public Property id As Integer
+        Public Property nombre As String = ""
+
+        Private _lst_DepositoEntidad As List(Of deposito_entidad)
+        Public Property lst_DepositoEntidad As List(Of deposito_entidad)
+            Get
+                If _lst_DepositoEntidad Is Nothing Then
+                    _lst_DepositoEntidad = ClsDatos.Lista(Of deposito_entidad)("SELECT * FROM deposito_entidad WHERE deposito_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_DepositoEntidad
+            End Get
+            Set(value As List(Of deposito_entidad))
+                _lst_DepositoEntidad = value
+            End Set
+        End Property
+    End Class
+
+End Namespace
