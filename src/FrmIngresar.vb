@@ -27,7 +27,7 @@ Public Class FrmIngresar
         btnCancelar.Visible = cancelable
         ClientSize = New Size(360, 110)
         FormBorderStyle = FormBorderStyle.FixedDialog
-        StartPosition = FormStartPosition.CenterParent
+        StartPosition = FormStartPosition.CenterScreen
         MaximizeBox = False
         MinimizeBox = False
         btnAceptar.Location = New Point(190, 78)

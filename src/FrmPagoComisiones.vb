@@ -8,10 +8,12 @@ Public Class FrmPagoComisiones
     Private WithEvents dtpDesde As New DateTimePicker
     Private WithEvents dtpHasta As New DateTimePicker
     Dim Cls As New ClsVendedor
-    Private bgsGasto As New BindingSource
+    ' The grids' sources carry their item type from the start: under Mono a grid bound to an
+    ' untyped source shows no cell values once the list arrives.
+    Private bgsGasto As New BindingSource(GetType(factura_linea), "")
     Private bgsAnticipo As New BindingSource
-    Private bgsFormaPago As New BindingSource
-    Private bgsCombo As New BindingSource
+    Private bgsFormaPago As New BindingSource(GetType(PagoComsision), "")
+    Private bgsCombo As New BindingSource(GetType(PagoComsision), "")
     Private Sub FrmOrdenPagoComisionesVendedores_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
         ' Automatic columns are turned off before binding, so only the designer's columns show.

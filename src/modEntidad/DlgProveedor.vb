@@ -22,7 +22,7 @@ Namespace Global.modEntidad
                                                                      .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False,
                                                                      .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Friend WithEvents cmsProveedor As New ContextMenuStrip
-        Friend WithEvents bgsProveedor As New BindingSource
+        Friend WithEvents bgsProveedor As New BindingSource(GetType(proveedor), "")
 
         Public Sub New()
             Text = "Proveedores"
@@ -34,6 +34,7 @@ Namespace Global.modEntidad
             tsBuscar.Items.Add(tsbBuscar)
             pnlFiltro.Controls.AddRange({lblProveedor, txtFiltro, lblLegajo, txtLegajo, tsBuscar})
             Controls.AddRange({dgvProveedores, pnlFiltro})
+            ActiveControl = txtFiltro
         End Sub
 
         ''' <summary>Busca por lo escrito y muestra los proveedores encontrados; avisa si no hay.</summary>

@@ -11,19 +11,19 @@ Public Class FrmLiquidacionOrden
     Private ReadOnly Sesion As ClsVariablesSesion
     Private ReadOnly OrdenPago As orden_pago
 
-    Friend WithEvents lblOrden As New Label With {.Dock = DockStyle.Top, .Height = 48, .Padding = New Padding(6)}
+    Friend WithEvents lblOrden As New Label With {.Dock = DockStyle.Top, .Height = 60, .Padding = New Padding(6)}
     Friend WithEvents cbxFormaPago As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents btnLiquidar As New Button With {.Text = "Liquidar", .Location = New Point(190, 84), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
-    Friend WithEvents btnCancelar As New Button With {.Text = "Cancelar", .Location = New Point(275, 84), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right,
+    Friend WithEvents btnLiquidar As New Button With {.Text = "Liquidar", .Location = New Point(190, 96), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right}
+    Friend WithEvents btnCancelar As New Button With {.Text = "Cancelar", .Location = New Point(275, 96), .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right,
                                                       .DialogResult = DialogResult.Cancel}
 
     Public Sub New(sesion As ClsVariablesSesion, orden As orden_pago)
         Me.Sesion = sesion
         OrdenPago = orden
         Text = "Liquidación de la orden de pago"
-        ClientSize = New Size(360, 116)
+        ClientSize = New Size(360, 128)
         FormBorderStyle = FormBorderStyle.FixedDialog
-        StartPosition = FormStartPosition.CenterParent
+        StartPosition = FormStartPosition.CenterScreen
         lblOrden.Text = "Orden Nro. " & orden.nro_orden & " - " & orden.Proveedor.v_ProveedorAyN & vbNewLine & "Total: " & String.Format("{0:C2}", orden.importe) & vbNewLine & "Forma de pago:"
         cbxFormaPago.DisplayMember = "nombre"
         cbxFormaPago.DataSource = ClsEnumerados.Instancia.Formas_Pago.Where(Function(fp) fp.aplicable.ToUpper.Contains("PROVEEDOR") AndAlso fp.tipo <> "ANTICIPO").ToList

@@ -100,6 +100,7 @@ Public Class VendedoresTests
             Dim fp = Filas(Of PagoComsision)(frm.dgvVentasFormasPago)
             Assert.Equal({"EFECTIVO (0 cuotas)|8000|0|5|400", "NBCH (6 cuotas)|7000|1000|13|780"},
                          fp.Select(Function(x) String.Join("|", x.descripcion, N(x.totalFpago), N(x.totalRefinanciado), N(x.comisionPorcentaje), N(x.comisionImporte))))
+            Assert.Equal({"EFECTIVO (0 cuotas)", "$8.000,00", "5,00", "$400,00"}, {0, 1, 4, 5}.Select(Function(i) frm.dgvVentasFormasPago.Rows(0).Cells(i).FormattedValue))
             Dim combo = Filas(Of PagoComsision)(frm.dgvVentasCombo).Single
             Assert.Equal("(# 1) COMBO DORMITORIO|8002|6|240", String.Join("|", combo.descripcion, combo.ID, N(combo.comisionPorcentaje), N(combo.comisionImporte)))
             Assert.Equal(C2(1420), frm.lblTotalComisiones.Text)
@@ -126,7 +127,7 @@ Public Class VendedoresTests
             Dim frm = Abrir(Of DlgProveedor)(ppal, ppal.mnuBuscarProveedores)
             frm.txtFiltro.Text = "norte"
             frm.tsbBuscar.PerformClick()
-            Assert.Equal({"DISTRIBUIDORA NORTE SA"}, Filas(Of proveedor)(frm.dgvProveedores).Select(Function(p) p.v_ProveedorAyN))
+            Assert.Equal({"DISTRIBUIDORA NORTE SA|P-001"}, frm.dgvProveedores.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value))
             Disparar(frm.dgvProveedores, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
             Dim gestion = ppal.MdiChildren.OfType(Of FrmGestionProveedor).Single
             gestion.Show()
