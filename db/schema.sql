@@ -322,7 +322,7 @@ CREATE TABLE IF NOT EXISTS servicio (
 CREATE TABLE IF NOT EXISTS producto (
   id INT AUTO_INCREMENT PRIMARY KEY,
   descripcion VARCHAR(150) NOT NULL DEFAULT '',
-  combo TINYINT(1) NOT NULL DEFAULT 0
+  es_combo TINYINT(1) NOT NULL DEFAULT 0
 );
 
 CREATE TABLE IF NOT EXISTS producto_stk (
@@ -386,6 +386,10 @@ CREATE TABLE orden_compra (
   observacion VARCHAR(255) NOT NULL DEFAULT ''
 );
 
+-- The columns these screens need where another area makes the table.
+ALTER TABLE servicio ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS observacion VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE producto ADD COLUMN IF NOT EXISTS es_combo TINYINT(1) NOT NULL DEFAULT 0;
+ALTER TABLE factura_linea ADD COLUMN IF NOT EXISTS servicio_id INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS gasto_tipo_id INT NOT NULL DEFAULT 0;
 ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE';
 ALTER TABLE pago_ctacte ADD COLUMN IF NOT EXISTS cuotas INT NOT NULL DEFAULT 0;
 -- An advance's ledger line is named "Anticipo por liquidacion de comisión".

@@ -297,7 +297,7 @@ INSERT INTO servicio (id, descripcion, detalle, tipo, aplicable, observacion) VA
   (8003, 'COMISION EFECTIVO', 'COMISION EFECTIVO', 'COMISION', 'PROVEEDOR', '1'),
   (8004, 'COMISION TARJETA', 'COMISION TARJETA VISA', 'COMISION', 'PROVEEDOR', '10'),
   (8005, 'COMISION CREDITO', 'COMISION CREDITO NBCH', 'COMISION', 'PROVEEDOR', '11410003');
-INSERT INTO producto (id, descripcion, combo) VALUES (8001, 'HELADERA', 0), (8002, 'COMBO DORMITORIO', 1);
+INSERT INTO producto (id, descripcion, es_combo) VALUES (8001, 'HELADERA', 0), (8002, 'COMBO DORMITORIO', 1);
 INSERT INTO producto_stk (id, producto_id) VALUES (8001, 8001), (8002, 8002);
 
 -- Sales in the week of Sunday 2026-09-06: GARCIA's (18000 without the refinancing: past the

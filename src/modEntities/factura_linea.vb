@@ -13,7 +13,7 @@ Namespace Global.modEntities
         Public Property servicio_id As Integer
         Public Property gasto_tipo_id As Integer
         Public Property descripcion As String = ""
-        Public Property cantidad As Integer
+        Public Property cantidad As Decimal
         Public Property precio As Decimal
         Public Property bonificacion As Decimal
 

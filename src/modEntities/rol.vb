@@ -1,6 +1,6 @@
 Namespace Global.modEntities
 
-    ''' <summary>Un rol de usuario (ADMINISTRACION, VENDEDOR...), con los permisos de rol_permiso.</summary>
+    ''' <summary>Un rol de usuarios: agrupa permisos (rol_permiso) y recibe avisos.</summary>
     Public Class rol
         Public Property id As Integer
         Public Property nombre As String = ""

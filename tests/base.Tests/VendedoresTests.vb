@@ -102,7 +102,8 @@ Public Class VendedoresTests
                          fp.Select(Function(x) String.Join("|", x.descripcion, N(x.totalFpago), N(x.totalRefinanciado), N(x.comisionPorcentaje), N(x.comisionImporte))))
             Assert.Equal({"EFECTIVO (0 cuotas)", "$8.000,00", "5,00", "$400,00"}, {0, 1, 4, 5}.Select(Function(i) frm.dgvVentasFormasPago.Rows(0).Cells(i).FormattedValue))
             Dim combo = Filas(Of PagoComsision)(frm.dgvVentasCombo).Single
-            Assert.Equal("(# 1) COMBO DORMITORIO|8002|6|240", String.Join("|", combo.descripcion, combo.ID, N(combo.comisionPorcentaje), N(combo.comisionImporte)))
+            Assert.Equal("(# " & CDec(BD.Escalar("SELECT cantidad FROM factura_linea WHERE factura_id = 8003")) & ") COMBO DORMITORIO|8002|6|240",
+                         String.Join("|", combo.descripcion, combo.ID, N(combo.comisionPorcentaje), N(combo.comisionImporte)))
             Assert.Equal(C2(1420), frm.lblTotalComisiones.Text)
             Assert.Equal(C2(1420), frm.txtTotalPago.Text)
             Assert.Equal(C2(14000), frm.lblTotalFacturado.Text)
@@ -210,6 +211,7 @@ Public Class VendedoresTests
             ' Enter with no vendor does not search: it clears.
             frm.cbxVendedor.ComboBox.SelectedIndex = -1
             Disparar(frm.cbxVendedor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(0, frm.dgvVentasFormasPago.Rows.Count)
             Assert.False(frm.btnConfirmar.Enabled)
             Buscar(frm, "MORENO, LUCIA", Semana, Semana.AddDays(6))
             Assert.Equal(C2(anticipoAntes), frm.lblAnticiposAnteriores.Text)
