@@ -54,6 +54,12 @@ Partial Class FrmPrincipal
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
         '
+        'mnuDevengamientos, mnuPagosCtaDigital
+        '
+        Me.mnuDevengamientos = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuDevengamientos", .Text = "De&vengamientos"}
+        Me.mnuPagosCtaDigital = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuPagosCtaDigital", .Text = "Pagos &Cuenta Digital"}
+        Me.mnuCobranzas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuDevengamientos, Me.mnuPagosCtaDigital})
+        '
         'mnuProveedores
         '
         Me.mnuProveedores.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBuscarProveedores, Me.mnuVendedores, Me.mnuPagoComisiones})
@@ -102,6 +108,8 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDevengamientos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPagosCtaDigital As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProveedores As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuBuscarProveedores As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVendedores As System.Windows.Forms.ToolStripMenuItem

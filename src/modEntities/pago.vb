@@ -35,6 +35,21 @@ Namespace Global.modEntities
                                            conn, ids.Cast(Of Object).ToArray)
         End Function
 
+        ' Issue 7: Cuenta Digital.
+        Private _Factura As factura
+        Public Property Factura As factura
+            Get
+                If _Factura Is Nothing Then
+                    _Factura = New factura
+                    _Factura.FillByfactura(factura_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Factura
+            End Get
+            Set(value As factura)
+                _Factura = value
+            End Set
+        End Property
+
         ' Vendedores y proveedores
         Public ReadOnly Property NombreFormaPago As String
             Get

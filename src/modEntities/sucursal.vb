@@ -13,6 +13,9 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM sucursal WHERE id = @p0", conn, id)
         End Sub
 
+        ' Issue 7: el icono de las pantallas de la sucursal.
+        Public Property pic_icon As Byte()
+
         ' Vendedores y proveedores
         Private _lst_UsuarioSucursal As List(Of usuario_sucursal)
         ''' <summary>Los usuarios que trabajan en la sucursal.</summary>

@@ -146,6 +146,13 @@ Namespace Global.modFunciones
             Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
         End Function
 
+        ' Issue 7: el icono de la sucursal en FrmPagosCtaDigital.
+        ''' <summary>El icono guardado en esos bytes; Nothing si no hay bytes.</summary>
+        Public Function Bytes2Icon(bytes As Byte()) As Icon
+            If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
+            Return New Icon(New IO.MemoryStream(bytes))
+        End Function
+
         ''' <summary>
         ''' Filtra la tecla que se escribe en un importe: deja pasar las de control, los digitos (hasta
         ''' los decimales pedidos), un separador decimal (punto o coma dan el de la cultura) y, si se
