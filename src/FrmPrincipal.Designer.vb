@@ -24,6 +24,10 @@ Partial Class FrmPrincipal
         Me.mnuHerramientas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuNotificaciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuExportarDatosMovil = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProveedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBuscarProveedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVendedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPagoComisiones = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -31,7 +35,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuHerramientas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuProveedores, Me.mnuHerramientas})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -67,6 +71,18 @@ Partial Class FrmPrincipal
         Me.mnuNotificaciones.Text = "&Notificaciones"
         Me.mnuExportarDatosMovil.Name = "mnuExportarDatosMovil"
         Me.mnuExportarDatosMovil.Text = "&Exportar datos a la aplicacion movil"
+        '
+        'mnuProveedores
+        '
+        Me.mnuProveedores.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBuscarProveedores, Me.mnuVendedores, Me.mnuPagoComisiones})
+        Me.mnuProveedores.Name = "mnuProveedores"
+        Me.mnuProveedores.Text = "&Proveedores"
+        Me.mnuBuscarProveedores.Name = "mnuBuscarProveedores"
+        Me.mnuBuscarProveedores.Text = "&Proveedores"
+        Me.mnuVendedores.Name = "mnuVendedores"
+        Me.mnuVendedores.Text = "&Vendedores"
+        Me.mnuPagoComisiones.Name = "mnuPagoComisiones"
+        Me.mnuPagoComisiones.Text = "Pago de &comisiones"
         '
         'ssEstado
         '
@@ -109,6 +125,10 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuNotificaciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExportarDatosMovil As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProveedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBuscarProveedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVendedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPagoComisiones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

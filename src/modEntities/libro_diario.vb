@@ -270,6 +270,14 @@ Namespace Global.modEntities
                 Return Entidad.nro_documento
             End Get
         End Property
+
+        ' Vendedores y proveedores
+        ''' <summary>Las lineas de la entidad en la cuenta de los procesos hasta la fecha, por fecha del proceso.</summary>
+        Public Shared Function FillListByEntidadCuentaHasta(entidad_id As Integer, cuenta_id As Integer, hasta As Date, conn As MySqlConnection) As List(Of libro_diario)
+            Return ClsDatos.Lista(Of libro_diario)("SELECT l.* FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id" &
+                                                   " WHERE l.entidad_id = @p0 AND l.cuenta_id = @p1 AND DATE(p.fechahora) <= @p2 ORDER BY p.fechahora, l.id",
+                                                   conn, entidad_id, cuenta_id, hasta)
+        End Function
     End Class
 
 End Namespace

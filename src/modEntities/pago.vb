@@ -49,6 +49,13 @@ Namespace Global.modEntities
                 _Factura = value
             End Set
         End Property
+
+        ' Vendedores y proveedores
+        Public ReadOnly Property NombreFormaPago As String
+            Get
+                Return Forma_pago.nombre
+            End Get
+        End Property
     End Class
 
 End Namespace

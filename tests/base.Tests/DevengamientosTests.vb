@@ -28,7 +28,7 @@ Public Class DevengamientosTests
         Return CInt(BD.Escalar("SELECT id FROM proceso WHERE id > @p0 AND operacion = @p1", ultimo, proceso))
     End Function
 
-    ''' <summary>The process's lines as "entity:account:instalment:debe:haber", in that order.</summary>
+    ''' <summary>The process's lines of this area's entities (7000-7003) as "entity:account:instalment:debe:haber", in that order.</summary>
     Private Shared Function Asiento(proceso As Integer) As String
         Return CStr(BD.Escalar("SELECT GROUP_CONCAT(entidad_id, ':', cuenta_id, ':', cuota, ':', debe, ':', haber ORDER BY entidad_id, cuenta_id SEPARATOR ' ') FROM libro_diario WHERE proceso_id = @p0 AND entidad_id BETWEEN 7000 AND 7003", proceso))
     End Function
