@@ -265,3 +265,65 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 10: reports. The tables the reports read (products and their units in stock, depots and
+-- stock movements, delivery notes, sales and presales lines, services, expense types, points of
+-- sale, tasks, commissions), as their owners write them; IF NOT EXISTS, so that one version stands.
+CREATE TABLE IF NOT EXISTS rubro (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, rubro_padre_id INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS marca (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS producto (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(200) NOT NULL, cod_bar VARCHAR(50) NOT NULL DEFAULT '', cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0, marca_id INT NOT NULL DEFAULT 0, es_producto_stk TINYINT(1) NOT NULL DEFAULT 1, es_combo TINYINT(1) NOT NULL DEFAULT 0,
+  baja TINYINT(1) NOT NULL DEFAULT 0, KEY ix_producto_cod (cod_bar));
+ALTER TABLE producto ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0, costo DECIMAL(14,2) NOT NULL DEFAULT 0, vendido TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, nro_deposito INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
+  sector_id INT NOT NULL DEFAULT 0, tipo VARCHAR(30) NOT NULL DEFAULT '');
+-- A stock movement moves one unit (producto_stk) into a depot or out of it, as its state's tipo
+-- (INGRESO or EGRESO) says.
+CREATE TABLE IF NOT EXISTS movimiento_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(60) NOT NULL, tipo VARCHAR(10) NOT NULL);
+CREATE TABLE IF NOT EXISTS movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, movimiento_estado_id INT NOT NULL, producto_stk_id INT NOT NULL, deposito_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0, prefactura_id INT NOT NULL DEFAULT 0,
+  propio TINYINT(1) NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '', KEY ix_movimiento_stk (producto_stk_id, fechahora));
+CREATE TABLE IF NOT EXISTS remito (
+  id INT AUTO_INCREMENT PRIMARY KEY, num_remito VARCHAR(20) NOT NULL DEFAULT '', fechahora DATETIME, entidad_origen_id INT NOT NULL DEFAULT 0,
+  entidad_destino_id INT NOT NULL DEFAULT 0, observaciones VARCHAR(500) NOT NULL DEFAULT '', anulado TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS remito_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, remito_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '', cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, deposito_origen_id INT NOT NULL DEFAULT 0, deposito_destino_id INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS servicio (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, detalle VARCHAR(255) NOT NULL DEFAULT '', tipo VARCHAR(30) NOT NULL DEFAULT '',
+  iva DECIMAL(5,2) NOT NULL DEFAULT 21, cuenta_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS gasto_tipo (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL, pertenece VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS pto_vta (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 1, tipo_factura_id INT NOT NULL DEFAULT 0, adicionales TEXT NULL);
+-- A sales line: a product unit, a service (tipo REFINANCIACION for a refinancing) or an expense
+-- (gasto_tipo_id); iva is the rate (%) included in the price.
+CREATE TABLE IF NOT EXISTS factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, prefactura_linea_id INT NOT NULL DEFAULT 0, gasto_tipo_id INT NOT NULL DEFAULT 0,
+  deposito_id INT NOT NULL DEFAULT 0, moneda_id INT NOT NULL DEFAULT 1, cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0, bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, interes DECIMAL(14,2) NOT NULL DEFAULT 0,
+  iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0, adicionales TEXT NULL, KEY ix_factura_linea_factura (factura_id));
+CREATE TABLE IF NOT EXISTS prefactura (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro_prefactura VARCHAR(20) NOT NULL DEFAULT '', fecha DATE NULL, entidad_id INT NOT NULL, usuario_id INT NOT NULL DEFAULT 0,
+  usuario_registra_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
+  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA', conciliado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL, ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
+  comunicacion_linea_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT NULL);
+CREATE TABLE IF NOT EXISTS prefactura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0, orden_entrega_linea_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS tarea (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_linea_id INT NOT NULL DEFAULT 0, tarea_categoria_id INT NOT NULL DEFAULT 0,
+  fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
+  descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS comision (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL DEFAULT '', periodo VARCHAR(20) NOT NULL, porcentaje DECIMAL(6,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS comision_producto (id INT AUTO_INCREMENT PRIMARY KEY, comision_id INT NOT NULL, producto_id INT NOT NULL);

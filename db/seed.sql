@@ -239,3 +239,93 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 10: reports. Each report has rows of its own in January and February 2025 (ids 10000+).
+-- Ledger: a cash sale, a bank deposit, another sale, a bank charge and a sale paid to the bank.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
+  (10101, '10101', 'CAJA REPORTES', 0, 0), (10102, '10102', 'BANCO REPORTES', 0, 0), (10103, '10103', 'VENTAS REPORTES', 0, 0),
+  (10104, '10104', 'GASTOS BANCARIOS REPORTES', 0, 0), (10105, '10105', 'VENTAS FINANCIADAS REPORTES', 0, 0),
+  (10106, '10106', 'RECAUDACION REPORTES', 0, 0), (10110, '10110', 'CUENTA CORRIENTE REPORTES', 0, 10110);
+INSERT INTO proceso (id, operacion, fecha_operacion, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (10001, 'VENTA CONTADO', '2025-01-05', '', '2025-01-05 10:00:00', 1, 1), (10002, 'DEPOSITO BANCARIO', '2025-01-20', '', '2025-01-20 10:00:00', 1, 1),
+  (10003, 'VENTA CONTADO', '2025-02-03', '', '2025-02-03 10:00:00', 1, 1), (10004, 'GASTO BANCARIO', '2025-02-15', '', '2025-02-15 10:00:00', 1, 1),
+  (10005, 'VENTA', '2025-02-25', '', '2025-02-25 10:00:00', 1, 1), (10006, 'FACTURACION VENTA', '2024-12-01', '', '2024-12-01 10:00:00', 1, 1),
+  (10007, 'COBRANZA', '2025-01-12', '', '2025-01-12 10:00:00', 1, 1);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, sucursal_id, conciliado) VALUES
+  (10001, 10001, 10101, 1000, 0, 'R-10001', 1, 1), (10001, 10001, 10103, 0, 1000, 'R-10001', 1, 1),
+  (10002, 0, 10102, 800, 0, 'D-10002', 1, 0), (10002, 0, 10101, 0, 800, 'D-10002', 1, 0),
+  (10003, 10001, 10101, 500, 0, 'R-10003', 1, 1), (10003, 10001, 10103, 0, 500, 'R-10003', 1, 1),
+  (10004, 10004, 10104, 50, 0, 'G-10004', 1, 0), (10004, 10004, 10102, 0, 50, 'G-10004', 1, 0),
+  (10005, 10002, 10102, 300, 0, 'R-10005', 1, 0), (10005, 10002, 10103, 0, 300, 'R-10005', 1, 0);
+
+-- Clients (10002 a wholesaler), a bank, a salesman, and the point of sale of the invoices.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil, localidad_id) VALUES
+  (10001, 'REPORTE', 'CLIENTE UNO', '40100001', '20401000011', 1), (10002, 'REPORTE', 'MAYORISTA DOS', '40100002', '30401000021', 1),
+  (10003, 'REPORTE', 'MOROSO TRES', '40100003', '', 2), (10004, 'BANCO REPORTES', '', '', '30401000041', 1);
+INSERT INTO cliente (id, entidad_id) VALUES (10001, 10001), (10002, 10002), (10003, 10003);
+INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES (10001, 'MAYORISTA', 'MA');
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (10002, 10001);
+INSERT INTO usuario (id, usuario, nombre, apellido, activo) VALUES (10001, 'vendedor', 'VICTOR', 'VENDEDOR', 1);
+INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado) VALUES (10001, 10, 'PUNTO DE VENTA REPORTES', 1, 1);
+
+-- Products in a tree of categories, one unit (producto_stk) per item with its cost and price, in
+-- two depots: everything comes in on 2 January, one TV goes to the mobile depot on the 10th,
+-- a TV and a blender are sold on the 15th and a mattress on 10 February.
+INSERT INTO rubro (id, descripcion, rubro_padre_id) VALUES (10001, 'ELECTRO REP', 0), (10002, 'TELEVISORES REP', 10001), (10003, 'COLCHONES REP', 0);
+INSERT INTO marca (id, descripcion) VALUES (10001, 'SONY REP');
+INSERT INTO producto (id, descripcion, cod_bar, rubro_id, marca_id, stockminimo) VALUES
+  (10001, 'TV 32 REP', '779100001', 10002, 10001, 4), (10002, 'COLCHON REP', '779100002', 10003, 0, 1), (10003, 'LICUADORA REP', '779100003', 10001, 0, 5);
+INSERT INTO producto_stk (id, producto_id, descripcion, cod_bar, rubro_id, costo, precio) VALUES
+  (10001, 10001, 'TV 32 REP', '779100001', 10002, 100, 150), (10002, 10001, 'TV 32 REP', '779100001', 10002, 100, 150),
+  (10003, 10001, 'TV 32 REP', '779100001', 10002, 100, 150), (10004, 10001, 'TV 32 REP', '779100001', 10002, 100, 150),
+  (10005, 10002, 'COLCHON REP', '779100002', 10003, 200, 260), (10006, 10002, 'COLCHON REP', '779100002', 10003, 200, 260),
+  (10007, 10003, 'LICUADORA REP', '779100003', 10001, 20, 35), (10008, 10003, 'LICUADORA REP', '779100003', 10001, 20, 35),
+  (10009, 10003, 'LICUADORA REP', '779100003', 10001, 20, 35);
+INSERT INTO deposito (id, nombre, nro_deposito, sucursal_id) VALUES (10001, 'CENTRAL REP', 901, 1), (10002, 'MOVIL REP', 902, 1);
+INSERT INTO movimiento_estado (nombre, tipo) SELECT n, t FROM (SELECT 'INGRESO' AS n, 'INGRESO' AS t UNION SELECT 'VENTA', 'EGRESO'
+  UNION SELECT 'TRASPASO EGRESO', 'EGRESO' UNION SELECT 'TRASPASO INGRESO', 'INGRESO') v WHERE NOT EXISTS (SELECT 1 FROM movimiento_estado e WHERE e.nombre = v.n);
+INSERT INTO remito (id, num_remito, fechahora) VALUES (10002, '0001-00010002', '2025-01-10 10:00:00');
+INSERT INTO remito_linea (remito_id, producto_id, producto_stk_id, descripcion, cantidad, deposito_origen_id, deposito_destino_id) VALUES
+  (10002, 10001, 10002, 'TV 32 REP', 1, 10001, 10002);
+INSERT INTO movimiento (fechahora, movimiento_estado_id, producto_stk_id, deposito_id, usuario_id, factura_id, remito_id)
+SELECT v.f, (SELECT MIN(id) FROM movimiento_estado WHERE nombre = v.e), v.u, v.d, 1, v.fac, v.r FROM (
+  SELECT '2025-01-02 09:00:00' AS f, 'INGRESO' AS e, id AS u, 10001 AS d, 0 AS fac, 0 AS r FROM producto_stk WHERE id BETWEEN 10001 AND 10009
+  UNION ALL SELECT '2025-01-10 10:00:00', 'TRASPASO EGRESO', 10002, 10001, 0, 10002 UNION ALL SELECT '2025-01-10 10:00:01', 'TRASPASO INGRESO', 10002, 10002, 0, 10002
+  UNION ALL SELECT '2025-01-15 11:00:00', 'VENTA', 10001, 10001, 10001, 0 UNION ALL SELECT '2025-01-15 11:00:00', 'VENTA', 10007, 10001, 10001, 0
+  UNION ALL SELECT '2025-02-10 12:00:00', 'VENTA', 10005, 10001, 10002, 0) v;
+
+-- Sales: on 15 January a TV (21% VAT) and a blender (10.5%) to client 10001, conciliated; on 10
+-- February a mattress and a refinancing to the wholesaler, by the salesman. Two instalment sales
+-- of December 2024 are owed on the current account 10110 (the first instalment of 10003 paid).
+-- A bank's invoice of 15 February carries a bank charge and a freight.
+INSERT INTO servicio (id, descripcion, tipo) VALUES (10001, 'REFINANCIACION REP', 'REFINANCIACION');
+INSERT INTO gasto_tipo (id, descripcion, pertenece) VALUES (10001, 'COMISION MANTENIMIENTO REP', 'GASTOS BANCARIOS'), (10002, 'FLETE REP', 'GASTOS VENTA');
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, usuario_id, sucursal_id, pto_vta_id, conciliado) VALUES
+  (10001, '0010-00010001', 'B', 'FACTURA', '2025-01-15', 10001, 1, 1, 10001, 1), (10002, '0010-00010002', 'B', 'FACTURA', '2025-02-10', 10002, 10001, 1, 10001, 0),
+  (10003, '0010-00010003', 'B', 'FACTURA', '2024-12-01', 10003, 10001, 1, 0, 0), (10004, '0010-00010004', 'B', 'FACTURA', '2024-12-01', 10002, 1, 1, 0, 0),
+  (10005, '0099-00010005', 'A', 'GASTO', '2025-02-15', 10004, 1, 1, 0, 0);
+INSERT INTO factura_linea (factura_id, producto_id, producto_stk_id, servicio_id, gasto_tipo_id, descripcion, cantidad, precio, bonificacion, iva) VALUES
+  (10001, 10001, 10001, 0, 0, 'TV 32 REP', 1, 150, 0, 21), (10001, 10003, 10007, 0, 0, 'LICUADORA REP', 1, 35, 0, 10.5),
+  (10002, 10002, 10005, 0, 0, 'COLCHON REP', 1, 260, 10, 21), (10002, 0, 0, 10001, 0, 'REFINANCIACION REP', 1, 500, 0, 21),
+  (10005, 0, 0, 0, 10001, 'COMISION MANTENIMIENTO REP', 1, 50, 0, 21), (10005, 0, 0, 0, 10002, 'FLETE REP', 1, 70, 0, 21);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, factura_id) VALUES
+  (10006, 10003, 10110, 400, 0, '0010-00010003', 1, 3, '2025-01-10', 1, 10003), (10006, 10003, 10110, 400, 0, '0010-00010003', 2, 3, '2025-02-10', 1, 10003),
+  (10006, 10003, 10110, 400, 0, '0010-00010003', 3, 3, '2025-03-10', 1, 10003), (10006, 10003, 10105, 0, 1200, '0010-00010003', 0, 0, NULL, 1, 10003),
+  (10006, 10002, 10110, 1000, 0, '0010-00010004', 1, 1, '2025-01-10', 1, 0), (10006, 10002, 10105, 0, 1000, '0010-00010004', 0, 0, NULL, 1, 0),
+  (10007, 10003, 10110, 0, 400, '0010-00010003', 1, 3, '2025-01-10', 1, 10003), (10007, 10003, 10106, 400, 0, '0010-00010003', 0, 0, NULL, 1, 10003);
+
+-- Presales: two TVs and a refinancing by the salesman to client 10001 on 20 January, ten
+-- blenders to the wholesaler on 5 February.
+INSERT INTO prefactura (id, nro_prefactura, fecha, entidad_id, usuario_id, sucursal_id) VALUES
+  (10001, 'P-10001', '2025-01-20', 10001, 10001, 1), (10002, 'P-10002', '2025-02-05', 10002, 1, 1);
+INSERT INTO prefactura_linea (prefactura_id, producto_id, servicio_id, descripcion, cantidad, precio, iva) VALUES
+  (10001, 10001, 0, 'TV 32 REP', 2, 150, 21), (10001, 0, 10001, 'REFINANCIACION REP', 1, 100, 21), (10002, 10003, 0, 'LICUADORA REP', 10, 30, 10.5);
+
+-- Tasks: three of the salesman's in January (two finished), one of the administrator's in February.
+INSERT INTO tarea (fecha_hora, fecha_hora_tarea, descripcion, usuario_id_registro, usuario_id_responsable, estado) VALUES
+  ('2025-01-02 09:00:00', '2025-01-05 09:00:00', 'Visitar cliente', 1, 10001, 'FINALIZADA'), ('2025-01-02 09:00:00', '2025-01-12 09:00:00', 'Cobrar cuota', 1, 10001, 'FINALIZADA'),
+  ('2025-01-02 09:00:00', '2025-01-20 09:00:00', 'Entregar pedido', 1, 10001, 'INICIADA'), ('2025-02-01 09:00:00', '2025-02-03 09:00:00', 'Llamar proveedor', 1, 1, 'FINALIZADA');
+
+-- Resellers' commissions: 10% on the TV, 5% on the mattress.
+INSERT INTO comision (id, descripcion, periodo, porcentaje) VALUES (10001, 'REVENDEDOR TV', 'REVENDEDOR', 10), (10002, 'REVENDEDOR COLCHONES', 'REVENDEDOR', 5);
+INSERT INTO comision_producto (comision_id, producto_id) VALUES (10001, 10001), (10002, 10002);

@@ -21,6 +21,7 @@ Partial Class FrmPrincipal
         Me.mnuCobranzas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRendiciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcesoEcom = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -28,7 +29,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuReportes})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -49,6 +50,11 @@ Partial Class FrmPrincipal
         '
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
+        '
+        'mnuReportes: one entry per report of FrmReportes, added by FrmPrincipal
+        '
+        Me.mnuReportes.Name = "mnuReportes"
+        Me.mnuReportes.Text = "R&eportes"
         '
         'ssEstado
         '
@@ -86,6 +92,7 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -22,6 +22,38 @@ Public Class FrmPrincipal
         Abrir(New FrmProcesoEcom)
     End Sub
 
+    ' Los reportes de FrmReportes, por grupo: el titulo de la entrada y el metodo que la abre.
+    Private Shared ReadOnly Reportes As String(,) = {
+        {"Contables", "Balance de sumas y saldos", "BalanceSumasYSaldos"}, {"Contables", "Libro mayor", "LibroMayor"},
+        {"Contables", "Libro IVA ventas por punto de venta", "LibroIvaVentaPtoVta"}, {"Contables", "Gastos bancarios", "GastosBancarios"},
+        {"Ventas", "Utilidades por ventas", "ReporteUtilidadesVentas"}, {"Ventas", "Ventas por rubro", "ReporteVentasPorRubro"},
+        {"Ventas", "Ventas de productos sin refinanciación", "ReporteVentasProductosSinRefinanciacion"},
+        {"Ventas", "Ventas de productos sin refinanciación (mayoristas)", "ReporteVentasProductosSinRefinanciacionMay"},
+        {"Ventas", "Ventas de productos sin refinanciación, sin importes", "ReporteVentasProductosSinRefinanciacionSinImportes"},
+        {"Ventas", "Ventas por vendedor", "ReporteRptVentasyKmsPorVendedores"},
+        {"Ventas", "Comisiones para revendedores", "rptComisionesParaRevendedores"},
+        {"Preventas", "Preventas de productos", "ReportePreVentasProductos"},
+        {"Preventas", "Preventas de productos sin refinanciación", "ReportePreVentasProductosSinRefinanciacion"},
+        {"Preventas", "Preventas de productos sin refinanciación (mayoristas)", "ReportePreVentasProductosSinRefinanciacionMay"},
+        {"Preventas", "Preventas de productos sin refinanciación, sin importes", "ReportePreVentasProductosSinRefinanciacionSinImportes"},
+        {"Preventas", "Preventas por vendedor", "ReporteRptPreVentasyKmsPorVendedores"},
+        {"Preventas", "Preventas por vendedor, sin importes", "ReporteRptPreVentasyKmsPorVendedoresSinImportes"},
+        {"Stock", "Stock valorizado", "StockValorizado"}, {"Stock", "Stock mínimo", "StockMinimo"},
+        {"Stock", "Movimientos de un producto", "MovimientosProductos"}, {"Stock", "Movimientos de un producto, agrupados", "MovimientosProductosAgr"},
+        {"Stock", "Movimientos por producto o depósito, agrupados", "MovimientosProductosDepositoAgr"}, {"Stock", "Reposiciones por período", "MovimientosPorFecha"},
+        {"Clientes", "Clientes morosos", "ClientesMorososDistribuidoraBelvitix"}, {"Clientes", "Clientes morosos (mayoristas)", "ClientesMorososDistribuidoraBelvitixMayorista"},
+        {"Clientes", "Ranking de incobrables por vendedor", "RankingIncobrablesDistribuidoraBelvitix"},
+        {"Clientes", "Ranking de incobrables por vendedor (mayoristas)", "RankingIncobrablesDistribuidoraBelvitixMayorista"},
+        {"Clientes", "Desempeño de usuarios (tareas)", "ReporteTareaUsuarios"}}
+
+    Private Sub FrmPrincipal_ArmarReportes(sender As Object, e As EventArgs) Handles MyBase.Load
+        For i = 0 To Reportes.GetLength(0) - 1
+            Dim grupo = mnuReportes.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(m) m.Text = Reportes(i, 0))
+            If grupo Is Nothing Then grupo = CType(mnuReportes.DropDownItems.Add(Reportes(i, 0)), ToolStripMenuItem)
+            grupo.DropDownItems.Add(Reportes(i, 1), Nothing, Sub(s, ev) Abrir(New FrmReportes(CStr(CType(s, ToolStripItem).Tag)))).Tag = Reportes(i, 2)
+        Next
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

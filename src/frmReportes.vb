@@ -567,6 +567,7 @@ Public Class FrmReportes
                 MessageBox.Show("La fecha 'Desde' debe ser anterior a la fecha 'Hasta'", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
                 Dim rptRepos As New rptResumenReposiciones
+                rptRepos.CargarDatos(fecha1, fecha2)
                 ReportViewer1.Report = rptRepos
                 ReportViewer1.RefreshReport()
             End If

@@ -58,6 +58,14 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function
 
+        Private _lst_Rubro As List(Of rubro)
+        Public ReadOnly Property lst_Rubro As List(Of rubro)
+            Get
+                If _lst_Rubro Is Nothing Then _lst_Rubro = Leer(Of rubro)("SELECT * FROM rubro ORDER BY id")
+                Return _lst_Rubro
+            End Get
+        End Property
+
     End Class
 
 End Namespace
