@@ -46,17 +46,23 @@ Namespace Global.modReportes
             spcIzq.Orientation = Orientation.Horizontal
             spcIzq.FixedPanel = FixedPanel.Panel2
             spcIzq.IsSplitterFixed = True
-            spcIzq.Panel1.AutoScroll = True
             btnAceptar.Text = "Aceptar"
             btnAceptar.Location = New Point(10, 8)
             btnAceptar.Size = New Size(100, 26)
             ReportViewer1.Dock = DockStyle.Fill
             spcIzq.Panel2.Controls.Add(btnAceptar)
+            AddHandler spcIzq.Panel1.ControlAdded, AddressOf spcIzq_Panel1_ControlAdded
             SplitContainer1.Panel1.Controls.Add(spcIzq)
             SplitContainer1.Panel2.Controls.Add(ReportViewer1)
             Controls.Add(SplitContainer1)
             SplitContainer1.SplitterDistance = 240
             spcIzq.SplitterDistance = spcIzq.Height - 45
+        End Sub
+
+        ' Under Mono a SplitterPanel's Width reads 0 until the form is shown, so a filter sized from
+        ' spcIzq.Panel1.Width in the first phase (the rubro tree) gets the panel's real width here.
+        Private Sub spcIzq_Panel1_ControlAdded(sender As Object, e As ControlEventArgs)
+            If e.Control.Width = 0 Then e.Control.Width = spcIzq.Panel1.Size.Width - e.Control.Left
         End Sub
 
         ''' <summary>Agrega un titulo y debajo la fecha n (1 = desde, 2 = hasta), con la de hoy.</summary>
