@@ -8,9 +8,9 @@ Namespace Telerik.ReportViewer.WinForms
     Public Class ReportViewer
         Inherits UserControl
 
-        Public WithEvents Grilla As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
+        Private WithEvents Grilla As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
                                                         .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .BackgroundColor = Drawing.Color.White}
-        Public ReadOnly Estado As New Label With {.Dock = DockStyle.Bottom, .Height = 20}
+        Private ReadOnly Estado As New Label With {.Dock = DockStyle.Bottom, .Height = 20}
 
         Public Sub New()
             Controls.Add(Grilla)
