@@ -28,6 +28,7 @@ Partial Class FrmPrincipal
         Me.mnuBuscarProveedores = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVendedores = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPagoComisiones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -35,7 +36,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuProveedores, Me.mnuHerramientas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuProveedores, Me.mnuReportes, Me.mnuHerramientas})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -83,6 +84,10 @@ Partial Class FrmPrincipal
         Me.mnuVendedores.Text = "&Vendedores"
         Me.mnuPagoComisiones.Name = "mnuPagoComisiones"
         Me.mnuPagoComisiones.Text = "Pago de &comisiones"
+        'mnuReportes: one entry per report of FrmReportes, added by FrmPrincipal
+        '
+        Me.mnuReportes.Name = "mnuReportes"
+        Me.mnuReportes.Text = "R&eportes"
         '
         'ssEstado
         '
@@ -129,6 +134,7 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuBuscarProveedores As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVendedores As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPagoComisiones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -120,6 +120,14 @@ Namespace Global.modEntities
                 Return New List(Of String) From {"SEMANAL", "MENSUAL", "ANUAL"}
             End Get
         End Property
+        Private _lst_Rubro As List(Of rubro)
+        Public ReadOnly Property lst_Rubro As List(Of rubro)
+            Get
+                If _lst_Rubro Is Nothing Then _lst_Rubro = Leer(Of rubro)("SELECT * FROM rubro ORDER BY id")
+                Return _lst_Rubro
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -1,9 +1,14 @@
+Imports MySql.Data.MySqlClient
+
 Namespace Global.modEntities
 
-    ''' <summary>Un deposito de mercaderia (el movil de un vendedor es uno), con las entidades que lo usan.</summary>
+    ''' <summary>Un deposito de una sucursal (tambien el movil de un vendedor, por su nro_deposito), con las entidades que lo usan.</summary>
     Public Class deposito
         Public Property id As Integer
         Public Property nombre As String = ""
+        Public Property nro_deposito As Integer
+        Public Property sucursal_id As Integer
+        Public Property tipo As String = ""
 
         Private _lst_DepositoEntidad As List(Of deposito_entidad)
         Public Property lst_DepositoEntidad As List(Of deposito_entidad)
