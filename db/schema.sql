@@ -265,3 +265,200 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 12: clients and sales.
+ALTER TABLE entidad
+  ADD COLUMN estado_civil VARCHAR(30) NOT NULL DEFAULT '',
+  ADD COLUMN sexo VARCHAR(10) NOT NULL DEFAULT '',
+  ADD COLUMN fecha_nacimiento DATE NULL,
+  ADD COLUMN mail VARCHAR(150) NOT NULL DEFAULT '',
+  ADD COLUMN observacion TEXT NULL,
+  ADD COLUMN foto LONGBLOB NULL,
+  ADD COLUMN iva VARCHAR(50) NOT NULL DEFAULT 'CONSUMIDOR FINAL';
+
+-- A client's row: its entity (entidad_id) with its client data.
+ALTER TABLE cliente
+  ADD COLUMN usuario_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN sucursal_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN estado_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN legajo VARCHAR(30) NOT NULL DEFAULT '',
+  ADD COLUMN fecha_casamiento DATE NULL,
+  ADD COLUMN fecha_bloqueo DATE NULL,
+  ADD COLUMN fecha_actualizacion DATETIME NULL,
+  ADD COLUMN profesion_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN ocupacion_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN cupo DECIMAL(14,2) NOT NULL DEFAULT 0,
+  ADD COLUMN exdomicilio VARCHAR(200) NOT NULL DEFAULT '',
+  ADD COLUMN domicilio_laboral VARCHAR(200) NOT NULL DEFAULT '',
+  ADD COLUMN tienemail TINYINT(1) NOT NULL DEFAULT 0,
+  ADD COLUMN tienetelefono TINYINT(1) NOT NULL DEFAULT 0,
+  ADD COLUMN tieneanio TINYINT(1) NOT NULL DEFAULT 0,
+  ADD COLUMN adicionales TEXT NULL;
+
+ALTER TABLE cliente_categoria ADD COLUMN padre_id INT NOT NULL DEFAULT 0;
+ALTER TABLE telefono ADD COLUMN horario_manana VARCHAR(30) NOT NULL DEFAULT '', ADD COLUMN horario_tarde VARCHAR(30) NOT NULL DEFAULT '';
+ALTER TABLE moneda ADD COLUMN cotizacion DECIMAL(14,4) NOT NULL DEFAULT 1;
+ALTER TABLE pago ADD COLUMN anulado TINYINT(1) NOT NULL DEFAULT 0;
+ALTER TABLE pago_ctacte ADD COLUMN cuotas INT NOT NULL DEFAULT 0, ADD COLUMN interes DECIMAL(8,2) NOT NULL DEFAULT 0, ADD COLUMN vencimiento DATE NULL;
+-- adicionales: "name=value" lines (fe_cae, fe_vto_cae, fe_nro from the e-invoice authority,
+-- nro_factura_remito, cliente_sucursal_id, imprimir_observaciones...).
+ALTER TABLE factura
+  ADD COLUMN observacion TEXT NULL,
+  ADD COLUMN prefactura_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN comunicacion_linea_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN adicionales TEXT NULL,
+  ADD COLUMN fe_request TEXT NULL,
+  ADD COLUMN fe_response TEXT NULL;
+
+CREATE TABLE estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
+CREATE TABLE foto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, foto LONGBLOB NULL, observacion VARCHAR(255) NOT NULL DEFAULT '');
+CREATE TABLE relacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id_Origen INT NOT NULL, entidad_id_Destino INT NOT NULL, relacion VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE motivacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, fuente_id INT NOT NULL DEFAULT 0, fecha_alta DATE NULL);
+CREATE TABLE hobbie (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, fecha_celebracion VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE cliente_hobbie (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, hobbie_id INT NOT NULL);
+CREATE TABLE zona (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE cliente_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', domicilio VARCHAR(200) NOT NULL DEFAULT '',
+  localidad_id INT NOT NULL DEFAULT 0, zona_id INT NOT NULL DEFAULT 0, punto VARCHAR(100) NOT NULL DEFAULT '', baja TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE cliente_intolerancias (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0);
+CREATE TABLE cliente_nutricional (
+  cliente_nutricional_id INT PRIMARY KEY, peso DECIMAL(8,2) NOT NULL DEFAULT 0, estatura DECIMAL(8,2) NOT NULL DEFAULT 0,
+  diagnostico_nutricional VARCHAR(255) NOT NULL DEFAULT '', diagnostico_medico VARCHAR(255) NOT NULL DEFAULT '', medico_tratante VARCHAR(150) NOT NULL DEFAULT '',
+  observaciones TEXT NULL, experiencia_dietas TEXT NULL, ingesta_alimentos_actual TEXT NULL, tipo_dieta VARCHAR(150) NOT NULL DEFAULT '', alimentos_restringidos TEXT NULL);
+CREATE TABLE dato_crediticio (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, referenciascomerciales TEXT NULL, estado_propiedad VARCHAR(50) NOT NULL DEFAULT '',
+  pago_propiedad VARCHAR(50) NOT NULL DEFAULT '', propietario VARCHAR(150) NOT NULL DEFAULT '', habita_desde VARCHAR(50) NOT NULL DEFAULT '',
+  relacion_laboral VARCHAR(50) NOT NULL DEFAULT '', lugar_trabajo VARCHAR(150) NOT NULL DEFAULT '', fecha_ingreso DATE NULL, fecha_fin DATE NULL,
+  jubilado_caja VARCHAR(100) NOT NULL DEFAULT '', nro_beneficiario VARCHAR(50) NOT NULL DEFAULT '', ingresos DECIMAL(14,2) NOT NULL DEFAULT 0,
+  ingresos_demostrables DECIMAL(14,2) NOT NULL DEFAULT 0, otros_ingresos DECIMAL(14,2) NOT NULL DEFAULT 0, observaciones TEXT NULL);
+CREATE TABLE caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE entidad_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, caracteristica_id INT NOT NULL, valor VARCHAR(255) NOT NULL DEFAULT '');
+-- The web shop's users (symfony sfGuard): password = SHA1(salt + password), salt = MD5(random + username).
+CREATE TABLE sf_guard_user (
+  id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0, username VARCHAR(128) NOT NULL, algorithm VARCHAR(128) NOT NULL DEFAULT 'sha1',
+  salt VARCHAR(128) NOT NULL DEFAULT '', password VARCHAR(128) NOT NULL DEFAULT '', is_active TINYINT(1) NOT NULL DEFAULT 1,
+  created_at DATETIME NULL, updated_at DATETIME NULL, UNIQUE KEY uq_sf_guard_user (username));
+CREATE TABLE log_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE log (
+  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, log_categoria_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
+  tabla VARCHAR(60) NOT NULL DEFAULT '', clave INT NOT NULL DEFAULT 0, log TEXT NULL, adicionales TEXT NULL, KEY ix_log_tabla (tabla, clave));
+CREATE TABLE comunicacion_cat (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE comunicacion_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
+CREATE TABLE motivo (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, padre_id INT NOT NULL DEFAULT 0, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE comunicacion (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_cat_id INT NOT NULL DEFAULT 0, comunicacion_estado_id INT NOT NULL DEFAULT 0, fecha_hora DATETIME NULL);
+CREATE TABLE comunicacion_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, comunicacion_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
+  motivo_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, observaciones TEXT NULL, valoracion VARCHAR(30) NOT NULL DEFAULT '', respuesta_id INT NOT NULL DEFAULT 0);
+CREATE TABLE tarea_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE tarea (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_linea_id INT NOT NULL DEFAULT 0, tarea_categoria_id INT NOT NULL DEFAULT 0,
+  fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
+  descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE tarea_tarea_finalizacion (id INT AUTO_INCREMENT PRIMARY KEY, tarea_id INT NOT NULL, tarea_finalizacion_id INT NOT NULL DEFAULT 0, observacion TEXT NULL);
+CREATE TABLE planes_financiacion (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', cuota INT NOT NULL, interes DECIMAL(8,2) NOT NULL DEFAULT 0);
+CREATE TABLE marketing (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE NULL, descripcion VARCHAR(255) NOT NULL DEFAULT '');
+-- A service sold on an invoice; cuenta_id is the account its sale is credited to (0: sales).
+CREATE TABLE servicio (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, detalle VARCHAR(255) NOT NULL DEFAULT '', tipo VARCHAR(30) NOT NULL DEFAULT '',
+  iva DECIMAL(5,2) NOT NULL DEFAULT 21, cuenta_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0);
+-- A point of sale; adicionales: TIPO_FACTURA (FC, E electronic...), PTO_VTA_FISCAL, OBSERVACIONES, FE_WEBSERVICE.
+CREATE TABLE pto_vta (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 1, tipo_factura_id INT NOT NULL DEFAULT 0, adicionales TEXT NULL);
+CREATE TABLE fiscal_lote (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+
+-- The stock that sales move (issue 11 holds the rest of the stock tables).
+CREATE TABLE rubro (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, rubro_padre_id INT NOT NULL DEFAULT 0);
+CREATE TABLE deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, nro_deposito INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
+  sector_id INT NOT NULL DEFAULT 0, tipo VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE producto (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(200) NOT NULL, cod_bar VARCHAR(50) NOT NULL DEFAULT '', cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0, marca_id INT NOT NULL DEFAULT 0, es_producto_stk TINYINT(1) NOT NULL DEFAULT 1, es_combo TINYINT(1) NOT NULL DEFAULT 0,
+  baja TINYINT(1) NOT NULL DEFAULT 0, KEY ix_producto_cod (cod_bar));
+CREATE TABLE producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0, costo DECIMAL(14,2) NOT NULL DEFAULT 0, vendido TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE movimiento_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(60) NOT NULL, tipo VARCHAR(10) NOT NULL);
+CREATE TABLE movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, movimiento_estado_id INT NOT NULL, producto_stk_id INT NOT NULL, deposito_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0, prefactura_id INT NOT NULL DEFAULT 0,
+  propio TINYINT(1) NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '', KEY ix_movimiento_stk (producto_stk_id, fechahora));
+
+-- Promotions: a line discounts a product, a category (rubro) or, with neither, an invoice's total; for a client or for all (entidad_id 0).
+CREATE TABLE promocion (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, fecha_inicio DATE NOT NULL, fecha_fin DATE NOT NULL, empresa_id INT NOT NULL DEFAULT 0,
+  baja TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE promocion_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, promocion_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, rubro_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '', tipo VARCHAR(20) NOT NULL DEFAULT 'PORCENTAJE', descuento DECIMAL(14,2) NOT NULL DEFAULT 0,
+  tope DECIMAL(14,2) NOT NULL DEFAULT 0, acumulativo TINYINT(1) NOT NULL DEFAULT 0, autorizar TINYINT(1) NOT NULL DEFAULT 0, orden INT NOT NULL DEFAULT 0);
+
+-- A sales document's lines, taxes and returns.
+CREATE TABLE factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, prefactura_linea_id INT NOT NULL DEFAULT 0, gasto_tipo_id INT NOT NULL DEFAULT 0,
+  deposito_id INT NOT NULL DEFAULT 0, moneda_id INT NOT NULL DEFAULT 1, cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0, bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, interes DECIMAL(14,2) NOT NULL DEFAULT 0,
+  iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0, adicionales TEXT NULL, KEY ix_factura_linea_factura (factura_id));
+CREATE TABLE factura_impuesto (
+  id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, descripcion VARCHAR(100) NOT NULL DEFAULT '', alicuota DECIMAL(5,2) NOT NULL DEFAULT 0,
+  base_imponible DECIMAL(14,2) NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE cred_deb (id INT AUTO_INCREMENT PRIMARY KEY, factura_linea_id INT NOT NULL, cred_deb_linea_id INT NOT NULL, observaciones TEXT NULL);
+
+-- Payments' card and cheque data.
+CREATE TABLE pago_tarjeta (
+  id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cupon INT NOT NULL DEFAULT 0, lote VARCHAR(30) NOT NULL DEFAULT '', lote_id INT NOT NULL DEFAULT 0,
+  cuotas INT NOT NULL DEFAULT 1, conciliado TINYINT(1) NOT NULL DEFAULT 0, controlado TINYINT(1) NOT NULL DEFAULT 0, fecha DATE NULL, vencimiento DATE NULL,
+  porcentaje_comercio DECIMAL(8,2) NOT NULL DEFAULT 0, porcentaje_banco DECIMAL(8,2) NOT NULL DEFAULT 0, porcentaje_tarjeta DECIMAL(8,2) NOT NULL DEFAULT 0,
+  tope_cliente DECIMAL(14,2) NOT NULL DEFAULT 0, tarjeta_cobro_id INT NOT NULL DEFAULT 0, tarjeta_banco_id INT NOT NULL DEFAULT 0, tarjeta_promocion_id INT NOT NULL DEFAULT 0,
+  KEY ix_pago_tarjeta_cupon (lote_id, cupon));
+CREATE TABLE cheque (
+  id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL DEFAULT 0, banco VARCHAR(100) NOT NULL DEFAULT '', nro_cheque VARCHAR(30) NOT NULL DEFAULT '',
+  fecha_emision DATE NULL, vencimiento DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, pertenece VARCHAR(150) NOT NULL DEFAULT '');
+CREATE TABLE cheque_movimiento (id INT AUTO_INCREMENT PRIMARY KEY, cheque_id INT NOT NULL, pago_id INT NOT NULL DEFAULT 0, pago_prov_id INT NOT NULL DEFAULT 0);
+
+-- Prefacturas (pre-sales): lines, planned deliveries, payments and their detail, taxes.
+CREATE TABLE prefactura (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro_prefactura VARCHAR(20) NOT NULL DEFAULT '', fecha DATE NULL, entidad_id INT NOT NULL, usuario_id INT NOT NULL DEFAULT 0,
+  usuario_registra_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
+  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA', conciliado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL, ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
+  comunicacion_linea_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT NULL);
+CREATE TABLE prefactura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0, orden_entrega_linea_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE preorden_entrega_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_linea_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE prefactura_pago (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, forma_pago_id INT NOT NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, anulado TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE prepago_tarjeta LIKE pago_tarjeta;
+CREATE TABLE precheque (
+  id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL DEFAULT 0, banco VARCHAR(100) NOT NULL DEFAULT '', nro_cheque VARCHAR(30) NOT NULL DEFAULT '',
+  fecha_emision DATE NULL, vencimiento DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, pertenece VARCHAR(150) NOT NULL DEFAULT '', pago_prov_id INT NOT NULL DEFAULT 0);
+CREATE TABLE prepago_ctacte (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cuotas INT NOT NULL DEFAULT 1, interes DECIMAL(8,2) NOT NULL DEFAULT 0, vencimiento DATE NULL);
+CREATE TABLE prefactura_impuesto LIKE factura_impuesto;
+ALTER TABLE prefactura_impuesto CHANGE factura_id prefactura_id INT NOT NULL;
+
+-- Repair orders, receipts, delivery orders.
+CREATE TABLE orden (id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL, recibo_id INT NOT NULL DEFAULT 0, fecha DATE NULL, facturada TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE orden_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_id INT NOT NULL, comunicacion_linea_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(255) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE recibo (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro_recibo VARCHAR(20) NOT NULL DEFAULT '', fechahora DATETIME NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
+  cliente_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, proceso_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
+  tipo_recibo VARCHAR(30) NOT NULL DEFAULT '', conciliado TINYINT(1) NOT NULL DEFAULT 0, anulado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL);
+CREATE TABLE recibo_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, recibo_id INT NOT NULL, libro_diario_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0, cuenta_id INT NOT NULL DEFAULT 0,
+  comprobante VARCHAR(30) NOT NULL DEFAULT '', cuota INT NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE orden_entrega (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', nro_factura VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, fecha_entrega DATETIME NULL, tipo VARCHAR(30) NOT NULL DEFAULT '',
+  estado VARCHAR(30) NOT NULL DEFAULT '', cerrada TINYINT(1) NOT NULL DEFAULT 0, anulada DATETIME NULL);
+CREATE TABLE orden_entrega_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_id INT NOT NULL, factura_linea_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '',
+  fecha_entrega DATETIME NULL, anulada DATETIME NULL);
+CREATE TABLE orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);

@@ -239,3 +239,93 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 12: clients and sales.
+-- Accounts of a sale: cash, cards to collect, sales and the VAT on them; the parameters name them.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
+  (12001, '1.1.1.01', 'CAJA', 0, 0),
+  (12002, '1.1.3.01', 'TARJETAS DE CREDITO A COBRAR', 0, 0),
+  (12003, '4.1.1.01', 'VENTAS', 0, 0),
+  (12004, '2.1.4.01', 'IVA DEBITO FISCAL', 0, 0),
+  (12005, '1.1.4.90', 'CUENTA CORRIENTE CLIENTES', 0, 12005);
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id) VALUES
+  (12001, 'TARJETA DE CREDITO', 'TARJETA', 12002),
+  (12002, 'CTA CTE CLIENTES', 'CTA CTE', 12005);
+INSERT INTO parametro (nombre, valor, descripcion, sucursal_id, acceso, grupo) VALUES
+  ('CUENTA CAJA', '12001', 'Cuenta de las ventas cobradas con una forma de pago sin cuenta propia', 0, 2, 'CONTABLE'),
+  ('CUENTA VENTAS', '12003', 'Cuenta de las ventas', 0, 2, 'CONTABLE'),
+  ('CUENTA IVA DEBITO FISCAL', '12004', 'Cuenta del IVA de las ventas', 0, 2, 'CONTABLE'),
+  ('DEPOSITO RESERVADOS', '12002', 'Identificador del depósito donde se colocan los productos de stock reservados por una orden de entrega', 1, 0, ''),
+  ('SERVICIO SENA', '12001', 'Id del servicio con que se cobran las señas', 0, 0, ''),
+  ('ID CATEGORIA MAYORISTA', '12001', 'Id de la categoria que corresponde a los mayoristas', 0, 0, ''),
+  ('USA WEBSERVICE FOTOS', '0', 'Si las fotos se guardan en un webservice en vez de la BD.', 0, 2, 'IMAGENES'),
+  ('FE_URL_WSFE', 'https://127.0.0.1/wsfev1/service.asmx', 'Direccion del servicio de factura electronica', 0, 2, 'FACTURA ELECTRONICA');
+
+-- Points of sale: the counter's, the pending-print one whose invoices get renumbered when
+-- printed, the preprinted forms' and the electronic one (its CAE from the authority).
+INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado, adicionales) VALUES
+  (12001, 2, 'MOSTRADOR', 1, 1, 'TIPO_FACTURA=FC'),
+  (12002, 99, 'PENDIENTES DE IMPRESION', 1, 1, 'TIPO_FACTURA=P'),
+  (12003, 5, 'FACTURA ELECTRONICA', 1, 1, 'TIPO_FACTURA=E\nPTO_VTA_FISCAL=5\nFE_WEBSERVICE=1'),
+  (12004, 3, 'FORMULARIOS PREIMPRESOS', 1, 1, 'TIPO_FACTURA=FC\nOBSERVACIONES=1');
+INSERT INTO estado (id, nombre) VALUES (12001, 'ACTIVO');
+INSERT INTO comunicacion_estado (id, nombre) VALUES (12001, 'INICIADA'), (12002, 'FINALIZADA');
+INSERT INTO planes_financiacion (id, empresa_id, nombre, cuota, interes) VALUES (12001, 1, 'CONTADO', 1, 0), (12002, 1, '3 CUOTAS', 3, 10);
+INSERT INTO servicio (id, descripcion, tipo, iva, cuenta_id) VALUES (12001, 'SEÑA', 'SENA', 0, 0), (12002, 'REFINANCIACION DE DEUDA', 'REFINANCIACION', 0, 0);
+INSERT INTO cliente_categoria (id, categoria, descripcion, padre_id) VALUES
+  (12001, 'MAYORISTA', 'MAY', 0), (12002, 'MINORISTA', 'MIN', 0), (12003, 'LIBRERIAS', 'LIB', 12001);
+INSERT INTO hobbie (id, nombre, fecha_celebracion) VALUES (12001, 'LECTURA', '23/04');
+
+-- Stock: a depot for sales and the one that keeps what is sold and picked up later.
+INSERT INTO deposito (id, nombre, nro_deposito, sucursal_id, tipo) VALUES (12001, 'DEPOSITO CENTRAL', 1, 1, 'VENTA'), (12002, 'RESERVADOS', 51, 1, 'RESERVADO');
+INSERT INTO rubro (id, descripcion, rubro_padre_id) VALUES (12001, 'LIBROS', 0), (12002, 'NOVELAS', 12001), (12003, 'PAPELERIA', 0);
+INSERT INTO producto (id, descripcion, cod_bar, rubro_id) VALUES
+  (12001, 'LIBRO DE COCINA', '7790000120011', 12001), (12002, 'NOVELA POLICIAL', '7790000120028', 12002), (12003, 'CUADERNO', '7790000120035', 12003);
+INSERT INTO movimiento_estado (id, nombre, tipo) VALUES (12001, 'INGRESO', 'INGRESO');
+INSERT INTO producto_stk (id, producto_id, precio, costo) VALUES
+  (12001, 12001, 1000, 600), (12002, 12001, 1000, 600), (12003, 12002, 500, 300), (12004, 12002, 500, 300), (12005, 12003, 200, 100);
+INSERT INTO movimiento (fechahora, movimiento_estado_id, producto_stk_id, deposito_id, usuario_id)
+SELECT '2026-09-01 09:00:00', 12001, id, 12001, 1 FROM producto_stk WHERE id BETWEEN 12001 AND 12005;
+
+-- Promotions in force: on a product, on a category (and its subcategories), on an invoice's
+-- total, and one for a client only.
+INSERT INTO promocion (id, descripcion, fecha_inicio, fecha_fin, empresa_id) VALUES
+  (12001, 'PROMO LIBROS', '2020-01-01', '2099-12-31', 1), (12002, 'PAGO CONTADO', '2020-01-01', '2099-12-31', 1), (12003, 'PROMO VENCIDA', '2020-01-01', '2020-12-31', 1);
+INSERT INTO promocion_linea (id, promocion_id, producto_id, rubro_id, entidad_id, descripcion, tipo, descuento) VALUES
+  (12001, 12001, 12001, 0, 0, '10% LIBRO DE COCINA', 'PORCENTAJE', 10),
+  (12002, 12001, 0, 12001, 0, '5% EN LIBROS', 'PORCENTAJE', 5),
+  (12003, 12002, 0, 0, 0, 'DESCUENTO PAGO CONTADO', 'IMPORTE', 100),
+  (12004, 12002, 0, 0, 12001, '3% CLIENTE MAYORISTA', 'PORCENTAJE', 3),
+  (12005, 12003, 12001, 0, 0, '20% VENCIDO', 'PORCENTAJE', 20);
+
+-- Clients with their categories, phones, mails and bank accounts.
+INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, cuil, domicilio, localidad_id, iva) VALUES
+  (12001, 'LIBRERIA DEL CENTRO', 'SRL', 'CUIT', '', '30712001005', 'SARMIENTO 250', 1, 'RESPONSABLE INSCRIPTO'),
+  (12002, 'FERNANDEZ', 'LUCIA', 'DNI', '28120002', '27281200024', 'MORENO 1200', 1, 'CONSUMIDOR FINAL'),
+  (12003, 'GARCIA', 'MARTIN', 'DNI', '30120003', '20301200035', 'ITALIA 75', 2, 'CONSUMIDOR FINAL');
+INSERT INTO cliente (entidad_id, estado_id, legajo) VALUES (12001, 12001, 'L-12001'), (12002, 12001, 'L-12002'), (12003, 12001, 'L-12003');
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (12001, 12001), (12001, 12003), (12002, 12002), (12003, 12002);
+INSERT INTO telefono (entidad_id, cod_area, numero, tipo) VALUES (12001, '362', '4412001', 'FIJO'), (12002, '362', '154412002', 'CELULAR');
+INSERT INTO mail (entidad_id, mail) VALUES (12001, 'ventas@libreriadelcentro.example'), (12002, 'lucia.fernandez@example.com');
+INSERT INTO entidad_cuenta (entidad_id, cbu, tipo, banco_id) SELECT 12002, '3110001811000012002001', 'CA', id FROM banco WHERE codigo = '311';
+
+-- Invoices waiting to be printed at the pending point of sale (each paid in cash).
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (12001, 'FACTURACION VENTA', 'Fc B 0099-00000001', '', '2026-10-05 10:00:00', 1, 1),
+  (12002, 'FACTURACION VENTA', 'Fc B 0099-00000002', '', '2026-10-05 11:00:00', 1, 1),
+  (12003, 'FACTURACION VENTA', 'Fc B 0099-00000003', '', '2026-10-05 12:00:00', 1, 1);
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, usuario_id, sucursal_id, pto_vta_id, proceso_id, conciliado, observacion) VALUES
+  (12001, '0099-00000001', 'B', 'VENTA', '2026-10-05', 12002, 1, 1, 12002, 12001, 1, 'ENTREGAR POR LA TARDE'),
+  (12002, '0099-00000002', 'B', 'VENTA', '2026-10-05', 12003, 1, 1, 12002, 12002, 1, ''),
+  (12003, '0099-00000003', 'B', 'VENTA', '2026-10-05', 12002, 1, 1, 12002, 12003, 1, '');
+INSERT INTO factura_linea (factura_id, producto_id, cantidad, descripcion, precio, iva) VALUES
+  (12001, 12003, 2, 'CUADERNO', 100, 21), (12001, 12002, 1, 'NOVELA POLICIAL', 400, 21),
+  (12002, 12003, 1, 'CUADERNO', 100, 21), (12003, 12001, 1, 'LIBRO DE COCINA', 1000, 21);
+INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES (12001, 1, 726), (12002, 1, 121), (12003, 1, 1210);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, vencimiento, sucursal_id, conciliado, factura_id) VALUES
+  (12001, 12002, 12001, 726, 0, '0099-00000001', '2026-10-05', 1, 1, 12001), (12001, 12002, 12004, 0, 126, '0099-00000001', '2026-10-05', 1, 1, 12001),
+  (12001, 12002, 12003, 0, 600, '0099-00000001', '2026-10-05', 1, 1, 12001),
+  (12002, 12003, 12001, 121, 0, '0099-00000002', '2026-10-05', 1, 1, 12002), (12002, 12003, 12004, 0, 21, '0099-00000002', '2026-10-05', 1, 1, 12002),
+  (12002, 12003, 12003, 0, 100, '0099-00000002', '2026-10-05', 1, 1, 12002),
+  (12003, 12002, 12001, 1210, 0, '0099-00000003', '2026-10-05', 1, 1, 12003), (12003, 12002, 12004, 0, 210, '0099-00000003', '2026-10-05', 1, 1, 12003),
+  (12003, 12002, 12003, 0, 1000, '0099-00000003', '2026-10-05', 1, 1, 12003);

@@ -57,11 +57,11 @@ Namespace Global.modEntities
             End Using
         End Function
 
-        Public Shared Sub Actualizar(obj As Object, tabla As String, conn As MySqlConnection, trn As MySqlTransaction)
-            Dim cols = ColumnasDe(tabla, conn).Where(Function(c) c <> "id" AndAlso Propiedad(obj.GetType, c) IsNot Nothing).ToList
-            Dim sql = "UPDATE " & tabla & " SET " & String.Join(", ", cols.Select(Function(c, i) c & " = @p" & i)) & " WHERE id = @p" & cols.Count
+        Public Shared Sub Actualizar(obj As Object, tabla As String, conn As MySqlConnection, trn As MySqlTransaction, Optional clave As String = "id")
+            Dim cols = ColumnasDe(tabla, conn).Where(Function(c) c <> "id" AndAlso c <> clave AndAlso Propiedad(obj.GetType, c) IsNot Nothing).ToList
+            Dim sql = "UPDATE " & tabla & " SET " & String.Join(", ", cols.Select(Function(c, i) c & " = @p" & i)) & " WHERE " & clave & " = @p" & cols.Count
             Dim valores = cols.Select(Function(c) Valor(obj, c)).ToList
-            valores.Add(Valor(obj, "id"))
+            valores.Add(Valor(obj, clave))
             Using cmd = Comando(sql, conn, trn, valores.ToArray)
                 cmd.ExecuteNonQuery()
             End Using
@@ -104,6 +104,61 @@ Namespace Global.modEntities
                 prop.SetValue(obj, If(tipo Is GetType(Object), dr.GetValue(i), Convert.ChangeType(dr.GetValue(i), tipo)))
             Next
         End Sub
+
+        Public Shared Sub Borrar(tabla As String, id As Integer, conn As MySqlConnection, trn As MySqlTransaction)
+            Ejecutar("DELETE FROM " & tabla & " WHERE id = @p0", conn, trn, id)
+        End Sub
+
+        Public Shared Sub Ejecutar(sql As String, conn As MySqlConnection, trn As MySqlTransaction, ParamArray valores() As Object)
+            Using cmd = Comando(sql, conn, trn, valores)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Sub
+
+        ''' <summary>El valor del dato adicional en un texto "nombre=valor" por linea; vacio si no esta.</summary>
+        Public Shared Function LeerAdicional(adicionales As String, nombre As String) As String
+            For Each linea In If(adicionales, "").Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Reverse
+                If linea.StartsWith(nombre & "=") Then Return linea.Substring(nombre.Length + 1)
+            Next
+            Return ""
+        End Function
+
+        ''' <summary>El texto de adicionales con el dato puesto (reemplazado si estaba).</summary>
+        Public Shared Function PonerAdicional(adicionales As String, nombre As String, valor As Object) As String
+            Dim lineas = If(adicionales, "").Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) Not l.StartsWith(nombre & "=")).ToList
+            lineas.Add(nombre & "=" & Convert.ToString(valor, Globalization.CultureInfo.InvariantCulture))
+            Return String.Join(vbLf, lineas)
+        End Function
+
+        ''' <summary>Un objeto nuevo con la fila de la tabla con ese id (vacio si no hay).</summary>
+        Public Shared Function PorId(Of T As New)(tabla As String, id As Integer) As T
+            Dim obj As New T
+            If id <> 0 Then Llenar(obj, "SELECT * FROM " & tabla & " WHERE id = @p0", ClsVariablesSesion.Instancia.getConn, id)
+            Return obj
+        End Function
+
+        ''' <summary>Las filas de la tabla con esa columna igual al valor, por id.</summary>
+        Public Shared Function PorColumna(Of T As New)(tabla As String, columna As String, valor As Object) As List(Of T)
+            Return Lista(Of T)("SELECT * FROM " & tabla & " WHERE " & columna & " = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, valor)
+        End Function
+
+        ''' <summary>
+        ''' El id de la fila de la tabla con ese nombre (y las otras columnas con sus valores, en
+        ''' pares columna, valor); la crea si no esta.
+        ''' </summary>
+        Public Shared Function IdPorNombre(tabla As String, columna As String, nombre As String, ParamArray otras() As Object) As Integer
+            Dim conn = ClsVariablesSesion.Instancia.getConn
+            Dim pares = Enumerable.Range(0, otras.Length \ 2).ToList
+            Dim cols = {columna}.Concat(pares.Select(Function(i) CStr(otras(2 * i)))).ToList
+            Dim valores = {CObj(nombre)}.Concat(pares.Select(Function(i) otras(2 * i + 1))).ToArray
+            Dim id = Escalar("SELECT id FROM " & tabla & " WHERE " & String.Join(" AND ", cols.Select(Function(c, i) c & " = @p" & i)) & " ORDER BY id LIMIT 1", conn, valores)
+            If id IsNot Nothing AndAlso Not IsDBNull(id) Then Return CInt(id)
+            Using cmd = Comando("INSERT INTO " & tabla & " (" & String.Join(", ", cols) & ") VALUES (" & String.Join(", ", cols.Select(Function(c, i) "@p" & i)) & ")",
+                                conn, Nothing, valores)
+                cmd.ExecuteNonQuery()
+                Return CInt(cmd.LastInsertedId)
+            End Using
+        End Function
 
     End Class
 

@@ -54,6 +54,93 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ' Issue 12: clients and sales.
+        Private _Estados As List(Of estado)
+        Public ReadOnly Property Estados As List(Of estado)
+            Get
+                If _Estados Is Nothing Then _Estados = Leer(Of estado)("SELECT * FROM estado ORDER BY id")
+                Return _Estados
+            End Get
+        End Property
+
+        Private _Hobbies As List(Of hobbie)
+        Public ReadOnly Property Hobbies As List(Of hobbie)
+            Get
+                If _Hobbies Is Nothing Then _Hobbies = Leer(Of hobbie)("SELECT * FROM hobbie ORDER BY nombre")
+                Return _Hobbies
+            End Get
+        End Property
+
+        Private _lstClienteCategoria As List(Of cliente_categoria)
+        Public ReadOnly Property lstClienteCategoria As List(Of cliente_categoria)
+            Get
+                If _lstClienteCategoria Is Nothing Then _lstClienteCategoria = Leer(Of cliente_categoria)("SELECT * FROM cliente_categoria ORDER BY categoria")
+                Return _lstClienteCategoria
+            End Get
+        End Property
+
+        Private _lstPtoVta As List(Of pto_vta)
+        Public ReadOnly Property lstPtoVta As List(Of pto_vta)
+            Get
+                If _lstPtoVta Is Nothing Then _lstPtoVta = Leer(Of pto_vta)("SELECT * FROM pto_vta ORDER BY id")
+                Return _lstPtoVta
+            End Get
+        End Property
+
+        ''' <summary>The session branch's points of sale.</summary>
+        Public ReadOnly Property lstPtoVtaSucursal As List(Of pto_vta)
+            Get
+                Return lstPtoVta.FindAll(Function(p) p.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id)
+            End Get
+        End Property
+
+        Private _lst_ComunicacionEstado As List(Of comunicacion_estado)
+        Public ReadOnly Property lst_ComunicacionEstado As List(Of comunicacion_estado)
+            Get
+                If _lst_ComunicacionEstado Is Nothing Then _lst_ComunicacionEstado = Leer(Of comunicacion_estado)("SELECT * FROM comunicacion_estado ORDER BY id")
+                Return _lst_ComunicacionEstado
+            End Get
+        End Property
+
+        Private _lst_Deposito As List(Of deposito)
+        Public ReadOnly Property lst_Deposito As List(Of deposito)
+            Get
+                If _lst_Deposito Is Nothing Then _lst_Deposito = Leer(Of deposito)("SELECT * FROM deposito ORDER BY id")
+                Return _lst_Deposito
+            End Get
+        End Property
+
+        ''' <summary>The session branch's depots.</summary>
+        Public ReadOnly Property lst_DepositoSucursal As List(Of deposito)
+            Get
+                Return lst_Deposito.FindAll(Function(d) d.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id)
+            End Get
+        End Property
+
+        Private _lst_PlanesFinanciacion As List(Of planes_financiacion)
+        Public ReadOnly Property lst_PlanesFinanciacion As List(Of planes_financiacion)
+            Get
+                If _lst_PlanesFinanciacion Is Nothing Then _lst_PlanesFinanciacion = Leer(Of planes_financiacion)("SELECT * FROM planes_financiacion ORDER BY cuota")
+                Return _lst_PlanesFinanciacion
+            End Get
+        End Property
+
+        Private _lst_Rubro As List(Of rubro)
+        Public ReadOnly Property lst_Rubro As List(Of rubro)
+            Get
+                If _lst_Rubro Is Nothing Then _lst_Rubro = Leer(Of rubro)("SELECT * FROM rubro ORDER BY descripcion")
+                Return _lst_Rubro
+            End Get
+        End Property
+
+        Private _lst_marketing As List(Of marketing)
+        Public ReadOnly Property lst_marketing As List(Of marketing)
+            Get
+                If _lst_marketing Is Nothing Then _lst_marketing = Leer(Of marketing)("SELECT * FROM marketing ORDER BY fecha")
+                Return _lst_marketing
+            End Get
+        End Property
+
         Private Shared Function Leer(Of T As New)(sql As String) As List(Of T)
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function

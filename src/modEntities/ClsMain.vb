@@ -46,6 +46,15 @@ Namespace Global.modEntities
             Return n
         End Function
 
+        ' Issue 12: the month's first and last days, for date filters.
+        Public Function get_FirstDay() As Date
+            Return FirstDay(FechaHoy)
+        End Function
+
+        Public Function get_LastDay() As Date
+            Return FirstDay(FechaHoy).AddMonths(1).AddDays(-1)
+        End Function
+
     End Class
 
 End Namespace

@@ -35,6 +35,176 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
                                               conn, ids.Cast(Of Object).ToArray)
         End Function
+        ' Issue 12: clients and sales. Client columns (the entity's in entidad): a client's id is
+        ' its entity's id, and its row in cliente is found by entidad_id.
+        Public Property usuario_id As Integer
+        Public Property sucursal_id As Integer
+        Public Property estado_id As Integer
+        Public Property legajo As String = ""
+        Public Property fecha_casamiento As Date
+        Public Property fecha_bloqueo As Date
+        Public Property fecha_actualizacion As DateTime
+        Public Property profesion_id As Integer
+        Public Property ocupacion_id As Integer
+        Public Property cupo As Decimal
+        Public Property exdomicilio As String = ""
+        Public Property domicilio_laboral As String = ""
+        Public Property tienemail As Boolean
+        Public Property tienetelefono As Boolean
+        Public Property tieneanio As Boolean
+        Public Property adicionales As String = ""
+
+        ''' <summary>"N" new, "U" changed, "D" to delete.</summary>
+        Public Property EstadoFila As String = ""
+        ''' <summary>The same for its row in cliente (an entity may exist before it is a client).</summary>
+        Public Property EstadoFila_cliente As String = ""
+
+        ''' <summary>The client as an entity: itself.</summary>
+        Public ReadOnly Property Entidad As entidad
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public Function getAdicional(nombre As String) As String
+            Return ClsDatos.LeerAdicional(adicionales, nombre)
+        End Function
+
+        Public Sub setAdicional(nombre As String, valor As Object)
+            adicionales = ClsDatos.PonerAdicional(adicionales, nombre, valor)
+        End Sub
+
+        Private _lst_Relacion As List(Of relacion)
+        Public Property lst_Relacion As List(Of relacion)
+            Get
+                If _lst_Relacion Is Nothing Then _lst_Relacion = ClsDatos.PorColumna(Of relacion)("relacion", "entidad_id_Origen", id)
+                Return _lst_Relacion
+            End Get
+            Set(value As List(Of relacion))
+                _lst_Relacion = value
+            End Set
+        End Property
+
+        Private _lst_Motivacion As List(Of motivacion)
+        Public Property lst_Motivacion As List(Of motivacion)
+            Get
+                If _lst_Motivacion Is Nothing Then _lst_Motivacion = ClsDatos.PorColumna(Of motivacion)("motivacion", "entidad_id", id)
+                Return _lst_Motivacion
+            End Get
+            Set(value As List(Of motivacion))
+                _lst_Motivacion = value
+            End Set
+        End Property
+
+        Private _lst_ClienteHobbie As List(Of cliente_hobbie)
+        Public Property lst_ClienteHobbie As List(Of cliente_hobbie)
+            Get
+                If _lst_ClienteHobbie Is Nothing Then _lst_ClienteHobbie = ClsDatos.PorColumna(Of cliente_hobbie)("cliente_hobbie", "entidad_id", id)
+                Return _lst_ClienteHobbie
+            End Get
+            Set(value As List(Of cliente_hobbie))
+                _lst_ClienteHobbie = value
+            End Set
+        End Property
+
+        Private _lst_Cliente_sucursal As List(Of cliente_sucursal)
+        ''' <summary>The client's branches (addresses it is served at) still active.</summary>
+        Public Property lst_Cliente_sucursal As List(Of cliente_sucursal)
+            Get
+                If _lst_Cliente_sucursal Is Nothing Then
+                    _lst_Cliente_sucursal = ClsDatos.Lista(Of cliente_sucursal)("SELECT * FROM cliente_sucursal WHERE cliente_id = @p0 AND NOT baja ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_Cliente_sucursal
+            End Get
+            Set(value As List(Of cliente_sucursal))
+                _lst_Cliente_sucursal = value
+            End Set
+        End Property
+
+        Private _ClienteNutricional As cliente_nutricional
+        Public Property ClienteNutricional As cliente_nutricional
+            Get
+                If _ClienteNutricional Is Nothing Then
+                    _ClienteNutricional = If(ClsDatos.PorColumna(Of cliente_nutricional)("cliente_nutricional", "cliente_nutricional_id", id).FirstOrDefault, New cliente_nutricional)
+                End If
+                Return _ClienteNutricional
+            End Get
+            Set(value As cliente_nutricional)
+                _ClienteNutricional = value
+            End Set
+        End Property
+
+        Private _Dato_Crediticio As dato_crediticio
+        Public Property Dato_Crediticio As dato_crediticio
+            Get
+                If _Dato_Crediticio Is Nothing Then
+                    _Dato_Crediticio = If(ClsDatos.PorColumna(Of dato_crediticio)("dato_crediticio", "entidad_id", id).FirstOrDefault, New dato_crediticio)
+                End If
+                Return _Dato_Crediticio
+            End Get
+            Set(value As dato_crediticio)
+                _Dato_Crediticio = value
+            End Set
+        End Property
+
+        Public ReadOnly Property Usuario As usuario
+            Get
+                Dim u As New usuario
+                u.FillByusuario(usuario_id, ClsVariablesSesion.Instancia.getConn)
+                Return u
+            End Get
+        End Property
+
+        ''' <summary>The client with that entity id, with its entity's data.</summary>
+        Public Sub FillBycliente(entidad_id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT c.*, e.* FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id = @p0", conn, entidad_id)
+        End Sub
+
+        ''' <summary>
+        ''' Clients whose name has every word of the search, or whose document, CUIL or file number
+        ''' is the search; the retired ones only with incluirBajas; limite &gt; 0 keeps that many.
+        ''' </summary>
+        Public Function FillListByStrBusqueda(busqueda As String, incluirBajas As Boolean, conn As MySqlConnection, Optional limite As Integer = 0, Optional sucursales As List(Of sucursal) = Nothing) As List(Of cliente)
+            Dim palabras = If(busqueda, "").Split({" "c, ","c}, StringSplitOptions.RemoveEmptyEntries).ToList
+            Dim valores As New List(Of Object) From {incluirBajas, If(busqueda, "").Trim}
+            Dim sql = "SELECT c.*, e.* FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE (@p0 OR NOT e.baja) AND ((e.nro_documento = @p1 OR e.cuil = @p1 OR c.legajo = @p1)"
+            If palabras.Count > 0 Then
+                sql &= " OR (" & String.Join(" AND ", palabras.Select(Function(p, i) "CONCAT(e.apellido, ' ', e.nombre) LIKE CONCAT('%', @p" & (i + 2) & ", '%')")) & ")"
+                valores.AddRange(palabras)
+            End If
+            sql &= ")"
+            If sucursales IsNot Nothing AndAlso sucursales.Count > 0 Then
+                sql &= " AND c.sucursal_id IN (" & String.Join(", ", sucursales.Select(Function(s, i) "@p" & (valores.Count + i))) & ")"
+                valores.AddRange(sucursales.Select(Function(s) CObj(s.id)))
+            End If
+            sql &= " ORDER BY e.apellido, e.nombre" & If(limite > 0, " LIMIT " & limite, "")
+            Return ClsDatos.Lista(Of cliente)(sql, conn, valores.ToArray)
+        End Function
+
+        ''' <summary>Inserts the entity (where it has no id yet) and its row in cliente.</summary>
+        Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then id = ClsDatos.Insertar(Me, "entidad", conn, trn)
+            entidad_id = id
+            ClsDatos.Insertar(Me, "cliente", conn, trn)
+            EstadoFila = ""
+            EstadoFila_cliente = ""
+        End Sub
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "entidad", conn, trn)
+            ClsDatos.Actualizar(Me, "cliente", conn, trn, "entidad_id")
+        End Sub
+
+        ''' <summary>Updates the client, or makes a client of an entity that was not one.</summary>
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 OrElse CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM cliente WHERE entidad_id = @p0", conn, id)) = 0 Then
+                Insert(conn, trn)
+            Else
+                entidad_id = id
+                Update(conn, trn)
+            End If
+        End Sub
+
     End Class
 
 End Namespace

@@ -14,6 +14,25 @@ Namespace Global.modEntities
         Public Sub FillBycliente_categoria(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM cliente_categoria WHERE id = @p0", conn, id)
         End Sub
+        ' Issue 12: the category tree and its administration.
+        Public Property padre_id As Integer
+        Public Property EstadoFila As String = ""
+        ''' <summary>The category with its path in the tree, for lists ("A -> B").</summary>
+        Public Property DescripcionModif As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "cliente_categoria", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "cliente_categoria", conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Borrar("cliente_categoria", id, conn, trn)
+        End Sub
+
     End Class
 
 End Namespace

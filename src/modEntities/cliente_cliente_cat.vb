@@ -24,6 +24,32 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente_cliente_cat)("SELECT * FROM cliente_cliente_cat WHERE cliente_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                                           conn, ids.Cast(Of Object).ToArray)
         End Function
+        ' Issue 12: a client's categories as the client screen keeps them.
+        Public Property EstadoFila As String = ""
+
+        ''' <summary>The client (its entity id), as cliente_id.</summary>
+        Public Property entidad_id As Integer
+            Get
+                Return cliente_id
+            End Get
+            Set(value As Integer)
+                cliente_id = value
+            End Set
+        End Property
+
+        Public Shared Function FillListByCliente(cliente_id As Integer, conn As MySqlConnection) As List(Of cliente_cliente_cat)
+            Return FillListByClienteIds(New List(Of Integer) From {cliente_id}, conn)
+        End Function
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "cliente_cliente_cat", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Borrar("cliente_cliente_cat", id, conn, trn)
+        End Sub
+
     End Class
 
 End Namespace

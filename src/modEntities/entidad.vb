@@ -68,7 +68,7 @@ Namespace Global.modEntities
         End Property
 
         Private _Localidad As localidad
-        Public ReadOnly Property Localidad As localidad
+        Public Property Localidad As localidad
             Get
                 If _Localidad Is Nothing Then
                     _Localidad = New localidad
@@ -76,6 +76,9 @@ Namespace Global.modEntities
                 End If
                 Return _Localidad
             End Get
+            Set(value As localidad)
+                _Localidad = value
+            End Set
         End Property
 
         Public ReadOnly Property vLocalidad As String
@@ -163,6 +166,86 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of entidad)("SELECT * FROM entidad WHERE (cuil IN (" & marcas & ") OR nro_documento IN (" & marcas & ")) AND (@p0 OR NOT baja)",
                                               ClsVariablesSesion.Instancia.getConn, valores.ToArray)
         End Function
+        ' Issue 12: clients and sales.
+        Public Property estado_civil As String = ""
+        Public Property sexo As String = ""
+        Public Property fecha_nacimiento As Date
+        Public Property mail As String = ""
+        Public Property observacion As String = ""
+        Public Property foto As Byte()
+        Public Property iva As String = ""
+
+        Private _lstMail As List(Of mail)
+        Public Property lstMail As List(Of mail)
+            Get
+                If _lstMail Is Nothing Then _lstMail = Global.modEntities.mail.FillListByEntidad(id, ClsVariablesSesion.Instancia.getConn)
+                Return _lstMail
+            End Get
+            Set(value As List(Of mail))
+                _lstMail = value
+            End Set
+        End Property
+
+        Private _lst_Telefono As List(Of telefono)
+        Public Property lst_Telefono As List(Of telefono)
+            Get
+                If _lst_Telefono Is Nothing Then _lst_Telefono = telefono.FillListByEntidadIds(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
+                Return _lst_Telefono
+            End Get
+            Set(value As List(Of telefono))
+                _lst_Telefono = value
+            End Set
+        End Property
+
+        Private _lstFoto As List(Of foto)
+        Public Property lstFoto As List(Of foto)
+            Get
+                If _lstFoto Is Nothing Then _lstFoto = ClsDatos.PorColumna(Of Global.modEntities.foto)("foto", "entidad_id", id)
+                Return _lstFoto
+            End Get
+            Set(value As List(Of foto))
+                _lstFoto = value
+            End Set
+        End Property
+
+        Private _lstEntidadCaracteristica As List(Of entidad_caracteristica)
+        Public Property lstEntidadCaracteristica As List(Of entidad_caracteristica)
+            Get
+                If _lstEntidadCaracteristica Is Nothing Then _lstEntidadCaracteristica = ClsDatos.PorColumna(Of entidad_caracteristica)("entidad_caracteristica", "entidad_id", id)
+                Return _lstEntidadCaracteristica
+            End Get
+            Set(value As List(Of entidad_caracteristica))
+                _lstEntidadCaracteristica = value
+            End Set
+        End Property
+
+        ''' <summary>Los telefonos de la entidad, como v_telefonosLinea.</summary>
+        Public ReadOnly Property v_telefonos As String
+            Get
+                Return v_telefonosLinea
+            End Get
+        End Property
+
+        ''' <summary>La localidad y su provincia ("RESISTENCIA (CHACO)").</summary>
+        Public ReadOnly Property v_Ciudad As String
+            Get
+                Return If(vProvincia = "", vLocalidad, vLocalidad & " (" & vProvincia & ")")
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The entities whose name has every word of the search, or whose document or CUIL is the
+        ''' search; the retired ones only with incluirBajas.
+        ''' </summary>
+        Public Shared Function FillListByBusqueda(busqueda As String, incluirBajas As Boolean) As List(Of entidad)
+            Dim palabras = If(busqueda, "").Split({" "c, ","c}, StringSplitOptions.RemoveEmptyEntries).ToList
+            Dim valores As New List(Of Object) From {incluirBajas, If(busqueda, "").Trim}
+            valores.AddRange(palabras)
+            Dim porNombre = If(palabras.Count = 0, "FALSE", String.Join(" AND ", palabras.Select(Function(p, i) "CONCAT(apellido, ' ', nombre) LIKE CONCAT('%', @p" & (i + 2) & ", '%')")))
+            Return ClsDatos.Lista(Of entidad)("SELECT * FROM entidad WHERE (@p0 OR NOT baja) AND (nro_documento = @p1 OR cuil = @p1 OR (" & porNombre & ")) ORDER BY apellido, nombre LIMIT 500",
+                                              ClsVariablesSesion.Instancia.getConn, valores.ToArray)
+        End Function
+
     End Class
 
 End Namespace

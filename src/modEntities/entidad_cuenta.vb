@@ -82,6 +82,22 @@ Namespace Global.modEntities
         Public Shared Function FillByCBU(cbu As String) As entidad_cuenta
             Return ClsDatos.Lista(Of entidad_cuenta)("SELECT * FROM entidad_cuenta WHERE cbu = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, cbu.Trim).FirstOrDefault
         End Function
+        ' Issue 12: the accounts as the client screen keeps them.
+        Public Property EstadoFila As String = ""
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then
+                id = ClsDatos.Insertar(Me, "entidad_cuenta", conn, trn)
+            Else
+                ClsDatos.Actualizar(Me, "entidad_cuenta", conn, trn)
+            End If
+            EstadoFila = ""
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Borrar("entidad_cuenta", id, conn, trn)
+        End Sub
+
     End Class
 
 End Namespace

@@ -96,6 +96,241 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
                                               entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
         End Function
+        ' Issue 12: sales documents.
+        Public Property ticket_proforma As String = ""
+        Public Property observacion As String = ""
+        Public Property prefactura_id As Integer
+        Public Property comunicacion_linea_id As Integer
+        Public Property adicionales As String = ""
+        ''' <summary>The e-invoice request sent to the tax authority and its answer.</summary>
+        Public Property fe_request As String = ""
+        Public Property fe_response As String = ""
+        ''' <summary>"N" new, "U" changed, "D" to delete.</summary>
+        Public Property EstadoFila As String = ""
+
+        Public Function getAdicional(nombre As String) As String
+            Return ClsDatos.LeerAdicional(adicionales, nombre)
+        End Function
+
+        Public Sub setAdicional(nombre As String, valor As Object)
+            adicionales = ClsDatos.PonerAdicional(adicionales, nombre, valor)
+        End Sub
+
+        Private _Cliente As cliente
+        Public Property Cliente As cliente
+            Get
+                If _Cliente Is Nothing Then
+                    _Cliente = New cliente
+                    _Cliente.FillBycliente(entidad_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Cliente
+            End Get
+            Set(value As cliente)
+                _Cliente = value
+            End Set
+        End Property
+
+        Private _Prefactura As prefactura
+        Public Property Prefactura As prefactura
+            Get
+                If _Prefactura Is Nothing Then _Prefactura = ClsDatos.PorId(Of prefactura)("prefactura", prefactura_id)
+                Return _Prefactura
+            End Get
+            Set(value As prefactura)
+                _Prefactura = value
+            End Set
+        End Property
+
+        Private _Pto_vta As pto_vta
+        Public Property Pto_vta As pto_vta
+            Get
+                If _Pto_vta Is Nothing OrElse _Pto_vta.id <> pto_vta_id Then _Pto_vta = ClsDatos.PorId(Of pto_vta)("pto_vta", pto_vta_id)
+                Return _Pto_vta
+            End Get
+            Set(value As pto_vta)
+                _Pto_vta = value
+                If value IsNot Nothing Then pto_vta_id = value.id
+            End Set
+        End Property
+
+        Private _Proceso As proceso
+        Public Property Proceso As proceso
+            Get
+                If _Proceso Is Nothing Then
+                    _Proceso = New proceso
+                    _Proceso.FillByproceso(proceso_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Proceso
+            End Get
+            Set(value As proceso)
+                _Proceso = value
+            End Set
+        End Property
+
+        Private _Sucursal As sucursal
+        Public Property Sucursal As sucursal
+            Get
+                If _Sucursal Is Nothing Then _Sucursal = ClsDatos.PorId(Of sucursal)("sucursal", sucursal_id)
+                Return _Sucursal
+            End Get
+            Set(value As sucursal)
+                _Sucursal = value
+            End Set
+        End Property
+
+        Private _Usuario As usuario
+        Public Property Usuario As usuario
+            Get
+                If _Usuario Is Nothing Then _Usuario = ClsDatos.PorId(Of usuario)("usuario", usuario_id)
+                Return _Usuario
+            End Get
+            Set(value As usuario)
+                _Usuario = value
+            End Set
+        End Property
+
+        Private _Comunicacion_linea As comunicacion_linea
+        Public Property Comunicacion_linea As comunicacion_linea
+            Get
+                If _Comunicacion_linea Is Nothing Then _Comunicacion_linea = ClsDatos.PorId(Of comunicacion_linea)("comunicacion_linea", comunicacion_linea_id)
+                Return _Comunicacion_linea
+            End Get
+            Set(value As comunicacion_linea)
+                _Comunicacion_linea = value
+            End Set
+        End Property
+
+        Private _lst_FacturaLinea As List(Of factura_linea)
+        Public Property lst_FacturaLinea As List(Of factura_linea)
+            Get
+                If _lst_FacturaLinea Is Nothing Then
+                    _lst_FacturaLinea = If(id = 0, New List(Of factura_linea), factura_linea.FillListByFacturaIDS(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn))
+                End If
+                Return _lst_FacturaLinea
+            End Get
+            Set(value As List(Of factura_linea))
+                _lst_FacturaLinea = value
+            End Set
+        End Property
+
+        Private _lst_FacturaImpuesto As List(Of factura_impuesto)
+        ''' <summary>Its taxes: VAT by rate.</summary>
+        Public Property lst_FacturaImpuesto As List(Of factura_impuesto)
+            Get
+                If _lst_FacturaImpuesto Is Nothing Then
+                    _lst_FacturaImpuesto = If(id = 0, New List(Of factura_impuesto), ClsDatos.PorColumna(Of factura_impuesto)("factura_impuesto", "factura_id", id))
+                End If
+                Return _lst_FacturaImpuesto
+            End Get
+            Set(value As List(Of factura_impuesto))
+                _lst_FacturaImpuesto = value
+            End Set
+        End Property
+
+        ''' <summary>The lines' net plus their VAT.</summary>
+        Public ReadOnly Property v_TotalFactura As Decimal
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D").Sum(Function(l) l.v_Subtotal + l.vImporteIva)
+            End Get
+        End Property
+
+        ''' <summary>The e-invoice's CAE (empty if it has none).</summary>
+        Public ReadOnly Property v_CAE As String
+            Get
+                Return getAdicional("fe_cae")
+            End Get
+        End Property
+
+        ''' <summary>True when a delivery order is already stored for its lines.</summary>
+        Public ReadOnly Property v_TieneOEntregaEnBD As Boolean
+            Get
+                Return lst_FacturaLinea.Exists(Function(l) l.id > 0 AndAlso l.lst_OrdenEntregaLinea.Count > 0)
+            End Get
+        End Property
+
+        ''' <summary>A copy, with its own lists of lines and payments.</summary>
+        Public Function Clone() As factura
+            Dim f = DirectCast(MemberwiseClone(), factura)
+            f._lst_FacturaLinea = New List(Of factura_linea)(lst_FacturaLinea)
+            f._lst_Pago = New List(Of pago)(lst_Pago)
+            f._lst_FacturaImpuesto = Nothing
+            Return f
+        End Function
+
+        Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
+            If fecha = Date.MinValue Then fecha = ClsMain.FechaHoy
+            If usuario_id = 0 Then usuario_id = ClsVariablesSesion.Instancia.Usuario.id
+            id = ClsDatos.Insertar(Me, "factura", conn, trn)
+            EstadoFila = ""
+        End Sub
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "factura", conn, trn)
+        End Sub
+
+        ''' <summary>
+        ''' The next number of its kind (tipo_factura and letter) at the point of sale: the
+        ''' highest sequence after the dash, plus one.
+        ''' </summary>
+        Public Function ReturnLastNro(sucursal_id As Integer, tipo As String, conciliado As Boolean, pto_vta_id As Integer) As Integer
+            Dim n = ClsDatos.Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_factura, '-', -1) AS UNSIGNED)) FROM factura WHERE pto_vta_id = @p0 AND tipo = @p1 AND tipo_factura = @p2 AND conciliado = @p3",
+                                     ClsVariablesSesion.Instancia.getConn, pto_vta_id, tipo, tipo_factura, conciliado)
+            Return If(IsDBNull(n), 0, CInt(n)) + 1
+        End Function
+
+        ''' <summary>True when another document of its kind at its point of sale has its number.</summary>
+        Public Function nroRepetido(Optional sinId As Integer = 0) As Boolean
+            Return CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM factura WHERE nro_factura = @p0 AND tipo = @p1 AND tipo_factura = @p2 AND pto_vta_id = @p3 AND id <> @p4 AND id <> @p5",
+                                         ClsVariablesSesion.Instancia.getConn, nro_factura, tipo, tipo_factura, pto_vta_id, id, sinId)) > 0
+        End Function
+
+        ''' <summary>
+        ''' The letters the company may issue to the client: A between registered taxpayers, B from
+        ''' a registered one to any other, C from a small or exempt one; M, E, T (ticket) and X
+        ''' (internal) where asked.
+        ''' </summary>
+        Public Shared Function getTipoDeFactura(condicionEmpresa As String, ivaCliente As String, Optional incluirM As Boolean = False, Optional incluirE As Boolean = False,
+                                                Optional incluirT As Boolean = False, Optional incluirX As Boolean = False) As List(Of String)
+            Dim tipos As New List(Of String)
+            Dim inscripto = Function(c As String) If(c, "").ToUpper.Contains("INSCRIPTO")
+            If inscripto(condicionEmpresa) Then
+                tipos.Add(If(inscripto(ivaCliente), "A", "B"))
+                If incluirM Then tipos.Add("M")
+            Else
+                tipos.Add("C")
+            End If
+            If incluirE Then tipos.Add("E")
+            If incluirT Then tipos.Add("T")
+            If incluirX Then tipos.Add("X")
+            Return tipos
+        End Function
+
+        ''' <summary>
+        ''' The documents of that kind (tipo_factura) of those points of sale between the dates,
+        ''' not annulled; their lines and payments with conRelaciones.
+        ''' </summary>
+        Public Shared Function FillListByPtoVenta(ptosVta As List(Of Integer), desde As Date, hasta As Date, conRelaciones As Boolean, tipoFactura As String) As List(Of factura)
+            If ptosVta.Count = 0 Then Return New List(Of factura)
+            Dim valores As New List(Of Object) From {desde.Date, hasta.Date, tipoFactura}
+            valores.AddRange(ptosVta.Cast(Of Object))
+            Dim lst = ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE fecha BETWEEN @p0 AND @p1 AND tipo_factura = @p2 AND NOT IFNULL(anulado, 0) AND pto_vta_id IN (" &
+                                                 String.Join(", ", ptosVta.Select(Function(p, i) "@p" & (i + 3))) & ") ORDER BY nro_factura", ClsVariablesSesion.Instancia.getConn, valores.ToArray)
+            Return If(conRelaciones, CargarRelaciones(lst, Nothing), lst)
+        End Function
+
+        ''' <summary>Reads the lines and payments of the documents at once; returns the same list.</summary>
+        Public Shared Function CargarRelaciones(lst As List(Of factura), ByRef lineas As List(Of factura_linea)) As List(Of factura)
+            Dim ids = lst.Select(Function(f) f.id).ToList
+            lineas = factura_linea.FillListByFacturaIDS(ids, ClsVariablesSesion.Instancia.getConn)
+            Dim pagos = pago.FillListByFacturaIds(ids, ClsVariablesSesion.Instancia.getConn)
+            For Each f In lst
+                Dim fid = f.id
+                f.lst_FacturaLinea = lineas.FindAll(Function(l) l.factura_id = fid)
+                f.lst_Pago = pagos.FindAll(Function(p) p.factura_id = fid)
+            Next
+            Return lst
+        End Function
+
     End Class
 
 End Namespace

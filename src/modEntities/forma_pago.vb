@@ -31,6 +31,18 @@ Namespace Global.modEntities
         Public Enum TIPO_MEDIO_PAGO
             BCO_PATAGONIA_RECH_DEBITO = 1
         End Enum
+        ' Issue 12: sales.
+        ''' <summary>Ticked in a list of payment methods to choose from.</summary>
+        Public Property v_Seleccionada As Boolean
+
+        ''' <summary>The currency it is paid in (pesos where it names none).</summary>
+        Public ReadOnly Property Moneda As moneda
+            Get
+                Dim m = ClsEnumerados.Instancia.lst_Moneda.Find(Function(x) x.id = moneda_id)
+                Return If(m, ClsEnumerados.Instancia.lst_Moneda.Find(Function(x) x.id = 1))
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -257,6 +257,34 @@ Namespace Global.modEntities
         Public Shared Function FillListByCuentaFecha(cuenta_id As Integer, fecha As Date) As List(Of libro_diario)
             Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE cuenta_id = @p0 AND vencimiento = @p1", ClsVariablesSesion.Instancia.getConn, cuenta_id, fecha.Date)
         End Function
+        ' Issue 12: sales.
+        Public Sub FillBylibro_diario(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM libro_diario WHERE id = @p0", conn, id)
+        End Sub
+
+        Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
+            id = ClsDatos.Insertar(Me, "libro_diario", conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Borrar("libro_diario", id, conn, trn)
+        End Sub
+
+        ''' <summary>The lines of those vouchers (of the entity, where one is given).</summary>
+        Public Shared Function FillListByComprobantes(comprobantes As List(Of String), conn As MySqlConnection, Optional entidad_id As Integer = 0) As List(Of libro_diario)
+            If comprobantes.Count = 0 Then Return New List(Of libro_diario)
+            Dim valores As New List(Of Object) From {entidad_id}
+            valores.AddRange(comprobantes)
+            Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE (@p0 = 0 OR entidad_id = @p0) AND comprobante IN (" &
+                                                   String.Join(", ", comprobantes.Select(Function(c, i) "@p" & (i + 1))) & ") ORDER BY id", conn, valores.ToArray)
+        End Function
+
+        ''' <summary>The instalment of the entity's voucher on the account, with its balance (empty list if none).</summary>
+        Public Shared Function FillSaldoCuotaByComprobanteCuota(entidad_id As Integer, comprobante As String, cuenta_id As Integer, cuota As Integer) As List(Of libro_diario)
+            Return ClsDatos.Lista(Of libro_diario)(SqlCuotas & " AND l.comprobante = @p1 AND l.cuenta_id = @p2 AND l.cuota = @p3 GROUP BY l.entidad_id, l.cuenta_id, l.comprobante, l.cuota",
+                                                   ClsVariablesSesion.Instancia.getConn, entidad_id, comprobante, cuenta_id, cuota)
+        End Function
+
     End Class
 
 End Namespace

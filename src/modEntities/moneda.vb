@@ -4,6 +4,18 @@ Namespace Global.modEntities
         Public Property id As Integer
         Public Property nombre As String = ""
         Public Property simbolo As String = ""
+
+        ' Issue 12: sales.
+        ''' <summary>Pesos for one unit of the currency.</summary>
+        Public Property cotizacion As Decimal = 1
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(id As Integer)
+            Me.id = id
+        End Sub
+
     End Class
 
 End Namespace

@@ -17,6 +17,17 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of pago_ctacte)("SELECT * FROM pago_ctacte WHERE pago_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                                   conn, ids.Cast(Of Object).ToArray)
         End Function
+        ' Issue 12: the terms of a sale on an agreement.
+        Public Property cuotas As Integer
+        ''' <summary>The interest rate (percent) of the instalments.</summary>
+        Public Property interes As Decimal
+        ''' <summary>The first instalment's due date; the others fall month by month.</summary>
+        Public Property vencimiento As Date
+
+        Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
+            id = ClsDatos.Insertar(Me, "pago_ctacte", conn, trn)
+        End Sub
+
     End Class
 
 End Namespace

@@ -60,6 +60,19 @@ Namespace Global.modEntities
             If usuario_id = 0 Then usuario_id = ClsVariablesSesion.Instancia.Usuario.id
             id = ClsDatos.Insertar(Me, "proceso", conn, trn)
         End Sub
+        ' Issue 12: sales.
+        Private _lst_libro_diario As List(Of libro_diario)
+        ''' <summary>The ledger lines of the process.</summary>
+        Public Property lst_libro_diario As List(Of libro_diario)
+            Get
+                If _lst_libro_diario Is Nothing Then _lst_libro_diario = ClsDatos.PorColumna(Of libro_diario)("libro_diario", "proceso_id", id)
+                Return _lst_libro_diario
+            End Get
+            Set(value As List(Of libro_diario))
+                _lst_libro_diario = value
+            End Set
+        End Property
+
     End Class
 
 End Namespace

@@ -146,6 +146,26 @@ Namespace Global.modFunciones
             Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
         End Function
 
+        ''' <summary>
+        ''' For a text box's KeyPress: lets through digits, control keys, one decimal separator
+        ''' (while fewer than decimales digits follow it) and, with negativo, a leading minus;
+        ''' any other key comes back as Nothing, which the box ignores.
+        ''' </summary>
+        Public Function contDecimal(sender As Object, tecla As Char, negativo As Boolean, decimales As Integer) As Char
+            Dim txt = TryCast(sender, TextBoxBase)
+            Dim texto = If(txt Is Nothing, "", txt.Text)
+            Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator(0)
+            If Char.IsControl(tecla) Then Return tecla
+            If tecla = "."c OrElse tecla = ","c Then
+                Return If(decimales > 0 AndAlso Not texto.Contains(sep), sep, Nothing)
+            End If
+            If tecla = "-"c Then Return If(negativo AndAlso Not texto.Contains("-") AndAlso (txt Is Nothing OrElse txt.SelectionStart = 0), tecla, Nothing)
+            If Not Char.IsDigit(tecla) Then Return Nothing
+            Dim i = texto.IndexOf(sep)
+            If i >= 0 AndAlso txt IsNot Nothing AndAlso txt.SelectionStart > i AndAlso texto.Length - i > decimales AndAlso txt.SelectionLength = 0 Then Return Nothing
+            Return tecla
+        End Function
+
     End Module
 
 End Namespace

@@ -1,0 +1,40 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>A product a client does not tolerate.</summary>
+    Public Class cliente_intolerancias
+        Public Property id As Integer
+        Public Property entidad_id As Integer
+        Public Property producto_id As Integer
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "cliente_intolerancias", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "cliente_intolerancias", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("cliente_intolerancias", id, conn, trn)
+        End Sub
+
+        Public Sub FillBycliente_intolerancias(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM cliente_intolerancias WHERE id = @p0", conn, id)
+        End Sub
+
+        Public ReadOnly Property Producto As producto
+            Get
+                Return ClsDatos.PorId(Of producto)("producto", producto_id)
+            End Get
+        End Property
+    End Class
+
+End Namespace

@@ -1,0 +1,38 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>An e-mail address of an entity.</summary>
+    Public Class mail
+        Public Property id As Integer
+        Public Property entidad_id As Integer
+        Public Property mail As String = ""
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "mail", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "mail", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("mail", id, conn, trn)
+        End Sub
+
+        Public Sub FillBymail(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM mail WHERE id = @p0", conn, id)
+        End Sub
+
+        Public Shared Function FillListByEntidad(entidad_id As Integer, conn As MySqlConnection) As List(Of mail)
+            Return ClsDatos.Lista(Of mail)("SELECT * FROM mail WHERE entidad_id = @p0 ORDER BY id", conn, entidad_id)
+        End Function
+    End Class
+
+End Namespace

@@ -1,0 +1,35 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>What brought the client (its source) and when.</summary>
+    Public Class motivacion
+        Public Property id As Integer
+        Public Property entidad_id As Integer
+        Public Property fuente_id As Integer
+        Public Property fecha_alta As Date
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "motivacion", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "motivacion", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("motivacion", id, conn, trn)
+        End Sub
+
+        Public Sub FillBymotivacion(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM motivacion WHERE id = @p0", conn, id)
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,61 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>A card payment's data: lot, coupon, instalments.</summary>
+    Public Class pago_tarjeta
+        Public Property id As Integer
+        Public Property pago_id As Integer
+        Public Property cupon As Integer
+        Public Property lote As String = ""
+        Public Property lote_id As Integer
+        Public Property cuotas As Integer
+        Public Property conciliado As Boolean
+        Public Property controlado As Boolean
+        Public Property fecha As Date
+        Public Property vencimiento As Date
+        Public Property porcentaje_comercio As Decimal
+        Public Property porcentaje_banco As Decimal
+        Public Property porcentaje_tarjeta As Decimal
+        Public Property tope_cliente As Decimal
+        Public Property tarjeta_cobro_id As Integer
+        Public Property tarjeta_banco_id As Integer
+        Public Property tarjeta_promocion_id As Integer
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "pago_tarjeta", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "pago_tarjeta", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("pago_tarjeta", id, conn, trn)
+        End Sub
+
+        Public Sub FillBypago_tarjeta(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM pago_tarjeta WHERE id = @p0", conn, id)
+        End Sub
+
+        ''' <summary>Fills with the card payment of that lot and coupon (empty if none).</summary>
+        Public Sub FillByCupon(lote_id As Integer, cupon As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM pago_tarjeta WHERE lote_id = @p0 AND cupon = @p1 ORDER BY id LIMIT 1", conn, lote_id, cupon)
+        End Sub
+
+        ''' <summary>The payment it belongs to; Nothing if none.</summary>
+        Public ReadOnly Property Pago As pago
+            Get
+                If pago_id = 0 Then Return Nothing
+                Return ClsDatos.PorId(Of pago)("pago", pago_id)
+            End Get
+        End Property
+    End Class
+
+End Namespace

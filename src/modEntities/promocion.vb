@@ -1,0 +1,48 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>A promotion: its validity and its lines (what it discounts, for whom).</summary>
+    Public Class promocion
+        Public Property id As Integer
+        Public Property descripcion As String = ""
+        Public Property fecha_inicio As Date
+        Public Property fecha_fin As Date
+        Public Property empresa_id As Integer
+        Public Property baja As Boolean
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "promocion", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "promocion", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("promocion", id, conn, trn)
+        End Sub
+
+        Public Sub FillBypromocion(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM promocion WHERE id = @p0", conn, id)
+        End Sub
+
+        Private _lstPromocionLinea As List(Of promocion_linea)
+        Public Property lstPromocionLinea As List(Of promocion_linea)
+            Get
+                If _lstPromocionLinea Is Nothing Then _lstPromocionLinea = ClsDatos.PorColumna(Of promocion_linea)("promocion_linea", "promocion_id", id)
+                Return _lstPromocionLinea
+            End Get
+            Set(value As List(Of promocion_linea))
+                _lstPromocionLinea = value
+            End Set
+        End Property
+    End Class
+
+End Namespace

@@ -1,0 +1,70 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>A receipt: a client's payment of instalments.</summary>
+    Public Class recibo
+        Public Property id As Integer
+        Public Property nro_recibo As String = ""
+        Public Property fechahora As DateTime
+        Public Property sucursal_id As Integer
+        Public Property usuario_id As Integer
+        Public Property cliente_id As Integer
+        Public Property pto_vta_id As Integer
+        Public Property proceso_id As Integer
+        Public Property tipo As String = ""
+        Public Property tipo_recibo As String = ""
+        Public Property conciliado As Boolean
+        Public Property anulado As Boolean
+        Public Property observaciones As String = ""
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "recibo", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "recibo", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("recibo", id, conn, trn)
+        End Sub
+
+        Public Sub FillByrecibo(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM recibo WHERE id = @p0", conn, id)
+        End Sub
+
+        Private _lst_ReciboLinea As List(Of recibo_linea)
+        Public Property lst_ReciboLinea As List(Of recibo_linea)
+            Get
+                If _lst_ReciboLinea Is Nothing Then _lst_ReciboLinea = ClsDatos.PorColumna(Of recibo_linea)("recibo_linea", "recibo_id", id)
+                Return _lst_ReciboLinea
+            End Get
+            Set(value As List(Of recibo_linea))
+                _lst_ReciboLinea = value
+            End Set
+        End Property
+
+        Public ReadOnly Property v_total As Decimal
+            Get
+                Return lst_ReciboLinea.Sum(Function(l) l.importe)
+            End Get
+        End Property
+
+        ''' <summary>The next number of its kind at its point of sale.</summary>
+        Public ReadOnly Property ReturnLastNro As Integer
+            Get
+                Dim n = ClsDatos.Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_recibo, '-', -1) AS UNSIGNED)) FROM recibo WHERE pto_vta_id = @p0 AND tipo = @p1 AND conciliado = @p2",
+                                         ClsVariablesSesion.Instancia.getConn, pto_vta_id, tipo, conciliado)
+                Return If(IsDBNull(n), 0, CInt(n)) + 1
+            End Get
+        End Property
+    End Class
+
+End Namespace

@@ -1,0 +1,51 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>A product category, in a tree (rubro_padre_id 0 at the root).</summary>
+    Public Class rubro
+        Public Property id As Integer
+        Public Property descripcion As String = ""
+        Public Property rubro_padre_id As Integer
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "rubro", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "rubro", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("rubro", id, conn, trn)
+        End Sub
+
+        Public Sub FillByrubro(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM rubro WHERE id = @p0", conn, id)
+        End Sub
+
+        ''' <summary>The category with its path in the tree, for lists ("A -> B").</summary>
+        Public Property DescripcionModif As String = ""
+
+        Public ReadOnly Property Rubro_padre As rubro
+            Get
+                Return If(ClsEnumerados.Instancia.lst_Rubro.Find(Function(r) r.id = rubro_padre_id), ClsDatos.PorId(Of rubro)("rubro", rubro_padre_id))
+            End Get
+        End Property
+
+        ''' <summary>Its children, their children, and so on.</summary>
+        Public ReadOnly Property v_lst_Hijos As List(Of rubro)
+            Get
+                Dim hijos = ClsEnumerados.Instancia.lst_Rubro.FindAll(Function(r) r.rubro_padre_id = id AndAlso r.id <> id)
+                Return hijos.Concat(hijos.SelectMany(Function(h) h.v_lst_Hijos)).ToList
+            End Get
+        End Property
+    End Class
+
+End Namespace

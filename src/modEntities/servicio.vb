@@ -1,0 +1,38 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>A service sold on an invoice (repair, refinancing, deposit...), with its VAT and account.</summary>
+    Public Class servicio
+        Public Property id As Integer
+        Public Property descripcion As String = ""
+        Public Property detalle As String = ""
+        Public Property tipo As String = ""
+        Public Property iva As Decimal
+        Public Property cuenta_id As Integer
+        Public Property precio As Decimal
+        Public Property EstadoFila As String = ""
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "servicio", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "servicio", conn, trn)
+        End Sub
+
+        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
+            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            If id <> 0 Then ClsDatos.Borrar("servicio", id, conn, trn)
+        End Sub
+
+        Public Sub FillByservicio(id As Integer, conn As MySqlConnection)
+            ClsDatos.Llenar(Me, "SELECT * FROM servicio WHERE id = @p0", conn, id)
+        End Sub
+    End Class
+
+End Namespace
