@@ -84,13 +84,13 @@ Namespace Global.modEntities
         End Property
 
         ''' <summary>
-        ''' In stock: not sold and its last movement an INGRESO (into that depot, when one is
-        ''' given).
+        ''' In stock: its last movement an INGRESO (into that depot, when one is given). A unit
+        ''' sold and kept for pick-up is still in stock, in the reserved depot.
         ''' </summary>
         Public Function isStock(Optional dep As deposito = Nothing) As Boolean
             lst_Movimiento = Nothing
             Dim ult = vUltimoMovimiento
-            Return Not vendido AndAlso ult.tipo_estado = "INGRESO" AndAlso (dep Is Nothing OrElse dep.id = ult.deposito_id)
+            Return ult.tipo_estado = "INGRESO" AndAlso (dep Is Nothing OrElse dep.id = ult.deposito_id)
         End Function
 
         Public ReadOnly Property vCodDesc As String

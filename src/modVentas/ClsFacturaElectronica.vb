@@ -99,7 +99,7 @@ Namespace Global.modVentas
                     .CbteDesde = nro, .CbteHasta = nro, .CbteFch = If(f.fecha = Date.MinValue, ClsMain.FechaHoy, f.fecha).ToString("yyyyMMdd"),
                     .ImpTotal = CDbl(total), .ImpNeto = CDbl(total - impIva), .ImpIVA = CDbl(impIva), .MonId = "PES", .MonCotiz = 1, .Iva = ivas.ToArray}
                 Dim req As New wsfev1.FECAERequest With {.FeCabReq = New wsfev1.FECAECabRequest With {.CantReg = 1, .PtoVta = ptoVtaFiscal, .CbteTipo = tipo}, .FeDetReq = {det}}
-                f.fe_request = String.Format("PtoVta={0};CbteTipo={1};CbteNro={2};DocTipo={3};DocNro={4};ImpTotal={5:0.00};ImpNeto={6:0.00};ImpIVA={7:0.00}",
+                f.fe_request = String.Format(Globalization.CultureInfo.InvariantCulture, "PtoVta={0};CbteTipo={1};CbteNro={2};DocTipo={3};DocNro={4};ImpTotal={5:0.00};ImpNeto={6:0.00};ImpIVA={7:0.00}",
                                              ptoVtaFiscal, tipo, nro, det.DocTipo, det.DocNro, det.ImpTotal, det.ImpNeto, det.ImpIVA)
                 Dim resp = ws.FECAESolicitar(auth, req)
                 Dim r = If(resp.FeDetResp Is Nothing, Nothing, resp.FeDetResp.FirstOrDefault)

@@ -67,4 +67,90 @@ Public Class VentasTests
         Assert.Equal("RETIRA DE DEPOSITO:12002:LIBRO DE COCINA,RETIRA DE DEPOSITO:12002:NOVELA POLICIAL", BD.Escalar("SELECT GROUP_CONCAT(l.tipo_entrega, ':', l.deposito_id, ':', l.descripcion ORDER BY l.id) FROM orden_entrega o JOIN orden_entrega_linea l ON l.orden_entrega_id = o.id WHERE o.nro_factura = @p0 AND o.entidad_id = 12002", f.nro_factura))
     End Sub
 
+    ''' <summary>A credit note of the whole invoice, as FrmFacturaCliente(factura, conciliado) makes it: negated lines, refunded to the card.</summary>
+    Friend Shared Function NotaDeCredito(factura_id As Integer) As ClsFacturaVta
+        Dim cls As New ClsFacturaVta
+        Dim fac As New factura
+        fac.FillByfactura(factura_id, ClsVariablesSesion.Instancia.getConn)
+        cls.Factura = fac
+        cls.FacturaDeNota = fac.Clone()
+        With cls.Factura
+            .EstadoFila = "U"
+            .tipo_factura = "NOTA DE CREDITO"
+            For Each l In .lst_FacturaLinea
+                l.precio *= -1
+            Next
+            Dim total = .v_TotalFactura
+            .lst_Pago = New List(Of pago) From {New pago With {.forma_pago_id = 12001, .importe = total}}
+        End With
+        Return cls
+    End Function
+
+    <Fact>
+    Public Sub PersistirNotaCreditoRevierteLaFactura()
+        Dim u1 = Unidad(12001, 1000), u2 = Unidad(12003, 200)
+        Dim venta = VentasTests.Venta(12003, 90002, u1, u2)
+        venta.IniciarTrn()
+        venta.PersistirFacturaVenta(True, False)
+        venta.gettrn.Commit()
+        Dim nc = NotaDeCredito(venta.Factura.id)
+        nc.IniciarTrn()
+        nc.AnularOrdenesEntregaLineas()
+        nc.PersistirNotaCredito(12001)
+        nc.gettrn.Commit()
+        Dim n = nc.Factura
+        Assert.NotEqual(venta.Factura.id, n.id)
+        Assert.Equal("NOTA DE CREDITO", BD.Escalar("SELECT tipo_factura FROM factura WHERE id = @p0", n.id))
+        Assert.Equal(-1452D, CDec(BD.Escalar("SELECT SUM(cantidad * precio * (1 + iva / 100)) FROM factura_linea WHERE factura_id = @p0", n.id)))
+        Assert.Equal(2L, CLng(BD.Escalar("SELECT COUNT(*) FROM cred_deb c JOIN factura_linea l ON l.id = c.factura_linea_id WHERE l.factura_id = @p0", venta.Factura.id)))
+        ' The units leave the reserved depot and come back to the central one, unsold.
+        For Each u In {u1, u2}
+            Assert.Equal("EGRESO:12002,NC-INGRESO:12001", BD.Escalar("SELECT GROUP_CONCAT(e.nombre, ':', m.deposito_id ORDER BY m.fechahora, m.id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.factura_id = @p0 AND m.producto_stk_id = @p1", n.id, u.id))
+            Assert.False(CBool(BD.Escalar("SELECT vendido FROM producto_stk WHERE id = @p0", u.id)))
+        Next
+        ' The sale's entry the other way round, and its delivery order annulled.
+        Assert.Equal("12002:0.00:1452.00,12003:1200.00:0.00,12004:252.00:0.00", BD.Escalar("SELECT GROUP_CONCAT(cuenta_id, ':', debe, ':', haber ORDER BY cuenta_id) FROM libro_diario WHERE proceso_id = @p0", n.proceso_id))
+        Assert.Equal("CERRADA", BD.Escalar("SELECT estado FROM orden_entrega WHERE nro_factura = @p0 AND entidad_id = 12003 AND anulada IS NOT NULL", venta.Factura.nro_factura))
+    End Sub
+
+    <Fact>
+    Public Sub ImprimirRenumeraLasPendientesYLaElectronicaLlevaElCae()
+        Dim cls As New ClsFacturaVta
+        cls.CargarFacturasAImprimir(New Date(2026, 10, 1), New Date(2026, 10, 31), New List(Of Integer) From {1}, "VENTA", 1, 12002)
+        Assert.Equal({"0099-00000001", "0099-00000002", "0099-00000003"}, cls.lst_Factura.Select(Function(f) f.nro_factura))
+        Using frm As New Form, grilla As New DataGridView With {.SelectionMode = DataGridViewSelectionMode.FullRowSelect, .Dock = DockStyle.Fill}
+            frm.Controls.Add(grilla)
+            frm.Show()
+            grilla.DataSource = cls.lst_Factura
+            grilla.ClearSelection()
+            grilla.Rows(0).Selected = True
+            grilla.Rows(1).Selected = True
+            Dim lst = cls.ImrimirFacturasActualizarPtoVenta(grilla, ClsDatos.PorId(Of pto_vta)("pto_vta", 12004), False)
+            ' An exempt company issues C: numbered in turn at the new point of sale, with their ledger lines.
+            Assert.Equal({"C 0003-00000001", "C 0003-00000002"}, lst.OrderBy(Function(f) f.id).Select(Function(f) f.tipo & " " & f.nro_factura))
+            Assert.Equal("0003-00000001", BD.Escalar("SELECT GROUP_CONCAT(DISTINCT comprobante) FROM libro_diario WHERE factura_id = 12001"))
+            Assert.Equal("0099-00000001", BD.Escalar("SELECT nro_anterior FROM (SELECT SUBSTRING_INDEX(SUBSTRING_INDEX(adicionales, 'nro_anterior=', -1), CHAR(10), 1) AS nro_anterior FROM log WHERE tabla = 'factura' AND clave = 12001) x"))
+            ' The electronic point of sale: the number and CAE that the authority gives.
+            grilla.ClearSelection()
+            grilla.Rows(2).Selected = True
+            Dim fe = cls.ImrimirFacturasActualizarPtoVenta(grilla, ClsDatos.PorId(Of pto_vta)("pto_vta", 12003), False).Single
+            Dim guardada = ClsDatos.PorId(Of factura)("factura", 12003)
+            Assert.Equal(14, guardada.getAdicional("fe_cae").Length)
+            Assert.Equal("0005-" & guardada.getAdicional("fe_nro").PadLeft(8, "0"c), guardada.nro_factura)
+            Assert.Contains("DocTipo=80;DocNro=27281200024;ImpTotal=1210.00;ImpNeto=1210.00;ImpIVA=0.00", guardada.fe_request)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CuponRepetidoEncuentraElPagoDelLoteYCupon()
+        Dim cls = Venta(12002, 90003, Unidad(12003, 200))
+        cls.IniciarTrn()
+        cls.PersistirFacturaVenta(False, False)
+        cls.gettrn.Commit()
+        Dim otra As New ClsFacturaVta
+        Assert.Equal(cls.Factura.id, otra.CuponRepetido(7, 90003).factura_id)
+        Assert.Null(otra.CuponRepetido(7, 90004))
+    End Sub
+
+
 End Class
