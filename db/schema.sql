@@ -462,3 +462,4 @@ CREATE TABLE orden_entrega_linea (
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '',
   fecha_entrega DATETIME NULL, anulada DATETIME NULL);
 CREATE TABLE orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);
+CREATE TABLE lote (id INT AUTO_INCREMENT PRIMARY KEY, nro_lote VARCHAR(30) NOT NULL DEFAULT '', forma_pago_id INT NOT NULL DEFAULT 0, fecha DATE NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);

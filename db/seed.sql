@@ -329,3 +329,5 @@ INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, compro
   (12002, 12003, 12003, 0, 100, '0099-00000002', '2026-10-05', 1, 1, 12002),
   (12003, 12002, 12001, 1210, 0, '0099-00000003', '2026-10-05', 1, 1, 12003), (12003, 12002, 12004, 0, 210, '0099-00000003', '2026-10-05', 1, 1, 12003),
   (12003, 12002, 12003, 0, 1000, '0099-00000003', '2026-10-05', 1, 1, 12003);
+INSERT INTO permiso (nombre, descripcion, grupo) VALUES ('ANULAR FACTURA', 'Anular facturas de venta', 'PERMISOS');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre = 'ANULAR FACTURA';

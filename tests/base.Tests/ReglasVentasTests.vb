@@ -73,10 +73,10 @@ Public Class ReglasVentasTests
     <Fact>
     Public Sub UnaFacturaConCaeNoPasaAlPuntoElectronicoYUnaNotaDeCreditoPideSuTipo()
         Dim id = CInt(BD.Escalar("INSERT INTO factura (nro_factura, tipo, tipo_factura, fecha, entidad_id, sucursal_id, pto_vta_id, conciliado, adicionales) " &
-                                 "VALUES ('0099-00000090', 'B', 'VENTA', '2026-10-20', 12003, 1, 12002, 1, 'fe_cae=71234567890123'); SELECT LAST_INSERT_ID()"))
+                                 "VALUES ('0099-00000090', 'B', 'VENTA', '2026-11-20', 12003, 1, 12002, 1, 'fe_cae=71234567890123'); SELECT LAST_INSERT_ID()"))
         BD.Escalar("INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES (@p0, 1, 100)", id)
         Dim cls As New ClsFacturaVta
-        cls.CargarFacturasAImprimir(New Date(2026, 10, 20), New Date(2026, 10, 20), New List(Of Integer) From {1}, "VENTA", 1, 12002)
+        cls.CargarFacturasAImprimir(New Date(2026, 11, 20), New Date(2026, 11, 20), New List(Of Integer) From {1}, "VENTA", 1, 12002)
         Using frm As New Form, grilla As New DataGridView With {.SelectionMode = DataGridViewSelectionMode.FullRowSelect}
             frm.Controls.Add(grilla)
             frm.Show()
