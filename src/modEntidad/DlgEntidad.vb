@@ -47,6 +47,10 @@ Namespace Global.modEntidad
             AddHandler btnBuscar.Click, AddressOf Buscar
             AddHandler btnAceptar.Click, AddressOf Aceptar
             AddHandler dgvEntidades.CellDoubleClick, AddressOf Aceptar
+            ' Accepting without a click takes the row the cursor is on.
+            AddHandler FormClosing, Sub()
+                                        If DialogResult = DialogResult.OK AndAlso Tag Is Nothing AndAlso dgvEntidades.CurrentRow IsNot Nothing Then Tag = dgvEntidades.CurrentRow.DataBoundItem
+                                    End Sub
             AddHandler dgvEntidades.KeyDown, Sub(s, e)
                                                  If e.KeyCode = Keys.Enter Then
                                                      e.Handled = True

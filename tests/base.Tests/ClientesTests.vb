@@ -142,4 +142,22 @@ Public Class ClientesTests
         Assert.Equal("FINALIZADA", BD.Escalar("SELECT estado FROM tarea WHERE id = @p0", nueva.id))
     End Sub
 
+    <Fact>
+    Public Sub UnDocumentoYaCargadoOfreceElegirLaPersonaExistente()
+        For Each nombre In {"PRIMERA", "SEGUNDA"}
+            BD.Escalar("INSERT INTO entidad (apellido, nombre, nro_documento) VALUES ('DUPLICADA', @p0, '33120077')", nombre)
+        Next
+        Dim cls As New ClsCliente
+        ' Use one of them? yes; then the chooser lists both and takes the first.
+        Using d As New Dialogos(DialogResult.Yes, DialogResult.OK)
+            cls.BuscarEntidadesRelacionadas("", "", 33120077)
+            Assert.Contains(d.Mensajes, Function(m) m.Contains("DUPLICADA, PRIMERA") AndAlso m.Contains("DUPLICADA, SEGUNDA"))
+        End Using
+        Assert.Equal("DUPLICADA, PRIMERA", cls.Cliente.AyN)
+        ' Not a client yet: it is to be made one.
+        Assert.Equal("N", cls.Cliente.EstadoFila_cliente)
+        Assert.Equal("U", cls.Cliente.EstadoFila)
+    End Sub
+
+
 End Class
