@@ -173,12 +173,13 @@ Public Class DlgPromocion
     End Function
 
     Private Sub btnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscar.Click
-        dgvPromociones.DataSource = bgsPromociones
         ' An unchecked filter, or one with no id set, is passed as Nothing so the preset value is
         ' ignored.
         bgsPromociones.DataSource = Cls.FindPromociones(vigente, IIf(Me.chkProducto.Checked And Cls.Promocion_linea.producto_id > 0, Cls.Promocion_linea.Producto, Nothing),
                                                         IIf(Me.chkCliente.Checked And Cls.Promocion_linea.entidad_id > 0, Cls.Promocion_linea.entidad_id, Nothing), Me.chkFecha.Checked,
                                                         Me.dtpFechaDesde.Value, Me.dtpFechaHasta.Value)
+        ' Bound once the source holds the promotions, so that the columns find their properties.
+        dgvPromociones.DataSource = bgsPromociones
         ' With no rows the grid is left as bound and only the message is shown.
         If bgsPromociones.Count <> 0 Then
             bgsPromociones.ResetBindings(False)

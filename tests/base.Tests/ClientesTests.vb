@@ -93,6 +93,7 @@ Public Class ClientesTests
             ' The product's own line and the one on its category, not the expired one.
             Dim filas = dlg.dgvPromociones.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, promocion_linea)).ToList
             Assert.Equal({"10% LIBRO DE COCINA", "5% EN LIBROS"}, filas.Select(Function(x) x.descripcion))
+            Assert.Equal("PROMO LIBROS", dlg.dgvPromociones.Rows(1).Cells("Descripcion").Value)
             dlg.dgvPromociones.CurrentCell = dlg.dgvPromociones.Rows(1).Cells(0)
             dlg.btnAceptar.PerformClick()
             Assert.Equal(DialogResult.OK, dlg.DialogResult)
