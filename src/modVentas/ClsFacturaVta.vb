@@ -583,6 +583,18 @@ Namespace Global.modVentas
             If pg IsNot Nothing Then pg.importe += Factura.v_TotalFactura - antes
         End Sub
 
+        ''' <summary>Shows the invoice's voucher (without prices, with its CAE, marked as a duplicate, where asked).</summary>
+        Public Sub ImprimirReporteComprobanteVenta(sinPrecios As Boolean, conCae As Boolean, duplicado As Boolean)
+            Dim r As New Global.base.rptComprobanteVenta(Sesion)
+            r.CargarDatos(Factura, sinPrecios, Nothing)
+            If conCae AndAlso Factura.v_CAE = "" Then Throw New Exception("El comprobante " & Factura.nro_factura & " no tiene CAE.")
+            r.DocumentName = If(duplicado, "DUPLICADO ", "") & Factura.tipo & " " & Factura.nro_factura
+            Dim frm As New modReportes.FrmConsultaReports With {.Text = r.DocumentName}
+            frm.ReportViewer1.Report = r
+            frm.ReportViewer1.RefreshReport()
+            frm.Show()
+        End Sub
+
     End Class
 
 End Namespace
