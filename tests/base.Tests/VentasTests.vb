@@ -142,7 +142,7 @@ Public Class VentasTests
     End Sub
 
     <Fact>
-    Public Sub CuponRepetidoEncuentraElPagoDelLoteYCupon()
+    Public Sub CuponRepetidoYTareaDeUnaFacturaGuardada()
         Dim cls = Venta(12002, 90003, Unidad(12003, 200))
         cls.IniciarTrn()
         cls.PersistirFacturaVenta(False, False)
@@ -150,6 +150,15 @@ Public Class VentasTests
         Dim otra As New ClsFacturaVta
         Assert.Equal(cls.Factura.id, otra.CuponRepetido(7, 90003).factura_id)
         Assert.Null(otra.CuponRepetido(7, 90004))
+        ' The task to check the client's data after the sale: two days, with its bank accounts.
+        cls.IniciarTrn()
+        cls.crearTareaFactura()
+        cls.gettrn.Commit()
+        Dim tarea = ClsDatos.Lista(Of tarea)("SELECT * FROM tarea WHERE entidad_id = 12002 AND descripcion LIKE CONCAT('%', @p0, '%')", ClsVariablesSesion.Instancia.getConn, cls.Factura.nro_factura).Single
+        Assert.StartsWith("Llamar al cliente FERNANDEZ, LUCIA para constatar datos vinculados a la factura nro " & cls.Factura.nro_factura, tarea.descripcion)
+        Assert.Contains("CBU: 3110001811000012002001", tarea.descripcion)
+        Assert.Equal(2, (tarea.fecha_hora_fin - tarea.fecha_hora).Days)
+        Assert.Equal("INICIADA", tarea.estado)
     End Sub
 
 
