@@ -17,11 +17,6 @@ Namespace Global.modEntities
         Public Property estado As String = ""
         Public Property EstadoFila As String = ""
 
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "movimiento", conn, trn)
-            Return id
-        End Function
-
         Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
             ClsDatos.Actualizar(Me, "movimiento", conn, trn)
         End Sub
@@ -40,6 +35,13 @@ Namespace Global.modEntities
 
         ''' <summary>INGRESO or EGRESO, as read with the unit's movements.</summary>
         Public Property tipo_estado As String = ""
+
+        '''<summary>Inserts it; with no estado, it takes its kind's (INGRESO or EGRESO).</summary>
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            If estado = "" Then estado = CStr(If(ClsDatos.Escalar("SELECT tipo FROM movimiento_estado WHERE id = @p0", conn, movimiento_estado_id), ""))
+            id = ClsDatos.Insertar(Me, "movimiento", conn, trn)
+            Return id
+        End Function
 
         Public Function Clone() As movimiento
             Return DirectCast(MemberwiseClone(), movimiento)

@@ -12,7 +12,7 @@ Namespace Global.modEntities
         Public Property marca_id As Integer
         Public Property es_producto_stk As Boolean
         Public Property es_combo As Boolean
-        Public Property baja As Boolean
+        Public Property baja As Date
         Public Property EstadoFila As String = ""
 
         Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
@@ -67,7 +67,7 @@ Namespace Global.modEntities
         ''' of the signature are not used here.
         ''' </summary>
         Public Shared Function FillListByFilter(conn As MySqlConnection, descripcion As String, cod_bar As String, ParamArray otros() As Object) As List(Of producto)
-            Return ClsDatos.Lista(Of producto)("SELECT * FROM producto WHERE NOT baja AND (@p0 = '' OR descripcion LIKE CONCAT('%', @p0, '%'))" &
+            Return ClsDatos.Lista(Of producto)("SELECT * FROM producto WHERE baja IS NULL AND (@p0 = '' OR descripcion LIKE CONCAT('%', @p0, '%'))" &
                                                " AND (@p1 = '' OR cod_bar = @p1 OR cod_bar_proveedor = @p1) ORDER BY descripcion", conn, If(descripcion, ""), If(cod_bar, "").Trim)
         End Function
     End Class

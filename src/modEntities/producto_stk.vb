@@ -54,7 +54,7 @@ Namespace Global.modEntities
         Public Property lst_Movimiento As List(Of movimiento)
             Get
                 If _lst_Movimiento Is Nothing Then
-                    _lst_Movimiento = ClsDatos.Lista(Of movimiento)("SELECT m.*, e.tipo AS tipo_estado FROM movimiento m LEFT JOIN movimiento_estado e ON e.id = m.movimiento_estado_id" &
+                    _lst_Movimiento = ClsDatos.Lista(Of movimiento)("SELECT m.*, IF(m.estado <> '', m.estado, e.tipo) AS tipo_estado FROM movimiento m LEFT JOIN movimiento_estado e ON e.id = m.movimiento_estado_id" &
                                                                      " WHERE m.producto_stk_id = @p0 ORDER BY m.fechahora, m.id", ClsVariablesSesion.Instancia.getConn, id)
                 End If
                 Return _lst_Movimiento

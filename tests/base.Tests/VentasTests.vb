@@ -10,7 +10,7 @@ Public Class VentasTests
     ''' <summary>A new unit of the product, in the central depot (12001).</summary>
     Friend Shared Function Unidad(producto_id As Integer, precio As Decimal) As producto_stk
         Dim id = CInt(BD.Escalar("INSERT INTO producto_stk (producto_id, precio) VALUES (@p0, @p1); SELECT LAST_INSERT_ID()", producto_id, precio))
-        BD.Escalar("INSERT INTO movimiento (fechahora, movimiento_estado_id, producto_stk_id, deposito_id) VALUES ('2026-09-01', 12001, @p0, 12001)", id)
+        BD.Escalar("INSERT INTO movimiento (fechahora, movimiento_estado_id, estado, producto_stk_id, deposito_id) VALUES ('2026-09-01', 12001, 'INGRESO', @p0, 12001)", id)
         Return ClsDatos.PorId(Of producto_stk)("producto_stk", id)
     End Function
 
