@@ -36,9 +36,10 @@ Namespace Global.modEntities
         ''' <summary>INGRESO or EGRESO, as read with the unit's movements.</summary>
         Public Property tipo_estado As String = ""
 
-        '''<summary>Inserts it; with no estado, it takes its kind's (INGRESO or EGRESO).</summary>
+        '''<summary>Inserts it, with its kind's estado (INGRESO or EGRESO) where the kind has one.</summary>
         Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            If estado = "" Then estado = CStr(If(ClsDatos.Escalar("SELECT tipo FROM movimiento_estado WHERE id = @p0", conn, movimiento_estado_id), ""))
+            Dim tipo = CStr(If(ClsDatos.Escalar("SELECT tipo FROM movimiento_estado WHERE id = @p0", conn, movimiento_estado_id), ""))
+            If tipo <> "" Then estado = tipo
             id = ClsDatos.Insertar(Me, "movimiento", conn, trn)
             Return id
         End Function

@@ -126,9 +126,7 @@ Public Class ClientesTests
         promo.Promocion.fecha_inicio = New Date(2026, 1, 1)
         promo.Promocion.fecha_fin = New Date(2026, 12, 31)
         promo.Promocion.lstPromocionLinea.Add(New promocion_linea With {.producto_id = 12003, .tipo = "IMPORTE", .descuento = 20, .descripcion = "CUADERNO -20"})
-        promo.IniciarTrn()
-        promo.PersistirPromocion()
-        promo.gettrn.Commit()
+        VentasTests.EnTransaccion(promo, Sub() promo.PersistirPromocion())
         Assert.Equal("CUADERNO -20:12003:20.00", BD.Escalar("SELECT CONCAT(descripcion, ':', producto_id, ':', descuento) FROM promocion_linea WHERE promocion_id = @p0", promo.Promocion.id))
         ' A task with its communication and line, and a change of state.
         Dim t As New ClsTarea

@@ -10,9 +10,7 @@ Public Class GestionVentasTests
     ''' <summary>A sale of new units recorded as FrmFacturaCliente does.</summary>
     Private Shared Function Vendida(haceOrdenEntrega As Boolean, cupon As Integer, ParamArray productos() As Integer) As ClsFacturaVta
         Dim cls = VentasTests.Venta(12003, cupon, productos.Select(Function(p) VentasTests.Unidad(p, 100)).ToArray)
-        cls.IniciarTrn()
-        cls.PersistirFacturaVenta(haceOrdenEntrega, False)
-        cls.gettrn.Commit()
+        VentasTests.EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(haceOrdenEntrega, False))
         Return cls
     End Function
 
@@ -46,9 +44,7 @@ Public Class GestionVentasTests
         Dim cls = Vendida(False, 90020, 12003)
         cls.Factura.lst_Pago = New List(Of pago) From {New pago With {.forma_pago_id = 1, .importe = 121}}
         cls.SePuedenModificarPagos(cls.Factura)
-        cls.IniciarTrn()
-        cls.PersistirFacturaSoloPagos()
-        cls.gettrn.Commit()
+        VentasTests.EnTransaccion(cls, Sub() cls.PersistirFacturaSoloPagos())
         Assert.Equal("1:121.00", BD.Escalar("SELECT GROUP_CONCAT(forma_pago_id, ':', importe) FROM pago WHERE factura_id = @p0", cls.Factura.id))
         ' Now cash, at the cash account, instead of the card.
         Assert.Equal("12001:121.00:0.00,12003:0.00:100.00,12004:0.00:21.00", BD.Escalar("SELECT GROUP_CONCAT(cuenta_id, ':', debe, ':', haber ORDER BY cuenta_id) FROM libro_diario WHERE proceso_id = @p0", cls.Factura.proceso_id))
@@ -60,9 +56,7 @@ Public Class GestionVentasTests
         Dim cls = Vendida(True, 90021, 12003, 12002)
         Dim f = cls.Factura
         Dim unidades = f.lst_FacturaLinea.Select(Function(l) l.producto_stk_id).ToList
-        cls.IniciarTrn()
-        cls.EliminarFactura()
-        cls.gettrn.Commit()
+        VentasTests.EnTransaccion(cls, Sub() cls.EliminarFactura())
         Assert.Equal(0L, CLng(BD.Escalar("SELECT (SELECT COUNT(*) FROM factura WHERE id = @p0) + (SELECT COUNT(*) FROM factura_linea WHERE factura_id = @p0) + (SELECT COUNT(*) FROM pago WHERE factura_id = @p0)" &
                                          " + (SELECT COUNT(*) FROM libro_diario WHERE proceso_id = @p1) + (SELECT COUNT(*) FROM proceso WHERE id = @p1) + (SELECT COUNT(*) FROM movimiento WHERE factura_id = @p0)" &
                                          " + (SELECT COUNT(*) FROM orden_entrega WHERE nro_factura = @p2 AND entidad_id = 12003)", f.id, f.proceso_id, f.nro_factura)))
@@ -107,17 +101,13 @@ Public Class GestionVentasTests
             p.PagoCtaCte.vencimiento = New Date(2026, 11, 10)
             .lst_Pago.Add(p)
         End With
-        cls.IniciarTrn()
-        cls.PersistirFacturaVenta(False, False)
-        cls.gettrn.Commit()
+        VentasTests.EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(False, False))
         ' A bank settlement paid the first instalment.
         Dim liq = CInt(BD.Escalar("INSERT INTO proceso (operacion, fechahora) VALUES ('LIQUIDACION BANCARIA', NOW()); SELECT LAST_INSERT_ID()"))
         BD.Escalar("INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, comprobante) VALUES (@p0, 12002, 12001, 100, @p1)", liq, cls.Factura.nro_factura)
         BD.Escalar("INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, haber, comprobante, cuota, cuotas) VALUES (@p0, 12002, 12005, 100, @p1, 1, 2)", liq, cls.Factura.nro_factura)
         Dim debitada = ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE proceso_id = @p0 AND haber > 0", ClsVariablesSesion.Instancia.getConn, liq)
-        cls.IniciarTrn()
-        cls.RevertirCuotasDebitadas(debitada)
-        cls.gettrn.Commit()
+        VentasTests.EnTransaccion(cls, Sub() cls.RevertirCuotasDebitadas(debitada))
         Dim cuota = libro_diario.FillSaldoCuotaByComprobanteCuota(12002, cls.Factura.nro_factura, 12005, 1).Single
         Assert.Equal(100D, cuota.saldo)
         Assert.Equal("12001:0.00:100.00,12005:100.00:0.00", BD.Escalar("SELECT GROUP_CONCAT(l.cuenta_id, ':', l.debe, ':', l.haber ORDER BY l.cuenta_id) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id WHERE p.operacion = 'REVERSION CUOTA DEBITADA' AND p.comprobante = @p0", cls.Factura.nro_factura))

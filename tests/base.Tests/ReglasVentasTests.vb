@@ -26,9 +26,7 @@ Public Class ReglasVentasTests
             p.PagoCtaCte.vencimiento = New Date(2026, 11, 10)
             .lst_Pago.Add(p)
         End With
-        cls.IniciarTrn()
-        cls.PersistirFacturaVenta(False, False)
-        cls.gettrn.Commit()
+        VentasTests.EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(False, False))
         Dim f = cls.Factura
         Assert.Equal("IVA 10,5%:100.00:10.50,IVA 21%:180.00:37.80", BD.Escalar("SELECT GROUP_CONCAT(descripcion, ':', base_imponible, ':', importe ORDER BY alicuota) FROM factura_impuesto WHERE factura_id = @p0", f.id))
         ' Three instalments a month apart, the last one with the cents left over; the entry balances.
@@ -43,13 +41,9 @@ Public Class ReglasVentasTests
     Public Sub UnaUnidadQueYaNoEstaEnStockNoSeVendeYNadaQuedaGuardado()
         Dim u = VentasTests.Unidad(12003, 200)
         Dim primera = VentasTests.Venta(12002, 90010, u)
-        primera.IniciarTrn()
-        primera.PersistirFacturaVenta(False, False)
-        primera.gettrn.Commit()
+        VentasTests.EnTransaccion(primera, Sub() primera.PersistirFacturaVenta(False, False))
         Dim segunda = VentasTests.Venta(12002, 90011, ClsDatos.PorId(Of producto_stk)("producto_stk", u.id))
-        segunda.IniciarTrn()
-        Dim ex = Assert.ThrowsAny(Of Exception)(Sub() segunda.PersistirFacturaVenta(False, False))
-        segunda.gettrn.Rollback()
+        Dim ex = Assert.ThrowsAny(Of Exception)(Sub() VentasTests.EnTransaccion(segunda, Sub() segunda.PersistirFacturaVenta(False, False)))
         Assert.StartsWith("No se encuentra stock del producto", ex.Message)
         ' The caller still holds the invoice's lines.
         Assert.Single(segunda.Factura.lst_FacturaLinea)
@@ -61,9 +55,7 @@ Public Class ReglasVentasTests
         Dim cls = VentasTests.Venta(12002, 90012, VentasTests.Unidad(12003, 200))
         BD.Escalar("UPDATE parametro SET valor = '12001' WHERE nombre = 'DEPOSITO RESERVADOS' AND sucursal_id = 1")
         Try
-            cls.IniciarTrn()
-            Dim ex = Assert.ThrowsAny(Of Exception)(Sub() cls.PersistirFacturaVenta(True, False))
-            cls.gettrn.Rollback()
+            Dim ex = Assert.ThrowsAny(Of Exception)(Sub() VentasTests.EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(True, False)))
             Assert.StartsWith("No es correcto el parámetro DEPOSITO RESERVADOS de la Sucursal.", ex.Message)
         Finally
             BD.Escalar("UPDATE parametro SET valor = '12002' WHERE nombre = 'DEPOSITO RESERVADOS' AND sucursal_id = 1")

@@ -39,6 +39,18 @@ Public Class VentasTests
         Return cls
     End Function
 
+    ''' <summary>Runs the writes in the session's transaction, as the screens do: committed, or rolled back on an error.</summary>
+    Friend Shared Sub EnTransaccion(cls As ClsMain, escribir As Action)
+        cls.IniciarTrn()
+        Try
+            escribir()
+            cls.gettrn.Commit()
+        Catch
+            cls.gettrn.Rollback()
+            Throw
+        End Try
+    End Sub
+
     ''' <summary>Sum of debe and of haber of the process's ledger lines.</summary>
     Friend Shared Function Asiento(proceso_id As Integer) As Decimal()
         Return {CDec(BD.Escalar("SELECT SUM(debe) FROM libro_diario WHERE proceso_id = @p0", proceso_id)), CDec(BD.Escalar("SELECT SUM(haber) FROM libro_diario WHERE proceso_id = @p0", proceso_id))}
@@ -48,9 +60,7 @@ Public Class VentasTests
     Public Sub PersistirFacturaVentaAsientaFacturaStockLibroYOrdenDeEntrega()
         Dim u1 = Unidad(12001, 1000), u2 = Unidad(12002, 500)
         Dim cls = Venta(12002, 90001, u1, u2)
-        cls.IniciarTrn()
-        cls.PersistirFacturaVenta(True, False)
-        cls.gettrn.Commit()
+        EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(True, False))
         Dim f = cls.Factura
         Assert.True(f.id > 0)
         Assert.Equal(1815D, CDec(BD.Escalar("SELECT SUM(p.importe) FROM pago p WHERE p.factura_id = @p0", f.id)))
@@ -90,14 +100,12 @@ Public Class VentasTests
     Public Sub PersistirNotaCreditoRevierteLaFactura()
         Dim u1 = Unidad(12001, 1000), u2 = Unidad(12003, 200)
         Dim venta = VentasTests.Venta(12003, 90002, u1, u2)
-        venta.IniciarTrn()
-        venta.PersistirFacturaVenta(True, False)
-        venta.gettrn.Commit()
+        EnTransaccion(venta, Sub() venta.PersistirFacturaVenta(True, False))
         Dim nc = NotaDeCredito(venta.Factura.id)
-        nc.IniciarTrn()
-        nc.AnularOrdenesEntregaLineas()
-        nc.PersistirNotaCredito(12001)
-        nc.gettrn.Commit()
+        EnTransaccion(nc, Sub()
+                              nc.AnularOrdenesEntregaLineas()
+                              nc.PersistirNotaCredito(12001)
+                          End Sub)
         Dim n = nc.Factura
         Assert.NotEqual(venta.Factura.id, n.id)
         Assert.Equal("NOTA DE CREDITO", BD.Escalar("SELECT tipo_factura FROM factura WHERE id = @p0", n.id))
@@ -144,21 +152,46 @@ Public Class VentasTests
     <Fact>
     Public Sub CuponRepetidoYTareaDeUnaFacturaGuardada()
         Dim cls = Venta(12002, 90003, Unidad(12003, 200))
-        cls.IniciarTrn()
-        cls.PersistirFacturaVenta(False, False)
-        cls.gettrn.Commit()
+        EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(False, False))
         Dim otra As New ClsFacturaVta
         Assert.Equal(cls.Factura.id, otra.CuponRepetido(7, 90003).factura_id)
         Assert.Null(otra.CuponRepetido(7, 90004))
         ' The task to check the client's data after the sale: two days, with its bank accounts.
-        cls.IniciarTrn()
-        cls.crearTareaFactura()
-        cls.gettrn.Commit()
+        EnTransaccion(cls, Sub() cls.crearTareaFactura())
         Dim tarea = ClsDatos.Lista(Of tarea)("SELECT * FROM tarea WHERE entidad_id = 12002 AND descripcion LIKE CONCAT('%', @p0, '%')", ClsVariablesSesion.Instancia.getConn, cls.Factura.nro_factura).Single
         Assert.StartsWith("Llamar al cliente FERNANDEZ, LUCIA para constatar datos vinculados a la factura nro " & cls.Factura.nro_factura, tarea.descripcion)
         Assert.Contains("CBU: 3110001811000012002001", tarea.descripcion)
         Assert.Equal(2, (tarea.fecha_hora_fin - tarea.fecha_hora).Days)
         Assert.Equal("INICIADA", tarea.estado)
+    End Sub
+
+
+    <Fact>
+    Public Sub PrefacturaReservaLaUnidadYLuegoSeFactura()
+        Dim u = Unidad(12002, 500)
+        Dim pre As New ClsFacturaVta
+        pre.Prefactura = New prefactura With {.entidad_id = 12003, .fecha = New Date(2026, 10, 15), .nro_prefactura = "0002-00012001", .tipo = "X", .sucursal_id = 1, .usuario_id = 1}
+        pre.Factura.Cliente = pre.Prefactura.Cliente
+        pre.Factura.lst_FacturaLinea.Add(New factura_linea With {.producto_stk_id = u.id, .producto_id = u.producto_id, .cantidad = 1, .precio = 500, .iva = 21, .descripcion = "NOVELA POLICIAL"})
+        Dim pg As New pago With {.forma_pago_id = 12001, .importe = 605}
+        pg.PagoTarjeta.cupon = 90030
+        pre.Factura.lst_Pago.Add(pg)
+        EnTransaccion(pre, Sub() pre.PersistirPrefactura(False))
+        ' The unit leaves its depot for the reserved one while the sale is agreed.
+        Assert.Equal("PREFACTURA EGRESO:12001,PREFACTURA INGRESO:12002", BD.Escalar("SELECT GROUP_CONCAT(e.nombre, ':', m.deposito_id ORDER BY m.fechahora, m.id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.prefactura_id = @p0", pre.Prefactura.id))
+        ' Invoiced later from what was stored.
+        Dim fac As New ClsFacturaVta
+        fac.Prefactura.FillByprefactura(pre.Prefactura.id, ClsVariablesSesion.Instancia.getConn)
+        fac.CargarPrefacturaEnFactura()
+        With fac.Factura
+            .tipo = "B" : .pto_vta_id = 12001 : .conciliado = True : .prefactura_id = fac.Prefactura.id : .Prefactura = fac.Prefactura
+            .nro_factura = "0002-" & CStr(.ReturnLastNro(1, "B", True, 12001)).PadLeft(8, "0"c)
+            Assert.Equal(605D, .v_TotalFactura)
+            Assert.Equal(90030, .lst_Pago.Single.PagoTarjeta.cupon)
+        End With
+        EnTransaccion(fac, Sub() fac.PersistirFacturaVenta(False, False))
+        Assert.Equal(fac.Factura.id, CInt(BD.Escalar("SELECT factura_id FROM prefactura WHERE id = @p0", pre.Prefactura.id)))
+        Assert.Equal("VENTA:12002", BD.Escalar("SELECT GROUP_CONCAT(e.nombre, ':', m.deposito_id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.factura_id = @p0", fac.Factura.id))
     End Sub
 
 
