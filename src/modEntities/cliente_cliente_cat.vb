@@ -34,6 +34,22 @@ Namespace Global.modEntities
                 cliente_id = value
             End Set
         End Property
+
+        ' Issue 12: a client's categories as the client screen keeps them.
+        Public Property EstadoFila As String = ""
+
+        Public Shared Function FillListByCliente(cliente_id As Integer, conn As MySqlConnection) As List(Of cliente_cliente_cat)
+            Return FillListByClienteIds(New List(Of Integer) From {cliente_id}, conn)
+        End Function
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "cliente_cliente_cat", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Borrar("cliente_cliente_cat", id, conn, trn)
+        End Sub
     End Class
 
 End Namespace

@@ -8,6 +8,9 @@ Namespace Telerik.Reporting
         ''' <summary>The report's rows (a DataTable or a list), shown by the viewer as they are.</summary>
         Public Property DataSource As Object
 
+        ''' <summary>The report's title (the window shows it).</summary>
+        Public Property DocumentName As String = ""
+
     End Class
 
 End Namespace
