@@ -88,6 +88,18 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property anterior() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("anterior"), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property siguiente() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("siguiente"), System.Drawing.Bitmap)
+            End Get
+        End Property
+
         Friend ReadOnly Property ATENCION() As String
             Get
                 Return ResourceManager.GetString("ATENCION")
