@@ -265,3 +265,257 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 7: accruals and Cuenta Digital payments
+-- An account's income account (where what is charged on it is credited) and its receivable
+-- account (a tax's, or the commissions of a Cuenta Digital account).
+ALTER TABLE cuenta ADD COLUMN IF NOT EXISTS ingreso INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS acobrar INT NOT NULL DEFAULT 0;
+ALTER TABLE sucursal ADD COLUMN IF NOT EXISTS pic_icon BLOB NULL;
+
+CREATE TABLE impuesto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(50) NOT NULL,
+  tipo VARCHAR(20) NOT NULL DEFAULT '',
+  valor DECIMAL(8,2) NOT NULL DEFAULT 0,
+  cuenta_id INT NOT NULL DEFAULT 0
+);
+
+-- A Cuenta Digital account: its payments page is url followed by the date (yyyyMMdd).
+CREATE TABLE cuenta_digital (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  numero_cuenta VARCHAR(30) NOT NULL,
+  descripcion VARCHAR(100) NOT NULL DEFAULT '',
+  url VARCHAR(255) NOT NULL DEFAULT '',
+  entidad_id INT NOT NULL DEFAULT 0,
+  cuenta_id INT NOT NULL DEFAULT 0,
+  fecha_alta DATE
+);
+
+-- A coupon issued for a payment; cheksum is set when the payment is registered.
+CREATE TABLE pago_digital (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  pago_id INT NOT NULL,
+  cuenta_digital_id INT NOT NULL,
+  nro_cupon VARCHAR(30) NOT NULL,
+  fecha_pago DATE,
+  importe_bruto DECIMAL(14,2) NOT NULL DEFAULT 0,
+  importe_comision DECIMAL(14,2) NOT NULL DEFAULT 0,
+  cheksum VARCHAR(64) NOT NULL DEFAULT '',
+  KEY ix_pago_digital_cupon (nro_cupon)
+);
+-- Issue 9: notices and the mobile-app export
+-- A notice shows from fecha_inicio to fecha_fin ('1900-01-01': no end) to its recipients:
+-- users (usuario_id) and roles (rol_id), the other one left at 0.
+CREATE TABLE notificacion (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  mensaje TEXT NOT NULL,
+  fecha_inicio DATE NOT NULL,
+  fecha_fin DATE NOT NULL DEFAULT '1900-01-01'
+);
+
+CREATE TABLE notificacion_receptor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  notificacion_id INT NOT NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  rol_id INT NOT NULL DEFAULT 0,
+  KEY ix_notificacion_receptor (notificacion_id)
+);
+
+-- The users of a branch (the notice recipients offered); issue 8 owns this table.
+CREATE TABLE IF NOT EXISTS usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL,
+  sucursal_id INT NOT NULL
+);
+
+-- Issue 8: vendors and suppliers
+-- A supplier is an entity (a vendor paid commissions is one too); its current account is kept in
+-- libro_diario on the account that parametro CUENTA_PROVEEDORES names.
+CREATE TABLE proveedor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  razon_social VARCHAR(150) NOT NULL DEFAULT '',
+  legajo VARCHAR(30) NOT NULL DEFAULT '',
+  codigo VARCHAR(30) NOT NULL DEFAULT '',
+  KEY ix_proveedor_entidad (entidad_id)
+);
+
+
+-- When a client last changed: the mobile export sends those changed since its last run.
+ALTER TABLE cliente ADD COLUMN IF NOT EXISTS fecha_actualizacion DATETIME NULL;
+-- Commission rules: a percentage for a period, by payment method or by product (combos).
+CREATE TABLE comision (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL DEFAULT '',
+  periodo VARCHAR(20) NOT NULL,
+  porcentaje DECIMAL(6,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE comision_forma_pago (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  comision_id INT NOT NULL,
+  forma_pago_id INT NOT NULL
+);
+
+CREATE TABLE comision_producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  comision_id INT NOT NULL,
+  producto_id INT NOT NULL
+);
+
+CREATE TABLE gasto_tipo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL,
+  pertenece VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS servicio (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  detalle VARCHAR(150) NOT NULL DEFAULT '',
+  tipo VARCHAR(50) NOT NULL DEFAULT '',
+  aplicable VARCHAR(50) NOT NULL DEFAULT '',
+  observacion VARCHAR(100) NOT NULL DEFAULT '',
+  iva DECIMAL(5,2) NOT NULL DEFAULT 21,
+  cuenta_id INT NOT NULL DEFAULT 0,
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  es_combo TINYINT(1) NOT NULL DEFAULT 0,
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0,
+  marca_id INT NOT NULL DEFAULT 0,
+  es_producto_stk TINYINT(1) NOT NULL DEFAULT 1,
+  baja TINYINT(1) NOT NULL DEFAULT 0,
+  KEY ix_producto_cod (cod_bar)
+);
+
+CREATE TABLE IF NOT EXISTS producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0,
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  costo DECIMAL(14,2) NOT NULL DEFAULT 0,
+  vendido TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  factura_id INT NOT NULL,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  servicio_id INT NOT NULL DEFAULT 0,
+  gasto_tipo_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad INT NOT NULL DEFAULT 0,
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0,
+  KEY ix_factura_linea_factura (factura_id),
+  producto_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0,
+  promocion_linea_id INT NOT NULL DEFAULT 0,
+  prefactura_linea_id INT NOT NULL DEFAULT 0,
+  deposito_id INT NOT NULL DEFAULT 0,
+  moneda_id INT NOT NULL DEFAULT 1,
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  interes DECIMAL(14,2) NOT NULL DEFAULT 0,
+  iva DECIMAL(5,2) NOT NULL DEFAULT 0,
+  suntuario DECIMAL(14,2) NOT NULL DEFAULT 0,
+  adicionales TEXT NULL
+);
+
+-- A vendor's mobile is a deposit shared by the vendor and the mobile's own seller entity.
+CREATE TABLE IF NOT EXISTS deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  nro_deposito INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  sector_id INT NOT NULL DEFAULT 0,
+  tipo VARCHAR(30) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS deposito_entidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  deposito_id INT NOT NULL,
+  entidad_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS remito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  num_remito VARCHAR(20) NOT NULL DEFAULT '',
+  fechahora DATETIME,
+  entidad_origen_id INT NOT NULL DEFAULT 0,
+  entidad_destino_id INT NOT NULL DEFAULT 0,
+  observaciones VARCHAR(500) NOT NULL DEFAULT '',
+  anulado TINYINT(1) NOT NULL DEFAULT 0
+);
+
+-- A payment order: forma_pago_id is the method it was settled with (0 until it is).
+CREATE TABLE orden_pago (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_orden VARCHAR(20) NOT NULL,
+  proveedor_id INT NOT NULL,
+  fechahora DATETIME NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  proceso_id INT NOT NULL DEFAULT 0,
+  forma_pago_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE orden_compra (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_orden VARCHAR(20) NOT NULL,
+  proveedor_id INT NOT NULL,
+  fecha DATE NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  autorizada TINYINT(1) NOT NULL DEFAULT 0,
+  observacion VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+-- The columns these screens need where another area makes the table.
+ALTER TABLE servicio ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS observacion VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE producto ADD COLUMN IF NOT EXISTS es_combo TINYINT(1) NOT NULL DEFAULT 0;
+ALTER TABLE factura_linea ADD COLUMN IF NOT EXISTS servicio_id INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS gasto_tipo_id INT NOT NULL DEFAULT 0;
+ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE';
+ALTER TABLE pago_ctacte ADD COLUMN IF NOT EXISTS cuotas INT NOT NULL DEFAULT 0;
+-- An advance's ledger line is named "Anticipo por liquidacion de comisión".
+ALTER TABLE libro_diario MODIFY comprobante VARCHAR(100) NOT NULL DEFAULT '';
+-- Issue 10: reports. The tables the reports read (products and their units in stock, depots and
+-- stock movements, delivery notes, sales and presales lines, services, expense types, points of
+-- sale, tasks, commissions), as their owners write them; IF NOT EXISTS, so that one version stands.
+CREATE TABLE IF NOT EXISTS rubro (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, rubro_padre_id INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS marca (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL);
+ALTER TABLE producto ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0;
+-- A stock movement moves one unit (producto_stk) into a depot or out of it, as its state's tipo
+-- (INGRESO or EGRESO) says.
+CREATE TABLE IF NOT EXISTS movimiento_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(60) NOT NULL, tipo VARCHAR(10) NOT NULL);
+CREATE TABLE IF NOT EXISTS movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, movimiento_estado_id INT NOT NULL, producto_stk_id INT NOT NULL, deposito_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0, prefactura_id INT NOT NULL DEFAULT 0,
+  propio TINYINT(1) NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '', KEY ix_movimiento_stk (producto_stk_id, fechahora));
+CREATE TABLE IF NOT EXISTS remito_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, remito_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '', cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, deposito_origen_id INT NOT NULL DEFAULT 0, deposito_destino_id INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS pto_vta (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 1, tipo_factura_id INT NOT NULL DEFAULT 0, adicionales TEXT NULL);
+-- A sales line: a product unit, a service (tipo REFINANCIACION for a refinancing) or an expense
+-- (gasto_tipo_id); iva is the rate (%) included in the price.
+CREATE TABLE IF NOT EXISTS prefactura (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro_prefactura VARCHAR(20) NOT NULL DEFAULT '', fecha DATE NULL, entidad_id INT NOT NULL, usuario_id INT NOT NULL DEFAULT 0,
+  usuario_registra_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
+  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA', conciliado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL, ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
+  comunicacion_linea_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT NULL);
+CREATE TABLE IF NOT EXISTS prefactura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0, orden_entrega_linea_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS tarea (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_linea_id INT NOT NULL DEFAULT 0, tarea_categoria_id INT NOT NULL DEFAULT 0,
+  fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
+  descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');

@@ -239,3 +239,285 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 7: accruals and Cuenta Digital payments
+-- The accounts: what is charged to clients (with the income account it is credited to), the
+-- loans' capital that the late-payment interest is computed on, the IVA DEBITO tax's account
+-- (with the receivable it is charged to clients on), and Cuenta Digital's coupons, funds and
+-- commissions.
+INSERT INTO cuenta (id, codigo, descripcion, ingreso, acobrar) VALUES
+  (7001, '7001', 'CUOTA SOCIAL A COBRAR', 7002, 0),
+  (7002, '7002', 'INGRESOS POR CUOTA SOCIAL', 0, 0),
+  (7003, '7003', 'INTERESES PUNITORIOS A COBRAR', 7004, 0),
+  (7004, '7004', 'INTERESES PUNITORIOS GANADOS', 0, 0),
+  (7005, '7005', 'IVA A COBRAR ASOCIADOS', 7006, 0),
+  (7006, '7006', 'IVA DEBITO FISCAL', 0, 7005),
+  (7007, '7007', 'PRESTAMOS A ASOCIADOS - CAPITAL', 0, 0),
+  (7008, '7008', 'CUPONES CUENTA DIGITAL A COBRAR', 0, 0),
+  (7009, '7009', 'CUENTA DIGITAL - FONDOS A ACREDITAR', 0, 7010),
+  (7010, '7010', 'COMISIONES CUENTA DIGITAL', 0, 0);
+INSERT INTO impuesto (id, nombre, tipo, valor, cuenta_id) VALUES (7001, 'IVA', 'DEBITO', 21, 7006);
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('CUOTA SOCIAL', '1500', 'IMPORTE DE LA CUOTA SOCIAL MENSUAL'),
+  ('CUENTA CUOTA SOCIAL', '7001', 'CUENTA DONDE SE DEVENGA LA CUOTA SOCIAL'),
+  ('INTERES PUNITORIO', '3', 'PORCENTAJE MENSUAL DE INTERES PUNITORIO'),
+  ('CUENTA INTERES PUNITORIO', '7003', 'CUENTA DONDE SE DEVENGAN LOS INTERESES PUNITORIOS'),
+  ('CUENTAS CAPITAL CALCULO PUNITORIO', '7007', 'CUENTAS (SEPARADAS POR COMA) CUYO SALDO VENCIDO GENERA PUNITORIOS');
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id) VALUES (7001, 'CUENTA DIGITAL', 'CUENTA DIGITAL', 7008);
+
+-- Cuenta Digital (the service, 7000) and three members: their loans' instalments on the capital
+-- account (7001 owes two, 7002 paid 400 of one, 7003's falls due in December) and a coupon each
+-- for a payment; 7003's coupon is already registered.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (7000, 'CUENTA DIGITAL', 'SERVICIO DE COBRANZA', '', '30700070007'),
+  (7001, 'ALVAREZ', 'MARTA', '70000001', '27700000011'),
+  (7002, 'BRITEZ', 'RAUL', '70000002', '20700000022'),
+  (7003, 'CABRERA', 'INES', '70000003', '27700000033');
+INSERT INTO cliente (id, entidad_id) VALUES (7001, 7001), (7002, 7002), (7003, 7003);
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (7001, 'FACTURACION VENTA', '', 'Prestamos y pagos de ejemplo', '2026-10-01 10:00:00', 1, 1);
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id, proceso_id) VALUES
+  (7001, '0007-00007001', 'B', '2026-10-01', 7001, 1, 1, 7001),
+  (7002, '0007-00007002', 'B', '2026-10-01', 7002, 1, 1, 7001),
+  (7003, '0007-00007003', 'B', '2026-10-01', 7003, 1, 1, 7001);
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES (7001, 7001, 7001, 1000), (7002, 7002, 7001, 500), (7003, 7003, 7001, 800);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id) VALUES
+  (7001, 7001, 7007, 2000, 0, '0007-00007001', 1, 2, '2026-11-10', 1),
+  (7001, 7001, 7007, 2000, 0, '0007-00007001', 2, 2, '2026-12-10', 1),
+  (7001, 7002, 7007, 1000, 0, '0007-00007002', 1, 1, '2026-11-20', 1),
+  (7001, 7002, 7007, 0, 400, '0007-00007002', 1, 1, '2026-11-20', 1),
+  (7001, 7003, 7007, 1500, 0, '0007-00007003', 1, 1, '2026-12-10', 1);
+INSERT INTO cuenta_digital (id, numero_cuenta, descripcion, url, entidad_id, cuenta_id, fecha_alta) VALUES
+  (7001, '7001001', 'CUENTA DIGITAL COBRANZAS', 'http://127.0.0.1/cuentadigital/pagos.php?cuenta=7001001&fecha=', 7000, 7009, '2026-01-01');
+INSERT INTO pago_digital (id, pago_id, cuenta_digital_id, nro_cupon, fecha_pago, importe_bruto, importe_comision, cheksum) VALUES
+  (7001, 7001, 7001, '70010001', NULL, 1000, 0, ''),
+  (7002, 7002, 7001, '70010002', NULL, 500, 0, ''),
+  (7003, 7003, 7001, '70010003', '2026-10-05', 800, 24, '5f2b9c01');
+-- Issue 9: notices and the mobile-app export
+-- Users of the branch (9004 a superuser, never offered as a recipient) and their roles.
+INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido, activo, superusuario) VALUES
+  (9001, NULL, 'bvera', 'Bruno', 'Vera', 1, 0),
+  (9002, NULL, 'cpaz', 'Carla', 'Paz', 1, 0),
+  (9003, NULL, 'dibarra', 'Dario', 'Ibarra', 1, 0),
+  (9004, NULL, 'soporte', 'Elena', 'Soporte', 1, 1);
+INSERT INTO rol (id, nombre) VALUES (9001, 'VENTAS'), (9002, 'COBRANZAS');
+INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (9001, 9001), (9002, 9002), (9003, 9002);
+INSERT INTO usuario_sucursal (id, usuario_id, sucursal_id) VALUES
+  (9001, 1, 1), (9002, 9001, 1), (9003, 9002, 1), (9004, 9003, 1), (9005, 9004, 1);
+-- Notices: two running (one without end), two ended; to users and to roles.
+INSERT INTO notificacion (id, mensaje, fecha_inicio, fecha_fin) VALUES
+  (9001, '<b>Bienvenidos</b> al tablero de avisos', '2026-01-01', '1900-01-01'),
+  (9002, 'Reunion de ventas los viernes a las 9', '2026-01-01', '2099-12-31'),
+  (9003, 'Cierre de caja anticipado por inventario', '2025-01-01', '2025-06-30'),
+  (9004, 'Nueva lista de precios de marzo', '2025-03-01', '2025-03-31');
+INSERT INTO notificacion_receptor (id, notificacion_id, usuario_id, rol_id) VALUES
+  (9001, 9001, 0, 1), (9002, 9002, 9001, 0), (9003, 9002, 9002, 0), (9004, 9002, 0, 9001),
+  (9005, 9003, 1, 0), (9006, 9004, 0, 9001);
+-- The mobile app's database: db/ensure.sh makes `<db>_movil` and points BD_MOVIL_NOMBRE at it.
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('BD_MOVIL_HOST', '127.0.0.1', 'Config. para la BD que sirve alimentar la App Movil'),
+  ('BD_MOVIL_NOMBRE', 'enterprise_movil', 'Config. para la BD que sirve alimentar la App Movil'),
+  ('BD_MOVIL_USUARIO', 'movil_ws', 'Config. para la BD que sirve alimentar la App Movil'),
+  ('BD_MOVIL_CLAVE', 'movil_clave', 'Config. para la BD que sirve alimentar la App Movil');
+
+-- Issue 8: vendors and suppliers
+-- Accounts: the suppliers' current account, their advances, purchases, payment orders waiting
+-- to be settled and the cash they are settled from.
+INSERT INTO cuenta (id, codigo, descripcion) VALUES
+  (8001, '21110001', 'PROVEEDORES CUENTA CORRIENTE'), (8002, '11510001', 'ANTICIPOS A PROVEEDORES'),
+  (8003, '51110001', 'COMISIONES Y GASTOS DE VENTA'), (8004, '21190001', 'ORDENES DE PAGO A LIQUIDAR'),
+  (8005, '11110002', 'CAJA PAGOS A PROVEEDORES');
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('CUENTA_PROVEEDORES', '8001', 'Cuenta corriente de los proveedores'),
+  ('CUENTA_COMPRAS', '8003', 'Cuenta al debe de las facturas de compra'),
+  ('CUENTA_ORDENES_PAGO', '8004', 'Cuenta de las ordenes de pago a liquidar');
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable) VALUES
+  (8001, 'ANTICIPO A PROVEEDOR', 'ANTICIPO', 8002, 'PROVEEDOR'),
+  (8002, 'CAJA PROVEEDORES', 'EFECTIVO', 8005, 'PROVEEDOR');
+
+INSERT IGNORE INTO permiso (nombre, descripcion, grupo) VALUES
+  ('FrmRemitosProveedor', '', 'FORMULARIOS'), ('FrmFacturasCompra', '', 'FORMULARIOS'),
+  ('FrmOrdenesDePago', '', 'FORMULARIOS'), ('FrmCuentaProveedor', '', 'FORMULARIOS'),
+  ('FrmAutorizarOrdenesCompraNuevo', '', 'FORMULARIOS'),
+  ('VER CTA CTE GESTION PROVEEDOR', '', 'PERMISOS'), ('VER ANTICIPO GESTION PROVEEDOR', '', 'PERMISOS');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre IN
+  ('FrmRemitosProveedor', 'FrmFacturasCompra', 'FrmOrdenesDePago', 'FrmCuentaProveedor', 'FrmAutorizarOrdenesCompraNuevo',
+   'VER CTA CTE GESTION PROVEEDOR', 'VER ANTICIPO GESTION PROVEEDOR');
+
+-- Vendors: users with the VENDEDOR role at branch 1 (a vendor's user id is its entity's id, the
+-- id its sales carry in factura.usuario_id). GARCIA is not a supplier yet; MORENO is, has a
+-- previous advance and shares the mobile deposit 8001 with MOVIL UNO, whose sales count toward
+-- her threshold.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (8001, 'GARCIA', 'PABLO', '30.111.222', '20301112223'), (8002, 'MORENO', 'LUCIA', '28999111', '27289991114'),
+  (8003, 'DISTRIBUIDORA NORTE SA', '', '', '30711111119'), (8004, 'DISTRIBUIDORA SUR SRL', '', '', '30722222228'),
+  (8101, 'TORRES', 'ELENA', '33111222', ''), (8102, 'VEGA', 'RAUL', '34222333', ''), (8103, 'RIOS', 'NORA', '35333444', ''),
+  (8104, 'MOVIL UNO', '', '', '');
+INSERT INTO cliente (id, entidad_id) VALUES (8101, 8101), (8102, 8102), (8103, 8103);
+INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido) VALUES
+  (8001, 8001, 'pgarcia', 'PABLO', 'GARCIA'), (8002, 8002, 'lmoreno', 'LUCIA', 'MORENO');
+INSERT INTO rol (id, nombre) VALUES (8001, 'VENDEDOR');
+INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (8001, 8001), (8002, 8001);
+INSERT INTO usuario_sucursal (usuario_id, sucursal_id) VALUES (8001, 1), (8002, 1);
+INSERT INTO deposito (id, nombre) VALUES (8001, 'MOVIL 1');
+INSERT INTO deposito_entidad (deposito_id, entidad_id) VALUES (8001, 8002), (8001, 8104);
+
+-- Weekly rules: cash 5%, VISA 8%, NBCH 9% (rule 3: 13% for 1 to 12 instalments), combo 6%.
+INSERT INTO comision (id, descripcion, periodo, porcentaje) VALUES
+  (1, 'CONTADO', 'SEMANAL', 5), (2, 'TARJETA', 'SEMANAL', 8), (3, 'CREDITO EN CUOTAS', 'SEMANAL', 9), (4, 'COMBOS', 'SEMANAL', 6);
+INSERT INTO comision_forma_pago (comision_id, forma_pago_id) VALUES (1, 1), (2, 10), (3, 11410003);
+INSERT INTO comision_producto (comision_id, producto_id) VALUES (4, 8002);
+INSERT INTO gasto_tipo (id, descripcion, pertenece) VALUES
+  (8001, 'COMBUSTIBLE', 'GASTOS VENTA'), (8002, 'VIATICOS', 'GASTOS VENTA'), (8003, 'TELEFONIA', 'GASTOS VENTA'),
+  (8004, 'LIBRERIA', 'GASTOS ADMINISTRACION');
+-- The commission invoice's services: combos, and one per payment method (its id in observacion).
+INSERT INTO servicio (id, descripcion, detalle, tipo, aplicable, observacion) VALUES
+  (8001, 'REFINANCIACION', 'REFINANCIACION DE DEUDA', 'REFINANCIACION', 'CLIENTE', ''),
+  (8002, 'COMISION COMBOS', 'COMISION POR COMBOS', 'FACTURA,COMISION', 'PROVEEDOR', ''),
+  (8003, 'COMISION EFECTIVO', 'COMISION EFECTIVO', 'COMISION', 'PROVEEDOR', '1'),
+  (8004, 'COMISION TARJETA', 'COMISION TARJETA VISA', 'COMISION', 'PROVEEDOR', '10'),
+  (8005, 'COMISION CREDITO', 'COMISION CREDITO NBCH', 'COMISION', 'PROVEEDOR', '11410003');
+INSERT INTO producto (id, descripcion, es_combo) VALUES (8001, 'HELADERA', 0), (8002, 'COMBO DORMITORIO', 1);
+INSERT INTO producto_stk (id, producto_id) VALUES (8001, 8001), (8002, 8002);
+
+-- Sales in the week of Sunday 2026-09-06: GARCIA's (18000 without the refinancing: past the
+-- weekly 15000), MORENO's (12000, plus 6000 of MOVIL UNO), and a MORENO sale later in September.
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id) VALUES
+  (8001, '0001-00008001', 'B', '2026-09-07', 8101, 8001, 1), (8002, '0001-00008002', 'B', '2026-09-08', 8102, 8001, 1),
+  (8003, '0001-00008003', 'B', '2026-09-09', 8103, 8001, 1), (8004, '0001-00008004', 'B', '2026-09-10', 8101, 8002, 1),
+  (8005, '0001-00008005', 'B', '2026-09-10', 8102, 8104, 1), (8006, '0001-00008006', 'B', '2026-09-12', 8103, 8002, 1),
+  (8007, '0001-00008007', 'B', '2026-09-20', 8101, 8002, 1);
+INSERT INTO factura_linea (factura_id, producto_stk_id, servicio_id, descripcion, cantidad, precio) VALUES
+  (8001, 8001, 0, 'HELADERA', 1, 8000), (8002, 8001, 0, 'HELADERA', 2, 3000), (8002, 0, 8001, 'REFINANCIACION DE DEUDA', 1, 1000),
+  (8003, 8002, 0, 'COMBO DORMITORIO', 1, 4000), (8004, 8001, 0, 'HELADERA', 1, 10000), (8005, 8001, 0, 'HELADERA', 1, 6000),
+  (8006, 8001, 0, 'HELADERA', 1, 2000), (8007, 8001, 0, 'HELADERA', 9, 10000);
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES
+  (8001, 8001, 1, 8000), (8002, 8002, 11410003, 7000), (8003, 8003, 10, 4000), (8004, 8004, 1, 10000),
+  (8005, 8005, 1, 6000), (8006, 8006, 11410003, 2000), (8007, 8007, 1, 90000);
+INSERT INTO pago_ctacte (pago_id, cuotas) VALUES (8001, 0), (8002, 6), (8003, 1), (8004, 0), (8005, 0), (8006, 18), (8007, 0);
+
+-- Suppliers: MORENO (the vendor), DISTRIBUIDORA NORTE with two purchase invoices, a delivery
+-- note, purchase orders and a payment order that paid one invoice and left a 500 advance, and
+-- DISTRIBUIDORA SUR. MORENO's earlier order left her a 300 advance.
+INSERT INTO proveedor (id, entidad_id, razon_social, legajo, codigo) VALUES
+  (8002, 8002, 'MORENO, LUCIA', '28999111', ''), (8003, 8003, 'DISTRIBUIDORA NORTE SA', 'P-001', '001'),
+  (8004, 8004, 'DISTRIBUIDORA SUR SRL', 'P-002', '002');
+INSERT INTO proceso (id, operacion, comprobante, fecha_operacion, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (8001, 'ORDEN DE PAGO', '00000001', CURDATE(), 'Orden de pago a MORENO, LUCIA', NOW(), 1, 1),
+  (8002, 'LIQUIDACION ORDEN DE PAGO', '00000001', CURDATE(), 'Liquidación de la orden de pago 00000001', NOW(), 1, 1),
+  (8003, 'FACTURA COMPRA', '0003-00000101', CURDATE(), 'Factura de compra A 0003-00000101', NOW(), 1, 1),
+  (8004, 'FACTURA COMPRA', '0003-00000102', CURDATE(), 'Factura de compra A 0003-00000102', NOW(), 1, 1),
+  (8005, 'ORDEN DE PAGO', '00000002', CURDATE(), 'Orden de pago a DISTRIBUIDORA NORTE SA', NOW(), 1, 1),
+  (8006, 'LIQUIDACION ORDEN DE PAGO', '00000002', CURDATE(), 'Liquidación de la orden de pago 00000002', NOW(), 1, 1);
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, sucursal_id, proceso_id, conciliado) VALUES
+  (8010, '0003-00000101', 'A', 'COMPRA', CURDATE(), 8003, 1, 8003, 1), (8011, '0003-00000102', 'A', 'COMPRA', CURDATE(), 8003, 1, 8004, 1);
+INSERT INTO factura_linea (factura_id, descripcion, cantidad, precio) VALUES (8010, 'MERCADERIA VARIA', 1, 5000), (8011, 'MERCADERIA VARIA', 1, 3000);
+INSERT INTO orden_pago (id, nro_orden, proveedor_id, fechahora, importe, proceso_id, forma_pago_id) VALUES
+  (8001, '00000001', 8002, NOW(), 300, 8001, 8002), (8002, '00000002', 8003, NOW(), 3500, 8005, 8002);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, conciliado, factura_id) VALUES
+  (8001, 8002, 8002, 300, 0, 'Anticipo por liquidacion de comisión', 0, 0, CURDATE(), 1, 1, 0),
+  (8001, 8002, 8004, 0, 300, '00000001', 0, 0, CURDATE(), 1, 1, 0),
+  (8002, 8002, 8004, 300, 0, '00000001', 0, 0, CURDATE(), 1, 1, 0),
+  (8002, 8002, 8005, 0, 300, '00000001', 0, 0, CURDATE(), 1, 1, 0),
+  (8003, 8003, 8003, 5000, 0, '0003-00000101', 0, 0, CURDATE(), 1, 1, 8010),
+  (8003, 8003, 8001, 0, 5000, '0003-00000101', 1, 1, CURDATE() + INTERVAL 30 DAY, 1, 1, 8010),
+  (8004, 8003, 8003, 3000, 0, '0003-00000102', 0, 0, CURDATE(), 1, 1, 8011),
+  (8004, 8003, 8001, 0, 3000, '0003-00000102', 1, 1, CURDATE(), 1, 1, 8011),
+  (8005, 8003, 8001, 3000, 0, '0003-00000102', 1, 1, CURDATE(), 1, 1, 8011),
+  (8005, 8003, 8002, 500, 0, 'Anticipo', 0, 0, CURDATE(), 1, 1, 0),
+  (8005, 8003, 8004, 0, 3500, '00000002', 0, 0, CURDATE(), 1, 1, 0),
+  (8006, 8003, 8004, 3500, 0, '00000002', 0, 0, CURDATE(), 1, 1, 0),
+  (8006, 8003, 8005, 0, 3500, '00000002', 0, 0, CURDATE(), 1, 1, 0);
+INSERT INTO remito (id, num_remito, fechahora, entidad_origen_id, entidad_destino_id, observaciones) VALUES
+  (8001, '0003-00000555', NOW(), 8003, 1, 'Mercaderia de la factura 0003-00000101');
+INSERT INTO orden_compra (id, nro_orden, proveedor_id, fecha, importe, autorizada, observacion) VALUES
+  (8001, '00000010', 8003, CURDATE(), 12000, 0, 'Reposicion de heladeras'), (8002, '00000009', 8003, CURDATE(), 4000, 1, 'Ya autorizada');
+-- Issue 10: reports. Each report has rows of its own in January and February 2025 (ids 10000+).
+-- Ledger: a cash sale, a bank deposit, another sale, a bank charge and a sale paid to the bank.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
+  (10101, '10101', 'CAJA REPORTES', 0, 0), (10102, '10102', 'BANCO REPORTES', 0, 0), (10103, '10103', 'VENTAS REPORTES', 0, 0),
+  (10104, '10104', 'GASTOS BANCARIOS REPORTES', 0, 0), (10105, '10105', 'VENTAS FINANCIADAS REPORTES', 0, 0),
+  (10106, '10106', 'RECAUDACION REPORTES', 0, 0), (10110, '10110', 'CUENTA CORRIENTE REPORTES', 0, 10110);
+INSERT INTO proceso (id, operacion, fecha_operacion, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (10001, 'VENTA CONTADO', '2025-01-05', '', '2025-01-05 10:00:00', 1, 1), (10002, 'DEPOSITO BANCARIO', '2025-01-20', '', '2025-01-20 10:00:00', 1, 1),
+  (10003, 'VENTA CONTADO', '2025-02-03', '', '2025-02-03 10:00:00', 1, 1), (10004, 'GASTO BANCARIO', '2025-02-15', '', '2025-02-15 10:00:00', 1, 1),
+  (10005, 'VENTA', '2025-02-25', '', '2025-02-25 10:00:00', 1, 1), (10006, 'FACTURACION VENTA', '2024-12-01', '', '2024-12-01 10:00:00', 1, 1),
+  (10007, 'COBRANZA', '2025-01-12', '', '2025-01-12 10:00:00', 1, 1);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, sucursal_id, conciliado) VALUES
+  (10001, 10001, 10101, 1000, 0, 'R-10001', 1, 1), (10001, 10001, 10103, 0, 1000, 'R-10001', 1, 1),
+  (10002, 0, 10102, 800, 0, 'D-10002', 1, 0), (10002, 0, 10101, 0, 800, 'D-10002', 1, 0),
+  (10003, 10001, 10101, 500, 0, 'R-10003', 1, 1), (10003, 10001, 10103, 0, 500, 'R-10003', 1, 1),
+  (10004, 10004, 10104, 50, 0, 'G-10004', 1, 0), (10004, 10004, 10102, 0, 50, 'G-10004', 1, 0),
+  (10005, 10002, 10102, 300, 0, 'R-10005', 1, 0), (10005, 10002, 10103, 0, 300, 'R-10005', 1, 0);
+
+-- Clients (10002 a wholesaler), a bank, a salesman, and the point of sale of the invoices.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil, localidad_id) VALUES
+  (10001, 'REPORTE', 'CLIENTE UNO', '40100001', '20401000011', 1), (10002, 'REPORTE', 'MAYORISTA DOS', '40100002', '30401000021', 1),
+  (10003, 'REPORTE', 'MOROSO TRES', '40100003', '', 2), (10004, 'BANCO REPORTES', '', '', '30401000041', 1);
+INSERT INTO cliente (id, entidad_id) VALUES (10001, 10001), (10002, 10002), (10003, 10003);
+INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES (10001, 'MAYORISTA', 'MA');
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (10002, 10001);
+INSERT INTO usuario (id, usuario, nombre, apellido, activo) VALUES (10001, 'vendedor', 'VICTOR', 'VENDEDOR', 1);
+INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado) VALUES (10001, 10, 'PUNTO DE VENTA REPORTES', 1, 1);
+
+-- Products in a tree of categories, one unit (producto_stk) per item with its cost and price, in
+-- two depots: everything comes in on 2 January, one TV goes to the mobile depot on the 10th,
+-- a TV and a blender are sold on the 15th and a mattress on 10 February.
+INSERT INTO rubro (id, descripcion, rubro_padre_id) VALUES (10001, 'ELECTRO REP', 0), (10002, 'TELEVISORES REP', 10001), (10003, 'COLCHONES REP', 0);
+INSERT INTO marca (id, descripcion) VALUES (10001, 'SONY REP');
+INSERT INTO producto (id, descripcion, cod_bar, rubro_id, marca_id, stockminimo) VALUES
+  (10001, 'TV 32 REP', '779100001', 10002, 10001, 4), (10002, 'COLCHON REP', '779100002', 10003, 0, 1), (10003, 'LICUADORA REP', '779100003', 10001, 0, 5);
+INSERT INTO producto_stk (id, producto_id, descripcion, cod_bar, rubro_id, costo, precio) VALUES
+  (10001, 10001, 'TV 32 REP', '779100001', 10002, 100, 150), (10002, 10001, 'TV 32 REP', '779100001', 10002, 100, 150),
+  (10003, 10001, 'TV 32 REP', '779100001', 10002, 100, 150), (10004, 10001, 'TV 32 REP', '779100001', 10002, 100, 150),
+  (10005, 10002, 'COLCHON REP', '779100002', 10003, 200, 260), (10006, 10002, 'COLCHON REP', '779100002', 10003, 200, 260),
+  (10007, 10003, 'LICUADORA REP', '779100003', 10001, 20, 35), (10008, 10003, 'LICUADORA REP', '779100003', 10001, 20, 35),
+  (10009, 10003, 'LICUADORA REP', '779100003', 10001, 20, 35);
+INSERT INTO deposito (id, nombre, nro_deposito, sucursal_id) VALUES (10001, 'CENTRAL REP', 901, 1), (10002, 'MOVIL REP', 902, 1);
+INSERT INTO movimiento_estado (nombre, tipo) SELECT n, t FROM (SELECT 'INGRESO' AS n, 'INGRESO' AS t UNION SELECT 'VENTA', 'EGRESO'
+  UNION SELECT 'TRASPASO EGRESO', 'EGRESO' UNION SELECT 'TRASPASO INGRESO', 'INGRESO') v WHERE NOT EXISTS (SELECT 1 FROM movimiento_estado e WHERE e.nombre = v.n);
+INSERT INTO remito (id, num_remito, fechahora) VALUES (10002, '0001-00010002', '2025-01-10 10:00:00');
+INSERT INTO remito_linea (remito_id, producto_id, producto_stk_id, descripcion, cantidad, deposito_origen_id, deposito_destino_id) VALUES
+  (10002, 10001, 10002, 'TV 32 REP', 1, 10001, 10002);
+INSERT INTO movimiento (fechahora, movimiento_estado_id, producto_stk_id, deposito_id, usuario_id, factura_id, remito_id)
+SELECT v.f, (SELECT MIN(id) FROM movimiento_estado WHERE nombre = v.e), v.u, v.d, 1, v.fac, v.r FROM (
+  SELECT '2025-01-02 09:00:00' AS f, 'INGRESO' AS e, id AS u, 10001 AS d, 0 AS fac, 0 AS r FROM producto_stk WHERE id BETWEEN 10001 AND 10009
+  UNION ALL SELECT '2025-01-10 10:00:00', 'TRASPASO EGRESO', 10002, 10001, 0, 10002 UNION ALL SELECT '2025-01-10 10:00:01', 'TRASPASO INGRESO', 10002, 10002, 0, 10002
+  UNION ALL SELECT '2025-01-15 11:00:00', 'VENTA', 10001, 10001, 10001, 0 UNION ALL SELECT '2025-01-15 11:00:00', 'VENTA', 10007, 10001, 10001, 0
+  UNION ALL SELECT '2025-02-10 12:00:00', 'VENTA', 10005, 10001, 10002, 0) v;
+
+-- Sales: on 15 January a TV (21% VAT) and a blender (10.5%) to client 10001, conciliated; on 10
+-- February a mattress and a refinancing to the wholesaler, by the salesman. Two instalment sales
+-- of December 2024 are owed on the current account 10110 (the first instalment of 10003 paid).
+-- A bank's invoice of 15 February carries a bank charge and a freight.
+INSERT INTO servicio (id, descripcion, tipo) VALUES (10001, 'REFINANCIACION REP', 'REFINANCIACION');
+INSERT INTO gasto_tipo (id, descripcion, pertenece) VALUES (10001, 'COMISION MANTENIMIENTO REP', 'GASTOS BANCARIOS'), (10002, 'FLETE REP', 'GASTOS ADMINISTRACION');
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, usuario_id, sucursal_id, pto_vta_id, conciliado) VALUES
+  (10001, '0010-00010001', 'B', 'FACTURA', '2025-01-15', 10001, 1, 1, 10001, 1), (10002, '0010-00010002', 'B', 'FACTURA', '2025-02-10', 10002, 10001, 1, 10001, 0),
+  (10003, '0010-00010003', 'B', 'FACTURA', '2024-12-01', 10003, 10001, 1, 0, 0), (10004, '0010-00010004', 'B', 'FACTURA', '2024-12-01', 10002, 1, 1, 0, 0),
+  (10005, '0099-00010005', 'A', 'GASTO', '2025-02-15', 10004, 1, 1, 0, 0);
+INSERT INTO factura_linea (factura_id, producto_id, producto_stk_id, servicio_id, gasto_tipo_id, descripcion, cantidad, precio, bonificacion, iva) VALUES
+  (10001, 10001, 10001, 0, 0, 'TV 32 REP', 1, 150, 0, 21), (10001, 10003, 10007, 0, 0, 'LICUADORA REP', 1, 35, 0, 10.5),
+  (10002, 10002, 10005, 0, 0, 'COLCHON REP', 1, 260, 10, 21), (10002, 0, 0, 10001, 0, 'REFINANCIACION REP', 1, 500, 0, 21),
+  (10005, 0, 0, 0, 10001, 'COMISION MANTENIMIENTO REP', 1, 50, 0, 21), (10005, 0, 0, 0, 10002, 'FLETE REP', 1, 70, 0, 21);
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, factura_id) VALUES
+  (10006, 10003, 10110, 400, 0, '0010-00010003', 1, 3, '2025-01-10', 1, 10003), (10006, 10003, 10110, 400, 0, '0010-00010003', 2, 3, '2025-02-10', 1, 10003),
+  (10006, 10003, 10110, 400, 0, '0010-00010003', 3, 3, '2025-03-10', 1, 10003), (10006, 10003, 10105, 0, 1200, '0010-00010003', 0, 0, NULL, 1, 10003),
+  (10006, 10002, 10110, 1000, 0, '0010-00010004', 1, 1, '2025-01-10', 1, 0), (10006, 10002, 10105, 0, 1000, '0010-00010004', 0, 0, NULL, 1, 0),
+  (10007, 10003, 10110, 0, 400, '0010-00010003', 1, 3, '2025-01-10', 1, 10003), (10007, 10003, 10106, 400, 0, '0010-00010003', 0, 0, NULL, 1, 10003);
+
+-- Presales: two TVs and a refinancing by the salesman to client 10001 on 20 January, ten
+-- blenders to the wholesaler on 5 February.
+INSERT INTO prefactura (id, nro_prefactura, fecha, entidad_id, usuario_id, sucursal_id) VALUES
+  (10001, 'P-10001', '2025-01-20', 10001, 10001, 1), (10002, 'P-10002', '2025-02-05', 10002, 1, 1);
+INSERT INTO prefactura_linea (prefactura_id, producto_id, servicio_id, descripcion, cantidad, precio, iva) VALUES
+  (10001, 10001, 0, 'TV 32 REP', 2, 150, 21), (10001, 0, 10001, 'REFINANCIACION REP', 1, 100, 21), (10002, 10003, 0, 'LICUADORA REP', 10, 30, 10.5);
+
+-- Tasks: three of the salesman's in January (two finished), one of the administrator's in February.
+INSERT INTO tarea (fecha_hora, fecha_hora_tarea, descripcion, usuario_id_registro, usuario_id_responsable, estado) VALUES
+  ('2025-01-02 09:00:00', '2025-01-05 09:00:00', 'Visitar cliente', 1, 10001, 'FINALIZADA'), ('2025-01-02 09:00:00', '2025-01-12 09:00:00', 'Cobrar cuota', 1, 10001, 'FINALIZADA'),
+  ('2025-01-02 09:00:00', '2025-01-20 09:00:00', 'Entregar pedido', 1, 10001, 'INICIADA'), ('2025-02-01 09:00:00', '2025-02-03 09:00:00', 'Llamar proveedor', 1, 1, 'FINALIZADA');
+
+-- Resellers' commissions: 10% on the TV, 5% on the mattress.
+INSERT INTO comision (id, descripcion, periodo, porcentaje) VALUES (10001, 'REVENDEDOR TV', 'REVENDEDOR', 10), (10002, 'REVENDEDOR COLCHONES', 'REVENDEDOR', 5);
+INSERT INTO comision_producto (comision_id, producto_id) VALUES (10001, 10001), (10002, 10002);

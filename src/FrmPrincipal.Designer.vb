@@ -21,6 +21,14 @@ Partial Class FrmPrincipal
         Me.mnuCobranzas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRendiciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcesoEcom = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHerramientas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuNotificaciones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuExportarDatosMovil = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProveedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBuscarProveedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVendedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPagoComisiones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -28,7 +36,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuProveedores, Me.mnuReportes, Me.mnuHerramientas})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -49,6 +57,37 @@ Partial Class FrmPrincipal
         '
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
+        '
+        'mnuDevengamientos, mnuPagosCtaDigital
+        '
+        Me.mnuDevengamientos = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuDevengamientos", .Text = "De&vengamientos"}
+        Me.mnuPagosCtaDigital = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuPagosCtaDigital", .Text = "Pagos &Cuenta Digital"}
+        Me.mnuCobranzas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuDevengamientos, Me.mnuPagosCtaDigital})
+        'mnuHerramientas
+        '
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuNotificaciones, Me.mnuExportarDatosMovil})
+        Me.mnuHerramientas.Name = "mnuHerramientas"
+        Me.mnuHerramientas.Text = "&Herramientas"
+        Me.mnuNotificaciones.Name = "mnuNotificaciones"
+        Me.mnuNotificaciones.Text = "&Notificaciones"
+        Me.mnuExportarDatosMovil.Name = "mnuExportarDatosMovil"
+        Me.mnuExportarDatosMovil.Text = "&Exportar datos a la aplicacion movil"
+        '
+        'mnuProveedores
+        '
+        Me.mnuProveedores.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBuscarProveedores, Me.mnuVendedores, Me.mnuPagoComisiones})
+        Me.mnuProveedores.Name = "mnuProveedores"
+        Me.mnuProveedores.Text = "&Proveedores"
+        Me.mnuBuscarProveedores.Name = "mnuBuscarProveedores"
+        Me.mnuBuscarProveedores.Text = "&Proveedores"
+        Me.mnuVendedores.Name = "mnuVendedores"
+        Me.mnuVendedores.Text = "&Vendedores"
+        Me.mnuPagoComisiones.Name = "mnuPagoComisiones"
+        Me.mnuPagoComisiones.Text = "Pago de &comisiones"
+        'mnuReportes: one entry per report of FrmReportes, added by FrmPrincipal
+        '
+        Me.mnuReportes.Name = "mnuReportes"
+        Me.mnuReportes.Text = "R&eportes"
         '
         'ssEstado
         '
@@ -86,6 +125,16 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDevengamientos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPagosCtaDigital As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNotificaciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExportarDatosMovil As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProveedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBuscarProveedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVendedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPagoComisiones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

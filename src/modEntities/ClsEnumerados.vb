@@ -54,9 +54,79 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ' Issue 7: devengamientos y Cuenta Digital.
+        Private _lst_impuesto As List(Of impuesto)
+        Public ReadOnly Property lst_impuesto As List(Of impuesto)
+            Get
+                If _lst_impuesto Is Nothing Then _lst_impuesto = Leer(Of impuesto)("SELECT * FROM impuesto ORDER BY id")
+                Return _lst_impuesto
+            End Get
+        End Property
+
+        Private _lst_cuenta_digital As List(Of cuenta_digital)
+        Public ReadOnly Property lst_cuenta_digital As List(Of cuenta_digital)
+            Get
+                If _lst_cuenta_digital Is Nothing Then _lst_cuenta_digital = Leer(Of cuenta_digital)("SELECT * FROM cuenta_digital ORDER BY id")
+                Return _lst_cuenta_digital
+            End Get
+        End Property
+
         Private Shared Function Leer(Of T As New)(sql As String) As List(Of T)
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function
+
+        Private _Roles As List(Of rol)
+        Public ReadOnly Property Roles As List(Of rol)
+            Get
+                If _Roles Is Nothing Then _Roles = Leer(Of rol)("SELECT * FROM rol ORDER BY id")
+                Return _Roles
+            End Get
+        End Property
+
+        Private _lst_UsuariosSucursal As List(Of usuario)
+        ''' <summary>Los usuarios de la sucursal de la sesion.</summary>
+        Public ReadOnly Property lst_UsuariosSucursal As List(Of usuario)
+            Get
+                If _lst_UsuariosSucursal Is Nothing Then
+                    _lst_UsuariosSucursal = ClsDatos.Lista(Of usuario)("SELECT u.* FROM usuario u WHERE EXISTS (SELECT 1 FROM usuario_sucursal us" &
+                                                                        " WHERE us.usuario_id = u.id AND us.sucursal_id = @p0) ORDER BY u.id",
+                                                                        ClsVariablesSesion.Instancia.getConn, ClsVariablesSesion.Instancia.Sucursal.id)
+                End If
+                Return _lst_UsuariosSucursal
+            End Get
+        End Property
+
+
+        ' Vendedores y proveedores
+        Private _lst_Gasto_tipo As List(Of gasto_tipo)
+        Public ReadOnly Property lst_Gasto_tipo As List(Of gasto_tipo)
+            Get
+                If _lst_Gasto_tipo Is Nothing Then _lst_Gasto_tipo = Leer(Of gasto_tipo)("SELECT * FROM gasto_tipo ORDER BY id")
+                Return _lst_Gasto_tipo
+            End Get
+        End Property
+
+        Private _lstServicio As List(Of servicio)
+        Public ReadOnly Property lstServicio As List(Of servicio)
+            Get
+                If _lstServicio Is Nothing Then _lstServicio = Leer(Of servicio)("SELECT * FROM servicio ORDER BY id")
+                Return _lstServicio
+            End Get
+        End Property
+
+        ''' <summary>Los periodos en que se liquidan las comisiones de los vendedores.</summary>
+        Public ReadOnly Property lstComisionPeriodo As List(Of String)
+            Get
+                Return New List(Of String) From {"SEMANAL", "MENSUAL", "ANUAL"}
+            End Get
+        End Property
+        Private _lst_Rubro As List(Of rubro)
+        Public ReadOnly Property lst_Rubro As List(Of rubro)
+            Get
+                If _lst_Rubro Is Nothing Then _lst_Rubro = Leer(Of rubro)("SELECT * FROM rubro ORDER BY id")
+                Return _lst_Rubro
+            End Get
+        End Property
 
     End Class
 
