@@ -4,7 +4,7 @@ Namespace Global.modEntidad
 
     ''' <summary>
     ''' Las operaciones sobre una entidad y sus proveedores: la busqueda de proveedores y el alta o
-    ''' la modificacion del proveedor de la entidad (dentro de la transaccion de quien llama).
+    ''' la modificacion del proveedor de la entidad (dentro de la transaccion de quien llama), y las ya registradas parecidas a una nueva.
     ''' </summary>
     Public Class ClsEntidades
         Inherits ClsMain
@@ -42,6 +42,16 @@ Namespace Global.modEntidad
             End Select
             Proveedor.EstadoFila = ""
         End Sub
+        ''' <summary>
+        ''' Shows the first ten of the similar entities found (and texto) and asks whether to use
+        ''' one of them; True when the user says yes. False at once when none were found.
+        ''' </summary>
+        Public Function MostrarMensaje(lista As List(Of entidad), texto As String) As Boolean
+            If lista.Count = 0 Then Return False
+            Dim nombres = String.Join(vbNewLine, lista.Take(10).Select(Function(x) x.AyN & " (" & x.cuitOdni & ")")) & If(lista.Count > 10, vbNewLine & "...", "")
+            Return MessageBox.Show("Se encontraron los siguientes registros con datos similares." & vbNewLine & "Desea usar alguno de ellos en vez de crear uno nuevo?" & vbNewLine & vbNewLine &
+                                   nombres & If(texto <> "", vbNewLine & vbNewLine & texto, ""), "Registros similares", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes
+        End Function
 
     End Class
 

@@ -25,6 +25,9 @@ Namespace Global.modEntities
                                                           conn, ids.Cast(Of Object).ToArray)
         End Function
 
+        ' Issue 12: a client's categories as the client screen keeps them.
+        Public Property EstadoFila As String = ""
+
         ''' <summary>La entidad del cliente (el id de un cliente es el de su entidad).</summary>
         Public Property entidad_id As Integer
             Get
@@ -34,6 +37,20 @@ Namespace Global.modEntities
                 cliente_id = value
             End Set
         End Property
+
+        Public Shared Function FillListByCliente(cliente_id As Integer, conn As MySqlConnection) As List(Of cliente_cliente_cat)
+            Return FillListByClienteIds(New List(Of Integer) From {cliente_id}, conn)
+        End Function
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "cliente_cliente_cat", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Borrar("cliente_cliente_cat", id, conn, trn)
+        End Sub
+
     End Class
 
 End Namespace

@@ -20,6 +20,16 @@ Namespace Global.modEntities
 
         ' Vendedores y proveedores
         Public Property cuotas As Integer
+        ' Issue 12: the terms of a sale on an agreement.
+        ''' <summary>The interest rate (percent) of the instalments.</summary>
+        Public Property interes As Decimal
+        ''' <summary>The first instalment's due date; the others fall month by month.</summary>
+        Public Property vencimiento As Date
+
+        Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
+            id = ClsDatos.Insertar(Me, "pago_ctacte", conn, trn)
+        End Sub
+
     End Class
 
 End Namespace

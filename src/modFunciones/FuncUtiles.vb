@@ -154,19 +154,23 @@ Namespace Global.modFunciones
         End Function
 
         ''' <summary>
-        ''' Filtra la tecla que se escribe en un importe: deja pasar las de control, los digitos (hasta
-        ''' los decimales pedidos), un separador decimal (punto o coma dan el de la cultura) y, si se
-        ''' admite, un signo menos al principio; las demas vuelven como Chr(0), que no escribe nada.
+        ''' For a text box's KeyPress: lets through digits, control keys, one decimal separator
+        ''' (while fewer than decimales digits follow it) and, with negativo, a leading minus;
+        ''' any other key comes back as Nothing, which the box ignores.
         ''' </summary>
-        Public Function contDecimal(txt As TextBox, caracter As Char, negativo As Boolean, decimales As Integer) As Char
-            Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-            Dim resto = txt.Text.Remove(txt.SelectionStart, txt.SelectionLength)
-            If Char.IsControl(caracter) Then Return caracter
-            If caracter = "-"c Then Return If(negativo AndAlso txt.SelectionStart = 0 AndAlso Not resto.Contains("-"), caracter, Chr(0))
-            If caracter = "."c OrElse caracter = ","c Then Return If(decimales > 0 AndAlso Not resto.Contains(sep), sep(0), Chr(0))
-            If Not Char.IsDigit(caracter) Then Return Chr(0)
-            Dim pos = resto.IndexOf(sep)
-            Return If(pos >= 0 AndAlso txt.SelectionStart > pos AndAlso resto.Length - pos - 1 >= decimales, Chr(0), caracter)
+        Public Function contDecimal(sender As Object, tecla As Char, negativo As Boolean, decimales As Integer) As Char
+            Dim txt = TryCast(sender, TextBoxBase)
+            Dim texto = If(txt Is Nothing, "", txt.Text)
+            Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator(0)
+            If Char.IsControl(tecla) Then Return tecla
+            If tecla = "."c OrElse tecla = ","c Then
+                Return If(decimales > 0 AndAlso Not texto.Contains(sep), sep, Nothing)
+            End If
+            If tecla = "-"c Then Return If(negativo AndAlso Not texto.Contains("-") AndAlso (txt Is Nothing OrElse txt.SelectionStart = 0), tecla, Nothing)
+            If Not Char.IsDigit(tecla) Then Return Nothing
+            Dim i = texto.IndexOf(sep)
+            If i >= 0 AndAlso txt IsNot Nothing AndAlso txt.SelectionStart > i AndAlso texto.Length - i > decimales AndAlso txt.SelectionLength = 0 Then Return Nothing
+            Return tecla
         End Function
 
     End Module

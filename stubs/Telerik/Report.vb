@@ -7,6 +7,8 @@ Namespace Telerik.Reporting
 
         ''' <summary>The report's rows (a DataTable or a list), shown by the viewer as they are.</summary>
         Public Property DataSource As Object
+        ''' <summary>The name a printed or saved copy takes (the window's title here).</summary>
+        Public Property DocumentName As String = ""
 
     End Class
 
