@@ -54,7 +54,7 @@ Namespace Global.modEntities
         Public Property lst_Movimiento As List(Of movimiento)
             Get
                 If _lst_Movimiento Is Nothing Then
-                    _lst_Movimiento = ClsDatos.Lista(Of movimiento)("SELECT m.*, e.tipo AS tipo_estado FROM movimiento m LEFT JOIN movimiento_estado e ON e.id = m.movimiento_estado_id" &
+                    _lst_Movimiento = ClsDatos.Lista(Of movimiento)("SELECT m.*, IF(m.estado <> '', m.estado, e.tipo) AS tipo_estado FROM movimiento m LEFT JOIN movimiento_estado e ON e.id = m.movimiento_estado_id" &
                                                                      " WHERE m.producto_stk_id = @p0 ORDER BY m.fechahora, m.id", ClsVariablesSesion.Instancia.getConn, id)
                 End If
                 Return _lst_Movimiento
@@ -84,13 +84,13 @@ Namespace Global.modEntities
         End Property
 
         ''' <summary>
-        ''' In stock: not sold and its last movement an INGRESO (into that depot, when one is
-        ''' given).
+        ''' In stock: its last movement an INGRESO (into that depot, when one is given). A unit
+        ''' sold and kept for pick-up is still in stock, in the reserved depot.
         ''' </summary>
         Public Function isStock(Optional dep As deposito = Nothing) As Boolean
             lst_Movimiento = Nothing
             Dim ult = vUltimoMovimiento
-            Return Not vendido AndAlso ult.tipo_estado = "INGRESO" AndAlso (dep Is Nothing OrElse dep.id = ult.deposito_id)
+            Return ult.tipo_estado = "INGRESO" AndAlso (dep Is Nothing OrElse dep.id = ult.deposito_id)
         End Function
 
         Public ReadOnly Property vCodDesc As String
