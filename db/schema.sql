@@ -265,3 +265,353 @@ CREATE TABLE tarjetavisa (
   Aplicado VARCHAR(10),
   Observaciones VARCHAR(255)
 );
+
+-- Issue 11: stock and branch (depots and sectors, products and their price components, stock
+-- units and their movements, remitos, stock counts). A stock unit is in the depot of its last
+-- movement (by fechahora, id) when that movement is an INGRESO.
+CREATE TABLE sector (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  sucursal_id INT NOT NULL
+);
+
+CREATE TABLE deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  sucursal_id INT NOT NULL,
+  sector_id INT NOT NULL DEFAULT 0,
+  nro_deposito INT NOT NULL DEFAULT 0,
+  tipo VARCHAR(30) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE marca (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE rubro (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL,
+  rubro_padre_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(200) NOT NULL,
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  marca_id INT NOT NULL DEFAULT 0,
+  rubro_id INT NOT NULL DEFAULT 0,
+  detalles VARCHAR(255) NOT NULL DEFAULT '',
+  stockminimo INT NOT NULL DEFAULT 0,
+  garantia VARCHAR(50) NOT NULL DEFAULT '',
+  baja DATETIME NULL,
+  padre_producto_id INT NOT NULL DEFAULT 0,
+  KEY ix_producto_cod_bar (cod_bar),
+  KEY ix_producto_cod_bar_proveedor (cod_bar_proveedor)
+);
+
+CREATE TABLE producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  marca VARCHAR(100) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0,
+  detalles VARCHAR(255) NOT NULL DEFAULT '',
+  stockminimo INT NOT NULL DEFAULT 0,
+  garantia VARCHAR(50) NOT NULL DEFAULT '',
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  costo DECIMAL(14,2) NOT NULL DEFAULT 0,
+  utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
+  proveedor_id INT NOT NULL DEFAULT 0,
+  KEY ix_producto_stk_producto (producto_id)
+);
+
+CREATE TABLE tipo_producto_calculo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  tipo VARCHAR(50) NOT NULL
+);
+
+CREATE TABLE producto_calculo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  tipo_producto_calculo_id INT NOT NULL,
+  empresa_id INT NOT NULL,
+  moneda_id INT NOT NULL DEFAULT 1,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  fechahora DATETIME NULL,
+  KEY ix_producto_calculo_producto (producto_id, empresa_id)
+);
+
+CREATE TABLE producto_calculo_historico (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  tipo_producto_calculo_id INT NOT NULL,
+  empresa_id INT NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  fechahora DATETIME NULL
+);
+
+CREATE TABLE producto_cantidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  deposito_id INT NOT NULL,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE movimiento_estado (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  tipo VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_stk_id INT NOT NULL,
+  deposito_id INT NOT NULL,
+  movimiento_estado_id INT NOT NULL DEFAULT 0,
+  estado VARCHAR(20) NOT NULL DEFAULT '',
+  usuario_id INT NOT NULL DEFAULT 0,
+  remito_id INT NOT NULL DEFAULT 0,
+  factura_id INT NOT NULL DEFAULT 0,
+  prefactura_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NOT NULL,
+  propio TINYINT(1) NOT NULL DEFAULT 1,
+  KEY ix_movimiento_unidad (producto_stk_id, fechahora),
+  KEY ix_movimiento_remito (remito_id)
+);
+
+CREATE TABLE movimiento_cantidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  deposito_id INT NOT NULL,
+  movimiento_estado_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NOT NULL
+);
+
+CREATE TABLE remito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  num_remito VARCHAR(20) NOT NULL DEFAULT '',
+  fechahora DATETIME NOT NULL,
+  entregado DATETIME NULL,
+  anulado TINYINT(1) NOT NULL DEFAULT 0,
+  observaciones VARCHAR(255) NOT NULL DEFAULT '',
+  sucursal_origen_id INT NOT NULL DEFAULT 0,
+  sucursal_destino_id INT NOT NULL DEFAULT 0,
+  entidad_origen_id INT NOT NULL DEFAULT 0,
+  entidad_destino_id INT NOT NULL DEFAULT 0,
+  cliente_sucursal_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE remito_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  remito_id INT NOT NULL,
+  producto_id INT NOT NULL DEFAULT 0,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  deposito_origen_id INT NOT NULL DEFAULT 0,
+  deposito_destino_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  KEY ix_remito_linea_remito (remito_id)
+);
+
+CREATE TABLE hoja_ruta (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL,
+  fechahora DATETIME NOT NULL,
+  despachada DATETIME NULL,
+  liquidada DATETIME NULL
+);
+
+CREATE TABLE hoja_ruta_comprobante (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  hoja_ruta_id INT NOT NULL,
+  remito_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS gasto (
+  id INT AUTO_INCREMENT PRIMARY KEY
+);
+
+CREATE TABLE orden_produccion (
+  id INT AUTO_INCREMENT PRIMARY KEY
+);
+
+CREATE TABLE pedido (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  fecha DATETIME NOT NULL,
+  sucursal_origen_id INT NOT NULL DEFAULT 0,
+  sucursal_destino_id INT NOT NULL DEFAULT 0,
+  estado VARCHAR(30) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE material (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  material VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE material_utilidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  material_id INT NOT NULL,
+  utilidad DECIMAL(8,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE costo_material (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_stk_id INT NOT NULL,
+  material_id INT NOT NULL,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  costo DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE propiedad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  rubro_id INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL,
+  tipo VARCHAR(30) NOT NULL DEFAULT '',
+  pertenece VARCHAR(30) NOT NULL DEFAULT 'PRODUCTO',
+  codifica TINYINT(1) NOT NULL DEFAULT 0,
+  orden INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE propiedad_valor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  propiedad_id INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL,
+  codigo VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE propiedad_producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  propiedad_valor_id INT NOT NULL
+);
+
+CREATE TABLE propiedad_producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_stk_id INT NOT NULL,
+  propiedad_id INT NOT NULL DEFAULT 0,
+  valor VARCHAR(100) NOT NULL DEFAULT '',
+  fecha_hora DATETIME NULL
+);
+
+CREATE TABLE inventario_deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  deposito_id INT NOT NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  fecha DATETIME NULL,
+  registrado DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE inventario_deposito_producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  inventario_deposito_id INT NOT NULL,
+  producto_id INT NOT NULL,
+  sistema DECIMAL(14,3) NOT NULL DEFAULT 0,
+  fisico DECIMAL(14,3) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE inventario_diferencia (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  inventario_deposito_producto_id INT NOT NULL,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  motivo VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+-- Tables of other areas that these screens read (made here where missing).
+CREATE TABLE IF NOT EXISTS factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  factura_id INT NOT NULL,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  servicio_id INT NOT NULL DEFAULT 0,
+  gasto_tipo_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+ALTER TABLE factura_linea ADD COLUMN IF NOT EXISTS deposito_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS promocion_linea_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS combo_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS iva DECIMAL(8,2) NOT NULL DEFAULT 0;
+
+CREATE TABLE IF NOT EXISTS promocion (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  empresa_id INT NOT NULL DEFAULT 0,
+  baja TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS promocion_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  promocion_id INT NOT NULL,
+  producto_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  tipo VARCHAR(20) NOT NULL DEFAULT '',
+  descuento DECIMAL(14,2) NOT NULL DEFAULT 0,
+  tope DECIMAL(14,2) NOT NULL DEFAULT 0,
+  acumulativo TINYINT(1) NOT NULL DEFAULT 0,
+  autorizar TINYINT(1) NOT NULL DEFAULT 0,
+  orden INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS foto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL DEFAULT 0,
+  producto_id INT NOT NULL DEFAULT 0,
+  foto LONGBLOB,
+  observacion VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS log_categoria (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS log (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  fechahora DATETIME NOT NULL,
+  log_categoria_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0,
+  tabla VARCHAR(60) NOT NULL DEFAULT '',
+  clave INT NOT NULL DEFAULT 0,
+  log TEXT
+);
+
+CREATE TABLE IF NOT EXISTS cliente_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  cliente_id INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL DEFAULT '',
+  domicilio VARCHAR(200) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS orden_entrega (
+  id INT AUTO_INCREMENT PRIMARY KEY
+);
+
+CREATE TABLE IF NOT EXISTS proveedor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  razon_social VARCHAR(150) NOT NULL DEFAULT '',
+  legajo VARCHAR(30) NOT NULL DEFAULT '',
+  codigo VARCHAR(30) NOT NULL DEFAULT '',
+  KEY ix_proveedor_entidad (entidad_id)
+);
+
+CREATE TABLE IF NOT EXISTS orden_compra (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_orden VARCHAR(20) NOT NULL,
+  proveedor_id INT NOT NULL,
+  fecha DATE NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  autorizada TINYINT(1) NOT NULL DEFAULT 0,
+  observacion VARCHAR(255) NOT NULL DEFAULT ''
+);

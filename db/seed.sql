@@ -239,3 +239,107 @@ INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
+
+-- Issue 11: stock and branch. A second branch; sectors and depots (DEPOSITO CENTRAL and SALON
+-- DE VENTAS of the session branch for transfers, DEPOSITO INVENTARIO for stock counts, a
+-- RESERVADO one that holds no stock, DEPOSITO NORTE of the other branch); products with bar and
+-- supplier codes and their price components; stock units with the movements that place them;
+-- a remito each way between the branches, one to a client and a transfer between depots; two
+-- sales of the branch; a supplier's order waiting to be authorised.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
+  (11001, 'CLIENTE STOCK', 'CARLOS', '31100110', ''),
+  (11002, 'MUTUAL EJEMPLO', 'SUCURSAL NORTE', '', '30712345678'),
+  (11003, 'ACME SA', '', '', '30711000119');
+INSERT INTO sucursal (id, nombre, nro, entidad_id, empresa_id) VALUES (11002, 'SUCURSAL NORTE', 2, 11002, 1);
+INSERT INTO cliente (entidad_id) VALUES (11001);
+INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES (11001, 'CLIENTES STOCK', '');
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (11001, 11001);
+
+INSERT INTO sector (id, nombre, sucursal_id) VALUES
+  (11001, 'DEPOSITOS', 1), (11002, 'SALON', 1), (11003, 'DEPOSITOS NORTE', 11002);
+INSERT INTO deposito (id, nombre, descripcion, sucursal_id, sector_id, nro_deposito, tipo) VALUES
+  (11001, 'DEPOSITO CENTRAL', 'Depósito de la casa central', 1, 11001, 1, ''),
+  (11002, 'SALON DE VENTAS', 'Salón de la casa central', 1, 11002, 2, ''),
+  (11003, 'DEPOSITO NORTE', 'Depósito de la sucursal norte', 11002, 11003, 1, ''),
+  (11004, 'RESERVADOS CENTRAL', 'Vendido sin entregar', 1, 11001, 3, 'RESERVADO'),
+  (11005, 'DEPOSITO INVENTARIO', 'Depósito de control', 1, 11001, 4, '');
+
+INSERT INTO marca (id, descripcion) VALUES (11001, 'ACME');
+INSERT INTO rubro (id, descripcion, rubro_padre_id) VALUES (11001, 'ELECTRO', 0);
+INSERT INTO producto (id, descripcion, cod_bar, cod_bar_proveedor, marca_id, rubro_id) VALUES
+  (11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 11001, 11001),
+  (11002, 'LICUADORA', '7791100110028', 'PRV-LIC', 11001, 11001),
+  (11003, 'PAVA ELECTRICA', '7791100110035', 'PRV-PAV', 11001, 11001),
+  (11004, 'CAFETERA', '7791100110042', 'PRV-CAF', 11001, 11001),
+  (11005, 'MICROONDAS', '7791100110059', 'PRV-MIC', 11001, 11001),
+  (11006, 'HELADERA', '7791100110066', 'PRV-HEL', 11001, 11001);
+
+INSERT INTO tipo_producto_calculo (id, tipo) VALUES
+  (11001, 'IVA'), (11002, 'COSTO BRUTO'), (11003, 'UTILIDAD'), (11004, 'PRECIO VENTA'), (11005, 'MAYORISTA');
+INSERT INTO producto_calculo (id, producto_id, tipo_producto_calculo_id, empresa_id, importe, fechahora) VALUES
+  (11001, 11001, 11002, 1, 10000, '2026-12-01 09:00:00'), (11002, 11001, 11004, 1, 18000, '2026-12-01 09:00:00'),
+  (11003, 11002, 11002, 1, 20000, '2026-12-01 09:00:00'), (11004, 11002, 11004, 1, 36000, '2026-12-01 09:00:00'),
+  (11005, 11003, 11004, 1, 15000, '2026-12-01 09:00:00'), (11006, 11004, 11004, 1, 25000, '2026-12-01 09:00:00'),
+  (11007, 11005, 11002, 1, 50000, '2026-12-01 09:00:00'), (11008, 11005, 11003, 1, 50, '2026-12-01 09:00:00'),
+  (11009, 11005, 11001, 1, 21, '2026-12-01 09:00:00'), (11010, 11005, 11004, 1, 90000, '2026-12-01 09:00:00'),
+  (11011, 11006, 11002, 1, 300000, '2026-12-01 09:00:00'), (11012, 11006, 11003, 1, 40, '2026-12-01 09:00:00');
+
+INSERT INTO producto_stk (id, producto_id, descripcion, cod_bar, cod_bar_proveedor, marca, rubro_id, precio, costo, utilidad) VALUES
+  (11001, 11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 'ACME', 11001, 18000, 10000, 80),
+  (11002, 11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 'ACME', 11001, 18000, 10000, 80),
+  (11003, 11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 'ACME', 11001, 18000, 10000, 80),
+  (11004, 11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 'ACME', 11001, 18000, 10000, 80),
+  (11005, 11002, 'LICUADORA', '7791100110028', 'PRV-LIC', 'ACME', 11001, 36000, 20000, 80),
+  (11006, 11002, 'LICUADORA', '7791100110028', 'PRV-LIC', 'ACME', 11001, 36000, 20000, 80),
+  (11007, 11002, 'LICUADORA', '7791100110028', 'PRV-LIC', 'ACME', 11001, 36000, 20000, 80),
+  (11008, 11003, 'PAVA ELECTRICA', '7791100110035', 'PRV-PAV', 'ACME', 11001, 15000, 8000, 87.5),
+  (11009, 11003, 'PAVA ELECTRICA', '7791100110035', 'PRV-PAV', 'ACME', 11001, 15000, 8000, 87.5),
+  (11010, 11003, 'PAVA ELECTRICA', '7791100110035', 'PRV-PAV', 'ACME', 11001, 15000, 8000, 87.5),
+  (11011, 11004, 'CAFETERA', '7791100110042', 'PRV-CAF', 'ACME', 11001, 25000, 14000, 78.57),
+  (11012, 11004, 'CAFETERA', '7791100110042', 'PRV-CAF', 'ACME', 11001, 25000, 14000, 78.57),
+  (11013, 11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 'ACME', 11001, 18000, 10000, 80),
+  (11014, 11002, 'LICUADORA', '7791100110028', 'PRV-LIC', 'ACME', 11001, 36000, 20000, 80),
+  (11015, 11003, 'PAVA ELECTRICA', '7791100110035', 'PRV-PAV', 'ACME', 11001, 15000, 8000, 87.5),
+  (11016, 11001, 'TOSTADORA', '7791100110011', 'PRV-TOS', 'ACME', 11001, 18000, 10000, 80),
+  (11017, 11004, 'CAFETERA', '7791100110042', 'PRV-CAF', 'ACME', 11001, 25000, 14000, 78.57),
+  (11018, 11004, 'CAFETERA', '7791100110042', 'PRV-CAF', 'ACME', 11001, 25000, 14000, 78.57);
+
+INSERT IGNORE INTO movimiento_estado (id, nombre, tipo) VALUES (1, 'INGRESO', 'INGRESO');
+INSERT INTO movimiento_estado (id, nombre, tipo) VALUES
+  (11001, 'REPOSICION EGRESO', 'EGRESO'), (11002, 'REPOSICION INGRESO', 'INGRESO'),
+  (11003, 'REMITO EGRESO', 'EGRESO'), (11004, 'REMITO INGRESO', 'INGRESO'), (11005, 'VENTA', 'EGRESO');
+-- Every unit comes into its first depot; then the remitos and sales move some of them.
+INSERT INTO movimiento (producto_stk_id, deposito_id, movimiento_estado_id, estado, usuario_id, remito_id, factura_id, fechahora)
+  SELECT id, CASE WHEN id IN (11007, 11014) THEN 11003 WHEN id BETWEEN 11008 AND 11012 THEN 11005 ELSE 11001 END,
+         1, 'INGRESO', 1, 0, 0, '2026-12-01 09:00:00' FROM producto_stk WHERE id BETWEEN 11001 AND 11018;
+INSERT INTO movimiento (producto_stk_id, deposito_id, movimiento_estado_id, estado, usuario_id, remito_id, factura_id, fechahora) VALUES
+  (11013, 11001, 11003, 'EGRESO', 1, 11001, 0, '2026-12-10 10:00:00'), (11013, 11003, 11004, 'INGRESO', 1, 11001, 0, '2026-12-10 10:00:01'),
+  (11014, 11003, 11003, 'EGRESO', 1, 11002, 0, '2026-12-10 11:00:00'), (11014, 11001, 11004, 'INGRESO', 1, 11002, 0, '2026-12-10 11:00:01'),
+  (11015, 11001, 11003, 'EGRESO', 1, 11003, 0, '2026-12-10 12:00:00'),
+  (11016, 11001, 11001, 'EGRESO', 1, 11004, 0, '2026-12-10 13:00:00'), (11016, 11002, 11002, 'INGRESO', 1, 11004, 0, '2026-12-10 13:00:01'),
+  (11017, 11001, 11005, 'EGRESO', 1, 0, 11001, '2026-12-12 10:00:00'), (11018, 11001, 11005, 'EGRESO', 1, 0, 11002, '2026-12-12 11:00:00');
+
+INSERT INTO remito (id, num_remito, fechahora, entregado, observaciones, sucursal_origen_id, sucursal_destino_id, entidad_destino_id, usuario_id) VALUES
+  (11001, '0001-00000001', '2026-12-10 10:00:00', NULL, 'Envío a la sucursal norte', 1, 11002, 0, 1),
+  (11002, '0002-00000001', '2026-12-10 11:00:00', '2026-12-10 18:00:00', 'Devolución de la sucursal norte', 11002, 1, 0, 1),
+  (11003, '0001-00000002', '2026-12-10 12:00:00', NULL, 'Entrega a domicilio', 1, 0, 11001, 1),
+  (11004, '0001-00000001', '2026-12-10 13:00:00', '2026-12-10 13:00:00', 'Reposición del salón', 1, 1, 0, 1);
+INSERT INTO remito_linea (remito_id, producto_id, producto_stk_id, deposito_origen_id, deposito_destino_id, cantidad, descripcion) VALUES
+  (11001, 11001, 11013, 11001, 11003, 1, 'TOSTADORA'),
+  (11002, 11002, 11014, 11003, 11001, 1, 'LICUADORA'),
+  (11003, 11003, 11015, 11001, 0, 1, 'PAVA ELECTRICA'),
+  (11004, 11001, 11016, 11001, 11002, 1, 'TOSTADORA');
+
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, usuario_id, sucursal_id) VALUES
+  (11001, '0001-00011001', 'B', 'VENTA', '2026-12-12', 11001, 1, 1),
+  (11002, '0001-00011002', 'B', 'VENTA', '2026-12-12', 11001, 1, 1);
+INSERT INTO factura_linea (factura_id, producto_stk_id, deposito_id, descripcion, cod_bar, cantidad, precio, iva) VALUES
+  (11001, 11017, 11001, 'CAFETERA', '7791100110042', 1, 25000, 21),
+  (11002, 11018, 11001, 'CAFETERA', '7791100110042', 1, 25000, 21);
+INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES (11001, 1, 25000), (11002, 1, 25000);
+
+INSERT INTO proveedor (id, entidad_id, razon_social, codigo) VALUES (11001, 11003, 'ACME SA', '110');
+INSERT INTO orden_compra (id, nro_orden, proveedor_id, fecha, importe, autorizada) VALUES (11001, '0001-00011001', 11001, '2026-12-11', 120000, 0);
+INSERT IGNORE INTO permiso (nombre, descripcion, grupo) VALUES ('FrmAutorizarOrdenesCompraNuevo', '', 'FORMULARIOS');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, p.id FROM permiso p
+  WHERE p.nombre = 'FrmAutorizarOrdenesCompraNuevo' AND NOT EXISTS (SELECT 1 FROM rol_permiso rp WHERE rp.rol_id = 1 AND rp.permiso_id = p.id);

@@ -21,6 +21,11 @@ Partial Class FrmPrincipal
         Me.mnuCobranzas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRendiciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcesoEcom = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuStock = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGestionSucursal = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReposicion = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuInventarioDeposito = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuImportarPreciosExcel = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -28,7 +33,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuStock})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -49,6 +54,20 @@ Partial Class FrmPrincipal
         '
         Me.mnuProcesoEcom.Name = "mnuProcesoEcom"
         Me.mnuProcesoEcom.Text = "&Descuentos de haberes (ECOM)"
+        '
+        'mnuStock
+        '
+        Me.mnuStock.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGestionSucursal, Me.mnuReposicion, Me.mnuInventarioDeposito, Me.mnuImportarPreciosExcel})
+        Me.mnuStock.Name = "mnuStock"
+        Me.mnuStock.Text = "&Stock"
+        Me.mnuGestionSucursal.Name = "mnuGestionSucursal"
+        Me.mnuGestionSucursal.Text = "&Gestión de sucursal"
+        Me.mnuReposicion.Name = "mnuReposicion"
+        Me.mnuReposicion.Text = "&Reposición entre depósitos"
+        Me.mnuInventarioDeposito.Name = "mnuInventarioDeposito"
+        Me.mnuInventarioDeposito.Text = "&Inventario de depósito"
+        Me.mnuImportarPreciosExcel.Name = "mnuImportarPreciosExcel"
+        Me.mnuImportarPreciosExcel.Text = "I&mportar precios desde Excel"
         '
         'ssEstado
         '
@@ -86,6 +105,11 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuCobranzas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRendiciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStock As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGestionSucursal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReposicion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuInventarioDeposito As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImportarPreciosExcel As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -58,6 +58,112 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of T)(sql, ClsVariablesSesion.Instancia.getConn)
         End Function
 
+
+        ' Issue 11: stock.
+        ''' <summary>Que depositos ofrece el dialogo de depositos: los de stock (no los RESERVADO) o todos.</summary>
+        Public Enum PermisoDeposito
+            SoloStock
+            Todos
+            PorFormula
+        End Enum
+
+        Private _lst_Deposito As List(Of deposito)
+        Public ReadOnly Property lst_Deposito As List(Of deposito)
+            Get
+                If _lst_Deposito Is Nothing Then _lst_Deposito = Leer(Of deposito)("SELECT * FROM deposito ORDER BY sucursal_id, nombre")
+                Return _lst_Deposito
+            End Get
+        End Property
+
+        ''' <summary>Los depositos de la sucursal de la sesion.</summary>
+        Public ReadOnly Property lst_DepositoSucursal As List(Of deposito)
+            Get
+                Return lst_Deposito.FindAll(Function(d) d.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id)
+            End Get
+        End Property
+
+        Private _lst_Usuario As List(Of usuario)
+        Public ReadOnly Property lst_Usuario As List(Of usuario)
+            Get
+                If _lst_Usuario Is Nothing Then _lst_Usuario = Leer(Of usuario)("SELECT * FROM usuario ORDER BY id")
+                Return _lst_Usuario
+            End Get
+        End Property
+
+        Private _Empresas As List(Of empresa)
+        Public ReadOnly Property Empresas As List(Of empresa)
+            Get
+                If _Empresas Is Nothing Then _Empresas = Leer(Of empresa)("SELECT * FROM empresa ORDER BY id")
+                Return _Empresas
+            End Get
+        End Property
+
+        Private _lstTipoProductoCalculo As List(Of tipo_producto_calculo)
+        Public ReadOnly Property lstTipoProductoCalculo As List(Of tipo_producto_calculo)
+            Get
+                If _lstTipoProductoCalculo Is Nothing Then _lstTipoProductoCalculo = Leer(Of tipo_producto_calculo)("SELECT * FROM tipo_producto_calculo ORDER BY id")
+                Return _lstTipoProductoCalculo
+            End Get
+        End Property
+
+        Private _lstPromocion As List(Of promocion)
+        Public ReadOnly Property lstPromocion As List(Of promocion)
+            Get
+                If _lstPromocion Is Nothing Then _lstPromocion = Leer(Of promocion)("SELECT * FROM promocion WHERE NOT baja ORDER BY id")
+                Return _lstPromocion
+            End Get
+        End Property
+
+        Private _lstMarca As List(Of marca)
+        Public ReadOnly Property lstMarca As List(Of marca)
+            Get
+                If _lstMarca Is Nothing Then _lstMarca = Leer(Of marca)("SELECT * FROM marca ORDER BY descripcion")
+                Return _lstMarca
+            End Get
+        End Property
+
+        Private _lstMaterial As List(Of material)
+        ''' <summary>Los materiales; asignarle Nothing hace que se lean de nuevo.</summary>
+        Public Property lstMaterial As List(Of material)
+            Get
+                If _lstMaterial Is Nothing Then _lstMaterial = Leer(Of material)("SELECT * FROM material ORDER BY material")
+                Return _lstMaterial
+            End Get
+            Set(value As List(Of material))
+                _lstMaterial = value
+            End Set
+        End Property
+
+        Private _lst_Rubro As List(Of rubro)
+        Public ReadOnly Property lst_Rubro As List(Of rubro)
+            Get
+                If _lst_Rubro Is Nothing Then _lst_Rubro = Leer(Of rubro)("SELECT * FROM rubro ORDER BY descripcion")
+                Return _lst_Rubro
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Los rubros en arbol: cada uno seguido de sus hijos, con DescripcionModif = su camino
+        ''' ("A -> B"); con incluirTodos, primero un "(TODOS)".
+        ''' </summary>
+        Public ReadOnly Property TreeRubros(incluirTodos As Boolean, padre As rubro) As List(Of rubro)
+            Get
+                Dim lst As New List(Of rubro)
+                If incluirTodos Then lst.Add(New rubro With {.DescripcionModif = "(TODOS)"})
+                For Each r In lst_Rubro.FindAll(Function(x) x.rubro_padre_id = If(padre Is Nothing, 0, padre.id))
+                    r.DescripcionModif = If(padre Is Nothing, "", padre.DescripcionModif & " -> ") & r.descripcion
+                    lst.Add(r)
+                    lst.AddRange(TreeRubros(False, r))
+                Next
+                Return lst
+            End Get
+        End Property
+
+        ''' <summary>El largo maximo de una columna de texto de la base.</summary>
+        Public Function getLengthColumn(tabla As String, columna As String) As Long
+            Return CLng(ClsDatos.Escalar("SELECT IFNULL(CHARACTER_MAXIMUM_LENGTH, 0) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 AND COLUMN_NAME = @p1",
+                                         ClsVariablesSesion.Instancia.getConn, tabla, columna))
+        End Function
     End Class
 
 End Namespace

@@ -35,6 +35,14 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")",
                                               conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Issue 11: branch management.
+        ''' <summary>La primera categoria del cliente (Nothing si no tiene).</summary>
+        Public ReadOnly Property cliente_categoria As cliente_categoria
+            Get
+                Return lst_ClienteClienteCat.FirstOrDefault?.Cliente_categoria
+            End Get
+        End Property
     End Class
 
 End Namespace

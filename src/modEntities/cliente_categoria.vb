@@ -14,6 +14,15 @@ Namespace Global.modEntities
         Public Sub FillBycliente_categoria(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM cliente_categoria WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 11: branch management (a category is the same category wherever it was read).
+        Public Overrides Function Equals(obj As Object) As Boolean
+            Return TypeOf obj Is cliente_categoria AndAlso CType(obj, cliente_categoria).id = id
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return id
+        End Function
     End Class
 
 End Namespace

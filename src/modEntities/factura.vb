@@ -96,6 +96,60 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
                                               entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
         End Function
+
+        ' Issue 11: branch management.
+        Public ReadOnly Property Cliente As cliente
+            Get
+                Return If(cliente.FillListByClienteIds(New List(Of Integer) From {entidad_id}, ClsVariablesSesion.Instancia.getConn).FirstOrDefault, New cliente)
+            End Get
+        End Property
+
+        Public ReadOnly Property v_ApeyNom As String
+            Get
+                Return Entidad.ApeyNom
+            End Get
+        End Property
+
+        Private _lst_FacturaLinea As List(Of factura_linea)
+        Public Property lst_FacturaLinea As List(Of factura_linea)
+            Get
+                If _lst_FacturaLinea Is Nothing Then _lst_FacturaLinea = factura_linea.FillListByFacturaIDS(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
+                Return _lst_FacturaLinea
+            End Get
+            Set(value As List(Of factura_linea))
+                _lst_FacturaLinea = value
+            End Set
+        End Property
+
+        Public ReadOnly Property v_TotalFactura As Decimal
+            Get
+                Return lst_FacturaLinea.Sum(Function(l) l.v_Subtotal)
+            End Get
+        End Property
+
+        ''' <summary>Las lineas del libro diario del comprobante y su entidad (las asigna quien las lee de una vez).</summary>
+        Public Property v_LstLibroDiarioComprobanteEntidad As New List(Of libro_diario)
+
+        ''' <summary>
+        ''' ANULADA; FINALIZADA si sus cuotas estan pagas; MOROSO si alguna vencida debe algo;
+        ''' si no, VIGENTE (segun v_LstLibroDiarioComprobanteEntidad).
+        ''' </summary>
+        Public ReadOnly Property v_Estado As String
+            Get
+                If anulado Then Return "ANULADA"
+                Dim cuotas = v_LstLibroDiarioComprobanteEntidad.GroupBy(Function(l) New With {Key l.cuenta_id, Key l.cuota}).
+                             Select(Function(g) New With {.saldo = g.Sum(Function(l) l.debe - l.haber), .vence = g.Max(Function(l) l.vencimiento)}).ToList
+                If cuotas.All(Function(c) c.saldo <= 0) Then Return "FINALIZADA"
+                If cuotas.Any(Function(c) c.saldo > 0 AndAlso c.vence <> Date.MinValue AndAlso c.vence < ClsMain.FechaHoy) Then Return "MOROSO"
+                Return "VIGENTE"
+            End Get
+        End Property
+
+        ''' <summary>Los comprobantes de ese tipo (tipo_factura) de una entidad (0 todas) entre esas fechas (porFecha False no las filtra).</summary>
+        Public Shared Function FillListByTipoEntidadFecha(conn As MySqlConnection, entidad_id As Integer, tipo As String, porFecha As Boolean, desde As Date, hasta As Date) As List(Of factura)
+            Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE (@p0 = 0 OR entidad_id = @p0) AND tipo_factura = @p1 AND (NOT @p2 OR fecha BETWEEN DATE(@p3) AND DATE(@p4)) ORDER BY fecha, id",
+                                              conn, entidad_id, tipo, porFecha, desde, hasta)
+        End Function
     End Class
 
 End Namespace

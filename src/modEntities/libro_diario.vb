@@ -257,6 +257,14 @@ Namespace Global.modEntities
         Public Shared Function FillListByCuentaFecha(cuenta_id As Integer, fecha As Date) As List(Of libro_diario)
             Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE cuenta_id = @p0 AND vencimiento = @p1", ClsVariablesSesion.Instancia.getConn, cuenta_id, fecha.Date)
         End Function
+
+        ' Issue 11: branch management.
+        ''' <summary>Las lineas de esos comprobantes.</summary>
+        Public Shared Function FillListByComprobantes(comprobantes As List(Of String), conn As MySqlConnection) As List(Of libro_diario)
+            If comprobantes.Count = 0 Then Return New List(Of libro_diario)
+            Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE comprobante IN (" & String.Join(", ", comprobantes.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
+                                                   conn, comprobantes.Cast(Of Object).ToArray)
+        End Function
     End Class
 
 End Namespace

@@ -20,6 +20,14 @@ Namespace Global.modEntities
         Public Sub FillByusuario(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM usuario WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 11: branch management.
+        ''' <summary>Las categorias de clientes que ve el usuario.</summary>
+        Public ReadOnly Property vLstClienteCategoria As List(Of cliente_categoria)
+            Get
+                Return ClsDatos.Lista(Of cliente_categoria)("SELECT * FROM cliente_categoria ORDER BY categoria", ClsVariablesSesion.Instancia.getConn)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -146,6 +146,53 @@ Namespace Global.modFunciones
             Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
         End Function
 
+
+        ' Issue 11: price import.
+        ''' <summary>
+        ''' Lee la primera hoja de un libro de Excel (.xls o .xlsx, la primera fila como nombres de
+        ''' columnas) con ClsRendiciones.CargarExcelConJet; sin ruta, la pide. Nothing si se cancela
+        ''' o no se puede leer.
+        ''' </summary>
+        Public Function Imports4Excel(ruta As String) As DataSet
+            If ruta = "" Then
+                Using dlg As New OpenFileDialog With {.Title = "Abrir archivo Excel", .Filter = "Libros de Excel|*.xls;*.xlsx|Todos los archivos|*.*"}
+                    If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
+                    ruta = dlg.FileName
+                End Using
+            End If
+            Return Global.base.ClsRendiciones.CargarExcelConJet(ruta)
+        End Function
+
+        ''' <summary>El texto sin acentos: lo mismo que SinCaracteresEspeciales.</summary>
+        Public Function Sin_Acentos(texto As String) As String
+            Return SinCaracteresEspeciales(texto)
+        End Function
+
+        ''' <summary>
+        ''' Una imagen de un archivo (sin ruta, lo pide) achicada para caber en ancho x alto;
+        ''' Nothing si se cancela.
+        ''' </summary>
+        Public Function NewImage(ancho As Integer, alto As Integer, ruta As String) As Image
+            If ruta = "" Then
+                Using dlg As New OpenFileDialog With {.Title = "Abrir imagen", .Filter = "Imágenes|*.png;*.jpg;*.jpeg;*.bmp;*.gif"}
+                    If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
+                    ruta = dlg.FileName
+                End Using
+            End If
+            Using original = Image.FromFile(ruta)
+                Dim escala = Math.Min(1.0, Math.Min(ancho / original.Width, alto / original.Height))
+                Return New Bitmap(original, CInt(original.Width * escala), CInt(original.Height * escala))
+            End Using
+        End Function
+
+        ''' <summary>La imagen como PNG; Nothing sin imagen.</summary>
+        Public Function Image2Bytes(imagen As Image) As Byte()
+            If imagen Is Nothing Then Return Nothing
+            Using ms As New IO.MemoryStream
+                imagen.Save(ms, Imaging.ImageFormat.Png)
+                Return ms.ToArray
+            End Using
+        End Function
     End Module
 
 End Namespace

@@ -1,0 +1,71 @@
+Imports MySql.Data.MySqlClient
+
+Namespace Global.modEntities
+
+    ''' <summary>Un rubro del catalogo; los rubros forman un arbol (rubro_padre_id) y tienen propiedades.</summary>
+    Public Class rubro
+        Public Property id As Integer
+        Public Property descripcion As String = ""
+        Public Property rubro_padre_id As Integer
+        ''' <summary>La descripcion con el camino desde la raiz (no es columna).</summary>
+        Public Property DescripcionModif As String = ""
+        Public Property EstadoFila As String = ""
+
+        Public ReadOnly Property Rubro_padre As rubro
+            Get
+                Return If(ClsEnumerados.Instancia.lst_Rubro.Find(Function(r) r.id = rubro_padre_id), New rubro)
+            End Get
+        End Property
+
+        ''' <summary>Los padres del rubro, desde la raiz.</summary>
+        Public ReadOnly Property RubrosPadres As List(Of rubro)
+            Get
+                Dim lst As New List(Of rubro)
+                Dim r = Me
+                While r.rubro_padre_id > 0 AndAlso lst.Count < 50
+                    r = r.Rubro_padre
+                    lst.Insert(0, r)
+                End While
+                Return lst
+            End Get
+        End Property
+
+        Public ReadOnly Property v_lst_Hijos As List(Of rubro)
+            Get
+                Return ClsEnumerados.Instancia.lst_Rubro.FindAll(Function(r) r.rubro_padre_id = id AndAlso id > 0)
+            End Get
+        End Property
+
+        ''' <summary>Los ids del rubro y de todos sus descendientes ("4,7,9").</summary>
+        Public ReadOnly Property v_lstIdRubroHijos As String
+            Get
+                Return String.Join(",", {id.ToString}.Concat(v_lst_Hijos.Select(Function(h) h.v_lstIdRubroHijos)))
+            End Get
+        End Property
+
+        Private _lst_Propiedad As List(Of propiedad)
+        Public Property lst_Propiedad As List(Of propiedad)
+            Get
+                If _lst_Propiedad Is Nothing Then _lst_Propiedad = ClsDatos.Lista(Of propiedad)("SELECT * FROM propiedad WHERE rubro_id = @p0 ORDER BY orden, id", ClsVariablesSesion.Instancia.getConn, id)
+                Return _lst_Propiedad
+            End Get
+            Set(value As List(Of propiedad))
+                _lst_Propiedad = value
+            End Set
+        End Property
+
+        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+            id = ClsDatos.Insertar(Me, "rubro", conn, trn)
+            Return id
+        End Function
+
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "rubro", conn, trn)
+        End Sub
+
+        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Comando("DELETE FROM rubro WHERE id = @p0", conn, trn, {id}).ExecuteNonQuery()
+        End Sub
+    End Class
+
+End Namespace
