@@ -98,7 +98,7 @@ Partial Class FrmGestionSucursal
         Next
     End Sub
 
-    'Required by the Windows Form Designer; the hoja-de-ruta page is made but Inicializar leaves it out.
+    'Required by the Windows Form Designer; the hoja-de-ruta page is made but nothing adds it.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
@@ -620,7 +620,7 @@ Partial Class FrmGestionSucursal
         'tabGestion
         '
         Me.tabGestion.Dock = DockStyle.Fill
-        Me.tabGestion.TabPages.AddRange({Me.tabReposicion, Me.tabVentas, Me.tabRemitos, Me.tabHojaRuta})
+        ' The pages are added by Inicializar (the hoja-de-ruta page is not).
         Me.ToolStripContainer1.Dock = DockStyle.Fill
         Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.tabGestion)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tsAcciones)

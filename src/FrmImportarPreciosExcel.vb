@@ -249,6 +249,8 @@ Public Class FrmImportarPreciosExcel
                         End With
 
                         t.Producto.lstProductoCalculo.Add(nProductoCalculo)
+                        ' Kept with the preloaded ones too, so the wholesale block below, which rereads them, keeps it.
+                        lstProducto_calculo.Add(nProductoCalculo)
 
                     End If
 

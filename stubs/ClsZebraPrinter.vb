@@ -42,13 +42,13 @@ Public Class ClsZebraPrinter
 
     ''' <summary>One label with its id as a bar code for each unit.</summary>
     Public Shared Sub ImprimirEtiquetaBelvitixIds(productosStk As IEnumerable)
-        Escribir(productosStk.Cast(Of Object).Select(Function(ps) "^XA^CI28" & vbLf & "^FO30,20^A0N,24,24^FD" & ps.descripcion & "^FS" & vbLf &
-                                                                  "^FO30,55^BY2^BCN,70,Y,N,N^FD" & ps.id & "^FS" & vbLf & "^XZ"))
+        Escribir(productosStk.Cast(Of Object).Select(Function(ps) CStr("^XA^CI28" & vbLf & "^FO30,20^A0N,24,24^FD" & ps.descripcion & "^FS" & vbLf &
+                                                                  "^FO30,55^BY2^BCN,70,Y,N,N^FD" & ps.id & "^FS" & vbLf & "^XZ")))
     End Sub
 
     Private Shared Function EtiquetaCodigo(ps As Object) As String
-        Return "^XA^CI28" & vbLf & "^FO30,20^A0N,28,28^FD" & ps.descripcion & "^FS" & vbLf & "^FO30,60^BY2^BCN,70,Y,N,N^FD" & ps.cod_bar & "^FS" & vbLf &
-               "^FO30,170^A0N,24,24^FD$ " & Format(ps.v_PrecioPublico, "0.00") & "^FS" & vbLf & "^XZ"
+        Return CStr("^XA^CI28" & vbLf & "^FO30,20^A0N,28,28^FD" & ps.descripcion & "^FS" & vbLf & "^FO30,60^BY2^BCN,70,Y,N,N^FD" & ps.cod_bar & "^FS" & vbLf &
+               "^FO30,170^A0N,24,24^FD$ " & Format(ps.v_PrecioPublico, "0.00") & "^FS" & vbLf & "^XZ")
     End Function
 
     ''' <summary>Writes the labels, one after the other, to a new etiquetas_*.zpl file in the printer's folder.</summary>

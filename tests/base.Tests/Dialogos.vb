@@ -2,7 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Answers the program's modal dialogs from a timer, as a user would: each answer in turn for
-''' the next dialog that opens (a DialogResult; a folder name for a folder dialog, a file path for a file dialog),
+''' the next dialog that opens (a DialogResult; a folder name for a folder dialog, a file path for a file dialog;
+''' an Action(Of Form) that fills the dialog and closes it),
 ''' and OK once the answers run out. Keeps the text of every message shown.
 ''' </summary>
 Public Class Dialogos
@@ -25,7 +26,9 @@ Public Class Dialogos
             Dim texto = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Mensajes.Add(f.Text & ": " & If(texto IsNot Nothing, CStr(texto.GetValue(f)), ""))
             Dim r = If(respuestas.Count > 0, respuestas.Dequeue, DialogResult.OK)
-            If TypeOf r Is String AndAlso f.Controls.OfType(Of TreeView).Any Then
+            If TypeOf r Is Action(Of Form) Then
+                CType(r, Action(Of Form))(f)
+            ElseIf TypeOf r Is String AndAlso f.Controls.OfType(Of TreeView).Any Then
                 Dim arbol = f.Controls.OfType(Of TreeView).First
                 arbol.SelectedNode = arbol.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = CStr(r))
                 f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
