@@ -212,6 +212,13 @@ Namespace Global.modEntities
             End If
         End Sub
 
+        ' Issue 11: branch management.
+        ''' <summary>La primera categoria del cliente (Nothing si no tiene).</summary>
+        Public ReadOnly Property cliente_categoria As cliente_categoria
+            Get
+                Return lst_ClienteClienteCat.FirstOrDefault?.Cliente_categoria
+            End Get
+        End Property
     End Class
 
 End Namespace

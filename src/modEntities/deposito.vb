@@ -32,6 +32,9 @@ Namespace Global.modEntities
         Public Sub FillBydeposito(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM deposito WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 11: stock.
+        Public Property descripcion As String = ""
     End Class
 
 End Namespace

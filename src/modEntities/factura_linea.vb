@@ -259,6 +259,16 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura_linea)("SELECT * FROM factura_linea WHERE factura_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",
                                                     conn, ids.Cast(Of Object).ToArray)
         End Function
+
+        ' Issue 11: stock.
+        Public Property combo_id As Integer
+
+        ''' <summary>El deposito de donde salio la unidad.</summary>
+        Public ReadOnly Property v_DepositoProd As String
+            Get
+                Return If(ClsEnumerados.Instancia.lst_Deposito.Find(Function(d) d.id = deposito_id)?.nombre, "")
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -1,14 +1,15 @@
 Namespace Global.modReportes
 
-    ''' <summary>The window that shows a report.</summary>
+    ''' <summary>La ventana que muestra un informe en su visor.</summary>
     Public Class FrmConsultaReports
         Inherits Form
 
-        Public ReadOnly ReportViewer1 As New Telerik.ReportViewer.WinForms.ReportViewer With {.Dock = DockStyle.Fill}
+        Friend WithEvents ReportViewer1 As New Telerik.ReportViewer.WinForms.ReportViewer With {.Dock = DockStyle.Fill}
 
         Public Sub New()
-            Text = "Reporte"
-            Size = New Size(900, 600)
+            Text = "Consulta de informes"
+            Size = New Size(800, 560)
+            StartPosition = FormStartPosition.CenterScreen
             Controls.Add(ReportViewer1)
         End Sub
 
