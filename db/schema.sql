@@ -966,3 +966,50 @@ CREATE TABLE orden_entrega_linea (
   fecha_entrega DATETIME NULL, anulada DATETIME NULL);
 CREATE TABLE orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);
 CREATE TABLE lote (id INT AUTO_INCREMENT PRIMARY KEY, nro_lote VARCHAR(30) NOT NULL DEFAULT '', forma_pago_id INT NOT NULL DEFAULT 0, fecha DATE NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+
+
+-- Issue 13: members and sales screens (FrmAsociado, FrmFacturaCliente, FrmPrefacturaCliente).
+-- Countries over the provinces; a member's profession, occupation and what brought them; the
+-- characteristics' kind ("DIAGNOSTICO", "CLIENTE.<group>", "DOCUMENTO CLIENTE").
+CREATE TABLE pais (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+ALTER TABLE provincia ADD COLUMN IF NOT EXISTS pais_id INT NOT NULL DEFAULT 0;
+CREATE TABLE profesion (id INT AUTO_INCREMENT PRIMARY KEY, profesion VARCHAR(100) NOT NULL);
+CREATE TABLE ocupacion (id INT AUTO_INCREMENT PRIMARY KEY, ocupacion VARCHAR(100) NOT NULL);
+CREATE TABLE fuente (id INT AUTO_INCREMENT PRIMARY KEY, tipo VARCHAR(50) NOT NULL DEFAULT '', nombre VARCHAR(100) NOT NULL);
+ALTER TABLE caracteristica ADD COLUMN IF NOT EXISTS tipo VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE cliente ADD COLUMN IF NOT EXISTS valora TEXT NULL;
+ALTER TABLE dato_crediticio ADD COLUMN IF NOT EXISTS domicilio_propiedad VARCHAR(200) NOT NULL DEFAULT '';
+-- adicionales: "name=value" lines. A company's nombre_campo_cuit; a role's PERMISOS, es_vendedor
+-- and filtrar_categoria_cliente (category ids); a client category's mayorista and formas_pago.
+ALTER TABLE empresa ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
+ALTER TABLE rol ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
+ALTER TABLE cliente_categoria ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
+CREATE TABLE usuario_autorizado (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL, autorizado_id INT NOT NULL, permiso VARCHAR(100) NOT NULL DEFAULT '', fechahora DATETIME NULL);
+-- The branch's users (issue 8 owns it) and the depots a vendor sells from.
+CREATE TABLE IF NOT EXISTS usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL,
+  sucursal_id INT NOT NULL
+);
+CREATE TABLE IF NOT EXISTS deposito_entidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  deposito_id INT NOT NULL,
+  entidad_id INT NOT NULL
+);
+-- Payment methods offered to clients, in order, conciliated or not, and where they are taken.
+ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE',
+  ADD COLUMN IF NOT EXISTS orden INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS operacion_conciliada VARCHAR(2) NOT NULL DEFAULT '';
+CREATE TABLE forma_pago_sucursal (id INT AUTO_INCREMENT PRIMARY KEY, forma_pago_id INT NOT NULL, sucursal_id INT NOT NULL);
+CREATE TABLE tipo_factura (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(30) NOT NULL);
+ALTER TABLE factura ADD COLUMN IF NOT EXISTS vencimiento DATE NULL;
+-- Withholdings and payments credited to an account (QR, PAGOTIC).
+CREATE TABLE retencion (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE pago_retencion (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, retencion_id INT NOT NULL, nro_retencion VARCHAR(30) NOT NULL DEFAULT '', importe_neto DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE pago_cuenta (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, fechahora DATETIME NULL, nro_referencia VARCHAR(60) NOT NULL DEFAULT '');
+-- Combos (a product made of others) and quotes.
+CREATE TABLE combo (id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '');
+CREATE TABLE combo_linea (id INT AUTO_INCREMENT PRIMARY KEY, combo_id INT NOT NULL, producto_id INT NOT NULL, cantidad DECIMAL(14,2) NOT NULL DEFAULT 1);
+CREATE TABLE presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, fecha DATE NULL, observaciones TEXT NULL);
+CREATE TABLE presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad DECIMAL(14,2) NOT NULL DEFAULT 1, precio DECIMAL(14,2) NOT NULL DEFAULT 0, descuento DECIMAL(8,2) NOT NULL DEFAULT 0);
+ALTER TABLE remito_linea ADD COLUMN IF NOT EXISTS factura_linea_id INT NOT NULL DEFAULT 0;

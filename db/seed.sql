@@ -489,3 +489,40 @@ INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, compro
   (12003, 12002, 12003, 0, 1000, '0099-00000003', '2026-10-05', 1, 1, 12003);
 INSERT INTO permiso (nombre, descripcion, grupo) VALUES ('ANULAR FACTURA', 'Anular facturas de venta', 'PERMISOS');
 INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre = 'ANULAR FACTURA';
+
+
+-- Issue 13: members and sales screens.
+-- The country of the provinces; professions, occupations, sources and characteristics a member
+-- is given; the members' category (shown in the member's screen).
+INSERT INTO pais (id, nombre) VALUES (13001, 'ARGENTINA'), (13002, 'PARAGUAY');
+UPDATE provincia SET pais_id = 13001 WHERE pais_id = 0;
+INSERT INTO profesion (id, profesion) VALUES (13001, 'SIN ESPECIFICAR'), (13002, 'DOCENTE');
+INSERT INTO ocupacion (id, ocupacion) VALUES (13001, 'SIN ESPECIFICAR'), (13002, 'EMPLEADO');
+INSERT INTO fuente (id, tipo, nombre) VALUES (13001, 'PUBLICIDAD', 'RADIO'), (13002, 'RECOMENDACION', 'OTRO SOCIO');
+INSERT INTO caracteristica (id, nombre, tipo) VALUES
+  (13001, 'CELIAQUIA', 'DIAGNOSTICO'), (13002, 'DIABETES', 'DIAGNOSTICO'), (13003, 'LECTURA', 'CLIENTE.INTERESES'), (13004, 'DEPORTES', 'CLIENTE.INTERESES');
+INSERT INTO cliente_categoria (id, categoria, descripcion, padre_id) VALUES (13001, 'SOCIO ACTIVO', 'SA', 0);
+INSERT INTO parametro (nombre, valor, descripcion, sucursal_id, acceso, grupo) VALUES
+  ('MOSTRAR_CATEGORIA_CLIENTE', 'SI', 'Indica si muestra categorias para seleccionar al cliente', 0, 0, ''),
+  ('MERCADOPAGO CAJA QR', 'CAJA-13001', 'Caja QR de MercadoPago de la sucursal', 1, 1, 'VENTA'),
+  ('MERCADOPAGO ESPERA PAGO', '2', 'Segundos que se espera el pago de una orden QR', 0, 0, 'VENTA');
+
+-- The counter's vendor: a user whose entity has its id, in the branch, with a role that sells to
+-- every client category and the sales depot to sell from.
+INSERT INTO entidad (id, apellido, nombre, nro_documento) VALUES (13001, 'VENDEDOR', 'PEDRO', '13000001');
+INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido, activo) VALUES (13001, 13001, 'pvendedor', 'PEDRO', 'VENDEDOR', 1);
+INSERT INTO rol (id, nombre, adicionales) VALUES (13001, 'VENDEDOR MOSTRADOR', 'PERMISOS=VENDEDOR\nes_vendedor=1\nfiltrar_categoria_cliente=1,2,3,12001,12002,12003,13001');
+INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (13001, 13001);
+INSERT INTO usuario_sucursal (id, usuario_id, sucursal_id) VALUES (13001, 13001, 1);
+INSERT INTO deposito_entidad (id, deposito_id, entidad_id) VALUES (13001, 12001, 13001);
+
+-- The counter's payment methods (cash and MercadoPago QR), its point of sale for invoices (FC)
+-- and the accounts the sale is posted on.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES (13001, '1.1.3.13', 'MERCADOPAGO A COBRAR', 0, 0);
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable, orden, adicionales) VALUES
+  (13001, 'EFECTIVO MOSTRADOR', 'EFECTIVO', 12001, 'CLIENTE', 1, 'comprobante=FACTURA'),
+  (13002, 'MERCADOPAGO QR', 'MERCADOPAGO QR', 13001, 'CLIENTE', 2, 'comprobante=FACTURA');
+INSERT INTO forma_pago_sucursal (forma_pago_id, sucursal_id) VALUES (13001, 1), (13002, 1);
+INSERT INTO tipo_factura (id, nombre) VALUES (13001, 'FC');
+INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado, tipo_factura_id, adicionales) VALUES (13001, 13, 'MOSTRADOR SOCIOS', 1, 1, 13001, '');
+INSERT INTO retencion (id, nombre) VALUES (13001, 'RETENCION IIBB');

@@ -212,7 +212,7 @@ Partial Public Class FrmFacturaCliente
     Private Sub BuscarPromo(prod As Boolean)
         Dim frm As Form
         If prod Then
-            frm = loadForm(New DlgPromocion(dgvLineas.CurrentRow.DataBoundItem.producto_id, dgvLineas.CurrentRow.DataBoundItem.precio), False)
+            frm = loadForm(New DlgPromocion(CInt(dgvLineas.CurrentRow.DataBoundItem.producto_id), CDec(dgvLineas.CurrentRow.DataBoundItem.precio)), False)
         Else
             If cbxTipo.Text <> "X" Then
                 frm = loadForm(New DlgPromocion(Cls.Factura.Cliente, Total + TotalPromo), False)

@@ -227,7 +227,7 @@ Partial Public Class FrmFacturaCliente
             If CalcularDiferencia() <> 0 Then
                 AgregarDiferecia()
             End If
-            ActualizarLineas()
+            ActualizarLineas(False)
         End If
 
     End Sub

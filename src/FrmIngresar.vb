@@ -57,4 +57,25 @@ Public Class FrmIngresar
         DialogResult = DialogResult.OK
     End Sub
 
+
+    ' Issue 13: elegir un elemento de una lista (el depósito de una devolución).
+    Friend WithEvents cbxValor As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
+
+    ''' <summary>
+    ''' Elige un elemento de la lista, mostrado por displayMember (valor elige el que tiene ese
+    ''' valueMember); con Aceptar el elemento queda en Tag.
+    ''' </summary>
+    Public Sub New(mensaje As String, titulo As String, lista As IList, Optional valueMember As String = "", Optional displayMember As String = "", Optional valor As Object = Nothing)
+        Me.New(mensaje, titulo, Nothing, "S"c, 0, False, True)
+        txtValor.Visible = False
+        cbxValor.DisplayMember = displayMember
+        cbxValor.ValueMember = valueMember
+        Controls.Add(cbxValor)
+        cbxValor.BringToFront()
+        cbxValor.DataSource = lista
+        AddHandler Load, Sub()
+                             If valor IsNot Nothing AndAlso valueMember <> "" Then cbxValor.SelectedValue = valor
+                         End Sub
+        AddHandler btnAceptar.Click, Sub() Tag = cbxValor.SelectedItem
+    End Sub
 End Class

@@ -75,6 +75,13 @@ Partial Class FrmPrincipal
         Me.mnuImportarPreciosExcel.Name = "mnuImportarPreciosExcel"
         Me.mnuImportarPreciosExcel.Text = "I&mportar precios desde Excel"
         '
+        'mnuSocios, mnuNuevoAsociado
+        '
+        Me.mnuNuevoAsociado = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuNuevoAsociado", .Text = "&Nuevo asociado"}
+        Me.mnuSocios = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuSocios", .Text = "&Socios"}
+        Me.mnuSocios.DropDownItems.Add(Me.mnuNuevoAsociado)
+        Me.msMenu.Items.Add(Me.mnuSocios)
+        '
         'ssEstado
         '
         Me.ssEstado.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblSesion})
@@ -118,6 +125,8 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuReposicion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuInventarioDeposito As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuImportarPreciosExcel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSocios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNuevoAsociado As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -52,6 +52,10 @@ Public Class FrmPrincipal
         Abrir(New FrmImportarPreciosExcel(ClsVariablesSesion.Instancia))
     End Sub
 
+    Private Sub mnuNuevoAsociado_Click(sender As Object, e As EventArgs) Handles mnuNuevoAsociado.Click
+        Abrir(New FrmAsociado(""))
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

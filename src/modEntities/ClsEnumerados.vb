@@ -170,6 +170,38 @@ Namespace Global.modEntities
             Todos
             PorFormula
         End Enum
+        ' Issue 13: las pantallas de socios y de venta.
+        Private _lstCaracteristica As List(Of caracteristica)
+        Public ReadOnly Property lstCaracteristica As List(Of caracteristica)
+            Get
+                If _lstCaracteristica Is Nothing Then _lstCaracteristica = Leer(Of caracteristica)("SELECT * FROM caracteristica ORDER BY tipo, nombre")
+                Return _lstCaracteristica
+            End Get
+        End Property
+
+        Private _Paises As List(Of pais)
+        Public ReadOnly Property Paises As List(Of pais)
+            Get
+                If _Paises Is Nothing Then _Paises = Leer(Of pais)("SELECT * FROM pais ORDER BY nombre")
+                Return _Paises
+            End Get
+        End Property
+
+        Private _Profesiones As List(Of profesion)
+        Public ReadOnly Property Profesiones As List(Of profesion)
+            Get
+                If _Profesiones Is Nothing Then _Profesiones = Leer(Of profesion)("SELECT * FROM profesion ORDER BY id")
+                Return _Profesiones
+            End Get
+        End Property
+
+        Private _Ocupaciones As List(Of ocupacion)
+        Public ReadOnly Property Ocupaciones As List(Of ocupacion)
+            Get
+                If _Ocupaciones Is Nothing Then _Ocupaciones = Leer(Of ocupacion)("SELECT * FROM ocupacion ORDER BY id")
+                Return _Ocupaciones
+            End Get
+        End Property
 
         Private _lst_Usuario As List(Of usuario)
         Public ReadOnly Property lst_Usuario As List(Of usuario)
@@ -244,6 +276,41 @@ Namespace Global.modEntities
         Public Function getLengthColumn(tabla As String, columna As String) As Long
             Return CLng(ClsDatos.Escalar("SELECT IFNULL(CHARACTER_MAXIMUM_LENGTH, 0) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 AND COLUMN_NAME = @p1",
                                          ClsVariablesSesion.Instancia.getConn, tabla, columna))
+        End Function
+
+        Private _Usuario_Roles As List(Of usuario_rol)
+        Public ReadOnly Property Usuario_Roles As List(Of usuario_rol)
+            Get
+                If _Usuario_Roles Is Nothing Then _Usuario_Roles = Leer(Of usuario_rol)("SELECT * FROM usuario_rol ORDER BY id")
+                Return _Usuario_Roles
+            End Get
+        End Property
+
+        Private _lstTipoFactura As List(Of tipo_factura)
+        Public ReadOnly Property lstTipoFactura As List(Of tipo_factura)
+            Get
+                If _lstTipoFactura Is Nothing Then _lstTipoFactura = Leer(Of tipo_factura)("SELECT * FROM tipo_factura ORDER BY id")
+                Return _lstTipoFactura
+            End Get
+        End Property
+
+        ''' <summary>Las terminales de tarjeta que la pantalla de pagos tiene leídas (Nothing para que se vuelvan a leer).</summary>
+        Public Property lst_Posnet As List(Of Object)
+
+        Public ReadOnly Property lst_CondicionIVA As New List(Of String) From {"CONSUMIDOR FINAL", "RESPONSABLE INSCRIPTO", "MONOTRIBUTO", "EXENTO", "NO RESPONSABLE"}
+        Public ReadOnly Property lst_Sexo As New List(Of String) From {"MASCULINO", "FEMENINO", "OTRO"}
+        Public ReadOnly Property lst_Tipo_Doc As New List(Of String) From {"D.N.I.", "L.E.", "L.C.", "C.I.", "PASAPORTE", "CUIT"}
+        Public ReadOnly Property lst_Estado_Civil As New List(Of String) From {"SOLTERO/A", "CASADO/A", "DIVORCIADO/A", "VIUDO/A", "CONVIVIENTE"}
+        Public ReadOnly Property lst_Relacion As New List(Of String) From {"CONYUGE", "HIJO/A", "PADRE", "MADRE", "HERMANO/A", "GARANTE", "OTRO"}
+        Public ReadOnly Property lst_ingesta_alimentaria_actual As New List(Of String) From {"NORMAL", "ESCASA", "EXCESIVA"}
+        Public ReadOnly Property lst_Estado_Propiedad As New List(Of String) From {"Propia", "Alquilada", "Prestada", "Compartida", "Otros"}
+        Public ReadOnly Property lst_Pago_Propiedad As New List(Of String) From {"Pagada", "Pagándose"}
+        Public ReadOnly Property lst_Relacion_Laborales As New List(Of String) From {"EMPLEADO PUBLICO", "EMPLEADO PRIVADO", "AUTONOMO", "JUBILADO", "DESOCUPADO"}
+
+        ''' <summary>Los dígitos de la columna numérica (el largo, si la columna es de texto).</summary>
+        Public Function getPrecisionColumn(tabla As String, columna As String) As Integer
+            Return CInt(If(ClsDatos.Escalar("SELECT IFNULL(NUMERIC_PRECISION, IFNULL(CHARACTER_MAXIMUM_LENGTH, 0)) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 AND COLUMN_NAME = @p1",
+                                               ClsVariablesSesion.Instancia.getConn, tabla, columna), 0))
         End Function
     End Class
 

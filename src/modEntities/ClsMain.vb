@@ -55,6 +55,19 @@ Namespace Global.modEntities
             Return FirstDay(FechaHoy).AddMonths(1).AddDays(-1)
         End Function
 
+
+        ' Issue 13: la pantalla del socio y la de venta.
+        ''' <summary>El cliente tiene una fecha de bloqueo y ya llegó.</summary>
+        Public Shared Function EstaBloqueado(cli As cliente) As Boolean
+            Return cli.vTieneFechaBloqueo AndAlso cli.fecha_bloqueo.Date <= FechaHoy
+        End Function
+
+        ''' <summary>Otra entidad (no la del cliente que se edita) tiene ese documento, o ese CUIL si se da.</summary>
+        Public Function IsExistNroDoc(nro_documento As UInteger, cuil As String) As Boolean
+            Dim propia = If(TypeOf Me Is Global.base.ClsCliente, CType(Me, Global.base.ClsCliente).Cliente.entidad_id, 0)
+            Return CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM entidad WHERE (nro_documento = @p0 OR (@p1 <> '' AND cuil = @p1)) AND id <> @p2", getConn,
+                                         nro_documento.ToString, If(cuil, ""), propia)) > 0
+        End Function
     End Class
 
 End Namespace

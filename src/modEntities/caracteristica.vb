@@ -27,6 +27,17 @@ Namespace Global.modEntities
         Public Sub FillBycaracteristica(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM caracteristica WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: el tipo de la característica ("DIAGNOSTICO", "CLIENTE.HOBBIES", "DOCUMENTO CLIENTE"...).
+        Public Property tipo As String = ""
+
+        ''' <summary>El prefijo del tipo hasta su primer punto, con el punto ("CLIENTE." de "CLIENTE.HOBBIES"); vacío si no tiene.</summary>
+        Public ReadOnly Property vPrefijoTipo As String
+            Get
+                Dim i = tipo.IndexOf("."c)
+                Return If(i < 0, "", tipo.Substring(0, i + 1))
+            End Get
+        End Property
     End Class
 
 End Namespace

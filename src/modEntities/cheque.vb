@@ -33,6 +33,14 @@ Namespace Global.modEntities
         Public Sub FillBycheque(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM cheque WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: los pagos en la pantalla de la factura.
+        ''' <summary>Tiene los datos que pide un cheque: banco, número, fechas e importe.</summary>
+        Public ReadOnly Property vDatosCargados As Boolean
+            Get
+                Return banco.Trim <> "" AndAlso nro_cheque.Trim <> "" AndAlso fecha_emision <> Date.MinValue AndAlso vencimiento <> Date.MinValue AndAlso importe <> 0
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -48,8 +48,8 @@ Namespace Global.modEntities
         Public Property sucursal_id As Integer
         Public Property estado_id As Integer
         Public Property legajo As String = ""
-        Public Property fecha_casamiento As Date
-        Public Property fecha_bloqueo As Date
+        Public Property fecha_casamiento As Date = New Date(1900, 1, 1)
+        Public Property fecha_bloqueo As Date = New Date(1900, 1, 1)
         Public Property fecha_actualizacion As DateTime
         Public Property profesion_id As Integer
         Public Property ocupacion_id As Integer
@@ -217,6 +217,48 @@ Namespace Global.modEntities
         Public ReadOnly Property cliente_categoria As cliente_categoria
             Get
                 Return lst_ClienteClienteCat.FirstOrDefault?.Cliente_categoria
+            End Get
+        End Property
+
+        ' Issue 13: la pantalla del socio y la de venta.
+        ''' <summary>Lo que el cliente valora (fidelización).</summary>
+        Public Property valora As String = ""
+
+        ''' <summary>Tiene una fecha de bloqueo puesta.</summary>
+        Public ReadOnly Property vTieneFechaBloqueo As Boolean
+            Get
+                Return fecha_bloqueo > CDate(dbCOLUMNS.getDefaultValue(GetType(Date)))
+            End Get
+        End Property
+
+        Private ReadOnly Property CategoriasVigentes As List(Of cliente_categoria)
+            Get
+                Return lst_ClienteClienteCat.Where(Function(c) c.EstadoFila <> "D").Select(Function(c) c.Cliente_categoria).ToList
+            End Get
+        End Property
+
+        ''' <summary>Los nombres de sus categorías, entre corchetes ("[MINORISTA]"); vacío si no tiene.</summary>
+        Public ReadOnly Property vCategorias As String
+            Get
+                Dim nombres = CategoriasVigentes.Select(Function(c) c.categoria).ToList
+                Return If(nombres.Count = 0, "", "[" & String.Join(", ", nombres) & "]")
+            End Get
+        End Property
+
+        ''' <summary>Los ids de sus categorías, separados por comas.</summary>
+        Public ReadOnly Property vCategoriasID As String
+            Get
+                Return String.Join(",", CategoriasVigentes.Select(Function(c) c.id))
+            End Get
+        End Property
+
+        ''' <summary>Las formas de pago que sus categorías admiten (con las de sus categorías madre, si se pide).</summary>
+        Public ReadOnly Property vLstFormasPagoCategoria(conPadres As Boolean) As List(Of forma_pago)
+            Get
+                Dim cats = CategoriasVigentes
+                If conPadres Then cats = cats.Concat(cats.SelectMany(Function(c) c.vLstPadres)).ToList
+                Dim ids = cats.SelectMany(Function(c) c.getAdicional("formas_pago").Split(","c)).Select(Function(v) v.Trim).Where(Function(v) v <> "").ToList
+                Return ClsEnumerados.Instancia.Formas_Pago.FindAll(Function(f) ids.Contains(CStr(f.id)))
             End Get
         End Property
     End Class

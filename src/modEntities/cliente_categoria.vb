@@ -42,6 +42,41 @@ Namespace Global.modEntities
         Public Overrides Function GetHashCode() As Integer
             Return id
         End Function
+
+        ' Issue 13: categorías mayoristas, sus madres y sus formas de pago.
+        ''' <summary>Datos adicionales, como "nombre=valor" por línea (mayorista, formas_pago).</summary>
+        Public Property adicionales As String = ""
+
+        Public Function getAdicional(nombre As String) As String
+            Return ClsDatos.LeerAdicional(adicionales, nombre)
+        End Function
+
+        ''' <summary>Es una categoría de mayoristas (adicional mayorista=1).</summary>
+        Public ReadOnly Property vEsMayoristaAdic As Boolean
+            Get
+                Return getAdicional("mayorista") = "1"
+            End Get
+        End Property
+
+        ''' <summary>Sus categorías madre, de la más cercana a la raíz.</summary>
+        Public ReadOnly Property vLstPadres As List(Of cliente_categoria)
+            Get
+                Dim lst As New List(Of cliente_categoria)
+                Dim actual = padre_id
+                While actual <> 0 AndAlso Not lst.Exists(Function(c) c.id = actual)
+                    Dim madre = ClsEnumerados.Instancia.lstClienteCategoria.Find(Function(c) c.id = actual)
+                    If madre Is Nothing Then Exit While
+                    lst.Add(madre)
+                    actual = madre.padre_id
+                End While
+                Return lst
+            End Get
+        End Property
+
+        ''' <summary>Es la categoría de ese id, o (con conPadres) una de sus hijas.</summary>
+        Public Function ContieneId(categoria_id As Integer, conPadres As Boolean) As Boolean
+            Return id = categoria_id OrElse (conPadres AndAlso vLstPadres.Exists(Function(c) c.id = categoria_id))
+        End Function
     End Class
 
 End Namespace

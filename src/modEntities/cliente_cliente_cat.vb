@@ -6,7 +6,7 @@ Namespace Global.modEntities
     Public Class cliente_cliente_cat
         Public Property id As Integer
         Public Property cliente_id As Integer
-        Public Property cliente_categoria_id As Integer
+        Public Property cliente_categoria_id As Integer?
 
         Private _Cliente_categoria As cliente_categoria
         Public ReadOnly Property Cliente_categoria As cliente_categoria
@@ -50,6 +50,13 @@ Namespace Global.modEntities
             ClsDatos.Borrar("cliente_cliente_cat", id, conn, trn)
         End Sub
 
+
+        ' Issue 13: la categoría como la tiene la lista de categorías.
+        Public ReadOnly Property vCategoria As cliente_categoria
+            Get
+                Return ClsEnumerados.Instancia.lstClienteCategoria.Find(Function(c) c.id = cliente_categoria_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -35,6 +35,27 @@ Namespace Global.modEntities
                 Return ClsDatos.PorId(Of producto)("producto", producto_id)
             End Get
         End Property
+
+        ' Issue 13: la pestaña nutricional del socio.
+        ''' <summary>El producto que no tolera (el id como lo muestra la grilla).</summary>
+        Public ReadOnly Property cliente_intolerancia_producto_id As Integer
+            Get
+                Return producto_id
+            End Get
+        End Property
+
+        ''' <summary>Lo que no tolera, por su nombre.</summary>
+        Public ReadOnly Property v_elemento As String
+            Get
+                Return Producto.descripcion
+            End Get
+        End Property
+
+        Public ReadOnly Property vProducto As String
+            Get
+                Return Producto.descripcion
+            End Get
+        End Property
     End Class
 
 End Namespace

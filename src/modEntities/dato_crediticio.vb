@@ -43,6 +43,9 @@ Namespace Global.modEntities
         Public Sub FillBydato_crediticio(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM dato_crediticio WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: el domicilio de la propiedad donde vive.
+        Public Property domicilio_propiedad As String = ""
     End Class
 
 End Namespace

@@ -35,6 +35,13 @@ Namespace Global.modEntities
 
         ' Issue 11: stock.
         Public Property descripcion As String = ""
+
+        ' Issue 13: el sector (y por él la sucursal) del depósito.
+        Public ReadOnly Property Sector As sector
+            Get
+                Return ClsDatos.PorId(Of sector)("sector", sector_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -12,6 +12,13 @@ Namespace Global.modEntities
         Public Sub FillByempresa(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM empresa WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: datos adicionales de la empresa (nombre_campo_cuit).
+        Public Property adicionales As String = ""
+
+        Public Function getAdicional(nombre As String) As String
+            Return ClsDatos.LeerAdicional(adicionales, nombre)
+        End Function
     End Class
 
 End Namespace

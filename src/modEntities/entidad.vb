@@ -169,7 +169,7 @@ Namespace Global.modEntities
         ' Issue 12: clients and sales.
         Public Property estado_civil As String = ""
         Public Property sexo As String = ""
-        Public Property fecha_nacimiento As Date
+        Public Property fecha_nacimiento As Date = New Date(1900, 1, 1)
         Public Property mail As String = ""
         Public Property observacion As String = ""
         Public Property foto As Byte()
@@ -246,6 +246,44 @@ Namespace Global.modEntities
                                               ClsVariablesSesion.Instancia.getConn, valores.ToArray)
         End Function
 
+
+        ' Issue 13: la pantalla del socio y la de venta.
+        Private _lstDepositoEntidad As List(Of deposito_entidad)
+        Public Property lstDepositoEntidad As List(Of deposito_entidad)
+            Get
+                If _lstDepositoEntidad Is Nothing Then _lstDepositoEntidad = deposito_entidad.FillListByEntidadIds(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
+                Return _lstDepositoEntidad
+            End Get
+            Set(value As List(Of deposito_entidad))
+                _lstDepositoEntidad = value
+            End Set
+        End Property
+
+        Private _lst_Intolerancias As List(Of cliente_intolerancias)
+        ''' <summary>Los productos que la entidad no tolera.</summary>
+        Public ReadOnly Property lst_Intolerancias As List(Of cliente_intolerancias)
+            Get
+                If _lst_Intolerancias Is Nothing Then _lst_Intolerancias = ClsDatos.PorColumna(Of cliente_intolerancias)("cliente_intolerancias", "entidad_id", id)
+                Return _lst_Intolerancias
+            End Get
+        End Property
+
+        ''' <summary>Los datos nutricionales: los del cliente, si la entidad es un cliente.</summary>
+        Public ReadOnly Property ClienteNutricional As cliente_nutricional
+            Get
+                If TypeOf Me Is cliente Then Return CType(Me, cliente).ClienteNutricional
+                Return If(ClsDatos.PorColumna(Of cliente_nutricional)("cliente_nutricional", "cliente_nutricional_id", id).FirstOrDefault, New cliente_nutricional)
+            End Get
+        End Property
+
+        ''' <summary>Vuelve a leer la entidad y olvida lo leído de sus listas.</summary>
+        Public Sub Refresh()
+            FillByEntidad(id, ClsVariablesSesion.Instancia.getConn)
+            _lstEntidadCuenta = Nothing
+            _Localidad = Nothing
+            _lstDepositoEntidad = Nothing
+            _lst_Intolerancias = Nothing
+        End Sub
     End Class
 
 End Namespace

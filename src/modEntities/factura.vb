@@ -363,6 +363,48 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE (@p0 = 0 OR entidad_id = @p0) AND tipo_factura = @p1 AND (NOT @p2 OR fecha BETWEEN DATE(@p3) AND DATE(@p4)) ORDER BY fecha, id",
                                               conn, entidad_id, tipo, porFecha, desde, hasta)
         End Function
+
+        ' Issue 13: la pantalla de la factura.
+        Public Property vencimiento As Date
+
+        ''' <summary>La forma de pago de la promoción especial elegida en la pantalla.</summary>
+        Public Property v_FormaPagoPromocionEspecial As forma_pago
+
+        ''' <summary>Es una prefactura (tipo X).</summary>
+        Public ReadOnly Property v_isPreFactura As Boolean
+            Get
+                Return tipo = "X"
+            End Get
+        End Property
+
+        ''' <summary>Las unidades de stock de sus líneas.</summary>
+        Public ReadOnly Property lst_Productos_stk As List(Of producto_stk)
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D" AndAlso l.producto_stk_id > 0).Select(Function(l) l.Producto_stk).ToList
+            End Get
+        End Property
+
+        ''' <summary>El total de las líneas sin las promociones generales (las que no van sobre un producto ni una orden).</summary>
+        Public ReadOnly Property v_TotSinBonifGral As Decimal
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D" AndAlso Not (l.promocion_linea_id > 0 AndAlso l.producto_stk_id = 0 AndAlso l.orden_id = 0)).
+                    Sum(Function(l) l.v_Subtotal + l.vImporteIva)
+            End Get
+        End Property
+
+        Public ReadOnly Property v_isHavePagoTarjeta As Boolean
+            Get
+                Return lst_Pago.Exists(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo.ToUpper.Contains("TARJETA"))
+            End Get
+        End Property
+
+        ''' <summary>Todos sus pagos con tarjeta tienen lote y cupón.</summary>
+        Public ReadOnly Property v_isHaveCompleteDataPagoTarjeta As Boolean
+            Get
+                Return lst_Pago.Where(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo.ToUpper.Contains("TARJETA")).
+                    All(Function(p) p.PagoTarjeta.Lote_ IsNot Nothing AndAlso p.PagoTarjeta.cupon <> 0)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -269,6 +269,31 @@ Namespace Global.modEntities
                 Return If(ClsEnumerados.Instancia.lst_Deposito.Find(Function(d) d.id = deposito_id)?.nombre, "")
             End Get
         End Property
+        ' Issue 13: la pantalla de la factura.
+        ''' <summary>La bonificación por unidad.</summary>
+        Public ReadOnly Property vBonificacionUnitaria As Decimal
+            Get
+                Return If(cantidad = 0, 0D, bonificacion / cantidad)
+            End Get
+        End Property
+
+        ''' <summary>El tipo de IVA de la línea (dato adicional tipo_iva).</summary>
+        Public Property vTipoIvaAdic As String
+            Get
+                Return getAdicional("tipo_iva")
+            End Get
+            Set(value As String)
+                setAdicional("tipo_iva", value)
+            End Set
+        End Property
+
+        ''' <summary>Las líneas de remito que entregan esta línea.</summary>
+        Public ReadOnly Property lst_Remito_Linea As List(Of remito_linea)
+            Get
+                If id = 0 Then Return New List(Of remito_linea)
+                Return ClsDatos.PorColumna(Of remito_linea)("remito_linea", "factura_linea_id", id)
+            End Get
+        End Property
     End Class
 
 End Namespace

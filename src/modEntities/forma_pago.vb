@@ -43,6 +43,23 @@ Namespace Global.modEntities
             End Get
         End Property
 
+
+        ' Issue 13: las formas de pago que ofrece la venta.
+        ''' <summary>A quien se aplica: CLIENTE, PROVEEDOR o los dos.</summary>
+        Public Property aplicable As String = ""
+        ''' <summary>El orden en que se ofrece.</summary>
+        Public Property orden As Integer
+        ''' <summary>"SI" si sus operaciones son conciliadas, "NO" si no lo son; vacío, las dos.</summary>
+        Public Property operacion_conciliada As String = ""
+
+        Private _lst_forma_pago_sucursal As List(Of forma_pago_sucursal)
+        ''' <summary>Las sucursales donde se acepta.</summary>
+        Public ReadOnly Property lst_forma_pago_sucursal As List(Of forma_pago_sucursal)
+            Get
+                If _lst_forma_pago_sucursal Is Nothing Then _lst_forma_pago_sucursal = ClsDatos.PorColumna(Of forma_pago_sucursal)("forma_pago_sucursal", "forma_pago_id", id)
+                Return _lst_forma_pago_sucursal
+            End Get
+        End Property
     End Class
 
 End Namespace

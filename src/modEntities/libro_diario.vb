@@ -299,6 +299,14 @@ Namespace Global.modEntities
                                                    ClsVariablesSesion.Instancia.getConn, entidad_id, comprobante, cuenta_id, cuota)
         End Function
 
+
+        ' Issue 13: los anticipos del cliente.
+        ''' <summary>Lo que la línea tiene a favor (haber menos debe).</summary>
+        Public ReadOnly Property v_ImporteAcreedor As Decimal
+            Get
+                Return haber - debe
+            End Get
+        End Property
     End Class
 
 End Namespace

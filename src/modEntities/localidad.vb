@@ -11,6 +11,22 @@ Namespace Global.modEntities
         Public Sub FillBylocalidad(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM localidad WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: los combos de país, provincia y localidad.
+        Private _Provincia As provincia
+        Public ReadOnly Property Provincia As provincia
+            Get
+                If _Provincia Is Nothing Then
+                    _Provincia = New provincia
+                    _Provincia.FillByprovincia(provincia_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Provincia
+            End Get
+        End Property
+
+        Public Shared Function FillListByProvincia(provincia_id As Integer, conn As MySqlConnection) As List(Of localidad)
+            Return ClsDatos.Lista(Of localidad)("SELECT * FROM localidad WHERE provincia_id = @p0 ORDER BY nombre", conn, provincia_id)
+        End Function
     End Class
 
 End Namespace

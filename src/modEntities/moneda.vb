@@ -16,6 +16,12 @@ Namespace Global.modEntities
             Me.id = id
         End Sub
 
+
+        ' Issue 13: los pagos en otra moneda.
+        ''' <summary>El importe en pesos llevado a esta moneda, a su cotización.</summary>
+        Public Function CotizarDePeso(importe As Decimal) As Decimal
+            Return If(cotizacion = 0, importe, importe / cotizacion)
+        End Function
     End Class
 
 End Namespace

@@ -30,6 +30,30 @@ Namespace Global.modEntities
         Public Sub FillBymotivacion(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM motivacion WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: la fuente en la pantalla del socio.
+        Private _Fuente As fuente
+        Public Property Fuente As fuente
+            Get
+                If _Fuente Is Nothing Then _Fuente = ClsDatos.PorId(Of fuente)("fuente", fuente_id)
+                Return _Fuente
+            End Get
+            Set(value As fuente)
+                _Fuente = value
+            End Set
+        End Property
+
+        Public ReadOnly Property vTipo As String
+            Get
+                Return Fuente.tipo
+            End Get
+        End Property
+
+        Public ReadOnly Property NombreFuente As String
+            Get
+                Return Fuente.nombre
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -9,10 +9,13 @@ Namespace Global.modEntities
         Public Property forma_pago_id As Integer
         Public Property importe As Decimal
 
-        Public ReadOnly Property Forma_pago As forma_pago
+        Public Property Forma_pago As forma_pago
             Get
                 Return ClsEnumerados.Instancia.Formas_Pago.Find(Function(f) f.id = forma_pago_id)
             End Get
+            Set(value As forma_pago)
+                forma_pago_id = value.id
+            End Set
         End Property
 
         Private _PagoCtaCte As pago_ctacte
@@ -111,6 +114,69 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "pago", conn, trn)
         End Sub
 
+
+        ' Issue 13: los pagos en la pantalla de la factura.
+        ''' <summary>El pago es el vuelto que se le da al cliente.</summary>
+        Public Property vuelto As Boolean
+
+        ''' <summary>Los billetes de un pago en efectivo en otra moneda.</summary>
+        Public Property v_lst_Billete As New List(Of billete)
+
+        Private _PagoRetencion As pago_retencion
+        ''' <summary>Sus datos de retención (vacíos si no los tiene).</summary>
+        Public Property PagoRetencion As pago_retencion
+            Get
+                If _PagoRetencion Is Nothing Then _PagoRetencion = New pago_retencion
+                Return _PagoRetencion
+            End Get
+            Set(value As pago_retencion)
+                _PagoRetencion = value
+            End Set
+        End Property
+
+        Private _PagoCuenta As pago_cuenta
+        ''' <summary>Sus datos de acreditación en cuenta (QR, PAGOTIC); vacíos si no los tiene.</summary>
+        Public Property PagoCuenta As pago_cuenta
+            Get
+                If _PagoCuenta Is Nothing Then _PagoCuenta = New pago_cuenta
+                Return _PagoCuenta
+            End Get
+            Set(value As pago_cuenta)
+                _PagoCuenta = value
+            End Set
+        End Property
+
+        ''' <summary>La forma de pago, con las cuotas si va en cuotas ("VISA (3 cuotas)").</summary>
+        Public ReadOnly Property vFormaPago As String
+            Get
+                Dim cuotas = If(Forma_pago IsNot Nothing AndAlso Forma_pago.tipo = "TARJETA", PagoTarjeta.cuotas,
+                                If(Forma_pago IsNot Nothing AndAlso Forma_pago.tipo = "CTA CTE" AndAlso PagoCtaCte IsNot Nothing, PagoCtaCte.cuotas, 0))
+                Return NombreFormaPago & If(cuotas > 1, " (" & cuotas & " cuotas)", "")
+            End Get
+        End Property
+
+        ''' <summary>Lo que se paga en pesos con su financiación: el interés (porcentaje) de la cuenta corriente.</summary>
+        Public ReadOnly Property v_total As Decimal
+            Get
+                If Forma_pago IsNot Nothing AndAlso Forma_pago.tipo.Contains("CTA CTE") AndAlso PagoCtaCte IsNot Nothing AndAlso PagoCtaCte.interes > 0 Then
+                    Return Math.Round(ImportePesos * (1 + PagoCtaCte.interes / 100), 2)
+                End If
+                Return ImportePesos
+            End Get
+        End Property
+
+        ''' <summary>El vencimiento de la primera cuota en cuenta corriente; el valor "sin fecha" si no va en cuenta corriente.</summary>
+        Public ReadOnly Property v_PrimerVencimiento As Date
+            Get
+                If Forma_pago IsNot Nothing AndAlso Forma_pago.tipo = "CTA CTE" AndAlso PagoCtaCte IsNot Nothing AndAlso PagoCtaCte.vencimiento <> Date.MinValue Then Return PagoCtaCte.vencimiento
+                Return CDate(dbCOLUMNS.getDefaultValue(GetType(Date)))
+            End Get
+        End Property
+
+        ''' <summary>Las columnas del pago y su comprobante, en un pago nuevo.</summary>
+        Public Function Clone() As pago
+            Return New pago With {.factura_id = factura_id, .forma_pago_id = forma_pago_id, .importe = importe, .Factura = Factura}
+        End Function
     End Class
 
 End Namespace

@@ -56,6 +56,38 @@ Namespace Global.modEntities
                 Return ClsDatos.PorId(Of pago)("pago", pago_id)
             End Get
         End Property
+
+        ' Issue 13: el lote y la anulación de cupones en la pantalla de la factura.
+        Private _Lote_ As Global.modEntities.lote
+        ''' <summary>El lote del cupón; Nothing mientras no se indique.</summary>
+        Public Property Lote_ As Global.modEntities.lote
+            Get
+                If _Lote_ Is Nothing AndAlso lote_id > 0 Then _Lote_ = ClsDatos.PorId(Of Global.modEntities.lote)("lote", lote_id)
+                Return _Lote_
+            End Get
+            Set(value As Global.modEntities.lote)
+                _Lote_ = value
+            End Set
+        End Property
+
+        Private _Pago_Tarjeta As pago_tarjeta
+        ''' <summary>El cupón que este anula (uno vacío, cupón 0, si no anula ninguno).</summary>
+        Public Property Pago_Tarjeta As pago_tarjeta
+            Get
+                If _Pago_Tarjeta Is Nothing Then _Pago_Tarjeta = New pago_tarjeta
+                Return _Pago_Tarjeta
+            End Get
+            Set(value As pago_tarjeta)
+                _Pago_Tarjeta = value
+            End Set
+        End Property
+
+        Public Function Clone() As pago_tarjeta
+            Dim c = CType(MemberwiseClone(), pago_tarjeta)
+            c.id = 0
+            c.pago_id = 0
+            Return c
+        End Function
     End Class
 
 End Namespace

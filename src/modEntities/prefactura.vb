@@ -81,10 +81,13 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        Public ReadOnly Property Entidad As entidad
+        Public Property Entidad As entidad
             Get
                 Return Cliente
             End Get
+            Set(value As entidad)
+                If TypeOf value Is cliente Then Cliente = CType(value, cliente)
+            End Set
         End Property
 
         Private _Usuario As usuario
@@ -198,6 +201,28 @@ Namespace Global.modEntities
                 Return String.Join("; ", lst_PrefacturaPago.Select(Function(p) If(p.Forma_pago Is Nothing, "", p.Forma_pago.nombre) & " " & p.importe.ToString("C2")))
             End Get
         End Property
+
+        ' Issue 13: la pantalla de la prefactura.
+        Private _Sucursal As sucursal
+        Public Property Sucursal As sucursal
+            Get
+                If _Sucursal Is Nothing Then
+                    _Sucursal = New sucursal
+                    _Sucursal.FillBysucursal(sucursal_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Sucursal
+            End Get
+            Set(value As sucursal)
+                _Sucursal = value
+            End Set
+        End Property
+
+        ''' <summary>El número siguiente de las prefacturas de su sucursal: el mayor después del guión, más uno.</summary>
+        Public Function ReturnLastNro() As Integer
+            Dim n = ClsDatos.Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_prefactura, '-', -1) AS UNSIGNED)) FROM prefactura WHERE sucursal_id = @p0",
+                                     ClsVariablesSesion.Instancia.getConn, If(sucursal_id = 0, ClsVariablesSesion.Instancia.Sucursal.id, sucursal_id))
+            Return If(IsDBNull(n), 0, CInt(n)) + 1
+        End Function
     End Class
 
 End Namespace

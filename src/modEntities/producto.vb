@@ -242,6 +242,27 @@ Namespace Global.modEntities
             sql &= enLista(ids(idsRubros), " AND rubro_id IN")
             Return ClsDatos.Lista(Of producto)(sql & " ORDER BY descripcion, id", conn, valores.ToArray)
         End Function
+
+        ' Issue 13: el precio y el IVA de la venta.
+        ''' <summary>La alícuota de IVA del producto (su componente IVA; 0 si no lo tiene). Los demás datos no cambian la alícuota.</summary>
+        Public Function ObtenerIVA(lst As List(Of producto_calculo), conciliado As Boolean, p3 As Decimal, fecha As Date, p5 As Decimal, p6 As Decimal) As Decimal
+            Return If(lst.Find(Function(c) c.Tipo_producto_calculo.tipo = "IVA")?.importe, 0D)
+        End Function
+
+        ''' <summary>El precio de venta para el cliente: el MAYORISTA a un cliente de una categoría mayorista (si lo hay), si no el PRECIO VENTA.</summary>
+        Public Function ObtenerPrecioVtaCliente(lst As List(Of producto_calculo), cli As cliente) As Decimal
+            Dim mayorista = cli IsNot Nothing AndAlso cli.lst_ClienteClienteCat.Exists(Function(x) x.Cliente_categoria.vEsMayoristaAdic OrElse x.Cliente_categoria.vLstPadres.Exists(Function(y) y.vEsMayoristaAdic))
+            Dim precioMayorista = If(lst.Find(Function(c) c.Tipo_producto_calculo.tipo = "MAYORISTA")?.importe, 0D)
+            If mayorista AndAlso precioMayorista > 0 Then Return precioMayorista
+            Return ObtenerPrecioVta(lst)
+        End Function
+
+        ''' <summary>El tipo de IVA del producto: su alícuota en texto ("21").</summary>
+        Public ReadOnly Property vTipoIvaAdic As String
+            Get
+                Return ObtenerIVA(lstProductoCalculo, True, 0, Date.MinValue, 0, 0).ToString("0.##", Globalization.CultureInfo.InvariantCulture)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -264,6 +264,19 @@ Namespace Global.modEntities
                 _v_deposito_id = value
             End Set
         End Property
+
+        ' Issue 13: la venta de la unidad.
+        ''' <summary>En stock en ese depósito; 0, en cualquiera.</summary>
+        Public Function isStock(deposito_id As Integer) As Boolean
+            Return isStock(If(deposito_id = 0, Nothing, New deposito With {.id = deposito_id}))
+        End Function
+
+        ''' <summary>El combo de su producto (uno vacío si no es combo).</summary>
+        Public ReadOnly Property Combo As combo
+            Get
+                Return Global.modEntities.combo.FillByProducto(producto_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

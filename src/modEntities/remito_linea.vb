@@ -80,6 +80,16 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "remito_linea", conn, trn)
             Return id
         End Function
+
+        ' Issue 13: las líneas de remito de una línea de factura.
+        ''' <summary>La línea de factura que entrega (0 si no entrega una venta).</summary>
+        Public Property factura_linea_id As Integer
+
+        Public ReadOnly Property vEstaAnulada As Boolean
+            Get
+                Return Remito.anulado
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -33,6 +33,13 @@ Namespace Global.modEntities
         Public Sub FillByservicio(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM servicio WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 13: el importe con que se factura el servicio.
+        Public ReadOnly Property importe As Decimal
+            Get
+                Return precio
+            End Get
+        End Property
     End Class
 
 End Namespace

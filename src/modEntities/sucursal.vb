@@ -30,6 +30,42 @@ Namespace Global.modEntities
                 Return If(ClsEnumerados.Instancia.Empresas.Find(Function(e) e.id = empresa_id)?.razonsocial, "") & " - " & nombre
             End Get
         End Property
+
+        ' Vendedores y proveedores
+        Private _lst_UsuarioSucursal As List(Of usuario_sucursal)
+        ''' <summary>Los usuarios que trabajan en la sucursal.</summary>
+        Public Property lst_UsuarioSucursal As List(Of usuario_sucursal)
+            Get
+                If _lst_UsuarioSucursal Is Nothing Then
+                    _lst_UsuarioSucursal = ClsDatos.Lista(Of usuario_sucursal)("SELECT * FROM usuario_sucursal WHERE sucursal_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_UsuarioSucursal
+            End Get
+            Set(value As List(Of usuario_sucursal))
+                _lst_UsuarioSucursal = value
+            End Set
+        End Property
+
+        ' Issue 13: la localidad y la empresa de la sucursal.
+        ''' <summary>La localidad de la sucursal (la de su entidad).</summary>
+        Public ReadOnly Property Localidad As localidad
+            Get
+                Dim ent As New entidad
+                ent.FillByEntidad(entidad_id, ClsVariablesSesion.Instancia.getConn)
+                Return ent.Localidad
+            End Get
+        End Property
+
+        Private _Empresa As empresa
+        Public ReadOnly Property Empresa As empresa
+            Get
+                If _Empresa Is Nothing Then
+                    _Empresa = New empresa
+                    _Empresa.FillByempresa(empresa_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Empresa
+            End Get
+        End Property
     End Class
 
 End Namespace

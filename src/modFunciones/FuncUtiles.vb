@@ -220,6 +220,34 @@ Namespace Global.modFunciones
                 Return ms.ToArray
             End Using
         End Function
+        ' Issue 13: socios y ventas.
+        ''' <summary>Un CUIT/CUIL de 11 dígitos (con o sin guiones) con su dígito verificador (módulo 11, pesos 5432765432).</summary>
+        Public Function CuitValido(cuit As String) As Boolean
+            Dim digitos = New String(If(cuit, "").Where(Function(c) Char.IsDigit(c)).ToArray)
+            If digitos.Length <> 11 OrElse digitos.Length <> If(cuit, "").Replace("-", "").Trim.Length Then Return False
+            Dim pesos = {5, 4, 3, 2, 7, 6, 5, 4, 3, 2}
+            Dim suma = Enumerable.Range(0, 10).Sum(Function(i) CInt(digitos(i).ToString) * pesos(i))
+            Dim dv = 11 - suma Mod 11
+            If dv = 11 Then dv = 0
+            Return dv <> 10 AndAlso dv = CInt(digitos(10).ToString)
+        End Function
+
+        ''' <summary>Una imagen elegida de un archivo; Nothing si no se elige ninguna.</summary>
+        Public Function NewImage() As Image
+            Using dlg As New OpenFileDialog With {.Title = "Elegir imagen", .Filter = "Imágenes|*.jpg;*.jpeg;*.png;*.bmp;*.gif|Todos los archivos|*.*"}
+                If dlg.ShowDialog() <> DialogResult.OK Then Return Nothing
+                Using img = Image.FromFile(dlg.FileName)
+                    Return New Bitmap(img)
+                End Using
+            End Using
+        End Function
+
+        ''' <summary>La imagen guardada en esos bytes; Nothing si no hay bytes.</summary>
+        Public Function Bytes2Image(bytes As Byte()) As Image
+            If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
+            Return Image.FromStream(New IO.MemoryStream(bytes))
+        End Function
+
     End Module
 
 End Namespace

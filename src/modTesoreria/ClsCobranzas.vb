@@ -75,6 +75,35 @@ Namespace Global.modTesoreria
             libro_diario.AsientoContable(lineas, getConn, gettrn)
         End Sub
 
+
+        ' Issue 13: la refinanciación de cuotas en la factura.
+        Private _lst_LibroDiarioBlack As List(Of libro_diario)
+        ''' <summary>Las cuotas ya puestas en la factura, que no se vuelven a ofrecer.</summary>
+        Public Property lst_LibroDiarioBlack As List(Of libro_diario)
+            Get
+                If _lst_LibroDiarioBlack Is Nothing Then _lst_LibroDiarioBlack = New List(Of libro_diario)
+                Return _lst_LibroDiarioBlack
+            End Get
+            Set(value As List(Of libro_diario))
+                _lst_LibroDiarioBlack = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Suma a la factura una línea del servicio de refinanciación (parámetro SERVICIO
+        ''' REFINANCIACION) por el saldo de cada cuota, con la cuota guardada en la línea; las
+        ''' cuotas pasan a la lista de las que no se ofrecen. La línea en edición queda como está.
+        ''' </summary>
+        Public Sub AgregarCuotasAFactura(cuotas As List(Of libro_diario), lineaActual As factura_linea)
+            Dim serv As New servicio
+            serv.FillByservicio(CInt(Val(parametro.GetValor("SERVICIO REFINANCIACION", "0", "Servicio con que se refinancian las cuotas de un cliente en una factura"))), getConn)
+            For Each c In cuotas
+                Factura.lst_FacturaLinea.Add(New factura_linea With {.Factura = Factura, .EstadoFila = "N", .Servicio = serv, .servicio_id = serv.id,
+                                                                     .descripcion = serv.descripcion & " " & c.comprobante & " cuota " & c.cuota_cuotas, .precio = c.v_Importe,
+                                                                     .cantidad = 1, .moneda_id = 1, .iva = If(Factura.conciliado, serv.iva, 0D), .libro_diario_tmp = c})
+                lst_LibroDiarioBlack.Add(c)
+            Next
+        End Sub
     End Class
 
 End Namespace
