@@ -208,6 +208,156 @@ Namespace Global.modEntities
             End Get
         End Property
 
+
+        ' Issue 11: stock.
+        ''' <summary>Que depositos ofrece el dialogo de depositos: los de stock (no los RESERVADO) o todos.</summary>
+        Public Enum PermisoDeposito
+            SoloStock
+            Todos
+            PorFormula
+        End Enum
+        ' Issue 13: las pantallas de socios y de venta.
+        Private _lstCaracteristica As List(Of caracteristica)
+        Public ReadOnly Property lstCaracteristica As List(Of caracteristica)
+            Get
+                If _lstCaracteristica Is Nothing Then _lstCaracteristica = Leer(Of caracteristica)("SELECT * FROM caracteristica ORDER BY tipo, nombre")
+                Return _lstCaracteristica
+            End Get
+        End Property
+
+        Private _Paises As List(Of pais)
+        Public ReadOnly Property Paises As List(Of pais)
+            Get
+                If _Paises Is Nothing Then _Paises = Leer(Of pais)("SELECT * FROM pais ORDER BY nombre")
+                Return _Paises
+            End Get
+        End Property
+
+        Private _Profesiones As List(Of profesion)
+        Public ReadOnly Property Profesiones As List(Of profesion)
+            Get
+                If _Profesiones Is Nothing Then _Profesiones = Leer(Of profesion)("SELECT * FROM profesion ORDER BY id")
+                Return _Profesiones
+            End Get
+        End Property
+
+        Private _Ocupaciones As List(Of ocupacion)
+        Public ReadOnly Property Ocupaciones As List(Of ocupacion)
+            Get
+                If _Ocupaciones Is Nothing Then _Ocupaciones = Leer(Of ocupacion)("SELECT * FROM ocupacion ORDER BY id")
+                Return _Ocupaciones
+            End Get
+        End Property
+
+        Private _lst_Usuario As List(Of usuario)
+        Public ReadOnly Property lst_Usuario As List(Of usuario)
+            Get
+                If _lst_Usuario Is Nothing Then _lst_Usuario = Leer(Of usuario)("SELECT * FROM usuario ORDER BY id")
+                Return _lst_Usuario
+            End Get
+        End Property
+
+        Private _Empresas As List(Of empresa)
+        Public ReadOnly Property Empresas As List(Of empresa)
+            Get
+                If _Empresas Is Nothing Then _Empresas = Leer(Of empresa)("SELECT * FROM empresa ORDER BY id")
+                Return _Empresas
+            End Get
+        End Property
+
+        Private _lstTipoProductoCalculo As List(Of tipo_producto_calculo)
+        Public ReadOnly Property lstTipoProductoCalculo As List(Of tipo_producto_calculo)
+            Get
+                If _lstTipoProductoCalculo Is Nothing Then _lstTipoProductoCalculo = Leer(Of tipo_producto_calculo)("SELECT * FROM tipo_producto_calculo ORDER BY id")
+                Return _lstTipoProductoCalculo
+            End Get
+        End Property
+
+        Private _lstPromocion As List(Of promocion)
+        Public ReadOnly Property lstPromocion As List(Of promocion)
+            Get
+                If _lstPromocion Is Nothing Then _lstPromocion = Leer(Of promocion)("SELECT * FROM promocion WHERE NOT baja ORDER BY id")
+                Return _lstPromocion
+            End Get
+        End Property
+
+        Private _lstMarca As List(Of marca)
+        Public ReadOnly Property lstMarca As List(Of marca)
+            Get
+                If _lstMarca Is Nothing Then _lstMarca = Leer(Of marca)("SELECT * FROM marca ORDER BY descripcion")
+                Return _lstMarca
+            End Get
+        End Property
+
+        Private _lstMaterial As List(Of material)
+        ''' <summary>Los materiales; asignarle Nothing hace que se lean de nuevo.</summary>
+        Public Property lstMaterial As List(Of material)
+            Get
+                If _lstMaterial Is Nothing Then _lstMaterial = Leer(Of material)("SELECT * FROM material ORDER BY material")
+                Return _lstMaterial
+            End Get
+            Set(value As List(Of material))
+                _lstMaterial = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Los rubros en arbol: cada uno seguido de sus hijos, con DescripcionModif = su camino
+        ''' ("A -> B"); con incluirTodos, primero un "(TODOS)".
+        ''' </summary>
+        Public ReadOnly Property TreeRubros(incluirTodos As Boolean, padre As rubro) As List(Of rubro)
+            Get
+                Dim lst As New List(Of rubro)
+                If incluirTodos Then lst.Add(New rubro With {.DescripcionModif = "(TODOS)"})
+                For Each r In lst_Rubro.FindAll(Function(x) x.rubro_padre_id = If(padre Is Nothing, 0, padre.id))
+                    r.DescripcionModif = If(padre Is Nothing, "", padre.DescripcionModif & " -> ") & r.descripcion
+                    lst.Add(r)
+                    lst.AddRange(TreeRubros(False, r))
+                Next
+                Return lst
+            End Get
+        End Property
+
+        ''' <summary>El largo maximo de una columna de texto de la base.</summary>
+        Public Function getLengthColumn(tabla As String, columna As String) As Long
+            Return CLng(ClsDatos.Escalar("SELECT IFNULL(CHARACTER_MAXIMUM_LENGTH, 0) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 AND COLUMN_NAME = @p1",
+                                         ClsVariablesSesion.Instancia.getConn, tabla, columna))
+        End Function
+
+        Private _Usuario_Roles As List(Of usuario_rol)
+        Public ReadOnly Property Usuario_Roles As List(Of usuario_rol)
+            Get
+                If _Usuario_Roles Is Nothing Then _Usuario_Roles = Leer(Of usuario_rol)("SELECT * FROM usuario_rol ORDER BY id")
+                Return _Usuario_Roles
+            End Get
+        End Property
+
+        Private _lstTipoFactura As List(Of tipo_factura)
+        Public ReadOnly Property lstTipoFactura As List(Of tipo_factura)
+            Get
+                If _lstTipoFactura Is Nothing Then _lstTipoFactura = Leer(Of tipo_factura)("SELECT * FROM tipo_factura ORDER BY id")
+                Return _lstTipoFactura
+            End Get
+        End Property
+
+        ''' <summary>Las terminales de tarjeta que la pantalla de pagos tiene leídas (Nothing para que se vuelvan a leer).</summary>
+        Public Property lst_Posnet As List(Of Object)
+
+        Public ReadOnly Property lst_CondicionIVA As New List(Of String) From {"CONSUMIDOR FINAL", "RESPONSABLE INSCRIPTO", "MONOTRIBUTO", "EXENTO", "NO RESPONSABLE"}
+        Public ReadOnly Property lst_Sexo As New List(Of String) From {"MASCULINO", "FEMENINO", "OTRO"}
+        Public ReadOnly Property lst_Tipo_Doc As New List(Of String) From {"D.N.I.", "L.E.", "L.C.", "C.I.", "PASAPORTE", "CUIT"}
+        Public ReadOnly Property lst_Estado_Civil As New List(Of String) From {"SOLTERO/A", "CASADO/A", "DIVORCIADO/A", "VIUDO/A", "CONVIVIENTE"}
+        Public ReadOnly Property lst_Relacion As New List(Of String) From {"CONYUGE", "HIJO/A", "PADRE", "MADRE", "HERMANO/A", "GARANTE", "OTRO"}
+        Public ReadOnly Property lst_ingesta_alimentaria_actual As New List(Of String) From {"NORMAL", "ESCASA", "EXCESIVA"}
+        Public ReadOnly Property lst_Estado_Propiedad As New List(Of String) From {"Propia", "Alquilada", "Prestada", "Compartida", "Otros"}
+        Public ReadOnly Property lst_Pago_Propiedad As New List(Of String) From {"Pagada", "Pagándose"}
+        Public ReadOnly Property lst_Relacion_Laborales As New List(Of String) From {"EMPLEADO PUBLICO", "EMPLEADO PRIVADO", "AUTONOMO", "JUBILADO", "DESOCUPADO"}
+
+        ''' <summary>Los dígitos de la columna numérica (el largo, si la columna es de texto).</summary>
+        Public Function getPrecisionColumn(tabla As String, columna As String) As Integer
+            Return CInt(If(ClsDatos.Escalar("SELECT IFNULL(NUMERIC_PRECISION, IFNULL(CHARACTER_MAXIMUM_LENGTH, 0)) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 AND COLUMN_NAME = @p1",
+                                               ClsVariablesSesion.Instancia.getConn, tabla, columna), 0))
+        End Function
     End Class
 
 End Namespace

@@ -45,6 +45,16 @@ Namespace Global.modEntities
         Public Sub FillBydeposito(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM deposito WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 11: stock.
+        Public Property descripcion As String = ""
+
+        ' Issue 13: el sector (y por él la sucursal) del depósito.
+        Public ReadOnly Property Sector As sector
+            Get
+                Return ClsDatos.PorId(Of sector)("sector", sector_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -195,10 +195,14 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ''' <summary>ANULADA; FINALIZADA (nada que cobrar); MOROSO (una cuota vencida impaga); si no, VIGENTE.</summary>
+        ''' <summary>
+        ''' ANULADA; FINALIZADA (nada que cobrar); MOROSO (una cuota vencida impaga); si no, VIGENTE.
+        ''' Con v_LstLibroDiarioComprobanteEntidad asignada, segun esas lineas.
+        ''' </summary>
         Public ReadOnly Property v_Estado As String
             Get
                 If anulado Then Return "ANULADA"
+                If v_LstLibroDiarioComprobanteEntidad.Count > 0 Then Return v_EstadoLineas()
                 Dim lst = Cuotas()
                 If lst.Sum(Function(c) c.saldo) <= 0 Then Return "FINALIZADA"
                 If lst.Any(Function(c) c.saldo > 0 AndAlso c.vencimiento < ClsMain.FechaHoy) Then Return "MOROSO"
@@ -304,6 +308,14 @@ Namespace Global.modEntities
             Set(value As comunicacion_linea)
                 _Comunicacion_linea = value
             End Set
+        End Property
+
+        ' Issue 11: branch management.
+        ''' <summary>El cliente del comprobante (su entidad).</summary>
+        Public ReadOnly Property AyNentidad As String
+            Get
+                Return Entidad.ApeyNom
+            End Get
         End Property
 
         Private _lst_FacturaLinea As List(Of factura_linea)
@@ -446,6 +458,71 @@ Namespace Global.modEntities
             Return lst
         End Function
 
+        ' Issue 11: branch management.
+
+        ''' <summary>Las lineas del libro diario del comprobante y su entidad (las asigna quien las lee de una vez).</summary>
+        Public Property v_LstLibroDiarioComprobanteEntidad As New List(Of libro_diario)
+
+        ''' <summary>
+        ''' ANULADA; FINALIZADA si sus cuotas estan pagas; MOROSO si alguna vencida debe algo;
+        ''' si no, VIGENTE (segun v_LstLibroDiarioComprobanteEntidad).
+        ''' </summary>
+        Private Function v_EstadoLineas() As String
+            If anulado Then Return "ANULADA"
+            Dim cuotas = v_LstLibroDiarioComprobanteEntidad.GroupBy(Function(l) New With {Key l.cuenta_id, Key l.cuota}).
+                         Select(Function(g) New With {.saldo = g.Sum(Function(l) l.debe - l.haber), .vence = g.Max(Function(l) l.vencimiento)}).ToList
+            If cuotas.All(Function(c) c.saldo <= 0) Then Return "FINALIZADA"
+            If cuotas.Any(Function(c) c.saldo > 0 AndAlso c.vence <> Date.MinValue AndAlso c.vence < ClsMain.FechaHoy) Then Return "MOROSO"
+            Return "VIGENTE"
+        End Function
+
+        ''' <summary>Los comprobantes de ese tipo (tipo_factura) de una entidad (0 todas) entre esas fechas (porFecha False no las filtra).</summary>
+        Public Shared Function FillListByTipoEntidadFecha(conn As MySqlConnection, entidad_id As Integer, tipo As String, porFecha As Boolean, desde As Date, hasta As Date) As List(Of factura)
+            Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE (@p0 = 0 OR entidad_id = @p0) AND tipo_factura = @p1 AND (NOT @p2 OR fecha BETWEEN DATE(@p3) AND DATE(@p4)) ORDER BY fecha, id",
+                                              conn, entidad_id, tipo, porFecha, desde, hasta)
+        End Function
+
+        ' Issue 13: la pantalla de la factura.
+        Public Property vencimiento As Date
+
+        ''' <summary>La forma de pago de la promoción especial elegida en la pantalla.</summary>
+        Public Property v_FormaPagoPromocionEspecial As forma_pago
+
+        ''' <summary>Es una prefactura (tipo X).</summary>
+        Public ReadOnly Property v_isPreFactura As Boolean
+            Get
+                Return tipo = "X"
+            End Get
+        End Property
+
+        ''' <summary>Las unidades de stock de sus líneas.</summary>
+        Public ReadOnly Property lst_Productos_stk As List(Of producto_stk)
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D" AndAlso l.producto_stk_id > 0).Select(Function(l) l.Producto_stk).ToList
+            End Get
+        End Property
+
+        ''' <summary>El total de las líneas sin las promociones generales (las que no van sobre un producto ni una orden).</summary>
+        Public ReadOnly Property v_TotSinBonifGral As Decimal
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D" AndAlso Not (l.promocion_linea_id > 0 AndAlso l.producto_stk_id = 0 AndAlso l.orden_id = 0)).
+                    Sum(Function(l) l.v_Subtotal + l.vImporteIva)
+            End Get
+        End Property
+
+        Public ReadOnly Property v_isHavePagoTarjeta As Boolean
+            Get
+                Return lst_Pago.Exists(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo.ToUpper.Contains("TARJETA"))
+            End Get
+        End Property
+
+        ''' <summary>Todos sus pagos con tarjeta tienen lote y cupón.</summary>
+        Public ReadOnly Property v_isHaveCompleteDataPagoTarjeta As Boolean
+            Get
+                Return lst_Pago.Where(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo.ToUpper.Contains("TARJETA")).
+                    All(Function(p) p.PagoTarjeta.Lote_ IsNot Nothing AndAlso p.PagoTarjeta.cupon <> 0)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -46,6 +46,38 @@ Namespace Global.modEntities
                 Return hijos.Concat(hijos.SelectMany(Function(h) h.v_lst_Hijos)).ToList
             End Get
         End Property
+
+        ' Issue 11: stock.
+        ''' <summary>Los padres del rubro, desde la raiz.</summary>
+        Public ReadOnly Property RubrosPadres As List(Of rubro)
+            Get
+                Dim lst As New List(Of rubro)
+                Dim r = Me
+                While r.rubro_padre_id > 0 AndAlso lst.Count < 50
+                    r = r.Rubro_padre
+                    lst.Insert(0, r)
+                End While
+                Return lst
+            End Get
+        End Property
+
+        ''' <summary>Los ids del rubro y de todos sus descendientes ("4,7,9").</summary>
+        Public ReadOnly Property v_lstIdRubroHijos As String
+            Get
+                Return String.Join(",", {id.ToString}.Concat(v_lst_Hijos.Select(Function(h) h.v_lstIdRubroHijos)))
+            End Get
+        End Property
+
+        Private _lst_Propiedad As List(Of propiedad)
+        Public Property lst_Propiedad As List(Of propiedad)
+            Get
+                If _lst_Propiedad Is Nothing Then _lst_Propiedad = ClsDatos.Lista(Of propiedad)("SELECT * FROM propiedad WHERE rubro_id = @p0 ORDER BY orden, id", ClsVariablesSesion.Instancia.getConn, id)
+                Return _lst_Propiedad
+            End Get
+            Set(value As List(Of propiedad))
+                _lst_Propiedad = value
+            End Set
+        End Property
     End Class
 
 End Namespace

@@ -16,6 +16,21 @@ Namespace Global.modEntities
         ' Issue 7: el icono de las pantallas de la sucursal.
         Public Property pic_icon As Byte()
 
+        ' Issue 11: stock.
+        Public ReadOnly Property lst_Sector As List(Of sector)
+            Get
+                Return ClsDatos.Lista(Of sector)("SELECT * FROM sector WHERE sucursal_id = @p0 ORDER BY nombre", ClsVariablesSesion.Instancia.getConn, id)
+            End Get
+        End Property
+
+        ''' <summary>La empresa y la sucursal ("MUTUAL EJEMPLO - CASA CENTRAL").</summary>
+        Public ReadOnly Property v_EmpresaSucursal As String
+            Get
+                If id = 0 Then Return nombre
+                Return If(ClsEnumerados.Instancia.Empresas.Find(Function(e) e.id = empresa_id)?.razonsocial, "") & " - " & nombre
+            End Get
+        End Property
+
         ' Vendedores y proveedores
         Private _lst_UsuarioSucursal As List(Of usuario_sucursal)
         ''' <summary>Los usuarios que trabajan en la sucursal.</summary>
@@ -29,6 +44,27 @@ Namespace Global.modEntities
             Set(value As List(Of usuario_sucursal))
                 _lst_UsuarioSucursal = value
             End Set
+        End Property
+
+        ' Issue 13: la localidad y la empresa de la sucursal.
+        ''' <summary>La localidad de la sucursal (la de su entidad).</summary>
+        Public ReadOnly Property Localidad As localidad
+            Get
+                Dim ent As New entidad
+                ent.FillByEntidad(entidad_id, ClsVariablesSesion.Instancia.getConn)
+                Return ent.Localidad
+            End Get
+        End Property
+
+        Private _Empresa As empresa
+        Public ReadOnly Property Empresa As empresa
+            Get
+                If _Empresa Is Nothing Then
+                    _Empresa = New empresa
+                    _Empresa.FillByempresa(empresa_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Empresa
+            End Get
         End Property
     End Class
 

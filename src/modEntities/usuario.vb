@@ -21,6 +21,14 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM usuario WHERE id = @p0", conn, id)
         End Sub
 
+        ' Issue 11: branch management.
+        ''' <summary>Las categorias de clientes que ve el usuario.</summary>
+        Public ReadOnly Property vLstClienteCategoria As List(Of cliente_categoria)
+            Get
+                Return ClsDatos.Lista(Of cliente_categoria)("SELECT * FROM cliente_categoria ORDER BY categoria", ClsVariablesSesion.Instancia.getConn)
+            End Get
+        End Property
+
         ' Vendedores y proveedores
         Private _Entidad As entidad
         ''' <summary>La persona del usuario (un vendedor se busca por ella en las facturas).</summary>
@@ -59,6 +67,25 @@ Namespace Global.modEntities
         Public Function vTienePermiso(permiso As String) As Boolean
             Return Global.modPermisos.ClsPermisos.EstaAutorizadoPara(Me, permiso)
         End Function
+
+        ' Issue 13: los depósitos de un vendedor.
+        Private _lstDepositoEntidad As List(Of deposito_entidad)
+        ''' <summary>Los depósitos por los que vende (los de su entidad).</summary>
+        Public Property lstDepositoEntidad As List(Of deposito_entidad)
+            Get
+                If _lstDepositoEntidad Is Nothing Then _lstDepositoEntidad = deposito_entidad.FillListByEntidadIds(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
+                Return _lstDepositoEntidad
+            End Get
+            Set(value As List(Of deposito_entidad))
+                _lstDepositoEntidad = value
+            End Set
+        End Property
+
+        Public ReadOnly Property lst_DepositoEntidad As List(Of deposito_entidad)
+            Get
+                Return lstDepositoEntidad
+            End Get
+        End Property
     End Class
 
 End Namespace
