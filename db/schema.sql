@@ -520,6 +520,377 @@ CREATE TABLE IF NOT EXISTS tarea (
   fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
   descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');
 
+-- Issue 11: stock and branch (depots and sectors, products and their price components, stock
+-- units and their movements, remitos, stock counts). A stock unit is in the depot of its last
+-- movement (by fechahora, id) when that movement is an INGRESO.
+CREATE TABLE IF NOT EXISTS sector (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  sucursal_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  sucursal_id INT NOT NULL,
+  sector_id INT NOT NULL DEFAULT 0,
+  nro_deposito INT NOT NULL DEFAULT 0,
+  tipo VARCHAR(30) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS marca (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS rubro (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL,
+  rubro_padre_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(200) NOT NULL,
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  marca_id INT NOT NULL DEFAULT 0,
+  rubro_id INT NOT NULL DEFAULT 0,
+  detalles VARCHAR(255) NOT NULL DEFAULT '',
+  stockminimo INT NOT NULL DEFAULT 0,
+  garantia VARCHAR(50) NOT NULL DEFAULT '',
+  baja DATETIME NULL,
+  padre_producto_id INT NOT NULL DEFAULT 0,
+  KEY ix_producto_cod_bar (cod_bar),
+  KEY ix_producto_cod_bar_proveedor (cod_bar_proveedor)
+);
+
+CREATE TABLE IF NOT EXISTS producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  marca VARCHAR(100) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0,
+  detalles VARCHAR(255) NOT NULL DEFAULT '',
+  stockminimo INT NOT NULL DEFAULT 0,
+  garantia VARCHAR(50) NOT NULL DEFAULT '',
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  costo DECIMAL(14,2) NOT NULL DEFAULT 0,
+  utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
+  proveedor_id INT NOT NULL DEFAULT 0,
+  KEY ix_producto_stk_producto (producto_id)
+);
+
+CREATE TABLE IF NOT EXISTS tipo_producto_calculo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  tipo VARCHAR(50) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS producto_calculo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  tipo_producto_calculo_id INT NOT NULL,
+  empresa_id INT NOT NULL,
+  moneda_id INT NOT NULL DEFAULT 1,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  fechahora DATETIME NULL,
+  KEY ix_producto_calculo_producto (producto_id, empresa_id)
+);
+
+CREATE TABLE IF NOT EXISTS producto_calculo_historico (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  tipo_producto_calculo_id INT NOT NULL,
+  empresa_id INT NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  fechahora DATETIME NULL
+);
+
+CREATE TABLE IF NOT EXISTS producto_cantidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  deposito_id INT NOT NULL,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS movimiento_estado (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL,
+  tipo VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_stk_id INT NOT NULL,
+  deposito_id INT NOT NULL,
+  movimiento_estado_id INT NOT NULL DEFAULT 0,
+  estado VARCHAR(20) NOT NULL DEFAULT '',
+  usuario_id INT NOT NULL DEFAULT 0,
+  remito_id INT NOT NULL DEFAULT 0,
+  factura_id INT NOT NULL DEFAULT 0,
+  prefactura_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NOT NULL,
+  propio TINYINT(1) NOT NULL DEFAULT 1,
+  KEY ix_movimiento_unidad (producto_stk_id, fechahora),
+  KEY ix_movimiento_remito (remito_id)
+);
+
+CREATE TABLE IF NOT EXISTS movimiento_cantidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  deposito_id INT NOT NULL,
+  movimiento_estado_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS remito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  num_remito VARCHAR(20) NOT NULL DEFAULT '',
+  fechahora DATETIME NOT NULL,
+  entregado DATETIME NULL,
+  anulado TINYINT(1) NOT NULL DEFAULT 0,
+  observaciones VARCHAR(255) NOT NULL DEFAULT '',
+  sucursal_origen_id INT NOT NULL DEFAULT 0,
+  sucursal_destino_id INT NOT NULL DEFAULT 0,
+  entidad_origen_id INT NOT NULL DEFAULT 0,
+  entidad_destino_id INT NOT NULL DEFAULT 0,
+  cliente_sucursal_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS remito_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  remito_id INT NOT NULL,
+  producto_id INT NOT NULL DEFAULT 0,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  deposito_origen_id INT NOT NULL DEFAULT 0,
+  deposito_destino_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  KEY ix_remito_linea_remito (remito_id)
+);
+
+CREATE TABLE IF NOT EXISTS hoja_ruta (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL,
+  fechahora DATETIME NOT NULL,
+  despachada DATETIME NULL,
+  liquidada DATETIME NULL
+);
+
+CREATE TABLE IF NOT EXISTS hoja_ruta_comprobante (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  hoja_ruta_id INT NOT NULL,
+  remito_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS gasto (
+  id INT AUTO_INCREMENT PRIMARY KEY
+);
+
+CREATE TABLE IF NOT EXISTS orden_produccion (
+  id INT AUTO_INCREMENT PRIMARY KEY
+);
+
+CREATE TABLE IF NOT EXISTS pedido (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  fecha DATETIME NOT NULL,
+  sucursal_origen_id INT NOT NULL DEFAULT 0,
+  sucursal_destino_id INT NOT NULL DEFAULT 0,
+  estado VARCHAR(30) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS material (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  material VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS material_utilidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  material_id INT NOT NULL,
+  utilidad DECIMAL(8,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS costo_material (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_stk_id INT NOT NULL,
+  material_id INT NOT NULL,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  costo DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS propiedad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  rubro_id INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL,
+  tipo VARCHAR(30) NOT NULL DEFAULT '',
+  pertenece VARCHAR(30) NOT NULL DEFAULT 'PRODUCTO',
+  codifica TINYINT(1) NOT NULL DEFAULT 0,
+  orden INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS propiedad_valor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  propiedad_id INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL,
+  codigo VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS propiedad_producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_id INT NOT NULL,
+  propiedad_valor_id INT NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS propiedad_producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  producto_stk_id INT NOT NULL,
+  propiedad_id INT NOT NULL DEFAULT 0,
+  valor VARCHAR(100) NOT NULL DEFAULT '',
+  fecha_hora DATETIME NULL
+);
+
+CREATE TABLE IF NOT EXISTS inventario_deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  deposito_id INT NOT NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  fecha DATETIME NULL,
+  registrado DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS inventario_deposito_producto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  inventario_deposito_id INT NOT NULL,
+  producto_id INT NOT NULL,
+  sistema DECIMAL(14,3) NOT NULL DEFAULT 0,
+  fisico DECIMAL(14,3) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS inventario_diferencia (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  inventario_deposito_producto_id INT NOT NULL,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  motivo VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+-- Tables of other areas that these screens read (made here where missing).
+CREATE TABLE IF NOT EXISTS factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  factura_id INT NOT NULL,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  servicio_id INT NOT NULL DEFAULT 0,
+  gasto_tipo_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+ALTER TABLE factura_linea ADD COLUMN IF NOT EXISTS deposito_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS promocion_linea_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS combo_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS iva DECIMAL(8,2) NOT NULL DEFAULT 0;
+
+CREATE TABLE IF NOT EXISTS promocion (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
+  empresa_id INT NOT NULL DEFAULT 0,
+  baja TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS promocion_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  promocion_id INT NOT NULL,
+  producto_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  tipo VARCHAR(20) NOT NULL DEFAULT '',
+  descuento DECIMAL(14,2) NOT NULL DEFAULT 0,
+  tope DECIMAL(14,2) NOT NULL DEFAULT 0,
+  acumulativo TINYINT(1) NOT NULL DEFAULT 0,
+  autorizar TINYINT(1) NOT NULL DEFAULT 0,
+  orden INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS foto (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL DEFAULT 0,
+  producto_id INT NOT NULL DEFAULT 0,
+  foto LONGBLOB,
+  observacion VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS log_categoria (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(100) NOT NULL
+);
+
+CREATE TABLE IF NOT EXISTS log (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  fechahora DATETIME NOT NULL,
+  log_categoria_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0,
+  tabla VARCHAR(60) NOT NULL DEFAULT '',
+  clave INT NOT NULL DEFAULT 0,
+  log TEXT
+);
+
+CREATE TABLE IF NOT EXISTS cliente_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  cliente_id INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL DEFAULT '',
+  domicilio VARCHAR(200) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE IF NOT EXISTS orden_entrega (
+  id INT AUTO_INCREMENT PRIMARY KEY
+);
+
+CREATE TABLE IF NOT EXISTS proveedor (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL,
+  razon_social VARCHAR(150) NOT NULL DEFAULT '',
+  legajo VARCHAR(30) NOT NULL DEFAULT '',
+  codigo VARCHAR(30) NOT NULL DEFAULT '',
+  KEY ix_proveedor_entidad (entidad_id)
+);
+
+CREATE TABLE IF NOT EXISTS orden_compra (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_orden VARCHAR(20) NOT NULL,
+  proveedor_id INT NOT NULL,
+  fecha DATE NOT NULL,
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  autorizada TINYINT(1) NOT NULL DEFAULT 0,
+  observacion VARCHAR(255) NOT NULL DEFAULT ''
+);
+
+-- (merge) Columns of issue 11's tables that the tables made before (reports, vendors) lack.
+ALTER TABLE deposito ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL DEFAULT '';
+ALTER TABLE producto
+  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS padre_producto_id INT NOT NULL DEFAULT 0;
+ALTER TABLE producto_stk
+  ADD COLUMN IF NOT EXISTS cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS marca VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS proveedor_id INT NOT NULL DEFAULT 0;
+ALTER TABLE remito
+  ADD COLUMN IF NOT EXISTS entregado DATETIME NULL,
+  ADD COLUMN IF NOT EXISTS sucursal_origen_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS sucursal_destino_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS cliente_sucursal_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0;
+
 -- Issue 12: clients and sales.
 ALTER TABLE entidad
   ADD COLUMN IF NOT EXISTS estado_civil VARCHAR(30) NOT NULL DEFAULT '',
@@ -564,18 +935,18 @@ ALTER TABLE factura
   ADD COLUMN IF NOT EXISTS fe_request TEXT NULL,
   ADD COLUMN IF NOT EXISTS fe_response TEXT NULL;
 
-CREATE TABLE estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS foto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, foto LONGBLOB NULL, observacion VARCHAR(255) NOT NULL DEFAULT '');
 ALTER TABLE foto
   ADD COLUMN IF NOT EXISTS entidad_id INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS foto LONGBLOB NULL,
   ADD COLUMN IF NOT EXISTS observacion VARCHAR(255) NOT NULL DEFAULT '';
-CREATE TABLE relacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id_Origen INT NOT NULL, entidad_id_Destino INT NOT NULL, relacion VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE motivacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, fuente_id INT NOT NULL DEFAULT 0, fecha_alta DATE NULL);
-CREATE TABLE hobbie (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, fecha_celebracion VARCHAR(30) NOT NULL DEFAULT '');
-CREATE TABLE cliente_hobbie (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, hobbie_id INT NOT NULL);
-CREATE TABLE zona (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS relacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id_Origen INT NOT NULL, entidad_id_Destino INT NOT NULL, relacion VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS motivacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, fuente_id INT NOT NULL DEFAULT 0, fecha_alta DATE NULL);
+CREATE TABLE IF NOT EXISTS hobbie (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, fecha_celebracion VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS cliente_hobbie (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, hobbie_id INT NOT NULL);
+CREATE TABLE IF NOT EXISTS zona (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
 CREATE TABLE IF NOT EXISTS cliente_sucursal (
   id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', domicilio VARCHAR(200) NOT NULL DEFAULT '',
   localidad_id INT NOT NULL DEFAULT 0, zona_id INT NOT NULL DEFAULT 0, punto VARCHAR(100) NOT NULL DEFAULT '', baja TINYINT(1) NOT NULL DEFAULT 0);
@@ -587,21 +958,21 @@ ALTER TABLE cliente_sucursal
   ADD COLUMN IF NOT EXISTS zona_id INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS punto VARCHAR(100) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS baja TINYINT(1) NOT NULL DEFAULT 0;
-CREATE TABLE cliente_intolerancias (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0);
-CREATE TABLE cliente_nutricional (
+CREATE TABLE IF NOT EXISTS cliente_intolerancias (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS cliente_nutricional (
   cliente_nutricional_id INT PRIMARY KEY, peso DECIMAL(8,2) NOT NULL DEFAULT 0, estatura DECIMAL(8,2) NOT NULL DEFAULT 0,
   diagnostico_nutricional VARCHAR(255) NOT NULL DEFAULT '', diagnostico_medico VARCHAR(255) NOT NULL DEFAULT '', medico_tratante VARCHAR(150) NOT NULL DEFAULT '',
   observaciones TEXT NULL, experiencia_dietas TEXT NULL, ingesta_alimentos_actual TEXT NULL, tipo_dieta VARCHAR(150) NOT NULL DEFAULT '', alimentos_restringidos TEXT NULL);
-CREATE TABLE dato_crediticio (
+CREATE TABLE IF NOT EXISTS dato_crediticio (
   id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, referenciascomerciales TEXT NULL, estado_propiedad VARCHAR(50) NOT NULL DEFAULT '',
   pago_propiedad VARCHAR(50) NOT NULL DEFAULT '', propietario VARCHAR(150) NOT NULL DEFAULT '', habita_desde VARCHAR(50) NOT NULL DEFAULT '',
   relacion_laboral VARCHAR(50) NOT NULL DEFAULT '', lugar_trabajo VARCHAR(150) NOT NULL DEFAULT '', fecha_ingreso DATE NULL, fecha_fin DATE NULL,
   jubilado_caja VARCHAR(100) NOT NULL DEFAULT '', nro_beneficiario VARCHAR(50) NOT NULL DEFAULT '', ingresos DECIMAL(14,2) NOT NULL DEFAULT 0,
   ingresos_demostrables DECIMAL(14,2) NOT NULL DEFAULT 0, otros_ingresos DECIMAL(14,2) NOT NULL DEFAULT 0, observaciones TEXT NULL);
-CREATE TABLE caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-CREATE TABLE entidad_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, caracteristica_id INT NOT NULL, valor VARCHAR(255) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS entidad_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, caracteristica_id INT NOT NULL, valor VARCHAR(255) NOT NULL DEFAULT '');
 -- The web shop's users (symfony sfGuard): password = SHA1(salt + password), salt = MD5(random + username).
-CREATE TABLE sf_guard_user (
+CREATE TABLE IF NOT EXISTS sf_guard_user (
   id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0, username VARCHAR(128) NOT NULL, algorithm VARCHAR(128) NOT NULL DEFAULT 'sha1',
   salt VARCHAR(128) NOT NULL DEFAULT '', password VARCHAR(128) NOT NULL DEFAULT '', is_active TINYINT(1) NOT NULL DEFAULT 1,
   created_at DATETIME NULL, updated_at DATETIME NULL, UNIQUE KEY uq_sf_guard_user (username));
@@ -619,21 +990,31 @@ ALTER TABLE log
   ADD COLUMN IF NOT EXISTS clave INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS log TEXT NULL,
   ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-CREATE TABLE comunicacion_cat (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, tipo VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE comunicacion_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
-CREATE TABLE motivo (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, padre_id INT NOT NULL DEFAULT 0, tipo VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE comunicacion (
+CREATE TABLE IF NOT EXISTS comunicacion_cat (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS comunicacion_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS motivo (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, padre_id INT NOT NULL DEFAULT 0, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS comunicacion (
   id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_cat_id INT NOT NULL DEFAULT 0, comunicacion_estado_id INT NOT NULL DEFAULT 0, fecha_hora DATETIME NULL);
-CREATE TABLE comunicacion_linea (
+CREATE TABLE IF NOT EXISTS comunicacion_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, comunicacion_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
   motivo_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, observaciones TEXT NULL, valoracion VARCHAR(30) NOT NULL DEFAULT '', respuesta_id INT NOT NULL DEFAULT 0);
-CREATE TABLE tarea_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-CREATE TABLE tarea_tarea_finalizacion (id INT AUTO_INCREMENT PRIMARY KEY, tarea_id INT NOT NULL, tarea_finalizacion_id INT NOT NULL DEFAULT 0, observacion TEXT NULL);
-CREATE TABLE planes_financiacion (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', cuota INT NOT NULL, interes DECIMAL(8,2) NOT NULL DEFAULT 0);
-CREATE TABLE marketing (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE NULL, descripcion VARCHAR(255) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS tarea_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS tarea (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_linea_id INT NOT NULL DEFAULT 0, tarea_categoria_id INT NOT NULL DEFAULT 0,
+  fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
+  descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS tarea_tarea_finalizacion (id INT AUTO_INCREMENT PRIMARY KEY, tarea_id INT NOT NULL, tarea_finalizacion_id INT NOT NULL DEFAULT 0, observacion TEXT NULL);
+CREATE TABLE IF NOT EXISTS planes_financiacion (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', cuota INT NOT NULL, interes DECIMAL(8,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS marketing (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE NULL, descripcion VARCHAR(255) NOT NULL DEFAULT '');
 -- A service sold on an invoice; cuenta_id is the account its sale is credited to (0: sales).
+CREATE TABLE IF NOT EXISTS servicio (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, detalle VARCHAR(255) NOT NULL DEFAULT '', tipo VARCHAR(30) NOT NULL DEFAULT '',
+  iva DECIMAL(5,2) NOT NULL DEFAULT 21, cuenta_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0);
 -- A point of sale; adicionales: TIPO_FACTURA (FC, E electronic...), PTO_VTA_FISCAL, OBSERVACIONES, FE_WEBSERVICE.
-CREATE TABLE fiscal_lote (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS pto_vta (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 1, tipo_factura_id INT NOT NULL DEFAULT 0, adicionales TEXT NULL);
+CREATE TABLE IF NOT EXISTS fiscal_lote (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
 
 -- The stock that sales move (issue 11 holds the rest of the stock tables). This block and
 -- issue 11's may come in either order: the tables both make are made where missing and given
@@ -656,6 +1037,11 @@ ALTER TABLE producto
   ADD COLUMN IF NOT EXISTS es_producto_stk TINYINT(1) NOT NULL DEFAULT 1,
   ADD COLUMN IF NOT EXISTS es_combo TINYINT(1) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS baja DATETIME NULL;
+-- (merge) producto.baja is the retirement date, as the stock and sales classes read it.
+ALTER TABLE producto MODIFY COLUMN baja DATETIME NULL;
+CREATE TABLE IF NOT EXISTS producto_stk (
+  id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0, costo DECIMAL(14,2) NOT NULL DEFAULT 0, vendido TINYINT(1) NOT NULL DEFAULT 0);
 ALTER TABLE producto_stk
   ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL,
   ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL DEFAULT '',
@@ -667,6 +1053,10 @@ ALTER TABLE producto_stk
 ALTER TABLE movimiento_estado
   ADD COLUMN IF NOT EXISTS nombre VARCHAR(60) NOT NULL,
   ADD COLUMN IF NOT EXISTS tipo VARCHAR(10) NOT NULL;
+CREATE TABLE IF NOT EXISTS movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, movimiento_estado_id INT NOT NULL, producto_stk_id INT NOT NULL, deposito_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0, prefactura_id INT NOT NULL DEFAULT 0,
+  propio TINYINT(1) NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '', KEY ix_movimiento_stk (producto_stk_id, fechahora));
 ALTER TABLE movimiento
   ADD COLUMN IF NOT EXISTS fechahora DATETIME NOT NULL,
   ADD COLUMN IF NOT EXISTS movimiento_estado_id INT NOT NULL,
@@ -727,45 +1117,56 @@ ALTER TABLE factura_linea
   ADD COLUMN IF NOT EXISTS iva DECIMAL(5,2) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS suntuario DECIMAL(14,2) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-CREATE TABLE factura_impuesto (
+ALTER TABLE factura_linea MODIFY COLUMN cantidad DECIMAL(14,3) NOT NULL DEFAULT 1;
+CREATE TABLE IF NOT EXISTS factura_impuesto (
   id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, descripcion VARCHAR(100) NOT NULL DEFAULT '', alicuota DECIMAL(5,2) NOT NULL DEFAULT 0,
   base_imponible DECIMAL(14,2) NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE cred_deb (id INT AUTO_INCREMENT PRIMARY KEY, factura_linea_id INT NOT NULL, cred_deb_linea_id INT NOT NULL, observaciones TEXT NULL);
+CREATE TABLE IF NOT EXISTS cred_deb (id INT AUTO_INCREMENT PRIMARY KEY, factura_linea_id INT NOT NULL, cred_deb_linea_id INT NOT NULL, observaciones TEXT NULL);
 
 -- Payments' card and cheque data.
-CREATE TABLE pago_tarjeta (
+CREATE TABLE IF NOT EXISTS pago_tarjeta (
   id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cupon INT NOT NULL DEFAULT 0, lote VARCHAR(30) NOT NULL DEFAULT '', lote_id INT NOT NULL DEFAULT 0,
   cuotas INT NOT NULL DEFAULT 1, conciliado TINYINT(1) NOT NULL DEFAULT 0, controlado TINYINT(1) NOT NULL DEFAULT 0, fecha DATE NULL, vencimiento DATE NULL,
   porcentaje_comercio DECIMAL(8,2) NOT NULL DEFAULT 0, porcentaje_banco DECIMAL(8,2) NOT NULL DEFAULT 0, porcentaje_tarjeta DECIMAL(8,2) NOT NULL DEFAULT 0,
   tope_cliente DECIMAL(14,2) NOT NULL DEFAULT 0, tarjeta_cobro_id INT NOT NULL DEFAULT 0, tarjeta_banco_id INT NOT NULL DEFAULT 0, tarjeta_promocion_id INT NOT NULL DEFAULT 0,
   KEY ix_pago_tarjeta_cupon (lote_id, cupon));
-CREATE TABLE cheque (
+CREATE TABLE IF NOT EXISTS cheque (
   id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL DEFAULT 0, banco VARCHAR(100) NOT NULL DEFAULT '', nro_cheque VARCHAR(30) NOT NULL DEFAULT '',
   fecha_emision DATE NULL, vencimiento DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, pertenece VARCHAR(150) NOT NULL DEFAULT '');
-CREATE TABLE cheque_movimiento (id INT AUTO_INCREMENT PRIMARY KEY, cheque_id INT NOT NULL, pago_id INT NOT NULL DEFAULT 0, pago_prov_id INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS cheque_movimiento (id INT AUTO_INCREMENT PRIMARY KEY, cheque_id INT NOT NULL, pago_id INT NOT NULL DEFAULT 0, pago_prov_id INT NOT NULL DEFAULT 0);
 
 -- Prefacturas (pre-sales): lines, planned deliveries, payments and their detail, taxes.
-CREATE TABLE preorden_entrega_linea (
+CREATE TABLE IF NOT EXISTS prefactura (
+  id INT AUTO_INCREMENT PRIMARY KEY, nro_prefactura VARCHAR(20) NOT NULL DEFAULT '', fecha DATE NULL, entidad_id INT NOT NULL, usuario_id INT NOT NULL DEFAULT 0,
+  usuario_registra_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
+  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA', conciliado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL, ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
+  comunicacion_linea_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT NULL);
+CREATE TABLE IF NOT EXISTS prefactura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0, orden_entrega_linea_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS preorden_entrega_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, prefactura_linea_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0,
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE prefactura_pago (
+CREATE TABLE IF NOT EXISTS prefactura_pago (
   id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, forma_pago_id INT NOT NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, anulado TINYINT(1) NOT NULL DEFAULT 0);
-CREATE TABLE prepago_tarjeta LIKE pago_tarjeta;
-CREATE TABLE precheque (
+CREATE TABLE IF NOT EXISTS prepago_tarjeta LIKE pago_tarjeta;
+CREATE TABLE IF NOT EXISTS precheque (
   id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL DEFAULT 0, banco VARCHAR(100) NOT NULL DEFAULT '', nro_cheque VARCHAR(30) NOT NULL DEFAULT '',
   fecha_emision DATE NULL, vencimiento DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, pertenece VARCHAR(150) NOT NULL DEFAULT '', pago_prov_id INT NOT NULL DEFAULT 0);
-CREATE TABLE prepago_ctacte (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cuotas INT NOT NULL DEFAULT 1, interes DECIMAL(8,2) NOT NULL DEFAULT 0, vencimiento DATE NULL);
-CREATE TABLE prefactura_impuesto LIKE factura_impuesto;
+CREATE TABLE IF NOT EXISTS prepago_ctacte (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cuotas INT NOT NULL DEFAULT 1, interes DECIMAL(8,2) NOT NULL DEFAULT 0, vencimiento DATE NULL);
+CREATE TABLE IF NOT EXISTS prefactura_impuesto LIKE factura_impuesto;
 ALTER TABLE prefactura_impuesto CHANGE factura_id prefactura_id INT NOT NULL;
 
 -- Repair orders, receipts, delivery orders.
-CREATE TABLE orden (id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL, recibo_id INT NOT NULL DEFAULT 0, fecha DATE NULL, facturada TINYINT(1) NOT NULL DEFAULT 0);
-CREATE TABLE orden_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_id INT NOT NULL, comunicacion_linea_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(255) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE recibo (
+CREATE TABLE IF NOT EXISTS orden (id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL, recibo_id INT NOT NULL DEFAULT 0, fecha DATE NULL, facturada TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS orden_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_id INT NOT NULL, comunicacion_linea_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(255) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS recibo (
   id INT AUTO_INCREMENT PRIMARY KEY, nro_recibo VARCHAR(20) NOT NULL DEFAULT '', fechahora DATETIME NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
   cliente_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, proceso_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
   tipo_recibo VARCHAR(30) NOT NULL DEFAULT '', conciliado TINYINT(1) NOT NULL DEFAULT 0, anulado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL);
-CREATE TABLE recibo_linea (
+CREATE TABLE IF NOT EXISTS recibo_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, recibo_id INT NOT NULL, libro_diario_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0, cuenta_id INT NOT NULL DEFAULT 0,
   comprobante VARCHAR(30) NOT NULL DEFAULT '', cuota INT NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
 CREATE TABLE IF NOT EXISTS orden_entrega (
@@ -784,9 +1185,56 @@ ALTER TABLE orden_entrega
   ADD COLUMN IF NOT EXISTS estado VARCHAR(30) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS cerrada TINYINT(1) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS anulada DATETIME NULL;
-CREATE TABLE orden_entrega_linea (
+CREATE TABLE IF NOT EXISTS orden_entrega_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_id INT NOT NULL, factura_linea_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0,
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '',
   fecha_entrega DATETIME NULL, anulada DATETIME NULL);
-CREATE TABLE orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);
-CREATE TABLE lote (id INT AUTO_INCREMENT PRIMARY KEY, nro_lote VARCHAR(30) NOT NULL DEFAULT '', forma_pago_id INT NOT NULL DEFAULT 0, fecha DATE NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);
+CREATE TABLE IF NOT EXISTS lote (id INT AUTO_INCREMENT PRIMARY KEY, nro_lote VARCHAR(30) NOT NULL DEFAULT '', forma_pago_id INT NOT NULL DEFAULT 0, fecha DATE NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+
+
+-- Issue 13: members and sales screens (FrmAsociado, FrmFacturaCliente, FrmPrefacturaCliente).
+-- Countries over the provinces; a member's profession, occupation and what brought them; the
+-- characteristics' kind ("DIAGNOSTICO", "CLIENTE.<group>", "DOCUMENTO CLIENTE").
+CREATE TABLE IF NOT EXISTS pais (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+ALTER TABLE provincia ADD COLUMN IF NOT EXISTS pais_id INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS profesion (id INT AUTO_INCREMENT PRIMARY KEY, profesion VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS ocupacion (id INT AUTO_INCREMENT PRIMARY KEY, ocupacion VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS fuente (id INT AUTO_INCREMENT PRIMARY KEY, tipo VARCHAR(50) NOT NULL DEFAULT '', nombre VARCHAR(100) NOT NULL);
+ALTER TABLE caracteristica ADD COLUMN IF NOT EXISTS tipo VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE cliente ADD COLUMN IF NOT EXISTS valora TEXT NULL;
+ALTER TABLE dato_crediticio ADD COLUMN IF NOT EXISTS domicilio_propiedad VARCHAR(200) NOT NULL DEFAULT '';
+-- adicionales: "name=value" lines. A company's nombre_campo_cuit; a role's PERMISOS, es_vendedor
+-- and filtrar_categoria_cliente (category ids); a client category's mayorista and formas_pago.
+ALTER TABLE empresa ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
+ALTER TABLE rol ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
+ALTER TABLE cliente_categoria ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
+CREATE TABLE IF NOT EXISTS usuario_autorizado (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL, autorizado_id INT NOT NULL, permiso VARCHAR(100) NOT NULL DEFAULT '', fechahora DATETIME NULL);
+-- The branch's users (issue 8 owns it) and the depots a vendor sells from.
+CREATE TABLE IF NOT EXISTS usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL,
+  sucursal_id INT NOT NULL
+);
+CREATE TABLE IF NOT EXISTS deposito_entidad (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  deposito_id INT NOT NULL,
+  entidad_id INT NOT NULL
+);
+-- Payment methods offered to clients, in order, conciliated or not, and where they are taken.
+ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE',
+  ADD COLUMN IF NOT EXISTS orden INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS operacion_conciliada VARCHAR(2) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS forma_pago_sucursal (id INT AUTO_INCREMENT PRIMARY KEY, forma_pago_id INT NOT NULL, sucursal_id INT NOT NULL);
+CREATE TABLE IF NOT EXISTS tipo_factura (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(30) NOT NULL);
+ALTER TABLE factura ADD COLUMN IF NOT EXISTS vencimiento DATE NULL;
+-- Withholdings and payments credited to an account (QR, PAGOTIC).
+CREATE TABLE IF NOT EXISTS retencion (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE IF NOT EXISTS pago_retencion (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, retencion_id INT NOT NULL, nro_retencion VARCHAR(30) NOT NULL DEFAULT '', importe_neto DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS pago_cuenta (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, fechahora DATETIME NULL, nro_referencia VARCHAR(60) NOT NULL DEFAULT '');
+-- Combos (a product made of others) and quotes.
+CREATE TABLE IF NOT EXISTS combo (id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS combo_linea (id INT AUTO_INCREMENT PRIMARY KEY, combo_id INT NOT NULL, producto_id INT NOT NULL, cantidad DECIMAL(14,2) NOT NULL DEFAULT 1);
+CREATE TABLE IF NOT EXISTS presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, fecha DATE NULL, observaciones TEXT NULL);
+CREATE TABLE IF NOT EXISTS presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad DECIMAL(14,2) NOT NULL DEFAULT 1, precio DECIMAL(14,2) NOT NULL DEFAULT 0, descuento DECIMAL(8,2) NOT NULL DEFAULT 0);
+ALTER TABLE remito_linea ADD COLUMN IF NOT EXISTS factura_linea_id INT NOT NULL DEFAULT 0;

@@ -29,6 +29,11 @@ Partial Class FrmPrincipal
         Me.mnuVendedores = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPagoComisiones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuStock = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGestionSucursal = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReposicion = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuInventarioDeposito = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuImportarPreciosExcel = New System.Windows.Forms.ToolStripMenuItem()
         Me.ssEstado = New System.Windows.Forms.StatusStrip()
         Me.lblSesion = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ssEstado.SuspendLayout()
@@ -36,7 +41,7 @@ Partial Class FrmPrincipal
         '
         'msMenu
         '
-        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuProveedores, Me.mnuReportes, Me.mnuHerramientas})
+        Me.msMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCobranzas, Me.mnuStock, Me.mnuProveedores, Me.mnuReportes, Me.mnuHerramientas})
         Me.msMenu.Location = New System.Drawing.Point(0, 0)
         Me.msMenu.Name = "msMenu"
         Me.msMenu.Size = New System.Drawing.Size(1024, 24)
@@ -89,6 +94,27 @@ Partial Class FrmPrincipal
         Me.mnuReportes.Name = "mnuReportes"
         Me.mnuReportes.Text = "R&eportes"
         '
+        'mnuStock
+        '
+        Me.mnuStock.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGestionSucursal, Me.mnuReposicion, Me.mnuInventarioDeposito, Me.mnuImportarPreciosExcel})
+        Me.mnuStock.Name = "mnuStock"
+        Me.mnuStock.Text = "&Stock"
+        Me.mnuGestionSucursal.Name = "mnuGestionSucursal"
+        Me.mnuGestionSucursal.Text = "&Gestión de sucursal"
+        Me.mnuReposicion.Name = "mnuReposicion"
+        Me.mnuReposicion.Text = "&Reposición entre depósitos"
+        Me.mnuInventarioDeposito.Name = "mnuInventarioDeposito"
+        Me.mnuInventarioDeposito.Text = "&Inventario de depósito"
+        Me.mnuImportarPreciosExcel.Name = "mnuImportarPreciosExcel"
+        Me.mnuImportarPreciosExcel.Text = "I&mportar precios desde Excel"
+        '
+        'mnuSocios, mnuNuevoAsociado
+        '
+        Me.mnuNuevoAsociado = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuNuevoAsociado", .Text = "&Nuevo asociado"}
+        Me.mnuSocios = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuSocios", .Text = "&Socios"}
+        Me.mnuSocios.DropDownItems.Add(Me.mnuNuevoAsociado)
+        Me.msMenu.Items.Add(Me.mnuSocios)
+        '
         'ssEstado
         '
         Me.ssEstado.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblSesion})
@@ -135,6 +161,13 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuVendedores As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPagoComisiones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStock As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGestionSucursal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReposicion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuInventarioDeposito As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImportarPreciosExcel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSocios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNuevoAsociado As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -14,6 +14,11 @@ Namespace Global.modCompras
         Friend WithEvents dgvOrdenes As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
                                                                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
 
+        ''' <summary>Las de todos los proveedores que falta autorizar (la pestaña de la gestion de la sucursal).</summary>
+        Public Sub New()
+            Me.New(New proveedor, ClsVariablesSesion.Instancia, True)
+        End Sub
+
         ''' <summary>soloPendientes: solo las ordenes que falta autorizar.</summary>
         Public Sub New(proveedor As proveedor, sesion As ClsVariablesSesion, soloPendientes As Boolean)
             Me.Proveedor = proveedor

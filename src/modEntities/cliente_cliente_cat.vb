@@ -6,7 +6,7 @@ Namespace Global.modEntities
     Public Class cliente_cliente_cat
         Public Property id As Integer
         Public Property cliente_id As Integer
-        Public Property cliente_categoria_id As Integer
+        Public Property cliente_categoria_id As Integer?
 
         Private _Cliente_categoria As cliente_categoria
         Public ReadOnly Property Cliente_categoria As cliente_categoria
@@ -25,6 +25,9 @@ Namespace Global.modEntities
                                                           conn, ids.Cast(Of Object).ToArray)
         End Function
 
+        ' Issue 12: a client's categories as the client screen keeps them.
+        Public Property EstadoFila As String = ""
+
         ''' <summary>La entidad del cliente (el id de un cliente es el de su entidad).</summary>
         Public Property entidad_id As Integer
             Get
@@ -34,9 +37,6 @@ Namespace Global.modEntities
                 cliente_id = value
             End Set
         End Property
-
-        ' Issue 12: a client's categories as the client screen keeps them.
-        Public Property EstadoFila As String = ""
 
         Public Shared Function FillListByCliente(cliente_id As Integer, conn As MySqlConnection) As List(Of cliente_cliente_cat)
             Return FillListByClienteIds(New List(Of Integer) From {cliente_id}, conn)
@@ -50,6 +50,14 @@ Namespace Global.modEntities
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             ClsDatos.Borrar("cliente_cliente_cat", id, conn, trn)
         End Sub
+
+
+        ' Issue 13: la categoría como la tiene la lista de categorías.
+        Public ReadOnly Property vCategoria As cliente_categoria
+            Get
+                Return ClsEnumerados.Instancia.lstClienteCategoria.Find(Function(c) c.id = cliente_categoria_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -2,15 +2,28 @@ Imports MySql.Data.MySqlClient
 
 Namespace Global.modEntities
 
-    ''' <summary>A depot of a branch; tipo RESERVADO keeps what is sold and not yet delivered.</summary>
+    ''' <summary>Un deposito de una sucursal (tambien el movil de un vendedor, por su nro_deposito), con las entidades que lo usan.</summary>
     Public Class deposito
         Public Property id As Integer
         Public Property nombre As String = ""
         Public Property nro_deposito As Integer
         Public Property sucursal_id As Integer
-        Public Property sector_id As Integer
         Public Property tipo As String = ""
+        Public Property sector_id As Integer
         Public Property EstadoFila As String = ""
+
+        Private _lst_DepositoEntidad As List(Of deposito_entidad)
+        Public Property lst_DepositoEntidad As List(Of deposito_entidad)
+            Get
+                If _lst_DepositoEntidad Is Nothing Then
+                    _lst_DepositoEntidad = ClsDatos.Lista(Of deposito_entidad)("SELECT * FROM deposito_entidad WHERE deposito_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                End If
+                Return _lst_DepositoEntidad
+            End Get
+            Set(value As List(Of deposito_entidad))
+                _lst_DepositoEntidad = value
+            End Set
+        End Property
 
         Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
             id = ClsDatos.Insertar(Me, "deposito", conn, trn)
@@ -33,18 +46,14 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM deposito WHERE id = @p0", conn, id)
         End Sub
 
-        Private _lst_DepositoEntidad As List(Of deposito_entidad)
+        ' Issue 11: stock.
+        Public Property descripcion As String = ""
 
-        Public Property lst_DepositoEntidad As List(Of deposito_entidad)
+        ' Issue 13: el sector (y por él la sucursal) del depósito.
+        Public ReadOnly Property Sector As sector
             Get
-                If _lst_DepositoEntidad Is Nothing Then
-                    _lst_DepositoEntidad = ClsDatos.Lista(Of deposito_entidad)("SELECT * FROM deposito_entidad WHERE deposito_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
-                End If
-                Return _lst_DepositoEntidad
+                Return ClsDatos.PorId(Of sector)("sector", sector_id)
             End Get
-            Set(value As List(Of deposito_entidad))
-                _lst_DepositoEntidad = value
-            End Set
         End Property
     End Class
 

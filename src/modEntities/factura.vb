@@ -96,11 +96,64 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
                                               entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
         End Function
+        ' Issue 12: sales documents.
+        Public Property ticket_proforma As String = ""
+        Public Property observacion As String = ""
+        Public Property prefactura_id As Integer
+        Public Property comunicacion_linea_id As Integer
+        Public Property adicionales As String = ""
+        ''' <summary>The e-invoice request sent to the tax authority and its answer.</summary>
+        Public Property fe_request As String = ""
+        Public Property fe_response As String = ""
+        ''' <summary>"N" new, "U" changed, "D" to delete.</summary>
+        Public Property EstadoFila As String = ""
 
-        ' Issue 9 (exportacion a la aplicacion movil): las cuotas del comprobante, su estado y sus cobros.
+        Public Function getAdicional(nombre As String) As String
+            Return ClsDatos.LeerAdicional(adicionales, nombre)
+        End Function
+
+        Public Sub setAdicional(nombre As String, valor As Object)
+            adicionales = ClsDatos.PonerAdicional(adicionales, nombre, valor)
+        End Sub
+
+        Private _Cliente As cliente
+        Public Property Cliente As cliente
+            Get
+                If _Cliente Is Nothing Then
+                    _Cliente = New cliente
+                    _Cliente.FillBycliente(entidad_id, ClsVariablesSesion.Instancia.getConn)
+                End If
+                Return _Cliente
+            End Get
+            Set(value As cliente)
+                _Cliente = value
+            End Set
+        End Property
+
+        Private _Prefactura As prefactura
+        Public Property Prefactura As prefactura
+            Get
+                If _Prefactura Is Nothing Then _Prefactura = ClsDatos.PorId(Of prefactura)("prefactura", prefactura_id)
+                Return _Prefactura
+            End Get
+            Set(value As prefactura)
+                _Prefactura = value
+            End Set
+        End Property
+
+        Private _Pto_vta As pto_vta
+        Public Property Pto_vta As pto_vta
+            Get
+                If _Pto_vta Is Nothing OrElse _Pto_vta.id <> pto_vta_id Then _Pto_vta = ClsDatos.PorId(Of pto_vta)("pto_vta", pto_vta_id)
+                Return _Pto_vta
+            End Get
+            Set(value As pto_vta)
+                _Pto_vta = value
+                If value IsNot Nothing Then pto_vta_id = value.id
+            End Set
+        End Property
 
         Private _Proceso As proceso
-        ''' <summary>El proceso que asento el comprobante.</summary>
         Public Property Proceso As proceso
             Get
                 If _Proceso Is Nothing Then
@@ -114,6 +167,7 @@ Namespace Global.modEntities
             End Set
         End Property
 
+        ' Issue 9 (exportacion a la aplicacion movil): las cuotas del comprobante, su estado y sus cobros.
         Private _lst_RendicionProceso As List(Of rendicion_proceso)
         ''' <summary>Las respuestas de los bancos para el comprobante.</summary>
         Public Property lst_RendicionProceso As List(Of rendicion_proceso)
@@ -141,10 +195,14 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ''' <summary>ANULADA; FINALIZADA (nada que cobrar); MOROSO (una cuota vencida impaga); si no, VIGENTE.</summary>
+        ''' <summary>
+        ''' ANULADA; FINALIZADA (nada que cobrar); MOROSO (una cuota vencida impaga); si no, VIGENTE.
+        ''' Con v_LstLibroDiarioComprobanteEntidad asignada, segun esas lineas.
+        ''' </summary>
         Public ReadOnly Property v_Estado As String
             Get
                 If anulado Then Return "ANULADA"
+                If v_LstLibroDiarioComprobanteEntidad.Count > 0 Then Return v_EstadoLineas()
                 Dim lst = Cuotas()
                 If lst.Sum(Function(c) c.saldo) <= 0 Then Return "FINALIZADA"
                 If lst.Any(Function(c) c.saldo > 0 AndAlso c.vencimiento < ClsMain.FechaHoy) Then Return "MOROSO"
@@ -219,9 +277,46 @@ Namespace Global.modEntities
             If ids.Count > 0 Then sql &= " AND f.id NOT IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ")"
             Return ClsDatos.Lista(Of factura)(sql & " ORDER BY f.id", ClsVariablesSesion.Instancia.getConn, ids.Cast(Of Object).ToArray)
         End Function
-        ' Vendedores y proveedores
-        ''' <summary>"N" para un comprobante nuevo.</summary>
-        Public Property EstadoFila As String = ""
+        Private _Sucursal As sucursal
+        Public Property Sucursal As sucursal
+            Get
+                If _Sucursal Is Nothing Then _Sucursal = ClsDatos.PorId(Of sucursal)("sucursal", sucursal_id)
+                Return _Sucursal
+            End Get
+            Set(value As sucursal)
+                _Sucursal = value
+            End Set
+        End Property
+
+        Private _Usuario As usuario
+        Public Property Usuario As usuario
+            Get
+                If _Usuario Is Nothing Then _Usuario = ClsDatos.PorId(Of usuario)("usuario", usuario_id)
+                Return _Usuario
+            End Get
+            Set(value As usuario)
+                _Usuario = value
+            End Set
+        End Property
+
+        Private _Comunicacion_linea As comunicacion_linea
+        Public Property Comunicacion_linea As comunicacion_linea
+            Get
+                If _Comunicacion_linea Is Nothing Then _Comunicacion_linea = ClsDatos.PorId(Of comunicacion_linea)("comunicacion_linea", comunicacion_linea_id)
+                Return _Comunicacion_linea
+            End Get
+            Set(value As comunicacion_linea)
+                _Comunicacion_linea = value
+            End Set
+        End Property
+
+        ' Issue 11: branch management.
+        ''' <summary>El cliente del comprobante (su entidad).</summary>
+        Public ReadOnly Property AyNentidad As String
+            Get
+                Return Entidad.ApeyNom
+            End Get
+        End Property
 
         Private _lst_FacturaLinea As List(Of factura_linea)
         Public Property lst_FacturaLinea As List(Of factura_linea)
@@ -236,13 +331,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ''' <summary>The lines' net plus their VAT.</summary>
-        Public ReadOnly Property v_TotalFactura As Decimal
-            Get
-                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D").Sum(Function(l) l.v_Subtotal + l.vImporteIva)
-            End Get
-        End Property
-
         ''' <summary>El numero que sigue al ultimo de los comprobantes de la entidad de este tipo (la parte tras el guion).</summary>
         Public Function ReturnLastNroEntidad() As Integer
             Return CInt(ClsDatos.Escalar("SELECT IFNULL(MAX(CAST(SUBSTRING_INDEX(nro_factura, '-', -1) AS UNSIGNED)), 0) + 1 FROM factura WHERE entidad_id = @p0 AND tipo_factura = @p1",
@@ -252,107 +340,6 @@ Namespace Global.modEntities
         Public Shared Function FillListByEntidadTipoFactura(entidad_id As Integer, tipo_factura As String, conn As MySqlConnection) As List(Of factura)
             Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0 AND tipo_factura = @p1 ORDER BY fecha DESC, id DESC", conn, entidad_id, tipo_factura)
         End Function
-
-        ' Issue 12: sales documents.
-        Public Property ticket_proforma As String = ""
-
-        Public Property observacion As String = ""
-
-        Public Property prefactura_id As Integer
-
-        Public Property comunicacion_linea_id As Integer
-
-        Public Property adicionales As String = ""
-
-        ''' <summary>The e-invoice request sent to the tax authority and its answer.</summary>
-        Public Property fe_request As String = ""
-
-        Public Property fe_response As String = ""
-
-        Public Function getAdicional(nombre As String) As String
-            Return ClsDatos.LeerAdicional(adicionales, nombre)
-        End Function
-
-        Public Sub setAdicional(nombre As String, valor As Object)
-            adicionales = ClsDatos.PonerAdicional(adicionales, nombre, valor)
-        End Sub
-
-        Private _Cliente As cliente
-
-        Public Property Cliente As cliente
-            Get
-                If _Cliente Is Nothing Then
-                    _Cliente = New cliente
-                    _Cliente.FillBycliente(entidad_id, ClsVariablesSesion.Instancia.getConn)
-                End If
-                Return _Cliente
-            End Get
-            Set(value As cliente)
-                _Cliente = value
-            End Set
-        End Property
-
-        Private _Prefactura As prefactura
-
-        Public Property Prefactura As prefactura
-            Get
-                If _Prefactura Is Nothing Then _Prefactura = ClsDatos.PorId(Of prefactura)("prefactura", prefactura_id)
-                Return _Prefactura
-            End Get
-            Set(value As prefactura)
-                _Prefactura = value
-            End Set
-        End Property
-
-        Private _Pto_vta As pto_vta
-
-        Public Property Pto_vta As pto_vta
-            Get
-                If _Pto_vta Is Nothing OrElse _Pto_vta.id <> pto_vta_id Then _Pto_vta = ClsDatos.PorId(Of pto_vta)("pto_vta", pto_vta_id)
-                Return _Pto_vta
-            End Get
-            Set(value As pto_vta)
-                _Pto_vta = value
-                If value IsNot Nothing Then pto_vta_id = value.id
-            End Set
-        End Property
-
-        Private _Sucursal As sucursal
-
-        Public Property Sucursal As sucursal
-            Get
-                If _Sucursal Is Nothing Then _Sucursal = ClsDatos.PorId(Of sucursal)("sucursal", sucursal_id)
-                Return _Sucursal
-            End Get
-            Set(value As sucursal)
-                _Sucursal = value
-            End Set
-        End Property
-
-        Private _Usuario As usuario
-
-        Public Property Usuario As usuario
-            Get
-                If _Usuario Is Nothing Then _Usuario = ClsDatos.PorId(Of usuario)("usuario", usuario_id)
-                Return _Usuario
-            End Get
-            Set(value As usuario)
-                _Usuario = value
-            End Set
-        End Property
-
-        Private _Comunicacion_linea As comunicacion_linea
-
-        Public Property Comunicacion_linea As comunicacion_linea
-            Get
-                If _Comunicacion_linea Is Nothing Then _Comunicacion_linea = ClsDatos.PorId(Of comunicacion_linea)("comunicacion_linea", comunicacion_linea_id)
-                Return _Comunicacion_linea
-            End Get
-            Set(value As comunicacion_linea)
-                _Comunicacion_linea = value
-            End Set
-        End Property
-
         Private _lst_FacturaImpuesto As List(Of factura_impuesto)
 
         ''' <summary>Its taxes: VAT by rate.</summary>
@@ -464,6 +451,72 @@ Namespace Global.modEntities
             Next
             Return lst
         End Function
+
+        ' Issue 11: branch management.
+
+        ''' <summary>Las lineas del libro diario del comprobante y su entidad (las asigna quien las lee de una vez).</summary>
+        Public Property v_LstLibroDiarioComprobanteEntidad As New List(Of libro_diario)
+
+        ''' <summary>
+        ''' ANULADA; FINALIZADA si sus cuotas estan pagas; MOROSO si alguna vencida debe algo;
+        ''' si no, VIGENTE (segun v_LstLibroDiarioComprobanteEntidad).
+        ''' </summary>
+        Private Function v_EstadoLineas() As String
+            If anulado Then Return "ANULADA"
+            Dim cuotas = v_LstLibroDiarioComprobanteEntidad.GroupBy(Function(l) New With {Key l.cuenta_id, Key l.cuota}).
+                         Select(Function(g) New With {.saldo = g.Sum(Function(l) l.debe - l.haber), .vence = g.Max(Function(l) l.vencimiento)}).ToList
+            If cuotas.All(Function(c) c.saldo <= 0) Then Return "FINALIZADA"
+            If cuotas.Any(Function(c) c.saldo > 0 AndAlso c.vence <> Date.MinValue AndAlso c.vence < ClsMain.FechaHoy) Then Return "MOROSO"
+            Return "VIGENTE"
+        End Function
+
+        ''' <summary>Los comprobantes de ese tipo (tipo_factura) de una entidad (0 todas) entre esas fechas (porFecha False no las filtra).</summary>
+        Public Shared Function FillListByTipoEntidadFecha(conn As MySqlConnection, entidad_id As Integer, tipo As String, porFecha As Boolean, desde As Date, hasta As Date) As List(Of factura)
+            Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE (@p0 = 0 OR entidad_id = @p0) AND tipo_factura = @p1 AND (NOT @p2 OR fecha BETWEEN DATE(@p3) AND DATE(@p4)) ORDER BY fecha, id",
+                                              conn, entidad_id, tipo, porFecha, desde, hasta)
+        End Function
+
+        ' Issue 13: la pantalla de la factura.
+        Public Property vencimiento As Date
+
+        ''' <summary>La forma de pago de la promoción especial elegida en la pantalla.</summary>
+        Public Property v_FormaPagoPromocionEspecial As forma_pago
+
+        ''' <summary>Es una prefactura (tipo X).</summary>
+        Public ReadOnly Property v_isPreFactura As Boolean
+            Get
+                Return tipo = "X"
+            End Get
+        End Property
+
+        ''' <summary>Las unidades de stock de sus líneas.</summary>
+        Public ReadOnly Property lst_Productos_stk As List(Of producto_stk)
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D" AndAlso l.producto_stk_id > 0).Select(Function(l) l.Producto_stk).ToList
+            End Get
+        End Property
+
+        ''' <summary>El total de las líneas sin las promociones generales (las que no van sobre un producto ni una orden).</summary>
+        Public ReadOnly Property v_TotSinBonifGral As Decimal
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D" AndAlso Not (l.promocion_linea_id > 0 AndAlso l.producto_stk_id = 0 AndAlso l.orden_id = 0)).
+                    Sum(Function(l) l.v_Subtotal + l.vImporteIva)
+            End Get
+        End Property
+
+        Public ReadOnly Property v_isHavePagoTarjeta As Boolean
+            Get
+                Return lst_Pago.Exists(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo.ToUpper.Contains("TARJETA"))
+            End Get
+        End Property
+
+        ''' <summary>Todos sus pagos con tarjeta tienen lote y cupón.</summary>
+        Public ReadOnly Property v_isHaveCompleteDataPagoTarjeta As Boolean
+            Get
+                Return lst_Pago.Where(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo.ToUpper.Contains("TARJETA")).
+                    All(Function(p) p.PagoTarjeta.Lote_ IsNot Nothing AndAlso p.PagoTarjeta.cupon <> 0)
+            End Get
+        End Property
     End Class
 
 End Namespace

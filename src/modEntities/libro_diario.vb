@@ -278,7 +278,6 @@ Namespace Global.modEntities
                                                    " WHERE l.entidad_id = @p0 AND l.cuenta_id = @p1 AND DATE(p.fechahora) <= @p2 ORDER BY p.fechahora, l.id",
                                                    conn, entidad_id, cuenta_id, hasta)
         End Function
-
         ' Issue 12: sales.
         Public Sub FillBylibro_diario(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM libro_diario WHERE id = @p0", conn, id)
@@ -306,6 +305,15 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of libro_diario)(SqlCuotas & " AND l.comprobante = @p1 AND l.cuenta_id = @p2 AND l.cuota = @p3 GROUP BY l.entidad_id, l.cuenta_id, l.comprobante, l.cuota",
                                                    ClsVariablesSesion.Instancia.getConn, entidad_id, comprobante, cuenta_id, cuota)
         End Function
+
+
+        ' Issue 13: los anticipos del cliente.
+        ''' <summary>Lo que la línea tiene a favor (haber menos debe).</summary>
+        Public ReadOnly Property v_ImporteAcreedor As Decimal
+            Get
+                Return haber - debe
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -130,6 +130,19 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND CURDATE() BETWEEN p.fecha_inicio AND p.fecha_fin AND l.producto_id = 0 AND l.rubro_id IN (" &
                                                       String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY l.orden, l.id", conn, ids.ToArray)
         End Function
+
+        ' Issue 11: stock.
+        Private Const DE_LA_EMPRESA As String = "SELECT pl.* FROM promocion_linea pl JOIN promocion p ON p.id = pl.promocion_id WHERE pl.producto_id = @p0 AND p.empresa_id IN (0, @p1) AND (@p2 = 0 OR p.id = @p2) ORDER BY pl.id"
+
+        ''' <summary>Las lineas del producto en las promociones de la empresa de la sesion.</summary>
+        Public Shared Function FillListByProductoEmpresaSesion(producto_id As Integer, conn As MySqlConnection) As List(Of promocion_linea)
+            Return ClsDatos.Lista(Of promocion_linea)(DE_LA_EMPRESA, conn, producto_id, ClsVariablesSesion.Instancia.Empresa.id, 0)
+        End Function
+
+        ''' <summary>Las lineas del producto en esa promocion de la empresa de la sesion.</summary>
+        Public Shared Function FillListByProductoEmpresaSesionPromocion(producto_id As Integer, promocion_id As Integer, conn As MySqlConnection) As List(Of promocion_linea)
+            Return ClsDatos.Lista(Of promocion_linea)(DE_LA_EMPRESA, conn, producto_id, ClsVariablesSesion.Instancia.Empresa.id, promocion_id)
+        End Function
     End Class
 
 End Namespace

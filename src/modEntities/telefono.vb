@@ -2,7 +2,7 @@ Imports MySql.Data.MySqlClient
 
 Namespace Global.modEntities
 
-    ''' <summary>A phone of an entity.</summary>
+    ''' <summary>Un telefono de una entidad.</summary>
     Public Class telefono
         Public Property id As Integer
         Public Property entidad_id As Integer

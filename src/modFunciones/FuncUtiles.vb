@@ -154,19 +154,98 @@ Namespace Global.modFunciones
         End Function
 
         ''' <summary>
-        ''' Filtra la tecla que se escribe en un importe: deja pasar las de control, los digitos (hasta
-        ''' los decimales pedidos), un separador decimal (punto o coma dan el de la cultura) y, si se
-        ''' admite, un signo menos al principio; las demas vuelven como Chr(0), que no escribe nada.
+        ''' For a text box's KeyPress: lets through digits, control keys, one decimal separator
+        ''' (while fewer than decimales digits follow it) and, with negativo, a leading minus;
+        ''' any other key comes back as Nothing, which the box ignores.
         ''' </summary>
-        Public Function contDecimal(txt As TextBox, caracter As Char, negativo As Boolean, decimales As Integer) As Char
-            Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-            Dim resto = txt.Text.Remove(txt.SelectionStart, txt.SelectionLength)
-            If Char.IsControl(caracter) Then Return caracter
-            If caracter = "-"c Then Return If(negativo AndAlso txt.SelectionStart = 0 AndAlso Not resto.Contains("-"), caracter, Chr(0))
-            If caracter = "."c OrElse caracter = ","c Then Return If(decimales > 0 AndAlso Not resto.Contains(sep), sep(0), Chr(0))
-            If Not Char.IsDigit(caracter) Then Return Chr(0)
-            Dim pos = resto.IndexOf(sep)
-            Return If(pos >= 0 AndAlso txt.SelectionStart > pos AndAlso resto.Length - pos - 1 >= decimales, Chr(0), caracter)
+        Public Function contDecimal(sender As Object, tecla As Char, negativo As Boolean, decimales As Integer) As Char
+            Dim txt = TryCast(sender, TextBoxBase)
+            Dim texto = If(txt Is Nothing, "", txt.Text)
+            Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator(0)
+            If Char.IsControl(tecla) Then Return tecla
+            If tecla = "."c OrElse tecla = ","c Then
+                Return If(decimales > 0 AndAlso Not texto.Contains(sep), sep, Nothing)
+            End If
+            If tecla = "-"c Then Return If(negativo AndAlso Not texto.Contains("-") AndAlso (txt Is Nothing OrElse txt.SelectionStart = 0), tecla, Nothing)
+            If Not Char.IsDigit(tecla) Then Return Nothing
+            Dim i = texto.IndexOf(sep)
+            If i >= 0 AndAlso txt IsNot Nothing AndAlso txt.SelectionStart > i AndAlso texto.Length - i > decimales AndAlso txt.SelectionLength = 0 Then Return Nothing
+            Return tecla
+        End Function
+
+
+        ' Issue 11: price import.
+        ''' <summary>
+        ''' Lee la primera hoja de un libro de Excel (.xls o .xlsx, la primera fila como nombres de
+        ''' columnas) con ClsRendiciones.CargarExcelConJet; sin ruta, la pide. Nothing si se cancela
+        ''' o no se puede leer.
+        ''' </summary>
+        Public Function Imports4Excel(ruta As String) As DataSet
+            If ruta = "" Then
+                Using dlg As New OpenFileDialog With {.Title = "Abrir archivo Excel", .Filter = "Libros de Excel|*.xls;*.xlsx|Todos los archivos|*.*"}
+                    If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
+                    ruta = dlg.FileName
+                End Using
+            End If
+            Return Global.base.ClsRendiciones.CargarExcelConJet(ruta)
+        End Function
+
+        ''' <summary>El texto sin acentos: lo mismo que SinCaracteresEspeciales.</summary>
+        Public Function Sin_Acentos(texto As String) As String
+            Return SinCaracteresEspeciales(texto)
+        End Function
+
+        ''' <summary>
+        ''' Una imagen de un archivo (sin ruta, lo pide) achicada para caber en ancho x alto;
+        ''' Nothing si se cancela.
+        ''' </summary>
+        Public Function NewImage(ancho As Integer, alto As Integer, ruta As String) As Image
+            If ruta = "" Then
+                Using dlg As New OpenFileDialog With {.Title = "Abrir imagen", .Filter = "Imágenes|*.png;*.jpg;*.jpeg;*.bmp;*.gif"}
+                    If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
+                    ruta = dlg.FileName
+                End Using
+            End If
+            Using original = Image.FromFile(ruta)
+                Dim escala = Math.Min(1.0, Math.Min(ancho / original.Width, alto / original.Height))
+                Return New Bitmap(original, CInt(original.Width * escala), CInt(original.Height * escala))
+            End Using
+        End Function
+
+        ''' <summary>La imagen como PNG; Nothing sin imagen.</summary>
+        Public Function Image2Bytes(imagen As Image) As Byte()
+            If imagen Is Nothing Then Return Nothing
+            Using ms As New IO.MemoryStream
+                imagen.Save(ms, Imaging.ImageFormat.Png)
+                Return ms.ToArray
+            End Using
+        End Function
+        ' Issue 13: socios y ventas.
+        ''' <summary>Un CUIT/CUIL de 11 dígitos (con o sin guiones) con su dígito verificador (módulo 11, pesos 5432765432).</summary>
+        Public Function CuitValido(cuit As String) As Boolean
+            Dim digitos = New String(If(cuit, "").Where(Function(c) Char.IsDigit(c)).ToArray)
+            If digitos.Length <> 11 OrElse digitos.Length <> If(cuit, "").Replace("-", "").Trim.Length Then Return False
+            Dim pesos = {5, 4, 3, 2, 7, 6, 5, 4, 3, 2}
+            Dim suma = Enumerable.Range(0, 10).Sum(Function(i) CInt(digitos(i).ToString) * pesos(i))
+            Dim dv = 11 - suma Mod 11
+            If dv = 11 Then dv = 0
+            Return dv <> 10 AndAlso dv = CInt(digitos(10).ToString)
+        End Function
+
+        ''' <summary>Una imagen elegida de un archivo; Nothing si no se elige ninguna.</summary>
+        Public Function NewImage() As Image
+            Using dlg As New OpenFileDialog With {.Title = "Elegir imagen", .Filter = "Imágenes|*.jpg;*.jpeg;*.png;*.bmp;*.gif|Todos los archivos|*.*"}
+                If dlg.ShowDialog() <> DialogResult.OK Then Return Nothing
+                Using img = Image.FromFile(dlg.FileName)
+                    Return New Bitmap(img)
+                End Using
+            End Using
+        End Function
+
+        ''' <summary>La imagen guardada en esos bytes; Nothing si no hay bytes.</summary>
+        Public Function Bytes2Image(bytes As Byte()) As Image
+            If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
+            Return Image.FromStream(New IO.MemoryStream(bytes))
         End Function
 
     End Module

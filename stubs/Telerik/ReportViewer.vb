@@ -8,7 +8,7 @@ Namespace Telerik.ReportViewer.WinForms
     Public Class ReportViewer
         Inherits UserControl
 
-        Private WithEvents Grilla As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
+        Public WithEvents Grilla As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
                                                         .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .BackgroundColor = Drawing.Color.White}
         Private ReadOnly Estado As New Label With {.Dock = DockStyle.Bottom, .Height = 20}
 
