@@ -372,7 +372,7 @@ CREATE TABLE gasto_tipo (
 CREATE TABLE IF NOT EXISTS servicio (
   id INT AUTO_INCREMENT PRIMARY KEY,
   descripcion VARCHAR(150) NOT NULL DEFAULT '',
-  detalle VARCHAR(255) NOT NULL DEFAULT '',
+  detalle VARCHAR(150) NOT NULL DEFAULT '',
   tipo VARCHAR(50) NOT NULL DEFAULT '',
   aplicable VARCHAR(50) NOT NULL DEFAULT '',
   observacion VARCHAR(100) NOT NULL DEFAULT '',
@@ -383,14 +383,14 @@ CREATE TABLE IF NOT EXISTS servicio (
 
 CREATE TABLE IF NOT EXISTS producto (
   id INT AUTO_INCREMENT PRIMARY KEY,
-  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  descripcion VARCHAR(150) NOT NULL DEFAULT '',
   es_combo TINYINT(1) NOT NULL DEFAULT 0,
   cod_bar VARCHAR(50) NOT NULL DEFAULT '',
   cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
   rubro_id INT NOT NULL DEFAULT 0,
   marca_id INT NOT NULL DEFAULT 0,
   es_producto_stk TINYINT(1) NOT NULL DEFAULT 1,
-  baja DATETIME NULL,
+  baja TINYINT(1) NOT NULL DEFAULT 0,
   KEY ix_producto_cod (cod_bar)
 );
 
@@ -411,8 +411,8 @@ CREATE TABLE IF NOT EXISTS factura_linea (
   producto_stk_id INT NOT NULL DEFAULT 0,
   servicio_id INT NOT NULL DEFAULT 0,
   gasto_tipo_id INT NOT NULL DEFAULT 0,
-  descripcion VARCHAR(255) NOT NULL DEFAULT '',
-  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad INT NOT NULL DEFAULT 0,
   precio DECIMAL(14,2) NOT NULL DEFAULT 0,
   bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0,
   KEY ix_factura_linea_factura (factura_id),
@@ -1019,15 +1019,23 @@ CREATE TABLE IF NOT EXISTS fiscal_lote (id INT AUTO_INCREMENT PRIMARY KEY, usuar
 -- The stock that sales move (issue 11 holds the rest of the stock tables). This block and
 -- issue 11's may come in either order: the tables both make are made where missing and given
 -- the columns they lack.
+CREATE TABLE IF NOT EXISTS rubro (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, rubro_padre_id INT NOT NULL DEFAULT 0);
 ALTER TABLE rubro
   ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL,
   ADD COLUMN IF NOT EXISTS rubro_padre_id INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS deposito (
+  id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, nro_deposito INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
+  sector_id INT NOT NULL DEFAULT 0, tipo VARCHAR(30) NOT NULL DEFAULT '');
 ALTER TABLE deposito
   ADD COLUMN IF NOT EXISTS nombre VARCHAR(100) NOT NULL,
   ADD COLUMN IF NOT EXISTS nro_deposito INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS sucursal_id INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS sector_id INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS tipo VARCHAR(30) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS producto (
+  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(200) NOT NULL, cod_bar VARCHAR(50) NOT NULL DEFAULT '', cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  rubro_id INT NOT NULL DEFAULT 0, marca_id INT NOT NULL DEFAULT 0, es_producto_stk TINYINT(1) NOT NULL DEFAULT 1, es_combo TINYINT(1) NOT NULL DEFAULT 0,
+  baja DATETIME NULL, KEY ix_producto_cod (cod_bar));
 ALTER TABLE producto
   ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL,
   ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
@@ -1050,6 +1058,7 @@ ALTER TABLE producto_stk
   ADD COLUMN IF NOT EXISTS precio DECIMAL(14,2) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS costo DECIMAL(14,2) NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS vendido TINYINT(1) NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS movimiento_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(60) NOT NULL, tipo VARCHAR(10) NOT NULL);
 ALTER TABLE movimiento_estado
   ADD COLUMN IF NOT EXISTS nombre VARCHAR(60) NOT NULL,
   ADD COLUMN IF NOT EXISTS tipo VARCHAR(10) NOT NULL;
@@ -1097,6 +1106,12 @@ ALTER TABLE promocion_linea
   ADD COLUMN IF NOT EXISTS orden INT NOT NULL DEFAULT 0;
 
 -- A sales document's lines, taxes and returns.
+CREATE TABLE IF NOT EXISTS factura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, prefactura_linea_id INT NOT NULL DEFAULT 0, gasto_tipo_id INT NOT NULL DEFAULT 0,
+  deposito_id INT NOT NULL DEFAULT 0, moneda_id INT NOT NULL DEFAULT 1, cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0, bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, interes DECIMAL(14,2) NOT NULL DEFAULT 0,
+  iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0, adicionales TEXT NULL, KEY ix_factura_linea_factura (factura_id));
 ALTER TABLE factura_linea
   ADD COLUMN IF NOT EXISTS factura_id INT NOT NULL,
   ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL DEFAULT 0,

@@ -667,10 +667,11 @@ INSERT INTO deposito (id, nombre, nro_deposito, sucursal_id, tipo) VALUES (12001
 INSERT INTO rubro (id, descripcion, rubro_padre_id) VALUES (12001, 'LIBROS', 0), (12002, 'NOVELAS', 12001), (12003, 'PAPELERIA', 0);
 INSERT INTO producto (id, descripcion, cod_bar, rubro_id) VALUES
   (12001, 'LIBRO DE COCINA', '7790000120011', 12001), (12002, 'NOVELA POLICIAL', '7790000120028', 12002), (12003, 'CUADERNO', '7790000120035', 12003);
+INSERT INTO movimiento_estado (id, nombre, tipo) VALUES (12001, 'INGRESO', 'INGRESO');
 INSERT INTO producto_stk (id, producto_id, precio, costo) VALUES
   (12001, 12001, 1000, 600), (12002, 12001, 1000, 600), (12003, 12002, 500, 300), (12004, 12002, 500, 300), (12005, 12003, 200, 100);
 INSERT INTO movimiento (fechahora, movimiento_estado_id, estado, producto_stk_id, deposito_id, usuario_id)
-SELECT '2026-09-01 09:00:00', (SELECT MIN(id) FROM movimiento_estado WHERE nombre = 'INGRESO'), 'INGRESO', id, 12001, 1 FROM producto_stk WHERE id BETWEEN 12001 AND 12005;
+SELECT '2026-09-01 09:00:00', 12001, 'INGRESO', id, 12001, 1 FROM producto_stk WHERE id BETWEEN 12001 AND 12005;
 
 -- Promotions in force: on a product, on a category (and its subcategories), on an invoice's
 -- total, and one for a client only.

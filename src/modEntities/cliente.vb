@@ -63,37 +63,25 @@ Namespace Global.modEntities
         ' Issue 12: clients and sales. Client columns (the entity's in entidad): a client's id is
         ' its entity's id, and its row in cliente is found by entidad_id.
         Public Property usuario_id As Integer
-
         Public Property sucursal_id As Integer
-
         Public Property estado_id As Integer
-
         Public Property legajo As String = ""
         Public Property fecha_casamiento As Date = New Date(1900, 1, 1)
         Public Property fecha_bloqueo As Date = New Date(1900, 1, 1)
         ''' <summary>La ultima vez que se modifico el cliente.</summary>
         Public Property fecha_actualizacion As DateTime
         Public Property profesion_id As Integer
-
         Public Property ocupacion_id As Integer
-
         Public Property cupo As Decimal
-
         Public Property exdomicilio As String = ""
-
         Public Property domicilio_laboral As String = ""
-
         Public Property tienemail As Boolean
-
         Public Property tienetelefono As Boolean
-
         Public Property tieneanio As Boolean
-
         Public Property adicionales As String = ""
 
         ''' <summary>"N" new, "U" changed, "D" to delete.</summary>
         Public Property EstadoFila As String = ""
-
         ''' <summary>The same for its row in cliente (an entity may exist before it is a client).</summary>
         Public Property EstadoFila_cliente As String = ""
 
@@ -113,7 +101,6 @@ Namespace Global.modEntities
         End Sub
 
         Private _lst_Relacion As List(Of relacion)
-
         Public Property lst_Relacion As List(Of relacion)
             Get
                 If _lst_Relacion Is Nothing Then _lst_Relacion = ClsDatos.PorColumna(Of relacion)("relacion", "entidad_id_Origen", id)
@@ -125,7 +112,6 @@ Namespace Global.modEntities
         End Property
 
         Private _lst_Motivacion As List(Of motivacion)
-
         Public Property lst_Motivacion As List(Of motivacion)
             Get
                 If _lst_Motivacion Is Nothing Then _lst_Motivacion = ClsDatos.PorColumna(Of motivacion)("motivacion", "entidad_id", id)
@@ -137,7 +123,6 @@ Namespace Global.modEntities
         End Property
 
         Private _lst_ClienteHobbie As List(Of cliente_hobbie)
-
         Public Property lst_ClienteHobbie As List(Of cliente_hobbie)
             Get
                 If _lst_ClienteHobbie Is Nothing Then _lst_ClienteHobbie = ClsDatos.PorColumna(Of cliente_hobbie)("cliente_hobbie", "entidad_id", id)
@@ -149,7 +134,6 @@ Namespace Global.modEntities
         End Property
 
         Private _lst_Cliente_sucursal As List(Of cliente_sucursal)
-
         ''' <summary>The client's branches (addresses it is served at) still active.</summary>
         Public Property lst_Cliente_sucursal As List(Of cliente_sucursal)
             Get
@@ -164,7 +148,6 @@ Namespace Global.modEntities
         End Property
 
         Private _ClienteNutricional As cliente_nutricional
-
         Public Property ClienteNutricional As cliente_nutricional
             Get
                 If _ClienteNutricional Is Nothing Then
@@ -178,7 +161,6 @@ Namespace Global.modEntities
         End Property
 
         Private _Dato_Crediticio As dato_crediticio
-
         Public Property Dato_Crediticio As dato_crediticio
             Get
                 If _Dato_Crediticio Is Nothing Then

@@ -197,19 +197,14 @@ Namespace Global.modEntities
         End Property
         ' Issue 12: clients and sales.
         Public Property estado_civil As String = ""
-
         Public Property sexo As String = ""
         Public Property fecha_nacimiento As Date = New Date(1900, 1, 1)
         Public Property mail As String = ""
-
         Public Property observacion As String = ""
-
         Public Property foto As Byte()
-
         Public Property iva As String = ""
 
         Private _lstMail As List(Of mail)
-
         Public Property lstMail As List(Of mail)
             Get
                 If _lstMail Is Nothing Then _lstMail = Global.modEntities.mail.FillListByEntidad(id, ClsVariablesSesion.Instancia.getConn)
@@ -221,7 +216,6 @@ Namespace Global.modEntities
         End Property
 
         Private _lst_Telefono As List(Of telefono)
-
         Public Property lst_Telefono As List(Of telefono)
             Get
                 If _lst_Telefono Is Nothing Then _lst_Telefono = telefono.FillListByEntidadIds(New List(Of Integer) From {id}, ClsVariablesSesion.Instancia.getConn)
@@ -233,7 +227,6 @@ Namespace Global.modEntities
         End Property
 
         Private _lstFoto As List(Of foto)
-
         Public Property lstFoto As List(Of foto)
             Get
                 If _lstFoto Is Nothing Then _lstFoto = ClsDatos.PorColumna(Of Global.modEntities.foto)("foto", "entidad_id", id)
@@ -245,7 +238,6 @@ Namespace Global.modEntities
         End Property
 
         Private _lstEntidadCaracteristica As List(Of entidad_caracteristica)
-
         Public Property lstEntidadCaracteristica As List(Of entidad_caracteristica)
             Get
                 If _lstEntidadCaracteristica Is Nothing Then _lstEntidadCaracteristica = ClsDatos.PorColumna(Of entidad_caracteristica)("entidad_caracteristica", "entidad_id", id)

@@ -341,7 +341,6 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)("SELECT * FROM factura WHERE entidad_id = @p0 AND tipo_factura = @p1 ORDER BY fecha DESC, id DESC", conn, entidad_id, tipo_factura)
         End Function
         Private _lst_FacturaImpuesto As List(Of factura_impuesto)
-
         ''' <summary>Its taxes: VAT by rate.</summary>
         Public Property lst_FacturaImpuesto As List(Of factura_impuesto)
             Get
@@ -353,6 +352,13 @@ Namespace Global.modEntities
             Set(value As List(Of factura_impuesto))
                 _lst_FacturaImpuesto = value
             End Set
+        End Property
+
+        ''' <summary>The lines' net plus their VAT.</summary>
+        Public ReadOnly Property v_TotalFactura As Decimal
+            Get
+                Return lst_FacturaLinea.Where(Function(l) l.EstadoFila <> "D").Sum(Function(l) l.v_Subtotal + l.vImporteIva)
+            End Get
         End Property
 
         ''' <summary>The e-invoice's CAE (empty if it has none).</summary>

@@ -60,9 +60,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 12: sales.
-        Public Property anulado As Boolean
-
         ''' <summary>The amount in pesos, at its currency's rate.</summary>
         Public ReadOnly Property ImportePesos As Decimal
             Get
@@ -78,7 +75,6 @@ Namespace Global.modEntities
         End Property
 
         Private _PagoTarjeta As pago_tarjeta
-
         ''' <summary>Its card data (empty where it has none).</summary>
         Public Property PagoTarjeta As pago_tarjeta
             Get
@@ -94,7 +90,6 @@ Namespace Global.modEntities
         End Property
 
         Private _ChequeMovimiento As cheque_movimiento
-
         ''' <summary>Its cheque (empty where it has none).</summary>
         Public Property ChequeMovimiento As cheque_movimiento
             Get

@@ -23,7 +23,6 @@ Namespace Global.modEntities
         ' Issue 12: the terms of a sale on an agreement.
         ''' <summary>The interest rate (percent) of the instalments.</summary>
         Public Property interes As Decimal
-
         ''' <summary>The first instalment's due date; the others fall month by month.</summary>
         Public Property vencimiento As Date
 

@@ -10,9 +10,6 @@ Namespace Telerik.Reporting
         ''' <summary>The name a printed or saved copy takes (the window's title here).</summary>
         Public Property DocumentName As String = ""
 
-        ''' <summary>The report's title (the window shows it).</summary>
-        Public Property DocumentName As String = ""
-
     End Class
 
 End Namespace
