@@ -340,6 +340,6 @@ INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES (11001, 1, 25000), 
 
 INSERT INTO proveedor (id, entidad_id, razon_social, codigo) VALUES (11001, 11003, 'ACME SA', '110');
 INSERT INTO orden_compra (id, nro_orden, proveedor_id, fecha, importe, autorizada) VALUES (11001, '0001-00011001', 11001, '2026-12-11', 120000, 0);
-INSERT IGNORE INTO permiso (nombre, descripcion, grupo) VALUES ('FrmAutorizarOrdenesCompraNuevo', '', 'FORMULARIOS');
+INSERT IGNORE INTO permiso (nombre, descripcion, grupo) VALUES ('FrmAutorizarOrdenesCompraNuevo', '', 'FORMULARIOS'), ('FrmRemitoCantidad', '', 'FORMULARIOS');
 INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, p.id FROM permiso p
-  WHERE p.nombre = 'FrmAutorizarOrdenesCompraNuevo' AND NOT EXISTS (SELECT 1 FROM rol_permiso rp WHERE rp.rol_id = 1 AND rp.permiso_id = p.id);
+  WHERE p.nombre IN ('FrmAutorizarOrdenesCompraNuevo', 'FrmRemitoCantidad') AND NOT EXISTS (SELECT 1 FROM rol_permiso rp WHERE rp.rol_id = 1 AND rp.permiso_id = p.id);

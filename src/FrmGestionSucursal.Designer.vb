@@ -67,7 +67,6 @@ Partial Class FrmGestionSucursal
     Private Shared Function Col(Of T As DataGridViewColumn)(columna As T, titulo As String, propiedad As String, Optional ancho As Integer = 100) As T
         columna.HeaderText = titulo
         columna.DataPropertyName = propiedad
-        columna.Name = If(columna.Name = "", propiedad, columna.Name)
         columna.Width = ancho
         columna.ReadOnly = True
         Return columna
@@ -90,11 +89,11 @@ Partial Class FrmGestionSucursal
         Dim x = 6
         For Each c In controles
             c.Location = New Point(x, If(TypeOf c Is Label OrElse TypeOf c Is CheckBox, 9, 5))
-            If TypeOf c Is Label Then CType(c, Label).AutoSize = True
+            If TypeOf c Is LinkLabel Then c.Width = 95 Else If TypeOf c Is Label Then CType(c, Label).AutoSize = True
             If TypeOf c Is DateTimePicker Then CType(c, DateTimePicker).Format = DateTimePickerFormat.Short : c.Width = 110
             If TypeOf c Is ComboBox Then CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList : c.Width = 200
             panel.Controls.Add(c)
-            x += If(TypeOf c Is Label, TextRenderer.MeasureText(c.Text, c.Font).Width + 2, c.Width) + 6
+            x += If(TypeOf c Is Label AndAlso Not TypeOf c Is LinkLabel, TextRenderer.MeasureText(c.Text, c.Font).Width + 2, c.Width) + 6
         Next
     End Sub
 
@@ -353,22 +352,16 @@ Partial Class FrmGestionSucursal
         Me.btnReimprimirRepo.Text = "Reimprimir"
         Me.btnAnularRepo.Text = "Anular"
         Me.ObservacionesCargarModficarToolStripMenuItem.Text = "Observaciones (cargar/modificar)"
-        Me.btnReposicionImprimirEtiquetas.Name = "btnReposicionImprimirEtiquetas"
         Me.btnReposicionImprimirEtiquetas.Text = "Imprimir etiquetas (códigos)"
-        Me.btnReposicionImprimirEtiquetasIDs.Name = "btnReposicionImprimirEtiquetasIDs"
         Me.btnReposicionImprimirEtiquetasIDs.Text = "Imprimir etiquetas (IDs)"
         Me.cmsReposiciones.Items.AddRange({Me.btnReimprimirRepo, Me.btnAnularRepo, Me.ToolStripSeparator8, Me.ObservacionesCargarModficarToolStripMenuItem, Me.ToolStripSeparator9,
                                            Me.btnReposicionImprimirEtiquetas, Me.btnReposicionImprimirEtiquetasIDs})
         Me.btnExportar.Text = "Exportar a Excel"
         Me.btnRepoLinVerAgrupacion.Text = "Ver unidades"
-        Me.btnReposicionLineaImprimirEtiqueta.Name = "btnReposicionLineaImprimirEtiqueta"
         Me.btnReposicionLineaImprimirEtiqueta.Text = "Imprimir etiquetas (códigos)"
-        Me.btnReposicionLineaImprimirEtiquetaID.Name = "btnReposicionLineaImprimirEtiquetaID"
         Me.btnReposicionLineaImprimirEtiquetaID.Text = "Imprimir etiquetas (IDs)"
         Me.cmdRepoLineas.Items.AddRange({Me.btnExportar, Me.btnRepoLinVerAgrupacion, Me.btnReposicionLineaImprimirEtiqueta, Me.btnReposicionLineaImprimirEtiquetaID})
-        Me.btnRemitoRepoMovimientosImprimirEtiqueta.Name = "btnRemitoRepoMovimientosImprimirEtiqueta"
         Me.btnRemitoRepoMovimientosImprimirEtiqueta.Text = "Imprimir etiquetas (códigos)"
-        Me.btnRemitoRepoMovimientosImprimirIDS.Name = "btnRemitoRepoMovimientosImprimirIDS"
         Me.btnRemitoRepoMovimientosImprimirIDS.Text = "Imprimir etiquetas (IDs)"
         Me.cmsRemitoRepoMovimientos.Items.AddRange({Me.btnRemitoRepoMovimientosImprimirEtiqueta, Me.btnRemitoRepoMovimientosImprimirIDS})
         Me.btnRemitoEntregado.Text = "Marcar entregado"
@@ -413,7 +406,7 @@ Partial Class FrmGestionSucursal
         Me.ToolStripMenuItem1.Text = "Reposiciones"
         Me.ToolStripMenuItem2.Text = "Etiquetas"
         Me.ToolStripDropDownButton2.DropDownItems.AddRange({Me.ToolStripMenuItem1, Me.ToolStripMenuItem2})
-        Me.ToolStripDropDownButton2.Visible = False
+        Me.ToolStrip1.Visible = False
         Me.ToolStrip1.Items.Add(Me.ToolStripDropDownButton2)
         Me.ToolStrip1.Dock = DockStyle.Right
         Me.Label6.Text = "Desde:"
@@ -476,6 +469,8 @@ Partial Class FrmGestionSucursal
                Col(Me.colCuotas, "Cuotas", "v_NroCuotas", 60), Col(Me.colCuotaImporte, "Importe cuota", "v_CuotaImporte", 90), Col(Me.colFechaUltCobro, "Últ. cobro", "v_UltCobro", 90),
                Col(Me.colLegajo, "Legajo", "ticket_proforma", 80), Col(Me.SucursalNombre, "Sucursal", "SucursalNombre", 120), Col(Me.UsuarioNombre, "Vendedor", "UsuarioNombre", 140),
                Col(Me.observacion, "Observación", "observacion", 200))
+        ' The invoices' binding source knows its item type before the grid binds to it.
+        Me.bgsFactura.DataSource = GetType(factura)
         Me.lblResultadoVentas.Text = "No se encontraron comprobantes."
         Me.lblResultadoVentas.Dock = DockStyle.Top
         Me.lblResultadoVentas.Visible = False
@@ -489,6 +484,9 @@ Partial Class FrmGestionSucursal
                Col(Me.bonificacion, "Bonif.", "bonificacion", 70), Col(Me.IVA, "IVA", "iva", 60), Col(Me.SubTotal, "Subtotal", "vSubtotal", 90), Col(Me.producto_id, "producto_id", "producto_id"),
                Col(Me.promocion_linea_id, "promocion_linea_id", "promocion_linea_id"))
         Me.producto_id.Visible = False
+        For Each c In {Me.totalDataGridView, Me.Precio, Me.bonificacion, Me.SubTotal, Me.importeDataGridView, Me.ImportePesos}
+            c.DefaultCellStyle.Format = "N2"
+        Next
         Me.promocion_linea_id.Visible = False
         Me.gbxLineasCompras.Text = "Items de la Factura Nro: "
         Me.gbxLineasCompras.Dock = DockStyle.Fill
@@ -519,9 +517,7 @@ Partial Class FrmGestionSucursal
         Me.ToolStrip2.Items.Add(Me.ToolStripDropDownButton1)
         Me.ToolStrip2.Dock = DockStyle.Right
         Me.lklRemRecibidos.Text = "Recibidos"
-        Me.lklRemRecibidos.AutoSize = True
         Me.lklRemEnviados.Text = "Enviados"
-        Me.lklRemEnviados.AutoSize = True
         Me.Label8.Text = "|"
         Me.Label9.Text = "Desde:"
         Me.Label7.Text = "Hasta:"
@@ -532,7 +528,7 @@ Partial Class FrmGestionSucursal
         Fila(Me.Panel5, Me.lklRemRecibidos, Me.Label8, Me.lklRemEnviados, Me.Label9, Me.dtpDesdeRem, Me.Label7, Me.dtpHastaRem, Me.btnBuscarRem)
         Me.Label16.Text = "Nro. Remito:"
         Me.chkEntidad.Text = "Prov."
-        Me.chkEntidad.AutoSize = True
+        Me.chkEntidad.Width = 80
         Me.Label17.Text = "Sucursal:"
         Me.chkRemitoLineaAgrupado.Text = "Agrupar líneas"
         Me.chkRemitoLineaAgrupado.AutoSize = True
@@ -630,6 +626,13 @@ Partial Class FrmGestionSucursal
         Me.ClientSize = New Size(1100, 700)
         Me.Controls.Add(Me.ToolStripContainer1)
         Me.Name = "FrmGestionSucursal"
+        ' Every control, menu item and column is named as its field, as the designer names them.
+        For Each p In GetType(FrmGestionSucursal).GetProperties(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly)
+            Dim valor = If(p.GetIndexParameters.Length = 0, p.GetValue(Me), Nothing)
+            If TypeOf valor Is Control AndAlso CType(valor, Control).Name = "" Then CType(valor, Control).Name = p.Name
+            If TypeOf valor Is ToolStripItem AndAlso CType(valor, ToolStripItem).Name = "" Then CType(valor, ToolStripItem).Name = p.Name
+            If TypeOf valor Is DataGridViewColumn Then CType(valor, DataGridViewColumn).Name = p.Name
+        Next
         Me.Text = "Gestión de Sucursal"
         Me.ResumeLayout(False)
         Me.PerformLayout()

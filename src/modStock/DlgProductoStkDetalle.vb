@@ -43,6 +43,7 @@ Namespace Global.modStock
         End Sub
 
         Private Sub Armar()
+            DialogoMdi.Vigilar(Me)
             Name = "DlgProdcutoStkDetalle"
             Text = "Unidades de stock"
             Size = New Size(640, 420)

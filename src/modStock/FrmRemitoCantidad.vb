@@ -25,6 +25,7 @@ Namespace Global.modStock
 
         Public Sub New(sesion As ClsVariablesSesion, interno As Boolean)
             Me.sesion = sesion
+            DialogoMdi.Vigilar(Me)
             Text = If(interno, "Remito interno", "Remito")
             Size = New Size(640, 420)
             StartPosition = FormStartPosition.CenterScreen

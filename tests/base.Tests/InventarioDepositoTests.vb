@@ -13,18 +13,22 @@ Public Class InventarioDepositoTests
 
     <Fact>
     Public Sub LosCodigosCuentanUnidadesYConfirmarGuardaElConteoConSusDiferencias()
-        ' The control of the inventory depot, as the main window opens it.
-        Dim inventario As New inventario_deposito
-        inventario.FillByDepositoStock(11005, ClsVariablesSesion.Instancia.getConn)
+        ' The main window asks for the depot to count.
+        Dim deposito As Action(Of Form) = Sub(f)
+                                              Dim dlg = CType(f, modStock.DlgDeposito)
+                                              Elegir(Of deposito)(dlg.dgvDepositos, Function(d) d.id = 11005)
+                                              dlg.DialogResult = DialogResult.OK
+                                          End Sub
         Dim motivo As Action(Of Form) = Sub(f)
                                             Dim dif = CType(f, modStock.FrmInventarioDiferencias)
                                             dif.dgvDiferencias.Rows.Add(-1D, "ROTURA")
                                             dif.DialogResult = DialogResult.OK
                                         End Sub
         ' The pot's differences; then: save? yes; saved.
-        Using dlg As New Dialogos(motivo, DialogResult.Yes, DialogResult.OK)
-            Dim frm = CType(modPermisos.ClsPermisos.loadForm(New FrmInventarioDeposito(inventario), False), FrmInventarioDeposito)
-            frm.Show()
+        Using principal As New FrmPrincipal, dlg As New Dialogos(deposito, motivo, DialogResult.Yes, DialogResult.OK)
+            principal.Show()
+            principal.mnuInventarioDeposito.PerformClick()
+            Dim frm = principal.MdiChildren.OfType(Of FrmInventarioDeposito).Single
             Assert.Equal("Inventario Depósito DEPOSITO INVENTARIO Depósito de control", frm.lblTitulo.Text)
             Assert.Equal("5", frm.lblTotSistema.Text)
             Escanear(frm, "7791100110035")

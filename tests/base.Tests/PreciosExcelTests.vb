@@ -24,6 +24,12 @@ Public Class PreciosExcelTests
         Return ruta
     End Function
 
+    Private Shared Function Abrir(principal As FrmPrincipal) As FrmImportarPreciosExcel
+        principal.Show()
+        principal.mnuImportarPreciosExcel.PerformClick()
+        Return principal.MdiChildren.OfType(Of FrmImportarPreciosExcel).Single
+    End Function
+
     Private Shared Function PrecioVenta(producto_id As Integer) As String
         Return CStr(BD.Escalar("SELECT GROUP_CONCAT(CAST(pc.importe AS CHAR)) FROM producto_calculo pc JOIN tipo_producto_calculo t ON t.id = pc.tipo_producto_calculo_id " &
                                 "WHERE pc.producto_id = @p0 AND t.tipo = 'PRECIO VENTA'", producto_id))
@@ -34,9 +40,8 @@ Public Class PreciosExcelTests
         Dim libro = Hoja("precios_importar", {"7791100110059", "", 95000, 0}, {"", "PRV-HEL", 450000, 400000}, {"0000000000017", "", 1000, 0})
         Dim antes = Directory.GetFiles(Rendicion.Escritorio, "*.xlsx").ToList
         ' The sheet to import; then: update? yes; updated.
-        Using dlg As New Dialogos(libro, DialogResult.Yes, DialogResult.OK)
-            Dim frm = CType(modPermisos.ClsPermisos.loadForm(New FrmImportarPreciosExcel(ClsVariablesSesion.Instancia), False), FrmImportarPreciosExcel)
-            frm.Show()
+        Using principal As New FrmPrincipal, dlg As New Dialogos(libro, DialogResult.Yes, DialogResult.OK)
+            Dim frm = Abrir(principal)
             frm.btnExportarFormato.PerformClick()
             Dim formato = Directory.GetFiles(Rendicion.Escritorio, "*.xlsx").Except(antes).Single
             Using pkg As New ExcelPackage(New FileInfo(formato))
@@ -60,9 +65,8 @@ Public Class PreciosExcelTests
     Public Sub LaFilaSeReconocePorCodigoDeBarrasDeProveedorOAmbosJuntos()
         ' Both codes of one product; both codes of different products; a repeated row.
         Dim libro = Hoja("precios_codigos", {"7791100110011", "PRV-TOS", 0, 0}, {"7791100110011", "PRV-LIC", 0, 0}, {"7791100110011", "PRV-TOS", 0, 0}, {"", "PRV-CAF", 0, 0})
-        Using dlg As New Dialogos(libro)
-            Dim frm = CType(modPermisos.ClsPermisos.loadForm(New FrmImportarPreciosExcel(ClsVariablesSesion.Instancia), False), FrmImportarPreciosExcel)
-            frm.Show()
+        Using principal As New FrmPrincipal, dlg As New Dialogos(libro)
+            Dim frm = Abrir(principal)
             frm.btnImportar.PerformClick()
             Dim filas = frm.dgvExcelProcesado.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.DataBoundItem).ToList
             Assert.Equal({11001, 11001, 11004}, filas.Select(Function(t) CType(t.Producto, producto).id))

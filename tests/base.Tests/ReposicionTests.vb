@@ -12,6 +12,13 @@ Public Class ReposicionTests
         If cbx.SelectedIndex = i Then boton.PerformClick() Else cbx.SelectedIndex = i
     End Sub
 
+    ''' <summary>The main window, with FrmReposicion opened from its menu (an MDI child).</summary>
+    Private Shared Function Abrir(principal As FrmPrincipal) As FrmReposicion
+        principal.Show()
+        principal.mnuReposicion.PerformClick()
+        Return principal.MdiChildren.OfType(Of FrmReposicion).Single
+    End Function
+
     Private Shared Sub Buscar(frm As FrmReposicion, texto As String)
         frm.txtBuscar.Text = texto
         frm.btnBuscarProducto.PerformClick()
@@ -23,9 +30,8 @@ Public Class ReposicionTests
         Global.base.My.Settings.ImpresoraEtiqueta = etiquetas
         ' Origin and destination depots; the bar code's units in the origin; then: send? yes;
         ' grouped? yes; labels? yes; the units to label (all).
-        Using dlg As New Dialogos(DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.Yes, DialogResult.Yes, DialogResult.Yes, DialogResult.OK)
-            Dim frm = CType(modPermisos.ClsPermisos.loadForm(New FrmReposicion, False), FrmReposicion)
-            frm.Show()
+        Using principal As New FrmPrincipal, dlg As New Dialogos(DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.Yes, DialogResult.Yes, DialogResult.Yes, DialogResult.OK)
+            Dim frm = Abrir(principal)
             ElegirSector(frm.cbxSectorOrigen, "DEPOSITOS", frm.btnBuscarDepositoOrigen)
             ElegirSector(frm.cbxSectorDestino, "SALON", frm.btnBuscarDepositoDestino)
             Assert.Equal("DEPOSITO CENTRAL", frm.lblDepositoOrigen.Text)
@@ -52,26 +58,25 @@ Public Class ReposicionTests
     <Fact>
     Public Sub UnaUnidadQueNoEstaEnElOrigenNoSeAgregaNiSeEnvia()
         ' Origin and destination; the unit's search finds nothing in the origin: the empty dialog is accepted.
-        Using dlg As New Dialogos(DialogResult.OK, DialogResult.OK, DialogResult.OK)
-            Dim frm = CType(modPermisos.ClsPermisos.loadForm(New FrmReposicion, False), FrmReposicion)
-            frm.Show()
+        Using principal As New FrmPrincipal, dlg As New Dialogos(DialogResult.OK, DialogResult.OK, DialogResult.OK)
+            Dim frm = Abrir(principal)
             ElegirSector(frm.cbxSectorOrigen, "DEPOSITOS", frm.btnBuscarDepositoOrigen)
             ElegirSector(frm.cbxSectorDestino, "SALON", frm.btnBuscarDepositoDestino)
-            Buscar(frm, "11013")
+            Buscar(frm, "11007")
             Assert.Empty(frm.Cls.lst_ProductoStk)
             frm.Close()
         End Using
         ' A unit that left the origin after it was picked stops the transfer, and nothing is kept.
         Dim cls As New ClsRemito
-        cls.lst_ProductoStk = producto_stk.FillListByIds(New List(Of Integer) From {11002, 11013}, ClsVariablesSesion.Instancia.getConn)
+        cls.lst_ProductoStk = producto_stk.FillListByIds(New List(Of Integer) From {11003, 11016}, ClsVariablesSesion.Instancia.getConn)
         Dim origen = ClsEnumerados.Instancia.lst_Deposito.Find(Function(d) d.id = 11001), destino = ClsEnumerados.Instancia.lst_Deposito.Find(Function(d) d.id = 11002)
         cls.Remito.num_remito = "9999-11000001"
         cls.IniciarTrn()
         Dim ex = Assert.ThrowsAny(Of Exception)(Sub() cls.PersistirReposicion(origen, destino, False, "rechazada"))
         cls.gettrn.Rollback()
-        Assert.Equal("No se encontraron 1 unidades del producto 7791100110011 - TOSTADORA - IDs: 11013.", ex.Message)
+        Assert.Equal("No se encontraron 1 unidades del producto 7791100110011 - TOSTADORA - IDs: 11016.", ex.Message)
         Assert.Equal(0L, BD.Escalar("SELECT COUNT(*) FROM remito WHERE num_remito = '9999-11000001'"))
-        Assert.Equal(11001, DepositoDe(11002))
+        Assert.Equal(11001, DepositoDe(11003))
     End Sub
 
 End Class
