@@ -1,15 +1,14 @@
 Namespace Global.modReportes
 
-    ''' <summary>La ventana que muestra un informe en su visor.</summary>
+    ''' <summary>Muestra un reporte solo: el que se le da a ReportViewer1.</summary>
     Public Class FrmConsultaReports
         Inherits Form
 
         Friend WithEvents ReportViewer1 As New Telerik.ReportViewer.WinForms.ReportViewer With {.Dock = DockStyle.Fill}
 
         Public Sub New()
-            Text = "Consulta de informes"
-            Size = New Size(800, 560)
-            StartPosition = FormStartPosition.CenterScreen
+            Text = "Reporte"
+            ClientSize = New Size(784, 562)
             Controls.Add(ReportViewer1)
         End Sub
 

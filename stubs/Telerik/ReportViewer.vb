@@ -8,15 +8,23 @@ Namespace Telerik.ReportViewer.WinForms
     Public Class ReportViewer
         Inherits UserControl
 
-        Public ReadOnly Grilla As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
-                                                        .AllowUserToDeleteRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells,
-                                                        .RowHeadersVisible = False, .BackgroundColor = Drawing.Color.White}
-        Public ReadOnly Estado As New Label With {.Dock = DockStyle.Bottom, .Height = 20}
+        Private WithEvents Grilla As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
+                                                        .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .BackgroundColor = Drawing.Color.White}
+        Private ReadOnly Estado As New Label With {.Dock = DockStyle.Bottom, .Height = 20}
 
         Public Sub New()
             Controls.Add(Grilla)
             Controls.Add(Estado)
             Estado.Text = Resources.MissingReportSource
+        End Sub
+
+        ''' <summary>Dates without the time, numbers with thousands, each column as wide as its contents.</summary>
+        Private Sub Ajustar() Handles Grilla.DataBindingComplete, Me.Load
+            For Each col As DataGridViewColumn In Grilla.Columns
+                If col.ValueType Is GetType(Date) Then col.DefaultCellStyle.Format = "d"
+                If col.ValueType Is GetType(Decimal) Then col.DefaultCellStyle.Format = "#,##0.##"
+            Next
+            Grilla.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         End Sub
 
         Public ReadOnly Property Resources As New ReportViewerResources
@@ -36,6 +44,7 @@ Namespace Telerik.ReportViewer.WinForms
             Set(value As Integer)
                 _ZoomPercent = value
                 Grilla.Font = New Drawing.Font(Font.FontFamily, Font.Size * value / 100)
+                Ajustar()
             End Set
         End Property
 

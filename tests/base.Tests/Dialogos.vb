@@ -2,8 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Answers the program's modal dialogs from a timer, as a user would: each answer in turn for
-''' the next dialog that opens (a DialogResult; a folder name for a folder dialog, a file path for a file dialog;
-''' an Action(Of Form) that fills the dialog and closes it),
+''' the next dialog that opens (a DialogResult; an Action(Of Form) that works the dialog itself; a folder name for a folder dialog, a file path for a file dialog),
 ''' and OK once the answers run out. Keeps the text of every message shown.
 ''' </summary>
 Public Class Dialogos

@@ -28,7 +28,7 @@ Public Module Stock
     ''' <summary>Closes the report windows left open, and gives the rows of the last one.</summary>
     Public Function CerrarInformes() As Integer
         Dim informes = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList
-        Dim filas = If(informes.Count = 0, -1, informes.Last.ReportViewer1.Grilla.Rows.Count)
+        Dim filas = If(informes.Count = 0, -1, CType(informes.Last.ReportViewer1.Report.DataSource, DataTable).Rows.Count)
         informes.ForEach(Sub(f) f.Close())
         Return filas
     End Function
