@@ -147,7 +147,7 @@ Namespace Global.modFunciones
         End Function
 
 
-        ' Issue 11: price import.
+        ' Issue 11: stock and price import.
         ''' <summary>
         ''' Lee la primera hoja de un libro de Excel (.xls o .xlsx, la primera fila como nombres de
         ''' columnas) con ClsRendiciones.CargarExcelConJet; sin ruta, la pide. Nothing si se cancela
