@@ -505,7 +505,9 @@ INSERT INTO cliente_categoria (id, categoria, descripcion, padre_id) VALUES (130
 INSERT INTO parametro (nombre, valor, descripcion, sucursal_id, acceso, grupo) VALUES
   ('MOSTRAR_CATEGORIA_CLIENTE', 'SI', 'Indica si muestra categorias para seleccionar al cliente', 0, 0, ''),
   ('MERCADOPAGO CAJA QR', 'CAJA-13001', 'Caja QR de MercadoPago de la sucursal', 1, 1, 'VENTA'),
-  ('MERCADOPAGO ESPERA PAGO', '2', 'Segundos que se espera el pago de una orden QR', 0, 0, 'VENTA');
+  ('MERCADOPAGO ESPERA PAGO', '2', 'Segundos que se espera el pago de una orden QR', 0, 0, 'VENTA'),
+  ('MESES LIMITE PARA COMPROBANTE', '1', 'Meses hacia atras que puede tener la fecha de un comprobante', 0, 0, 'VENTA'),
+  ('USA RETIRO POSTERIOR', '1', 'Para habilitar la opción de Retiro Posterior en una FC', 0, 0, '');
 
 -- The counter's vendor: a user whose entity has its id, in the branch, with a role that sells to
 -- every client category and the sales depot to sell from.
@@ -521,8 +523,27 @@ INSERT INTO deposito_entidad (id, deposito_id, entidad_id) VALUES (13001, 12001,
 INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES (13001, '1.1.3.13', 'MERCADOPAGO A COBRAR', 0, 0);
 INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable, orden, adicionales) VALUES
   (13001, 'EFECTIVO MOSTRADOR', 'EFECTIVO', 12001, 'CLIENTE', 1, 'comprobante=FACTURA'),
-  (13002, 'MERCADOPAGO QR', 'MERCADOPAGO QR', 13001, 'CLIENTE', 2, 'comprobante=FACTURA');
-INSERT INTO forma_pago_sucursal (forma_pago_id, sucursal_id) VALUES (13001, 1), (13002, 1);
+  (13002, 'MERCADOPAGO QR', 'MERCADOPAGO QR', 13001, 'CLIENTE', 2, 'comprobante=FACTURA'),
+  (13003, 'TRANSFERENCIA', 'TRANSFERENCIA', 11210003, 'CLIENTE', 3, 'comprobante=FACTURA');
+INSERT INTO forma_pago_sucursal (forma_pago_id, sucursal_id) VALUES (13001, 1), (13002, 1), (13003, 1);
 INSERT INTO tipo_factura (id, nombre) VALUES (13001, 'FC');
 INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado, tipo_factura_id, adicionales) VALUES (13001, 13, 'MOSTRADOR SOCIOS', 1, 1, 13001, '');
 INSERT INTO retencion (id, nombre) VALUES (13001, 'RETENCION IIBB');
+
+-- Products sold at the members' counter, with their sale price and VAT, and two stock units each
+-- in the vendor's depot.
+INSERT INTO producto (id, descripcion, cod_bar, rubro_id) VALUES (13001, 'AGENDA DEL SOCIO', '7790000130011', 12003), (13002, 'LIBRO DEL SOCIO', '7790000130028', 12003);
+INSERT INTO producto_calculo (producto_id, tipo_producto_calculo_id, empresa_id, importe, fechahora) VALUES
+  (13001, 11004, 1, 1000, '2026-01-01 09:00:00'), (13001, 11001, 1, 21, '2026-01-01 09:00:00'),
+  (13002, 11004, 1, 1000, '2026-01-01 09:00:00'), (13002, 11001, 1, 21, '2026-01-01 09:00:00');
+INSERT INTO producto_stk (id, producto_id, descripcion, precio, costo) VALUES
+  (13001, 13001, 'AGENDA DEL SOCIO', 1000, 600), (13002, 13001, 'AGENDA DEL SOCIO', 1000, 600), (13003, 13002, 'LIBRO DEL SOCIO', 1000, 600), (13004, 13002, 'LIBRO DEL SOCIO', 1000, 600);
+INSERT INTO movimiento (fechahora, movimiento_estado_id, estado, producto_stk_id, deposito_id, usuario_id)
+SELECT '2026-01-01 09:00:00', 12001, 'INGRESO', id, 12001, 1 FROM producto_stk WHERE id BETWEEN 13001 AND 13004;
+-- A promotion on the members' diary: 5% off.
+INSERT INTO promocion (id, descripcion, fecha_inicio, fecha_fin, empresa_id) VALUES (13001, 'PROMO SOCIOS', '2020-01-01', '2099-12-31', 1);
+INSERT INTO promocion_linea (id, promocion_id, producto_id, rubro_id, entidad_id, descripcion, tipo, descuento) VALUES (13001, 13001, 13001, 0, 0, '5% AGENDA DEL SOCIO', 'PORCENTAJE', 5);
+-- A member of the counter's (category SOCIO ACTIVO) whom the sales tests invoice.
+INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, domicilio, localidad_id) VALUES (13002, 'SOCIO', 'DE PRUEBA', 'D.N.I.', '13000002', 'BELGRANO 13', 1);
+INSERT INTO cliente (entidad_id, estado_id) VALUES (13002, 12001);
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (13002, 13001);

@@ -336,7 +336,7 @@ Partial Public Class FrmAsociado
             Else
                 chkBloquearCliente.Checked = False
             End If
-            If Not .nro_documento = 0 Then
+            If Val(.nro_documento) <> 0 Then
                 txtDocumento.Text = .nro_documento
             End If
             bgsEmail.DataSource = .lstMail
@@ -373,7 +373,7 @@ Partial Public Class FrmAsociado
             End If
 
 
-            If Not .legajo = 0 Then
+            If Val(.legajo) <> 0 Then
                 txtLegajo.Text = .legajo
             End If
             mtbCupo.Text = .cupo

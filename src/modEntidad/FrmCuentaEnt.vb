@@ -38,9 +38,11 @@ Namespace Global.modEntidad
             Size = New Size(360, 250)
             cbxTipo.Items.AddRange({"CAJA DE AHORRO", "CUENTA CORRIENTE"})
             Dim tabla As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .Padding = New Padding(8)}
+            Dim fila = 0
             For Each par In {("CBU:", CType(txtCbu, Control)), ("Banco:", lblBanco), ("Tipo:", cbxTipo), ("Titular:", txtDescripcion), ("CUIT:", txtCuit)}
-                tabla.Controls.Add(New Label With {.Text = par.Item1, .AutoSize = True, .Anchor = AnchorStyles.Left})
-                tabla.Controls.Add(par.Item2)
+                tabla.Controls.Add(New Label With {.Text = par.Item1, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, fila)
+                tabla.Controls.Add(par.Item2, 1, fila)
+                fila += 1
             Next
             Dim botones As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36, .FlowDirection = FlowDirection.RightToLeft}
             botones.Controls.AddRange({btnCancelar, btnAceptar})

@@ -34,9 +34,11 @@ Namespace Global.modEntidad
             Size = New Size(330, 250)
             cbxTipo.Items.AddRange({"PARTICULAR", "CELULAR", "TRABAJO", "OTRO"})
             Dim tabla As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .Padding = New Padding(8)}
+            Dim fila = 0
             For Each par In {("Tipo:", CType(cbxTipo, Control)), ("Cód. área:", txtCodArea), ("Número:", txtNumero), ("Horario mañana:", txtManana), ("Horario tarde:", txtTarde)}
-                tabla.Controls.Add(New Label With {.Text = par.Item1, .AutoSize = True, .Anchor = AnchorStyles.Left})
-                tabla.Controls.Add(par.Item2)
+                tabla.Controls.Add(New Label With {.Text = par.Item1, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, fila)
+                tabla.Controls.Add(par.Item2, 1, fila)
+                fila += 1
             Next
             Dim botones As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36, .FlowDirection = FlowDirection.RightToLeft}
             botones.Controls.AddRange({btnCancelar, btnAceptar})

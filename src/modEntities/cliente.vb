@@ -188,13 +188,15 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente)(sql, conn, valores.ToArray)
         End Function
 
-        ''' <summary>Inserts the entity (where it has no id yet) and its row in cliente.</summary>
+        ''' <summary>
+        ''' Inserts the entity (where it has no id yet) and its row in cliente. EstadoFila_cliente
+        ''' stays "N": the member's screen reads it after the save to offer the new client's prefactura.
+        ''' </summary>
         Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
             If id = 0 Then id = ClsDatos.Insertar(Me, "entidad", conn, trn)
             entidad_id = id
             ClsDatos.Insertar(Me, "cliente", conn, trn)
             EstadoFila = ""
-            EstadoFila_cliente = ""
         End Sub
 
         Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)

@@ -42,6 +42,14 @@ Namespace Global.modEntities
                 Return ClsDatos.PorId(Of sector)("sector", sector_id)
             End Get
         End Property
+
+        ' Issue 13: el depósito en los combos de la venta.
+        ''' <summary>El número y el nombre del depósito ("1 - DEPOSITO CENTRAL").</summary>
+        Public ReadOnly Property v_NombreDesc As String
+            Get
+                Return nro_deposito & " - " & nombre
+            End Get
+        End Property
     End Class
 
 End Namespace

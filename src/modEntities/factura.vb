@@ -405,6 +405,11 @@ Namespace Global.modEntities
                     All(Function(p) p.PagoTarjeta.Lote_ IsNot Nothing AndAlso p.PagoTarjeta.cupon <> 0)
             End Get
         End Property
+
+        ''' <summary>The next number of its kind at its own point of sale (the screen passes no other, ""), as the other ReturnLastNro.</summary>
+        Public Function ReturnLastNro(sucursal_id As Integer, tipo As String, conciliado As Boolean, ptoVta As String) As Integer
+            Return ReturnLastNro(sucursal_id, tipo, conciliado, If(ptoVta = "", pto_vta_id, CInt(ptoVta)))
+        End Function
     End Class
 
 End Namespace

@@ -174,7 +174,7 @@ Namespace Global.modEntities
         ''' <summary>The instalment of a repair order carried from a prefactura.</summary>
         Public Property libro_diario_tmp As libro_diario
         ''' <summary>The prefactura line it comes from.</summary>
-        Public Property vNPPrefacturaLinea As prefactura_linea
+        Public Property vNPPrefacturaLinea As New prefactura_linea
         Public Property v_orden_entrega_linea_id As Integer
 
         Private _v_deposito_id As Integer

@@ -15,7 +15,7 @@ Namespace Global.modEntities
         Public Property usuario_registra_id As Integer
         Public Property sucursal_id As Integer
         Public Property pto_vta_id As Integer
-        Public Property tipo As String = ""
+        Public Property tipo As String = "X"
         Public Property tipo_factura As String = ""
         Public Property conciliado As Boolean
         Public Property observaciones As String = ""

@@ -116,8 +116,8 @@ Namespace Global.modTesoreria
 
         Private Sub Agregar(etiqueta As String, c As Control)
             Dim lbl As New Label With {.Text = etiqueta, .AutoSize = True, .Anchor = AnchorStyles.Left}
-            tabla.Controls.Add(lbl)
-            tabla.Controls.Add(c)
+            tabla.Controls.Add(lbl, 0, filas.Count)
+            tabla.Controls.Add(c, 1, filas.Count)
             filas(c) = lbl
         End Sub
 

@@ -403,7 +403,7 @@ Namespace Global.modVentas
         Public Sub CrearPagoCuentaCorriente()
             Dim fp = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.tipo.ToUpper = "CTA CTE")
             If fp Is Nothing Then Throw New Exception("No hay una forma de pago de tipo CTA CTE.")
-            Dim pg As New pago With {.forma_pago_id = fp.id, .importe = Factura.v_TotalFactura}
+            Dim pg As New pago With {.forma_pago_id = fp.id, .importe = Factura.v_TotalFactura, .Factura = Factura}
             pg.PagoCtaCte.cuotas = 1
             pg.PagoCtaCte.vencimiento = get_LastDay()
             Factura.lst_Pago.Add(pg)
