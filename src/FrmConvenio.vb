@@ -608,7 +608,7 @@ Public Class FrmConvenio
     Private Sub dgvProceso_DataBindingComplete(sender As System.Object, e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles dgvProceso.DataBindingComplete
         ' Totals come from Cls.lstLibroDiario, not from the grid rows, so they reflect removals
         ' only after the bindings are reset.
-        lblTotal.Text = String.Format("Total Convenio: {0:c}", Me.Cls.lstLibroDiario.Sum(Of Decimal)(Function(l) l.v_Importe))
+        lblTotal.Text = String.Format("Total Convenio: {0:c}", Me.Cls.lstLibroDiario.Sum(Function(l) l.v_Importe))
         lblTotalReg.Text = String.Format("Total Registro: {0}", Me.Cls.lstLibroDiario.Count)
         ControlErrores()
         Me.Pintar()

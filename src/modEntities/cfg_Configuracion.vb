@@ -76,6 +76,19 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ' Issue 14: FrmConvenio
+        ''' <summary>Las categorias de cliente (ids separados por coma) que se ofrecen al generar un archivo; vacio, sin filtro.</summary>
+        Public Shared ReadOnly Property Param_CAT_CLIENTE_IDS_GENERACION_ARCHIVO_BANCO As String
+            Get
+                Return parametro.GetValor("CAT_CLIENTE_IDS_GENERACION_ARCHIVO_BANCO", "", "IDS DE CATEGORIAS DE CLIENTE (SEPARADOS POR COMA) PARA FILTRAR LA GENERACION DEL ARCHIVO DEL BANCO")
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property Param_UTILIZA_NUEVO_DISEÑO_CABAL As Boolean
+            Get
+                Return parametro.GetValor("UTILIZA_NUEVO_DISEÑO_CABAL", "1", "EL ARCHIVO DE CABAL CON EL DISEÑO NUEVO (1) O COMO LAS DEMAS TARJETAS DE CREDITO (0)") = "1"
+            End Get
+        End Property
     End Class
 
 End Namespace

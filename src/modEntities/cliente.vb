@@ -282,6 +282,20 @@ Namespace Global.modEntities
                 Return ClsEnumerados.Instancia.Formas_Pago.FindAll(Function(f) ids.Contains(CStr(f.id)))
             End Get
         End Property
+
+        ' Issue 14: FrmConvenio
+        ''' <summary>
+        ''' True si en alguna cuenta de convenio (de las formas de pago CTA CTE) lo cobrado al
+        ''' cliente supera lo cargado, con las lineas que vencen de desde a hasta; sin conn, la de la
+        ''' sesion.
+        ''' </summary>
+        Public Function TieneSaldoAFavorEnCtaCte(hasta As Date, conn As MySqlConnection, trn As MySqlTransaction, desde As Date) As Boolean
+            Dim sql = "SELECT COUNT(*) FROM (SELECT l.cuenta_id FROM libro_diario l WHERE l.entidad_id = @p0 AND l.vencimiento BETWEEN @p1 AND @p2" &
+                      " AND l.cuenta_id IN (SELECT cuenta_id FROM forma_pago WHERE tipo = 'CTA CTE') GROUP BY l.cuenta_id HAVING SUM(l.debe - l.haber) < 0) s"
+            Using cmd = ClsDatos.Comando(sql, If(conn, ClsVariablesSesion.Instancia.getConn), trn, {id, desde.Date, hasta.Date})
+                Return CInt(cmd.ExecuteScalar) > 0
+            End Using
+        End Function
     End Class
 
 End Namespace

@@ -314,6 +314,36 @@ Namespace Global.modEntities
                 Return haber - debe
             End Get
         End Property
+
+        ' Issue 14: FrmConvenio
+        ''' <summary>El CBU de la primera cuenta bancaria de la entidad; "0" si no tiene.</summary>
+        Public ReadOnly Property vCbuEntidad As String
+            Get
+                Dim cta = Entidad.lstEntidadCuenta.FirstOrDefault
+                Return If(cta Is Nothing OrElse cta.cbu.Trim = "", "0", cta.cbu.Trim)
+            End Get
+        End Property
+
+        ''' <summary>El comprobante (numero de tarjeta) del pago en cuenta corriente del primer pago de la factura; vacio si no tiene.</summary>
+        Public ReadOnly Property v_PrimerPagoCtaCteComprobante As String
+            Get
+                Dim pg = Proceso.Factura.lst_Pago.FirstOrDefault
+                Return If(pg Is Nothing OrElse pg.PagoCtaCte Is Nothing, "", pg.PagoCtaCte.comprobante)
+            End Get
+        End Property
+
+        Public ReadOnly Property vTelefonos As String
+            Get
+                Return Entidad.v_telefonosLinea
+            End Get
+        End Property
+
+        ''' <summary>El CUIL de la entidad, solo sus digitos.</summary>
+        Public ReadOnly Property vCuilClienteLimpio As String
+            Get
+                Return entidad.LimpiarCuitODni(Entidad.cuil)
+            End Get
+        End Property
     End Class
 
 End Namespace

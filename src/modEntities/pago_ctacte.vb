@@ -30,6 +30,11 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "pago_ctacte", conn, trn)
         End Sub
 
+
+        ' Issue 14: FrmConvenio
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "pago_ctacte", conn, trn)
+        End Sub
     End Class
 
 End Namespace

@@ -248,6 +248,54 @@ Namespace Global.modFunciones
             Return Image.FromStream(New IO.MemoryStream(bytes))
         End Function
 
+        ' Issue 14: FrmConvenio
+        ''' <summary>
+        ''' Exporta la grilla como DataGridView2Excel(dgv), con el titulo (y el subtitulo y el pie, si
+        ''' los hay) en las filas de arriba y de abajo; nombreArchivo Nothing lo nombra por la grilla.
+        ''' </summary>
+        Public Function DataGridView2Excel(titulo As String, dgv As DataGridView, nombreArchivo As String, subtitulo As String, pie As String) As Boolean
+            Dim arriba = {titulo, subtitulo}.Where(Function(t) Not String.IsNullOrEmpty(t)).ToList
+            Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
+            Using pkg As New OfficeOpenXml.ExcelPackage
+                Dim hoja = pkg.Workbook.Worksheets.Add("Hoja1")
+                For t = 0 To arriba.Count - 1
+                    hoja.Cells(t + 1, 1).Value = arriba(t)
+                    hoja.Cells(t + 1, 1).Style.Font.Bold = True
+                Next
+                Dim fila0 = arriba.Count + If(arriba.Count > 0, 2, 1)
+                For i = 0 To cols.Count - 1
+                    hoja.Cells(fila0, i + 1).Value = cols(i).HeaderText
+                    hoja.Cells(fila0, i + 1).Style.Font.Bold = True
+                Next
+                For r = 0 To dgv.Rows.Count - 1
+                    For i = 0 To cols.Count - 1
+                        Dim valor = dgv.Rows(r).Cells(cols(i).Index).Value
+                        hoja.Cells(fila0 + r + 1, i + 1).Value = If(TypeOf valor Is String OrElse TypeOf valor Is Date OrElse IsNumeric(valor), valor, dgv.Rows(r).Cells(cols(i).Index).FormattedValue)
+                    Next
+                Next
+                If Not String.IsNullOrEmpty(pie) Then hoja.Cells(fila0 + dgv.Rows.Count + 2, 1).Value = pie
+                Dim nombre = IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop, If(String.IsNullOrEmpty(nombreArchivo), dgv.Name & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"), nombreArchivo))
+                Dim n = 1
+                While IO.File.Exists(nombre & If(n = 1, "", "_" & n) & ".xlsx")
+                    n += 1
+                End While
+                pkg.SaveAs(New IO.FileInfo(nombre & If(n = 1, "", "_" & n) & ".xlsx"))
+            End Using
+            Return True
+        End Function
+
+        ''' <summary>Ensancha la lista desplegable hasta el texto de item mas largo (no menos que el control).</summary>
+        Public Sub cbxAjustaAnchoLista(cbx As Telerik.WinControls.UI.RadCheckedDropDownList)
+            Dim ancho = cbx.Items.Select(Function(i) TextRenderer.MeasureText(i.Text, cbx.Font).Width).DefaultIfEmpty(0).Max + SystemInformation.VerticalScrollBarWidth + 24
+            cbx.DropDownListElement.DropDownWidth = Math.Max(cbx.Width, ancho)
+        End Sub
+
+        ''' <summary>Tilda todos los items de la lista.</summary>
+        Public Sub SeleccionarTodosRadCombobox(cbx As Telerik.WinControls.UI.RadCheckedDropDownList)
+            cbx.Items.ForEach(Sub(i) i.Checked = True)
+            cbx.MostrarMarcados()
+        End Sub
+
     End Module
 
 End Namespace
