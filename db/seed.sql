@@ -775,3 +775,70 @@ INSERT INTO promocion_linea (id, promocion_id, producto_id, rubro_id, entidad_id
 INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, domicilio, localidad_id) VALUES (13002, 'SOCIO', 'DE PRUEBA', 'D.N.I.', '13000002', 'BELGRANO 13', 1);
 INSERT INTO cliente (entidad_id, estado_id) VALUES (13002, 12001);
 INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (13002, 13001);
+
+-- Issue 14: the bank-debit screen (FrmConvenio)
+-- Its own agreements, each payment method with the id of its account, on a point of sale whose
+-- forma_pago extra offers them: Corrientes DA by its name; Nacion Inteligente, Columbia (a
+-- spreadsheet), Patagonia split in lots, a credit card and the finance company (account 11410031)
+-- by FORMATO_BANCO, and one that has no file. The search offers the client categories of
+-- CAT_CLIENTE_IDS_GENERACION_ARCHIVO_BANCO (1 and 2, not 3).
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
+  (14001, '14001', 'CONVENIO BCO CORRIENTES DA (ARCHIVOS)', 11410000, 14001),
+  (14002, '14002', 'CONVENIO BCO NACION INTELIGENTE (ARCHIVOS)', 11410000, 14002),
+  (14003, '14003', 'CONVENIO BANCO COLUMBIA (ARCHIVOS)', 11410000, 14003),
+  (14004, '14004', 'CONVENIO BCO PATAGONIA LOTES (ARCHIVOS)', 11410000, 14004),
+  (14005, '14005', 'CONVENIO TARJETA CREDITO (ARCHIVOS)', 11410000, 14005),
+  (14006, '14006', 'CONVENIO FINANCIERA (ARCHIVOS)', 11410000, 14006),
+  (14007, '14007', 'CONVENIO OTRO BANCO (ARCHIVOS)', 11410000, 14007);
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, adicionales) VALUES
+  (14001, 'BCO CTES DA', 'CTA CTE', 14001, ''),
+  (14002, 'NACION INTELIGENTE ARCHIVOS', 'CTA CTE', 14002, 'FORMATO_BANCO=BCO. NACION INTELIGENTE'),
+  (14003, 'COLUMBIA ARCHIVOS', 'CTA CTE', 14003, 'FORMATO_BANCO=BANCO COLUMBIA'),
+  (14004, 'PATAGONIA LOTES ARCHIVOS', 'CTA CTE', 14004, 'FORMATO_BANCO=BCO PATAGONIA\nGENERA_ARCHIVO_POR_LOTES=1'),
+  (14005, 'TARJETA CREDITO ARCHIVOS', 'CTA CTE', 14005, 'FORMATO_BANCO=CABAL CREDITO DEBITO'),
+  (14006, 'FINANCIERA ARCHIVOS', 'CTA CTE', 14006, 'FORMATO_BANCO=11410031'),
+  (14007, 'OTRO BANCO ARCHIVOS', 'CTA CTE', 14007, '');
+INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado, adicionales) VALUES
+  (14001, 14, 'CONVENIOS BANCARIOS', 1, 1, 'forma_pago=14001,14002,14003,14004,14005,14006,14007');
+INSERT INTO parametro (nombre, valor, descripcion) VALUES
+  ('CAT_CLIENTE_IDS_GENERACION_ARCHIVO_BANCO', '1,2', 'IDS DE CATEGORIAS DE CLIENTE (SEPARADOS POR COMA) PARA FILTRAR LA GENERACION DEL ARCHIVO DEL BANCO');
+
+-- Members: on Corrientes DA ARIAS (category 1), BRAVO (2), CORIA (3, never offered) and DUARTE (1,
+-- paid 2500 ahead: a credit balance); ESPINDOLA at Nacion; FLORES at Columbia and GIMENEZ without a
+-- CBU; HERRERA at Patagonia; IBARRA on the card, without its number yet; JUAREZ at the finance
+-- company; KRAUSE at a bank without a file. Each bought in three monthly instalments of 1000 from
+-- 2026-11-10.
+INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil, domicilio, localidad_id) VALUES
+  (14001, 'ARIAS', 'ANA', '40140001', '27401400015', 'SAN MARTIN 1', 2),
+  (14002, 'BRAVO', 'BRUNO', '40140002', '20401400029', 'SAN MARTIN 2', 2),
+  (14003, 'CORIA', 'CELIA', '40140003', '27401400031', 'SAN MARTIN 3', 2),
+  (14004, 'DUARTE', 'DIEGO', '40140004', '20401400045', 'SAN MARTIN 4', 2),
+  (14005, 'ESPINDOLA', 'EVA', '40140005', '27401400058', 'SAN MARTIN 5', 1),
+  (14006, 'FLORES', 'FABIO', '40140006', '20401400061', 'SAN MARTIN 6', 1),
+  (14007, 'GIMENEZ', 'GLORIA', '40140007', '27401400074', 'SAN MARTIN 7', 1),
+  (14008, 'HERRERA', 'HUGO', '40140008', '20401400088', 'SAN MARTIN 8', 1),
+  (14009, 'IBARRA', 'INES', '40140009', '27401400090', 'SAN MARTIN 9', 1),
+  (14010, 'JUAREZ', 'JULIO', '40140010', '23401400109', 'SAN MARTIN 10', 1),
+  (14011, 'KRAUSE', 'KARINA', '40140011', '27401400112', 'SAN MARTIN 11', 1);
+INSERT INTO cliente (id, entidad_id) SELECT id, id FROM entidad WHERE id BETWEEN 14001 AND 14011;
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES
+  (14001, 1), (14002, 2), (14003, 3), (14004, 1), (14005, 1), (14006, 2), (14007, 1), (14008, 1), (14009, 2), (14010, 1), (14011, 1);
+INSERT INTO entidad_cuenta (entidad_id, cbu, tipo) VALUES
+  (14001, '0940099310000014000011', 'CA'), (14002, '0940099310000014000022', 'CA'), (14003, '0940099310000014000033', 'CA'),
+  (14004, '0940099310000014000044', 'CA'), (14005, '0110599510000014000055', 'CA'), (14006, '3890001710000014000066', 'CA'),
+  (14008, '0340123410000014000088', 'CA'), (14010, '0720001710000014000100', 'CA');
+UPDATE entidad_cuenta ec JOIN banco b ON b.codigo = LEFT(ec.cbu, 3) SET ec.banco_id = b.id WHERE ec.entidad_id BETWEEN 14001 AND 14999;
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id)
+SELECT id, 'FACTURACION VENTA', '', 'Ventas de ejemplo (archivos de debito)', '2026-10-20 10:00:00', 1, 1 FROM entidad WHERE id BETWEEN 14001 AND 14011;
+INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id, proceso_id)
+SELECT id, CONCAT('0014-', LPAD(id, 8, '0')), 'B', '2026-10-20', id, 1, 1, id FROM entidad WHERE id BETWEEN 14001 AND 14011;
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES
+  (14001, 14001, 14001, 3000), (14002, 14002, 14001, 3000), (14003, 14003, 14001, 3000), (14004, 14004, 14001, 3000), (14005, 14005, 14002, 3000),
+  (14006, 14006, 14003, 3000), (14007, 14007, 14003, 3000), (14008, 14008, 14004, 3000), (14009, 14009, 14005, 3000), (14010, 14010, 14006, 3000),
+  (14011, 14011, 14007, 3000);
+INSERT INTO pago_ctacte (pago_id, proceso_id, comprobante) VALUES (14009, 14009, '');
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
+SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-11-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
+FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c WHERE f.id BETWEEN 14001 AND 14011;
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
+VALUES (14004, 14004, 14001, 0, 2500, '', 0, 0, '2026-10-30', 1, 14001);

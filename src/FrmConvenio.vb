@@ -110,6 +110,7 @@ Public Class FrmConvenio
             System.Windows.Forms.Application.DoEvents()
         Else
             Me.pnlCatCliente.Visible = False
+            Me.cbxRadCategoriasCliente.Visible = False
 
         End If
     End Sub

@@ -68,6 +68,10 @@ Partial Class FrmPrincipal
         Me.mnuDevengamientos = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuDevengamientos", .Text = "De&vengamientos"}
         Me.mnuPagosCtaDigital = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuPagosCtaDigital", .Text = "Pagos &Cuenta Digital"}
         Me.mnuCobranzas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuDevengamientos, Me.mnuPagosCtaDigital})
+        'mnuConvenio
+        '
+        Me.mnuConvenio = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuConvenio", .Text = "&Generar archivo para el banco"}
+        Me.mnuCobranzas.DropDownItems.Add(Me.mnuConvenio)
         'mnuHerramientas
         '
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuNotificaciones, Me.mnuExportarDatosMovil})
@@ -153,6 +157,7 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuProcesoEcom As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuDevengamientos As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPagosCtaDigital As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConvenio As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuNotificaciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExportarDatosMovil As System.Windows.Forms.ToolStripMenuItem

@@ -30,6 +30,10 @@ Public Class FrmPrincipal
         Abrir(New FrmPagosCtaDigital)
     End Sub
 
+    Private Sub mnuConvenio_Click(sender As Object, e As EventArgs) Handles mnuConvenio.Click
+        Abrir(New FrmConvenio)
+    End Sub
+
     Private Sub mnuNotificaciones_Click(sender As Object, e As EventArgs) Handles mnuNotificaciones.Click
         Abrir(New FrmNotificaciones)
     End Sub

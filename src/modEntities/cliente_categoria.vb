@@ -77,6 +77,15 @@ Namespace Global.modEntities
         Public Function ContieneId(categoria_id As Integer, conPadres As Boolean) As Boolean
             Return id = categoria_id OrElse (conPadres AndAlso vLstPadres.Exists(Function(c) c.id = categoria_id))
         End Function
+
+        ' Issue 14: FrmConvenio
+        ''' <summary>La categoria con las de arriba en el arbol ("A -> B"); sola si no tiene padre.</summary>
+        Public ReadOnly Property vNombreCompleto As String
+            Get
+                Dim padre = If(padre_id = 0, Nothing, ClsEnumerados.Instancia.lstClienteCategoria.Find(Function(c) c.id = padre_id))
+                Return If(padre Is Nothing, categoria, padre.vNombreCompleto & " -> " & categoria)
+            End Get
+        End Property
     End Class
 
 End Namespace

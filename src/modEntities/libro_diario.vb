@@ -344,6 +344,12 @@ Namespace Global.modEntities
                 Return entidad.LimpiarCuitODni(Entidad.cuil)
             End Get
         End Property
+
+        Public ReadOnly Property vEntidadObservacion As String
+            Get
+                Return Entidad.observacion
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -73,6 +73,14 @@ Namespace Global.modEntities
                 Return If(n = "", CStr(nro), n)
             End Get
         End Property
+
+        ' Issue 14: FrmConvenio
+        ''' <summary>El numero (de cuatro cifras) y el nombre: "0002 - MOSTRADOR".</summary>
+        Public ReadOnly Property vDescripcionNro As String
+            Get
+                Return nro.ToString("0000") & " - " & nombre
+            End Get
+        End Property
     End Class
 
 End Namespace

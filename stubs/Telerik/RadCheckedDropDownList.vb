@@ -58,7 +58,7 @@ Namespace Telerik.WinControls.UI
         Inherits UserControl
 
         Private ReadOnly txtMarcados As New TextBox With {.ReadOnly = True, .Dock = DockStyle.Fill, .BackColor = Drawing.SystemColors.Window}
-        Private WithEvents btnDesplegar As New Button With {.Text = "▼", .Dock = DockStyle.Right, .Width = 20, .FlatStyle = FlatStyle.Flat}
+        Private WithEvents btnDesplegar As New Button With {.Dock = DockStyle.Right, .Width = 18}
         Private WithEvents txtFiltro As New TextBox With {.Dock = DockStyle.Top}
         Private WithEvents chkTodos As New CheckBox With {.Text = "(Todos)", .Dock = DockStyle.Top}
         Private WithEvents lstItems As New CheckedListBox With {.CheckOnClick = True, .Dock = DockStyle.Fill, .IntegralHeight = False}
@@ -129,11 +129,16 @@ Namespace Telerik.WinControls.UI
             ShowDropDown()
         End Sub
 
+        Private Sub btnDesplegar_Paint(sender As Object, e As PaintEventArgs) Handles btnDesplegar.Paint
+            ControlPaint.DrawComboButton(e.Graphics, btnDesplegar.ClientRectangle, ButtonState.Normal)
+        End Sub
+
         ''' <summary>Opens the list under the box, filter empty, each item with its tick.</summary>
         Public Sub ShowDropDown()
             txtFiltro.Visible = AutoCompleteMode <> AutoCompleteMode.None AndAlso DropDownListElement.AutoCompleteSuggest IsNot Nothing
             txtFiltro.Text = ""
             chkTodos.Visible = ShowCheckAllItems
+            pnlLista.Font = Font
             Llenar()
             Dim tam As New Drawing.Size(Math.Max(Width, DropDownListElement.DropDownWidth), DropDownListElement.DropDownHeight)
             pnlLista.Size = tam
