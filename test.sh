@@ -17,7 +17,7 @@ export MONO_IOMAP=all ENTERPRISE_TEST_DB="$db"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 export HOME=$(mktemp -d)
 mkdir -p "$HOME/Desktop"
-LC_ALL=es_AR.UTF-8 mono "$runner" tests/base.Tests/bin/Debug/net48/base.Tests.dll -parallel none -noshadow | tee "$HOME/xunit.out"
+LC_ALL=es_AR.UTF-8 timeout 1800 mono "$runner" tests/base.Tests/bin/Debug/net48/base.Tests.dll -parallel none -noshadow | tee "$HOME/xunit.out"
 summary=$(grep -E 'Total: [0-9]+' "$HOME/xunit.out" | tail -1)
 failed=$(( $(echo "$summary" | sed -E 's/.*Failed: ([0-9]+).*/\1/') + $(echo "$summary" | sed -E 's/.*Errors: ([0-9]+).*/\1/') ))
 total=$(echo "$summary" | sed -E 's/.*Total: ([0-9]+).*/\1/')

@@ -47,6 +47,8 @@ Namespace Global.modPermisos
             End If
             ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
             If Not esDialogo Then
+                ' Callers may set MdiParent back to Nothing to show it as a dialog (Mono: see DialogoMdi).
+                modStock.DialogoMdi.Vigilar(frm)
                 frm.MdiParent = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.IsMdiContainer)
             End If
             Return frm

@@ -71,6 +71,8 @@ Public Class AsociadosTests
         Return Sub(f) f.BeginInvoke(New MethodInvoker(
             Sub()
                 Dim pf = CType(f, FrmPrefacturaCliente)
+                ' The seed's units are in the central depot; other tests give the vendor more depots.
+                pf.cbxDeposito.SelectedItem = pf.cbxDeposito.Items.Cast(Of deposito).First(Function(d) d.id = 12001)
                 For Each id In {"13001", "13003"}
                     pf.txtCodigoProducto.Text = id
                     pf.btnBuscarProducto.PerformClick()
