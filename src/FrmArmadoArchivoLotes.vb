@@ -102,8 +102,10 @@ Public Class FrmArmadoArchivoLotes
     ''' changed in code without refiltering on every single change.
     ''' </summary>
     Private _cargandoFiltros As Boolean = False
-    Private bgsPendientes As New BindingSource
-    Private bgsGenerados As New BindingSource
+    ' The grids' sources carry their item type from the start: under Mono a grid bound to an
+    ' untyped source shows no cell values once the list arrives.
+    Private bgsPendientes As New BindingSource(GetType(RegistroLote), "")
+    Private bgsGenerados As New BindingSource(GetType(ArchivoGeneradoLote), "")
 
     Public Sub New(generador As IGeneradorArchivoLote, lstLibroDiario As List(Of modEntities.libro_diario), fechaDebitoPropuesta As Date)
         InitializeComponent()

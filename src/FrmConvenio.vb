@@ -156,6 +156,9 @@ Public Class FrmConvenio
             ' ActualizarBotonArmarArchivos compares it by reference with the current selection.
             _formaPagoBusqueda = cbxFormaPago.SelectedItem
             Me.bgsProceso.DataSource = New SortList(Of libro_diario)(Me.Cls.lstLibroDiario)
+            ' Unbound first so that the grid binds anew and raises DataBindingComplete (Mono does not
+            ' on a reset of the same source), which counts the rows and enables Generar.
+            Me.dgvProceso.DataSource = Nothing
             Me.dgvProceso.DataSource = bgsProceso
             Me.bgsProceso.ResetBindings(False)
             Me.btnConfirmar.Focus()

@@ -200,6 +200,7 @@ Public Class ConvenioTests
             cats.Items(0).Checked = False
             frm.btnBuscarProceso.PerformClick()
             Assert.Equal("ARIAS,DUARTE", Clientes(frm))
+            Assert.Equal("Total Registro: 2", frm.lblTotalReg.Text)
             cats.Items(1).Checked = False
             frm.btnBuscarProceso.PerformClick()
             Assert.Equal(0, frm.dgvProceso.Rows.Count)
