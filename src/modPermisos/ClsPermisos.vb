@@ -47,6 +47,8 @@ Namespace Global.modPermisos
             End If
             ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
             If Not esDialogo Then
+                ' Callers turn many of these back into dialogs (MdiParent = Nothing, then ShowDialog).
+                modStock.DialogoMdi.Vigilar(frm)
                 frm.MdiParent = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.IsMdiContainer)
             End If
             Return frm
