@@ -1253,3 +1253,14 @@ CREATE TABLE IF NOT EXISTS presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, entid
 CREATE TABLE IF NOT EXISTS presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
   cantidad DECIMAL(14,2) NOT NULL DEFAULT 1, precio DECIMAL(14,2) NOT NULL DEFAULT 0, descuento DECIMAL(8,2) NOT NULL DEFAULT 0);
 ALTER TABLE remito_linea ADD COLUMN IF NOT EXISTS factura_linea_id INT NOT NULL DEFAULT 0;
+
+-- Issue 15: the client hub (FrmGestionCliente)
+-- A receipt's payments are pago rows tied to it; a communication state may be retired; a user's
+-- password (its SHA-1) lets him authorize another user's operation (FrmAutorizar).
+ALTER TABLE pago ADD COLUMN IF NOT EXISTS recibo_id INT NOT NULL DEFAULT 0;
+ALTER TABLE comunicacion_estado ADD COLUMN IF NOT EXISTS baja TINYINT(1) NOT NULL DEFAULT 0;
+ALTER TABLE usuario ADD COLUMN IF NOT EXISTS clave VARCHAR(40) NOT NULL DEFAULT '';
+-- A client's contract for a service (a platform's subscription), in force from fecha_inicio to fecha_fin.
+CREATE TABLE IF NOT EXISTS contrato (
+  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, servicio_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  fecha_inicio DATE NOT NULL, fecha_fin DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0);

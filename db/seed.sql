@@ -754,3 +754,69 @@ INSERT INTO forma_pago_sucursal (forma_pago_id, sucursal_id) VALUES (13001, 1), 
 INSERT INTO tipo_factura (id, nombre) VALUES (13001, 'FC');
 INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado, tipo_factura_id, adicionales) VALUES (13001, 13, 'MOSTRADOR SOCIOS', 1, 1, 13001, '');
 INSERT INTO retencion (id, nombre) VALUES (13001, 'RETENCION IIBB');
+
+-- Issue 15: the client hub. A client (15001) with a sale on a bank-debit agreement in three
+-- instalments (the first debited by the bank, the second paid in part by a receipt), a cash
+-- sale, an open prefactura, an agenda entry and a contract; a second agreement for changing it;
+-- a supervisor (password 1234) who authorizes what the session's user may not do; a salesman.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
+  (15001, '15001', 'CONVENIO BANCO DE CORRIENTES CLIENTES', 0, 15001), (15002, '15002', 'CONVENIO BANCO NACION CLIENTES', 0, 15002);
+INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable, adicionales) VALUES
+  (15001, 'CONVENIO BCO CORRIENTES', 'CTA CTE', 15001, 'CLIENTE', 'comprobante=FACTURA\ncodigo_banco=094'),
+  (15002, 'CONVENIO BCO NACION', 'CTA CTE', 15002, 'CLIENTE', 'comprobante=FACTURA\ncodigo_banco=011');
+INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, cuil, domicilio, localidad_id, iva) VALUES
+  (15001, 'SOSA', 'ROBERTO', 'DNI', '25150001', '20251500013', 'JUNIN 150', 1, 'CONSUMIDOR FINAL'),
+  (15002, 'SOSA', 'MARIA', 'DNI', '27150002', '27271500024', 'JUNIN 150', 1, 'CONSUMIDOR FINAL');
+INSERT INTO cliente (id, entidad_id, sucursal_id, legajo) VALUES (15001, 15001, 1, 'L-15001');
+INSERT INTO entidad_cuenta (entidad_id, cbu, tipo, banco_id) SELECT 15001, '0110150030015000150011', 'CA', id FROM banco WHERE codigo = '011';
+INSERT INTO relacion (entidad_id_Origen, entidad_id_Destino, relacion) VALUES (15001, 15002, 'CONYUGE');
+INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
+  (15001, 'FACTURACION VENTA', 'Fc C 0002-00015001', '', '2026-10-20 10:00:00', 1, 1),
+  (15002, 'LIQUIDACION BANCARIA', '', '', '2026-11-02 09:00:00', 1, 1),
+  (15003, 'COBRANZA', '0002-00015001', '', '2026-11-10 11:00:00', 1, 1),
+  (15004, 'FACTURACION VENTA', 'Fc C 0002-00015002', '', '2026-11-05 12:00:00', 1, 1);
+INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, usuario_id, sucursal_id, pto_vta_id, proceso_id, conciliado) VALUES
+  (15001, '0002-00015001', 'C', 'VENTA', '2026-10-20', 15001, 1, 1, 12001, 15001, 1),
+  (15002, '0002-00015002', 'C', 'VENTA', '2026-11-05', 15001, 1, 1, 12001, 15004, 1);
+INSERT INTO factura_linea (factura_id, producto_id, cantidad, descripcion, precio, iva) VALUES
+  (15001, 12001, 1, 'LIBRO DE COCINA', 3000, 0), (15002, 12003, 1, 'CUADERNO', 200, 0);
+INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES (15001, 15001, 15001, 3000), (15002, 15002, 1, 200);
+INSERT INTO pago_ctacte (pago_id, proceso_id, cuotas, vencimiento) VALUES (15001, 15001, 3, '2026-10-31');
+INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, conciliado, factura_id, forma_pago_id) VALUES
+  (15001, 15001, 15001, 1000, 0, '0002-00015001', 1, 3, '2026-10-31', 1, 1, 15001, 15001),
+  (15001, 15001, 15001, 1000, 0, '0002-00015001', 2, 3, '2026-11-30', 1, 1, 15001, 15001),
+  (15001, 15001, 15001, 1000, 0, '0002-00015001', 3, 3, '2026-12-31', 1, 1, 15001, 15001),
+  (15001, 15001, 12003, 0, 3000, '0002-00015001', 0, 0, '2026-10-20', 1, 1, 15001, 0),
+  (15002, 15001, 15001, 0, 1000, '0002-00015001', 1, 3, '2026-10-31', 1, 1, 0, 0),
+  (15002, 15001, 12001, 1000, 0, '0002-00015001', 0, 0, '2026-11-02', 1, 1, 0, 0),
+  (15003, 15001, 15001, 0, 400, '0002-00015001', 2, 0, '2026-11-10', 1, 1, 0, 0),
+  (15003, 15001, 12001, 400, 0, '0002-00015001', 0, 0, '2026-11-10', 1, 1, 0, 0),
+  (15004, 15001, 12001, 200, 0, '0002-00015002', 0, 0, '2026-11-05', 1, 1, 15002, 1),
+  (15004, 15001, 12003, 0, 200, '0002-00015002', 0, 0, '2026-11-05', 1, 1, 15002, 0);
+INSERT INTO recibo (id, nro_recibo, fechahora, sucursal_id, usuario_id, cliente_id, pto_vta_id, proceso_id, tipo, tipo_recibo, conciliado) VALUES
+  (15001, '0002-00015001', '2026-11-10 11:00:00', 1, 1, 15001, 12001, 15003, 'X', 'COBRANZA', 1);
+INSERT INTO recibo_linea (recibo_id, entidad_id, cuenta_id, comprobante, cuota, importe) VALUES (15001, 15001, 15001, '0002-00015001', 2, 400);
+INSERT INTO pago (factura_id, recibo_id, forma_pago_id, importe) VALUES (0, 15001, 1, 400);
+INSERT INTO prefactura (id, nro_prefactura, fecha, entidad_id, usuario_id, sucursal_id, pto_vta_id, tipo, tipo_factura, conciliado) VALUES
+  (15001, '0001-00015001', '2026-12-01', 15001, 1, 1, 12001, 'X', 'VENTA', 1);
+INSERT INTO prefactura_linea (prefactura_id, producto_id, cantidad, descripcion, precio) VALUES (15001, 12002, 1, 'NOVELA POLICIAL', 500);
+INSERT INTO comunicacion_cat (id, nombre, tipo) VALUES (15001, 'LLAMADA DEL SOCIO', 'CLIENTE'), (15002, 'LLAMADA A SOCIO', 'CLIENTE');
+INSERT INTO motivo (id, nombre, padre_id, tipo) VALUES (15001, 'CONSULTA', 0, ''), (15002, 'RECLAMO', 0, ''), (15003, 'ENTREGA', 15002, '');
+INSERT INTO comunicacion (id, entidad_id, comunicacion_cat_id, comunicacion_estado_id, fecha_hora) VALUES (15001, 15001, 15001, 12001, '2026-12-02 10:00:00');
+INSERT INTO comunicacion_linea (comunicacion_id, entidad_id, usuario_id, motivo_id, fechahora, observaciones, valoracion) VALUES
+  (15001, 15001, 1, 15001, '2026-12-02 10:00:00', 'Consulta por el saldo de su cuenta', '2');
+INSERT INTO contrato (entidad_id, descripcion, fecha_inicio, importe) VALUES (15001, 'PLATAFORMA DE CURSOS', '2026-09-01', 150);
+INSERT INTO usuario (id, usuario, nombre, apellido, activo, clave) VALUES
+  (15001, 'supervisor', 'SILVIA', 'SUPERVISORA', 1, '7110eda4d09e062aa5e4a390b0a572ac0d2c0220'),
+  (15002, 'vendedor15', 'VALENTIN', 'VENDEDOR', 1, '');
+INSERT INTO rol (id, nombre, adicionales) VALUES (15001, 'SUPERVISION', ''), (15002, 'VENDEDOR SALON', 'PERMISOS=VENDEDOR');
+INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (15001, 15001), (15002, 15002);
+INSERT INTO usuario_sucursal (usuario_id, sucursal_id) VALUES (15001, 1), (15002, 1);
+INSERT INTO permiso (nombre, descripcion, grupo) VALUES
+  ('MODIFICAR_VENDEDOR_FACTURA_VENTA', 'Permite modificar vendedor a una factura venta registrada', 'PERMISOS'),
+  ('EXPORTAR_EXCEL_RECIBOS', 'Permite exportar a Excel los recibos con su forma de pagos registrados', 'PERMISOS'),
+  ('EXPORTAR_EXCEL_FACTURA_VENTA', 'Permite exportar a Excel las facturas de ventas registradas', 'PERMISOS'),
+  ('REPORTE ASIENTO CONTABLE', 'Habilita a ver el asiento contable de una operación.', 'PERMISOS'),
+  ('FrmAdmOrdenesEntega', '', 'FORMULARIOS'), ('FrmAdmRemitosCliente', '', 'FORMULARIOS'), ('FrmContrato', '', 'FORMULARIOS');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 15001, id FROM permiso WHERE nombre IN ('MODIFICAR_VENDEDOR_FACTURA_VENTA', 'EXPORTAR_EXCEL_RECIBOS', 'EXPORTAR_EXCEL_FACTURA_VENTA');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre IN ('REPORTE ASIENTO CONTABLE', 'FrmAdmOrdenesEntega', 'FrmAdmRemitosCliente', 'FrmContrato');

@@ -1508,7 +1508,7 @@ Partial Class FrmGestionCliente
         'DataGridViewTextBoxColumn20
         '
         Me.DataGridViewTextBoxColumn20.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.DataGridViewTextBoxColumn20.DataPropertyName = "observacion"
+        Me.DataGridViewTextBoxColumn20.DataPropertyName = "observaciones"
         Me.DataGridViewTextBoxColumn20.HeaderText = "Observación"
         Me.DataGridViewTextBoxColumn20.MinimumWidth = 150
         Me.DataGridViewTextBoxColumn20.Name = "DataGridViewTextBoxColumn20"
@@ -1795,7 +1795,7 @@ Partial Class FrmGestionCliente
         'Fecha
         '
         DataGridViewCellStyle19.Format = "g"
-        Me.Fecha.DataPropertyName = "fechahora"
+        Me.Fecha.DataPropertyName = "fecha_hora"
         Me.Fecha.DefaultCellStyle = DataGridViewCellStyle19
         Me.Fecha.HeaderText = "Fecha"
         Me.Fecha.Name = "Fecha"
@@ -2892,4 +2892,11 @@ Partial Class FrmGestionCliente
     Friend WithEvents Button2 As Button
     Friend WithEvents Label18 As Label
     Friend WithEvents Label16 As Label
+
+    ''' <summary>The sales class of the invoice chosen in dgvFacturas (btnCorregirPagosFactura's).</summary>
+    Private ReadOnly Property FacturaAux As ClsFacturaVta
+        Get
+            Return ClsFacVta
+        End Get
+    End Property
 End Class

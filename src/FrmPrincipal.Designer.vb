@@ -113,6 +113,8 @@ Partial Class FrmPrincipal
         Me.mnuNuevoAsociado = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuNuevoAsociado", .Text = "&Nuevo asociado"}
         Me.mnuSocios = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuSocios", .Text = "&Socios"}
         Me.mnuSocios.DropDownItems.Add(Me.mnuNuevoAsociado)
+        Me.mnuGestionCliente = New System.Windows.Forms.ToolStripMenuItem() With {.Name = "mnuGestionCliente", .Text = "&Gestión de cliente"}
+        Me.mnuSocios.DropDownItems.Add(Me.mnuGestionCliente)
         Me.msMenu.Items.Add(Me.mnuSocios)
         '
         'ssEstado
@@ -168,6 +170,7 @@ Partial Class FrmPrincipal
     Friend WithEvents mnuImportarPreciosExcel As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSocios As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuNuevoAsociado As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGestionCliente As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ssEstado As System.Windows.Forms.StatusStrip
     Friend WithEvents lblSesion As System.Windows.Forms.ToolStripStatusLabel
 End Class

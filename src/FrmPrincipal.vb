@@ -108,6 +108,20 @@ Public Class FrmPrincipal
         Abrir(New FrmAsociado(""))
     End Sub
 
+    ''' <summary>El cliente se elige con la busqueda de personas (solo clientes); su gestion se abre con el.</summary>
+    Private Sub mnuGestionCliente_Click(sender As Object, e As EventArgs) Handles mnuGestionCliente.Click
+        Dim dlg As New modEntidad.DlgEntidad(ClsVariablesSesion.Instancia)
+        dlg.chkSoloClientes.Checked = True
+        If dlg.ShowDialog <> DialogResult.OK OrElse dlg.Tag Is Nothing Then Return
+        Dim cli As New cliente
+        cli.FillBycliente(CType(dlg.Tag, entidad).id, ClsVariablesSesion.Instancia.getConn)
+        If cli.entidad_id = 0 Then
+            MessageBox.Show(CType(dlg.Tag, entidad).AyN & " no es un cliente.", "Gestión de cliente", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+        Abrir(New FrmGestionCliente(cli))
+    End Sub
+
     ''' <summary>Abre una pantalla dentro de la ventana principal, si el usuario tiene permiso.</summary>
     Private Sub Abrir(frm As Form)
         ClsPermisos.loadForm(frm, False).Show()

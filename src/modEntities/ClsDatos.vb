@@ -160,6 +160,22 @@ Namespace Global.modEntities
             End Using
         End Function
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' Reads obj's row again with the query given (by its id, @p0) and forgets the related rows
+        ''' and lists it had read, so that they are read again on their next use.
+        ''' </summary>
+        Public Shared Sub Releer(obj As Object, sql As String, id As Integer)
+            Llenar(obj, sql, ClsVariablesSesion.Instancia.getConn, id)
+            Dim t = obj.GetType
+            While t IsNot Nothing AndAlso t IsNot GetType(Object)
+                For Each f In t.GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+                    If f.Name.StartsWith("_") AndAlso Not f.FieldType.IsValueType AndAlso f.FieldType IsNot GetType(String) Then f.SetValue(obj, Nothing)
+                Next
+                t = t.BaseType
+            End While
+        End Sub
     End Class
 
 End Namespace

@@ -358,6 +358,28 @@ Namespace Global.modEntities
             Return CInt(If(ClsDatos.Escalar("SELECT IFNULL(NUMERIC_PRECISION, IFNULL(CHARACTER_MAXIMUM_LENGTH, 0)) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = @p0 AND COLUMN_NAME = @p1",
                                                ClsVariablesSesion.Instancia.getConn, tabla, columna), 0))
         End Function
+
+        ' Issue 15: the client hub.
+        ''' <summary>The payment methods the session offers (every one recorded).</summary>
+        Public ReadOnly Property lstFormasPagoSesion As List(Of forma_pago)
+            Get
+                Return Formas_Pago
+            End Get
+        End Property
+
+        ''' <summary>The active users of the session's branch.</summary>
+        Public ReadOnly Property lst_UsuariosSucursalActivos As List(Of usuario)
+            Get
+                Return lst_UsuariosSucursal.FindAll(Function(u) u.activo)
+            End Get
+        End Property
+
+        ''' <summary>The kinds of communication a new agenda entry can take.</summary>
+        Public ReadOnly Property lst_ComunicacionCatActivas As List(Of comunicacion_cat)
+            Get
+                Return Leer(Of comunicacion_cat)("SELECT * FROM comunicacion_cat ORDER BY nombre")
+            End Get
+        End Property
     End Class
 
 End Namespace

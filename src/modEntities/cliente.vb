@@ -280,6 +280,28 @@ Namespace Global.modEntities
                 Return ClsEnumerados.Instancia.Formas_Pago.FindAll(Function(f) ids.Contains(CStr(f.id)))
             End Get
         End Property
+
+        ' Issue 15: the client hub.
+        ''' <summary>Reads the client again, with its lists read anew.</summary>
+        Public Shadows Sub Refresh()
+            ClsDatos.Releer(Me, "SELECT c.*, e.* FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id = @p0", id)
+        End Sub
+
+        ''' <summary>
+        ''' The client's instalments due between desde and hasta (on those accounts, where given):
+        ''' with debe, what the instalments it owes add up to; without it, its credits (instalments
+        ''' paid beyond what they were, a credit note's), as a negative amount.
+        ''' </summary>
+        Public Function Saldo(hasta As Date, debe As Boolean, cuentas As List(Of Integer), desde As Date) As Decimal
+            Dim lst = libro_diario.FillListByCuotasCliente(ClsVariablesSesion.Instancia.getConn, id, hasta, False, "", Nothing).
+                FindAll(Function(l) l.vencimiento >= desde AndAlso (cuentas Is Nothing OrElse cuentas.Contains(l.cuenta_id)))
+            Return lst.Where(Function(l) If(debe, l.saldo > 0, l.saldo < 0)).Sum(Function(l) l.saldo)
+        End Function
+
+        ''' <summary>True when its characteristic FACTURA PRUEBA has that value (test invoices may be made for it).</summary>
+        Public Function get_CaractFacturaPrueba(valor As String) As Boolean
+            Return lstEntidadCaracteristica.Exists(Function(c) c.Caracteristica.nombre = "FACTURA PRUEBA" AndAlso c.valor = valor)
+        End Function
     End Class
 
 End Namespace

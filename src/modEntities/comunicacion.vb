@@ -43,10 +43,15 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        Public ReadOnly Property Comunicacion_cat As comunicacion_cat
+        Private _Comunicacion_cat As comunicacion_cat
+        Public Property Comunicacion_cat As comunicacion_cat
             Get
-                Return ClsDatos.PorId(Of comunicacion_cat)("comunicacion_cat", comunicacion_cat_id)
+                If _Comunicacion_cat Is Nothing OrElse _Comunicacion_cat.id <> comunicacion_cat_id AndAlso comunicacion_cat_id > 0 Then _Comunicacion_cat = ClsDatos.PorId(Of comunicacion_cat)("comunicacion_cat", comunicacion_cat_id)
+                Return _Comunicacion_cat
             End Get
+            Set(value As comunicacion_cat)
+                _Comunicacion_cat = value
+            End Set
         End Property
 
         Private _lst_ComunicacionLinea As List(Of comunicacion_linea)
@@ -58,6 +63,33 @@ Namespace Global.modEntities
             Set(value As List(Of comunicacion_linea))
                 _lst_ComunicacionLinea = value
             End Set
+        End Property
+
+        ' Issue 15: the client hub.
+        Public ReadOnly Property Comunicacion_estado As comunicacion_estado
+            Get
+                Return ClsDatos.PorId(Of comunicacion_estado)("comunicacion_estado", comunicacion_estado_id)
+            End Get
+        End Property
+
+        ''' <summary>Who started it: the user of its first line.</summary>
+        Public ReadOnly Property vIniciadaPor As String
+            Get
+                Dim l = lst_ComunicacionLinea.OrderBy(Function(x) x.id).FirstOrDefault
+                Return If(l Is Nothing, "", l.Usuario.ApeyNom)
+            End Get
+        End Property
+
+        Public ReadOnly Property vCategoria As String
+            Get
+                Return Comunicacion_cat.descripcion
+            End Get
+        End Property
+
+        Public ReadOnly Property vEstado As String
+            Get
+                Return Comunicacion_estado.nombre
+            End Get
         End Property
     End Class
 

@@ -33,6 +33,13 @@ Namespace Global.modEntities
         Public Shared Function getComunicacionCatId(nombre As String, tipo As String) As Integer
             Return ClsDatos.IdPorNombre("comunicacion_cat", "nombre", nombre, "tipo", tipo)
         End Function
+
+        ' Issue 15: the client hub.
+        Public ReadOnly Property descripcion As String
+            Get
+                Return nombre
+            End Get
+        End Property
     End Class
 
 End Namespace

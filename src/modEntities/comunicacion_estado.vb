@@ -27,6 +27,15 @@ Namespace Global.modEntities
         Public Sub FillBycomunicacion_estado(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM comunicacion_estado WHERE id = @p0", conn, id)
         End Sub
+
+        ' Issue 15: the client hub.
+        Public Property baja As Boolean
+
+        Public ReadOnly Property vDadaDeBaja As Boolean
+            Get
+                Return baja
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -79,6 +79,13 @@ Namespace Global.modEntities
                 _lst_Tarea = value
             End Set
         End Property
+
+        ' Issue 15: the client hub.
+        Public ReadOnly Property Motivo As motivo
+            Get
+                Return ClsDatos.PorId(Of motivo)("motivo", motivo_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

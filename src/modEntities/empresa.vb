@@ -19,6 +19,12 @@ Namespace Global.modEntities
         Public Function getAdicional(nombre As String) As String
             Return ClsDatos.LeerAdicional(adicionales, nombre)
         End Function
+
+        ' Issue 15: the client hub.
+        ''' <summary>True if the extra has that value, alone or among others separated by commas.</summary>
+        Public Function hasAdicional(nombre As String, valor As Object) As Boolean
+            Return getAdicional(nombre).Split(","c).Any(Function(v) v.Trim = CStr(valor))
+        End Function
     End Class
 
 End Namespace

@@ -313,6 +313,21 @@ Namespace Global.modEntities
             _lstDepositoEntidad = Nothing
             _lst_Intolerancias = Nothing
         End Sub
+
+        ' Issue 15: the client hub.
+        ''' <summary>The name with the document, as the client hub's title shows it ("PEREZ, JUAN (20123456)").</summary>
+        Public ReadOnly Property AyNCliente As String
+            Get
+                Return AyN & If(cuitOdni = "", "", " (" & cuitOdni & ")")
+            End Get
+        End Property
+
+        ''' <summary>The people related to the entity (a spouse, a guarantor...).</summary>
+        Public ReadOnly Property lst_Relacion As List(Of relacion)
+            Get
+                Return ClsDatos.PorColumna(Of relacion)("relacion", "entidad_id_Origen", id)
+            End Get
+        End Property
     End Class
 
 End Namespace

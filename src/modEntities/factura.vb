@@ -36,7 +36,7 @@ Namespace Global.modEntities
         Public Property lst_Pago As List(Of pago)
             Get
                 If _lst_Pago Is Nothing Then
-                    _lst_Pago = ClsDatos.Lista(Of pago)("SELECT * FROM pago WHERE factura_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id)
+                    _lst_Pago = If(id = 0, New List(Of pago), ClsDatos.Lista(Of pago)("SELECT * FROM pago WHERE factura_id = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, id))
                 End If
                 Return _lst_Pago
             End Get
@@ -523,6 +523,112 @@ Namespace Global.modEntities
                     All(Function(p) p.PagoTarjeta.Lote_ IsNot Nothing AndAlso p.PagoTarjeta.cupon <> 0)
             End Get
         End Property
+
+        ' Issue 15: the client hub.
+        ''' <summary>Reads the invoice again, with its lines, payments and the rest read anew.</summary>
+        Public Sub Refresh()
+            ClsDatos.Releer(Me, "SELECT * FROM factura WHERE id = @p0", id)
+        End Sub
+
+        ''' <summary>Kind, letter and number ("Fc B 0002-00000012"; Nc, Nd for the notes).</summary>
+        Public ReadOnly Property v_PrefijoTipoNro As String
+            Get
+                Dim prefijo = If(tipo_factura = "NOTA DE CREDITO", "Nc", If(tipo_factura = "NOTA DE DEBITO", "Nd", "Fc"))
+                Return prefijo & " " & tipo & " " & nro_factura
+            End Get
+        End Property
+
+        ''' <summary>The number of the remito printed for it (an extra).</summary>
+        Public ReadOnly Property vNroRemito As String
+            Get
+                Return getAdicional("nro_factura_remito")
+            End Get
+        End Property
+
+        Public ReadOnly Property SucursalNombre As String
+            Get
+                Return Sucursal.nombre
+            End Get
+        End Property
+
+        ''' <summary>What the client still owes of it on its instalments.</summary>
+        Public ReadOnly Property v_DeudaTotal As Decimal
+            Get
+                Return VSaldoFacturaClienteCtaCte
+            End Get
+        End Property
+
+        ''' <summary>What its current-account payments add up to.</summary>
+        Public ReadOnly Property v_TotalEnCtaCte As Decimal
+            Get
+                Return lst_Pago.Where(Function(p) Not p.anulado AndAlso p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.tipo = "CTA CTE").Sum(Function(p) p.importe)
+            End Get
+        End Property
+
+        ''' <summary>Its payments in a line ("CTA CTE CLIENTES (3 cuotas) $ 1.210,00").</summary>
+        Public ReadOnly Property vDetalleFormaPago As String
+            Get
+                Return String.Join(", ", lst_Pago.Where(Function(p) Not p.anulado).Select(Function(p) p.vFormaPago & " " & p.importe.ToString("C2")))
+            End Get
+        End Property
+
+        Public ReadOnly Property v_cuitOdni As String
+            Get
+                Return Entidad.cuitOdni
+            End Get
+        End Property
+
+        ''' <summary>A credit note that returns goods (its lines are products), not one by concept.</summary>
+        Public ReadOnly Property vEsDevolucion As Boolean
+            Get
+                Return tipo_factura = "NOTA DE CREDITO" AndAlso lst_FacturaLinea.Exists(Function(l) l.producto_id > 0 OrElse l.producto_stk_id > 0)
+            End Get
+        End Property
+
+        ''' <summary>A receipt not annulled pays one of its instalments.</summary>
+        Public ReadOnly Property vTieneReciboAsociado As Boolean
+            Get
+                Return CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM recibo_linea l JOIN recibo r ON r.id = l.recibo_id WHERE NOT r.anulado AND l.entidad_id = @p0 AND l.comprobante = @p1",
+                                             ClsVariablesSesion.Instancia.getConn, entidad_id, nro_factura)) > 0
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The lines that paid its instalments in a bank settlement (process LIQUIDACION BANCARIA)
+        ''' and have not been reversed since.
+        ''' </summary>
+        Public ReadOnly Property vLstLibroDiarioCuotasDebitadas As List(Of libro_diario)
+            Get
+                Return ClsDatos.Lista(Of libro_diario)("SELECT l.* FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id WHERE p.operacion = 'LIQUIDACION BANCARIA'" &
+                                                       " AND l.entidad_id = @p0 AND l.comprobante = @p1 AND l.cuota > 0 AND l.haber > 0 AND NOT EXISTS (SELECT 1 FROM libro_diario r" &
+                                                       " JOIN proceso pr ON pr.id = r.proceso_id WHERE pr.operacion = 'REVERSION CUOTA DEBITADA' AND r.entidad_id = l.entidad_id" &
+                                                       " AND r.comprobante = l.comprobante AND r.cuota = l.cuota AND r.cuenta_id = l.cuenta_id AND r.debe = l.haber) ORDER BY l.cuota, l.id",
+                                                       ClsVariablesSesion.Instancia.getConn, entidad_id, nro_factura)
+            End Get
+        End Property
+
+        Public ReadOnly Property vTieneCuotasDebitadas As Boolean
+            Get
+                Return vLstLibroDiarioCuotasDebitadas.Count > 0
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' A credit note can be made of it: a sale not annulled with some line not yet returned
+        ''' (motivo says why not, where not).
+        ''' </summary>
+        Public Function v_PuedeHacerseNC(ByRef motivo As String) As Boolean
+            If anulado Then
+                motivo = "El comprobante está anulado."
+            ElseIf tipo_factura <> "VENTA" Then
+                motivo = "Solo se hacen notas de crédito de facturas de venta."
+            ElseIf Not lst_FacturaLinea.Exists(Function(l) l.v_CantidadRemanente > 0) Then
+                motivo = "Todas sus líneas ya fueron devueltas."
+            Else
+                motivo = ""
+            End If
+            Return motivo = ""
+        End Function
     End Class
 
 End Namespace

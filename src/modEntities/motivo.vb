@@ -34,6 +34,16 @@ Namespace Global.modEntities
         Public Shared Function getMotivoId(nombre As String, padre_id As Integer, tipo As String) As Integer
             Return ClsDatos.IdPorNombre("motivo", "nombre", nombre, "padre_id", padre_id, "tipo", If(tipo, ""))
         End Function
+
+        ' Issue 15: the client hub.
+        Public ReadOnly Property descripcion As String
+            Get
+                Return nombre
+            End Get
+        End Property
+
+        ''' <summary>The reason with its path in the tree ("RECLAMO -> ENTREGA"), as the tree of reasons gives it.</summary>
+        Public Property descripcionModif As String = ""
     End Class
 
 End Namespace

@@ -177,6 +177,10 @@ Namespace Global.modEntities
         Public Function Clone() As pago
             Return New pago With {.factura_id = factura_id, .forma_pago_id = forma_pago_id, .importe = importe, .Factura = Factura}
         End Function
+
+        ' Issue 15: the client hub.
+        ''' <summary>The receipt it pays (0 for an invoice's payment).</summary>
+        Public Property recibo_id As Integer
     End Class
 
 End Namespace

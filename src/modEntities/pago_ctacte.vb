@@ -30,6 +30,10 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "pago_ctacte", conn, trn)
         End Sub
 
+        ' Issue 15: the client hub.
+        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "pago_ctacte", conn, trn)
+        End Sub
     End Class
 
 End Namespace

@@ -30,6 +30,17 @@ Namespace Global.modEntities
             End Using
             Return valorPorDefecto
         End Function
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' The dates a screen's search starts with: from as many months back as the parameter
+        ''' "BUSQUEDA INICIAL MESES " and the screen's name says (meses, where missing) to today.
+        ''' </summary>
+        Public Shared Sub GetBusquedaInicialDesdeHasta(ByRef desde As Date, ByRef hasta As Date, pantalla As String, meses As Integer)
+            Dim n = CInt(Val(GetValor("BUSQUEDA INICIAL MESES " & pantalla.ToUpper, CStr(meses), "Meses hacia atrás con que empieza la búsqueda de la pantalla " & pantalla)))
+            hasta = ClsMain.FechaHoy
+            desde = hasta.AddMonths(-n)
+        End Sub
     End Class
 
 End Namespace

@@ -223,6 +223,56 @@ Namespace Global.modEntities
                                      ClsVariablesSesion.Instancia.getConn, If(sucursal_id = 0, ClsVariablesSesion.Instancia.Sucursal.id, sucursal_id))
             Return If(IsDBNull(n), 0, CInt(n)) + 1
         End Function
+
+        ' Issue 15: the client hub.
+        ''' <summary>Reads the prefactura again, with its lines, payments and the rest read anew.</summary>
+        Public Sub Refresh()
+            ClsDatos.Releer(Me, "SELECT * FROM prefactura WHERE id = @p0", id)
+        End Sub
+
+        ''' <summary>Retired (baja) without having been invoiced.</summary>
+        Public ReadOnly Property v_estaAnulada As Boolean
+            Get
+                Return baja AndAlso factura_id = 0 AndAlso CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM factura WHERE prefactura_id = @p0", ClsVariablesSesion.Instancia.getConn, id)) = 0
+            End Get
+        End Property
+
+        Public ReadOnly Property SucursalNombre As String
+            Get
+                Return Sucursal.nombre
+            End Get
+        End Property
+
+        ''' <summary>Who recorded it and when.</summary>
+        Public ReadOnly Property vRegistro As String
+            Get
+                Return (Usuario_registra.ApeyNom & " " & If(vFechahoraAdic = Date.MinValue, "", vFechahoraAdic.ToString("g"))).Trim
+            End Get
+        End Property
+
+        ''' <summary>How many times it was changed (its MODIFICACION PREVENTA logs).</summary>
+        Public ReadOnly Property vModificaciones As Integer
+            Get
+                Return CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM log WHERE tabla = 'prefactura' AND clave = @p0 AND log_categoria_id = (SELECT id FROM log_categoria WHERE nombre = 'MODIFICACION PREVENTA')",
+                                             ClsVariablesSesion.Instancia.getConn, id))
+            End Get
+        End Property
+
+        ''' <summary>The task of its communication line, if it has one.</summary>
+        Public ReadOnly Property vTarea As String
+            Get
+                If comunicacion_linea_id = 0 Then Return ""
+                Dim t = Comunicacion_linea.lst_Tarea.FirstOrDefault
+                Return If(t Is Nothing, "", t.descripcion)
+            End Get
+        End Property
+
+        ''' <summary>"SI" once a remito was printed for it (the data of the last one are kept).</summary>
+        Public ReadOnly Property vRemitoImpreso As String
+            Get
+                Return If(getAdicional("valor_declarado_remito") = "", "", "SI")
+            End Get
+        End Property
     End Class
 
 End Namespace

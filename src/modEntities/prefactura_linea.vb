@@ -87,6 +87,13 @@ Namespace Global.modEntities
                 Return Math.Round(cantidad * precio - bonificacion, 2)
             End Get
         End Property
+
+        ' Issue 15: the client hub.
+        Public ReadOnly Property Promocion_linea As promocion_linea
+            Get
+                Return ClsDatos.PorId(Of promocion_linea)("promocion_linea", promocion_linea_id)
+            End Get
+        End Property
     End Class
 
 End Namespace

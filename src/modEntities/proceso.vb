@@ -73,6 +73,12 @@ Namespace Global.modEntities
             End Set
         End Property
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>Saves the process with the date and time it has now (an invoice's new date).</summary>
+        Public Sub UpdateConFecha(conn As MySqlConnection, trn As MySqlTransaction)
+            ClsDatos.Actualizar(Me, "proceso", conn, trn)
+        End Sub
     End Class
 
 End Namespace

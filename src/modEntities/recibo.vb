@@ -65,6 +65,44 @@ Namespace Global.modEntities
                 Return If(IsDBNull(n), 0, CInt(n)) + 1
             End Get
         End Property
+
+        ' Issue 15: the client hub.
+        Private _lst_Pago As List(Of pago)
+        ''' <summary>How the client paid it.</summary>
+        Public Property lst_Pago As List(Of pago)
+            Get
+                If _lst_Pago Is Nothing Then _lst_Pago = If(id = 0, New List(Of pago), ClsDatos.PorColumna(Of pago)("pago", "recibo_id", id))
+                Return _lst_Pago
+            End Get
+            Set(value As List(Of pago))
+                _lst_Pago = value
+            End Set
+        End Property
+
+        Public ReadOnly Property SucursalNombre As String
+            Get
+                Return ClsDatos.PorId(Of sucursal)("sucursal", sucursal_id).nombre
+            End Get
+        End Property
+
+        ''' <summary>The user who collected it.</summary>
+        Public ReadOnly Property UsuarioNombre As String
+            Get
+                Return ClsDatos.PorId(Of usuario)("usuario", usuario_id).ApeyNom
+            End Get
+        End Property
+
+        Public ReadOnly Property vCobrador As String
+            Get
+                Return UsuarioNombre
+            End Get
+        End Property
+
+        ''' <summary>The client's receipts made between the dates, the latest first.</summary>
+        Public Shared Function FillListByClienteFechas(cliente_id As Integer, desde As Date, hasta As Date) As List(Of recibo)
+            Return ClsDatos.Lista(Of recibo)("SELECT * FROM recibo WHERE cliente_id = @p0 AND DATE(fechahora) BETWEEN @p1 AND @p2 ORDER BY fechahora DESC, id DESC",
+                                             ClsVariablesSesion.Instancia.getConn, cliente_id, desde.Date, hasta.Date)
+        End Function
     End Class
 
 End Namespace

@@ -219,6 +219,14 @@ Namespace Global.modEntities
                 Return If(ClienteSucursal?.domicilio, "")
             End Get
         End Property
+
+        ' Issue 15: the client hub.
+        ''' <summary>The number after the last remito numbered at that point of sale (its number before the dash).</summary>
+        Public Function ReturnLastNro(pto_vta_id As Integer, conciliado As Boolean) As Integer
+            Dim pto = ClsDatos.PorId(Of pto_vta)("pto_vta", pto_vta_id)
+            Return CInt(ClsDatos.Escalar("SELECT IFNULL(MAX(CAST(SUBSTRING_INDEX(num_remito, '-', -1) AS UNSIGNED)), 0) + 1 FROM remito WHERE num_remito LIKE CONCAT(LPAD(@p0, 4, '0'), '-%')",
+                                         ClsVariablesSesion.Instancia.getConn, pto.nro))
+        End Function
     End Class
 
 End Namespace

@@ -86,6 +86,13 @@ Namespace Global.modEntities
                 Return lstDepositoEntidad
             End Get
         End Property
+
+        ' Issue 15: the client hub.
+        Public ReadOnly Property AyN As String
+            Get
+                Return ApeyNom
+            End Get
+        End Property
     End Class
 
 End Namespace

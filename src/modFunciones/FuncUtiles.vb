@@ -248,6 +248,59 @@ Namespace Global.modFunciones
             Return Image.FromStream(New IO.MemoryStream(bytes))
         End Function
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' Exports the grid's visible columns to an Excel book on the Desktop named by the title
+        ''' (and the time), with the title and subtitle above the rows and the footer below them.
+        ''' </summary>
+        Public Function DataGridView2Excel(dgv As DataGridView, titulo As String, subtitulo As String, pie As String) As Boolean
+            Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
+            Using pkg As New OfficeOpenXml.ExcelPackage
+                Dim hoja = pkg.Workbook.Worksheets.Add("Hoja1")
+                hoja.Cells(1, 1).Value = titulo
+                hoja.Cells(1, 1).Style.Font.Bold = True
+                hoja.Cells(2, 1).Value = subtitulo
+                For i = 0 To cols.Count - 1
+                    hoja.Cells(4, i + 1).Value = cols(i).HeaderText
+                    hoja.Cells(4, i + 1).Style.Font.Bold = True
+                Next
+                For r = 0 To dgv.Rows.Count - 1
+                    For i = 0 To cols.Count - 1
+                        Dim valor = dgv.Rows(r).Cells(cols(i).Index).Value
+                        hoja.Cells(r + 5, i + 1).Value = If(TypeOf valor Is String OrElse TypeOf valor Is Date OrElse IsNumeric(valor), valor, Convert.ToString(valor))
+                    Next
+                Next
+                hoja.Cells(dgv.Rows.Count + 6, 1).Value = pie
+                Dim nombre = IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop,
+                                             String.Concat(titulo.Select(Function(c) If(IO.Path.GetInvalidFileNameChars.Contains(c), "_"c, c))) & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"))
+                Dim n = 1
+                While IO.File.Exists(nombre & If(n = 1, "", "_" & n) & ".xlsx")
+                    n += 1
+                End While
+                pkg.SaveAs(New IO.FileInfo(nombre & If(n = 1, "", "_" & n) & ".xlsx"))
+            End Using
+            Return True
+        End Function
+
+        ''' <summary>Widens the combo's drop-down to its longest item (no narrower than the combo).</summary>
+        Public Sub cbxAjustaAncho(cbx As ComboBox)
+            Dim ancho = cbx.Items.Cast(Of Object).Select(Function(i) TextRenderer.MeasureText(cbx.GetItemText(i), cbx.Font).Width).DefaultIfEmpty(0).Max + SystemInformation.VerticalScrollBarWidth
+            cbx.DropDownWidth = Math.Max(cbx.Width, ancho)
+        End Sub
+
+        ''' <summary>A card number (ISO/IEC 7812, as ISO 2894 cards carry): 12 to 19 digits whose Luhn check digit is right.</summary>
+        Public Function EsCCValido(numero As String) As Boolean
+            Dim n = If(numero, "").Replace(" ", "").Replace("-", "")
+            If n.Length < 12 OrElse n.Length > 19 OrElse Not n.All(Function(c) Char.IsDigit(c)) Then Return False
+            Dim suma = 0
+            For i = 0 To n.Length - 1
+                Dim d = CInt(n(n.Length - 1 - i).ToString)
+                If i Mod 2 = 1 Then d = If(d * 2 > 9, d * 2 - 9, d * 2)
+                suma += d
+            Next
+            Return suma Mod 10 = 0
+        End Function
     End Module
 
 End Namespace

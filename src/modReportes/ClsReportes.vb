@@ -196,6 +196,23 @@ Namespace Global.modReportes
             Return dt
         End Function
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' Shows in a report window the ledger entry of an operation (an invoice, a receipt: what
+        ''' has a proceso_id): each line's account, voucher, instalment, debit and credit.
+        ''' </summary>
+        Public Shared Sub reporteOperacionInterna(operacion As Object, sesion As ClsVariablesSesion)
+            Dim proceso_id As Integer = operacion.proceso_id
+            Dim r As New Telerik.Reporting.Report With {.DocumentName = "Asiento de la operación " & CStr(If(TypeOf operacion Is factura, CType(operacion, factura).nro_factura, CType(operacion, recibo).nro_recibo))}
+            r.DataSource = Consultar("SELECT p.operacion AS Operacion, DATE(p.fechahora) AS Fecha, c.codigo AS Cuenta, c.descripcion AS Descripcion, l.comprobante AS Comprobante," &
+                                     " l.cuota AS Cuota, l.debe AS Debe, l.haber AS Haber FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id LEFT JOIN cuenta c ON c.id = l.cuenta_id" &
+                                     " WHERE l.proceso_id = @p0 ORDER BY l.id", New List(Of Object) From {proceso_id})
+            Dim frm As New FrmConsultaReports With {.Text = r.DocumentName}
+            frm.ReportViewer1.Report = r
+            frm.ReportViewer1.RefreshReport()
+            frm.Show()
+        End Sub
     End Class
 
 End Namespace

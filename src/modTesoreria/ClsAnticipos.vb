@@ -26,4 +26,22 @@ Public Class ClsAnticipos
                                      Sesion.getConn, valores.ToArray))
     End Function
 
+
+    ' Issue 15: a client's advances (señas), for the client hub.
+    Public Property Cliente As cliente
+
+    ''' <summary>The advance lines CargarAnticipos read.</summary>
+    Public Property lst_FacturaLinea As New List(Of factura_linea)
+
+    ''' <summary>
+    ''' Reads the lines of the advance service (parameter SERVICIO SENA) in the client's documents
+    ''' not annulled: with debe, the advances collected (positive); without it, those used or
+    ''' given back (negative); with VAT or without it as iva says (all, if Nothing).
+    ''' </summary>
+    Public Sub CargarAnticipos(debe As Boolean, iva As Boolean?)
+        Dim sena = CInt(Val(parametro.GetValor("SERVICIO SENA", "0", "Servicio de las señas (anticipos) de los clientes")))
+        lst_FacturaLinea = ClsDatos.Lista(Of factura_linea)("SELECT fl.* FROM factura_linea fl JOIN factura f ON f.id = fl.factura_id WHERE f.entidad_id = @p0 AND fl.servicio_id = @p1" &
+                                                            " AND NOT f.anulado AND IF(@p2, fl.precio > 0, fl.precio < 0) ORDER BY f.fecha, fl.id", Sesion.getConn, Cliente.id, sena, debe).
+                           FindAll(Function(x) Not iva.HasValue OrElse (x.iva > 0) = iva.Value)
+    End Sub
 End Class

@@ -104,6 +104,62 @@ Namespace Global.modTesoreria
                 lst_LibroDiarioBlack.Add(c)
             Next
         End Sub
+
+        ' Issue 15: the client hub's receipts.
+        ''' <summary>
+        ''' In the open transaction, annuls the receipt: a process ANULACION RECIBO that reverses its
+        ''' entry (the instalments it paid are owed again), the receipt and its payments marked
+        ''' annulled, and a log. An annulled receipt cannot be annulled again.
+        ''' </summary>
+        Public Sub AnularRecibo()
+            If Recibo.anulado Then Throw New Exception("El recibo " & Recibo.nro_recibo & " ya está anulado.")
+            Dim p As New proceso("ANULACION RECIBO", Recibo.nro_recibo, FechaHoy, "Anulación del recibo " & Recibo.nro_recibo)
+            p.Insert(getConn, gettrn)
+            Dim lineas = ClsDatos.PorColumna(Of libro_diario)("libro_diario", "proceso_id", Recibo.proceso_id)
+            For Each l In lineas
+                Dim debe = l.debe
+                l.debe = l.haber
+                l.haber = debe
+                l.proceso_id = p.id
+            Next
+            libro_diario.AsientoContable(lineas, getConn, gettrn)
+            Recibo.anulado = True
+            Recibo.Update(getConn, gettrn)
+            ClsDatos.Ejecutar("UPDATE pago SET anulado = 1 WHERE recibo_id = @p0", getConn, gettrn, Recibo.id)
+            Dim lg As New log("ANULACION RECIBO", "recibo", Recibo.id, String.Format("Anulación del recibo {0} del {1:d} por {2:N2}.", Recibo.nro_recibo, Recibo.fechahora, Recibo.v_total))
+            lg.Insert(getConn, gettrn)
+        End Sub
+
+        ''' <summary>
+        ''' In the open transaction, deletes the receipt with all it made: its entry and process,
+        ''' its payments and lines; and logs it. What it paid is owed again, with no trace but the log.
+        ''' </summary>
+        Public Sub EliminarRecibo()
+            If Recibo.proceso_id > 0 Then
+                ClsDatos.Ejecutar("DELETE FROM libro_diario WHERE proceso_id = @p0", getConn, gettrn, Recibo.proceso_id)
+                ClsDatos.Borrar("proceso", Recibo.proceso_id, getConn, gettrn)
+            End If
+            ClsDatos.Ejecutar("DELETE FROM pago WHERE recibo_id = @p0", getConn, gettrn, Recibo.id)
+            ClsDatos.Ejecutar("DELETE FROM recibo_linea WHERE recibo_id = @p0", getConn, gettrn, Recibo.id)
+            Dim lg As New log("ELIMINAR RECIBO", "recibo", Recibo.id, String.Format("Eliminación del recibo {0} del {1:d} por {2:N2}.", Recibo.nro_recibo, Recibo.fechahora, Recibo.v_total))
+            Recibo.Delete(getConn, gettrn)
+            lg.Insert(getConn, gettrn)
+        End Sub
+
+        ''' <summary>Stores how the receipt was paid (its payments, tied to it), in the open transaction.</summary>
+        Public Sub PersistirPagosRecibo()
+            For Each pg In Recibo.lst_Pago
+                pg.recibo_id = Recibo.id
+                pg.Insert(getConn, gettrn)
+            Next
+        End Sub
+
+        Public Sub New()
+        End Sub
+
+        ''' <summary>For the session given (its connection and transaction are the session's).</summary>
+        Public Sub New(sesion As ClsVariablesSesion)
+        End Sub
     End Class
 
 End Namespace

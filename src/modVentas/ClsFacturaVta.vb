@@ -595,6 +595,25 @@ Namespace Global.modVentas
             frm.Show()
         End Sub
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' Makes the invoice's payments add up to its total again: the difference goes on its last
+        ''' payment, and its payments and entry are stored anew; in its own transaction.
+        ''' </summary>
+        Public Sub CorregirPagosFactura()
+            Dim dif = Factura.v_TotalFactura - Factura.lst_Pago.Where(Function(p) Not p.anulado).Sum(Function(p) p.importe)
+            If dif = 0 Then Return
+            Factura.lst_Pago.Last(Function(p) Not p.anulado).importe += dif
+            IniciarTrn()
+            Try
+                PersistirFacturaSoloPagos()
+                gettrn.Commit()
+            Catch
+                gettrn.Rollback()
+                Throw
+            End Try
+        End Sub
     End Class
 
 End Namespace

@@ -56,6 +56,18 @@ Namespace Global.modVentas
             libro_diario.AsientoContable(lineas.Where(Function(l) l.debe <> 0 OrElse l.haber <> 0).ToList, sesion.getConn, sesion.getTrn)
         End Sub
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' The client's payments with the credit-note payment method (parameter FORMA PAGO NOTA DE
+        ''' CREDITO), on documents not annulled: with debe, the credit used to pay (positive);
+        ''' without it, the credit its notes gave it (negative).
+        ''' </summary>
+        Public Shared Function getSaldosAFavorCliente(sesion As ClsVariablesSesion, cli As cliente, debe As Boolean) As List(Of pago)
+            Dim fp = CInt(Val(parametro.GetValor("FORMA PAGO NOTA DE CREDITO", "0", "Forma de pago con que se usan las notas de crédito de anticipos", ClsEnumerados.Acceso.RESTRINGIDO, "VENTA")))
+            Return ClsDatos.Lista(Of pago)("SELECT p.* FROM pago p JOIN factura f ON f.id = p.factura_id WHERE f.entidad_id = @p0 AND p.forma_pago_id = @p1 AND NOT f.anulado AND NOT p.anulado" &
+                                           " AND IF(@p2, p.importe > 0, p.importe < 0) ORDER BY p.id", sesion.getConn, cli.id, fp, debe)
+        End Function
     End Class
 
 End Namespace
