@@ -809,7 +809,9 @@ INSERT INTO contrato (entidad_id, descripcion, fecha_inicio, importe) VALUES (15
 INSERT INTO usuario (id, usuario, nombre, apellido, activo, clave) VALUES
   (15001, 'supervisor', 'SILVIA', 'SUPERVISORA', 1, '7110eda4d09e062aa5e4a390b0a572ac0d2c0220'),
   (15002, 'vendedor15', 'VALENTIN', 'VENDEDOR', 1, '');
-INSERT INTO rol (id, nombre, adicionales) VALUES (15001, 'SUPERVISION', ''), (15002, 'VENDEDOR SALON', 'PERMISOS=VENDEDOR');
+INSERT INTO rol (id, nombre, adicionales) VALUES (15001, 'SUPERVISION', ''), (15002, 'VENDEDOR SALON', 'PERMISOS=VENDEDOR\nes_vendedor=1\nfiltrar_categoria_cliente=12002');
+INSERT INTO deposito_entidad (deposito_id, entidad_id) VALUES (12001, 15002);
+INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (15001, 12002);
 INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (15001, 15001), (15002, 15002);
 INSERT INTO usuario_sucursal (usuario_id, sucursal_id) VALUES (15001, 1), (15002, 1);
 INSERT INTO permiso (nombre, descripcion, grupo) VALUES
@@ -817,6 +819,10 @@ INSERT INTO permiso (nombre, descripcion, grupo) VALUES
   ('EXPORTAR_EXCEL_RECIBOS', 'Permite exportar a Excel los recibos con su forma de pagos registrados', 'PERMISOS'),
   ('EXPORTAR_EXCEL_FACTURA_VENTA', 'Permite exportar a Excel las facturas de ventas registradas', 'PERMISOS'),
   ('REPORTE ASIENTO CONTABLE', 'Habilita a ver el asiento contable de una operación.', 'PERMISOS'),
-  ('FrmAdmOrdenesEntega', '', 'FORMULARIOS'), ('FrmAdmRemitosCliente', '', 'FORMULARIOS'), ('FrmContrato', '', 'FORMULARIOS');
+  ('FrmAdmOrdenesEntega', '', 'FORMULARIOS'), ('FrmAdmRemitosCliente', '', 'FORMULARIOS'), ('FrmContrato', '', 'FORMULARIOS'), ('FrmNotaCDBelvitix', '', 'FORMULARIOS');
 INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 15001, id FROM permiso WHERE nombre IN ('MODIFICAR_VENDEDOR_FACTURA_VENTA', 'EXPORTAR_EXCEL_RECIBOS', 'EXPORTAR_EXCEL_FACTURA_VENTA');
-INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre IN ('REPORTE ASIENTO CONTABLE', 'FrmAdmOrdenesEntega', 'FrmAdmRemitosCliente', 'FrmContrato');
+INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre IN ('REPORTE ASIENTO CONTABLE', 'FrmAdmOrdenesEntega', 'FrmAdmRemitosCliente', 'FrmContrato', 'FrmNotaCDBelvitix');
+-- FrmFacturaCliente reads how many months back an invoice may be dated (issue 13 seeds it too).
+INSERT INTO parametro (nombre, valor, descripcion, sucursal_id, acceso, grupo)
+  SELECT 'MESES LIMITE PARA COMPROBANTE', '1', 'Meses hacia atras que puede tener la fecha de un comprobante', 0, 0, 'VENTA' FROM DUAL
+  WHERE NOT EXISTS (SELECT 1 FROM parametro WHERE nombre = 'MESES LIMITE PARA COMPROBANTE');

@@ -171,7 +171,9 @@ Namespace Global.modEntities
             Dim t = obj.GetType
             While t IsNot Nothing AndAlso t IsNot GetType(Object)
                 For Each f In t.GetFields(BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-                    If f.Name.StartsWith("_") AndAlso Not f.FieldType.IsValueType AndAlso f.FieldType IsNot GetType(String) Then f.SetValue(obj, Nothing)
+                    ' The fields behind lazy properties; not those of auto-implemented properties (compiler generated), which hold what was given.
+                    If f.Name.StartsWith("_") AndAlso Not f.FieldType.IsValueType AndAlso f.FieldType IsNot GetType(String) AndAlso
+                       Not f.IsDefined(GetType(Runtime.CompilerServices.CompilerGeneratedAttribute), False) Then f.SetValue(obj, Nothing)
                 Next
                 t = t.BaseType
             End While

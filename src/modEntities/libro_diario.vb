@@ -137,7 +137,7 @@ Namespace Global.modEntities
         ' Las cuotas de una entidad: una fila por cuenta, comprobante y cuota, con lo cargado al
         ' debe, lo cobrado al haber y los datos de la linea que la origino.
         Private Const SqlCuotas As String =
-            "SELECT l.entidad_id, l.cuenta_id, l.comprobante, l.cuota, MAX(l.cuotas) AS cuotas, MIN(l.vencimiento) AS vencimiento," &
+            "SELECT l.entidad_id, l.cuenta_id, l.comprobante, l.cuota, MAX(l.cuotas) AS cuotas, IFNULL(MIN(IF(l.debe > 0, l.vencimiento, NULL)), MIN(l.vencimiento)) AS vencimiento," &
             " SUM(l.debe) AS debe, SUM(l.haber) AS haber, SUM(l.debe - l.haber) AS saldo, MAX(l.moneda_id) AS moneda_id, MAX(l.sucursal_id) AS sucursal_id," &
             " MAX(l.conciliado) AS conciliado, MAX(l.factura_id) AS factura_id, MAX(l.forma_pago_id) AS forma_pago_id," &
             " IF(SUM(l.debe - l.haber) <= 0, MAX(p.fechahora), NULL) AS Fecha_pago" &

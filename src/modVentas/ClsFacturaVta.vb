@@ -229,9 +229,9 @@ Namespace Global.modVentas
             ClsDatos.Ejecutar("UPDATE movimiento SET usuario_id = @p0 WHERE factura_id = @p1", getConn, gettrn, Factura.usuario_id, Factura.id)
         End Sub
 
-        ''' <summary>The lines of the invoice's own instalments paid by other processes (receipts, settlements).</summary>
+        ''' <summary>What other processes (receipts, settlements) paid of the invoice's own instalments, less what annulments gave back.</summary>
         Private Function CobrosDeCuotas(f As factura) As Decimal
-            Return CDec(ClsDatos.Escalar("SELECT IFNULL(SUM(haber), 0) FROM libro_diario WHERE entidad_id = @p0 AND comprobante = @p1 AND cuota > 0 AND proceso_id <> @p2",
+            Return CDec(ClsDatos.Escalar("SELECT IFNULL(SUM(haber - debe), 0) FROM libro_diario WHERE entidad_id = @p0 AND comprobante = @p1 AND cuota > 0 AND proceso_id <> @p2",
                                          getConn, f.entidad_id, f.nro_factura, f.proceso_id))
         End Function
 
