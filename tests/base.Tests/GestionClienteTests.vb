@@ -133,6 +133,18 @@ Public Class GestionClienteTests
                 frm.btnAgregarFactura.PerformClick()
             End Using
             Assert.Equal("FrmFacturaCliente:Factura de Cliente: GESTION, 15100 [MINORISTA]", abierta)
+            ' A wholesale invoice from the stock on hand: two of the three units of a product of the depot.
+            Dim producto = CInt(BD.Escalar("INSERT INTO producto (descripcion) VALUES ('MAYORISTA 15100'); SELECT LAST_INSERT_ID()"))
+            Dim unidades = Enumerable.Range(1, 3).Select(Function(i) VentasTests.Unidad(producto, 80).id).ToList
+            Using dlg As New Dialogos(Clic(Function(f)
+                                               Dim d = CType(f, modVentas.FrmFacturaExistencia)
+                                               d.cbxDeposito.SelectedIndex = d.cbxDeposito.Items.Cast(Of deposito).ToList.FindIndex(Function(x) x.id = 12001)
+                                               Items(Of modVentas.FrmFacturaExistencia.Existencia)(d.dgvProductos).Single(Function(x) x.producto_id = producto).Cantidad = 2
+                                               Return d.btnGuardar
+                                           End Function))
+                frm.btnFacturaMay.PerformClick()
+            End Using
+            Assert.Equal("160.00:" & unidades(0) & "," & unidades(1), BD.Escalar("SELECT CONCAT(SUM(l.precio), ':', GROUP_CONCAT(l.producto_stk_id ORDER BY l.producto_stk_id)) FROM factura_linea l JOIN factura f ON f.id = l.factura_id WHERE f.entidad_id = @p0 AND l.producto_id = @p1", fac.entidad_id, producto))
             ' A credit note by concept for the client, and a debit note by concept on the invoice.
             Using dlg As New Dialogos(Nota("BONIFICACION POR DEMORA", "300"))
                 frm.btnNotaCreditoConcepto.PerformClick()
@@ -143,7 +155,7 @@ Public Class GestionClienteTests
             End Using
             Assert.Equal("NOTA DE CREDITO:-300.00:BONIFICACION POR DEMORA|NOTA DE DEBITO:150.00:GASTOS DE COBRANZA", BD.Escalar(
                 "SELECT GROUP_CONCAT(f.tipo_factura, ':', p.importe, ':', f.observacion ORDER BY f.id SEPARATOR '|') FROM factura f JOIN pago p ON p.factura_id = f.id WHERE f.entidad_id = @p0 AND f.tipo_factura LIKE 'NOTA%'", fac.entidad_id))
-            Assert.Equal(3, frm.dgvFacturas.Rows.Count)
+            Assert.Equal(4, frm.dgvFacturas.Rows.Count)
             ' Re-posting makes the invoice's entry again: the three instalments and the sale.
             ElegirFactura(frm, fac.id)
             Using dlg As New Dialogos(DialogResult.Yes, DialogResult.OK)
