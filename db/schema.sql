@@ -522,8 +522,7 @@ CREATE TABLE IF NOT EXISTS tarea (
 
 -- Issue 11: stock and branch (depots and sectors, products and their price components, stock
 -- units and their movements, remitos, stock counts). A stock unit is in the depot of its last
--- movement (by fechahora, id) when that movement is an INGRESO. The tables that other areas
--- make too are made where missing and given the columns they lack.
+-- movement (by fechahora, id) when that movement is an INGRESO.
 CREATE TABLE IF NOT EXISTS sector (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(100) NOT NULL,
@@ -941,6 +940,27 @@ CREATE TABLE IF NOT EXISTS orden_compra (
   autorizada TINYINT(1) NOT NULL DEFAULT 0,
   observacion VARCHAR(255) NOT NULL DEFAULT ''
 );
+
+-- (merge) Columns of issue 11's tables that the tables made before (reports, vendors) lack.
+ALTER TABLE deposito ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL DEFAULT '';
+ALTER TABLE producto
+  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS padre_producto_id INT NOT NULL DEFAULT 0;
+ALTER TABLE producto_stk
+  ADD COLUMN IF NOT EXISTS cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS marca VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS proveedor_id INT NOT NULL DEFAULT 0;
+ALTER TABLE remito
+  ADD COLUMN IF NOT EXISTS entregado DATETIME NULL,
+  ADD COLUMN IF NOT EXISTS sucursal_origen_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS sucursal_destino_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS cliente_sucursal_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0;
 
 -- Issue 12: clients and sales.
 ALTER TABLE entidad

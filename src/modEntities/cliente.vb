@@ -207,13 +207,15 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of cliente)(sql, conn, valores.ToArray)
         End Function
 
-        ''' <summary>Inserts the entity (where it has no id yet) and its row in cliente.</summary>
+        ''' <summary>
+        ''' Inserts the entity (where it has no id yet) and its row in cliente. EstadoFila_cliente
+        ''' stays "N": the member's screen reads it after the save to offer the new client's prefactura.
+        ''' </summary>
         Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)
             If id = 0 Then id = ClsDatos.Insertar(Me, "entidad", conn, trn)
             entidad_id = id
             ClsDatos.Insertar(Me, "cliente", conn, trn)
             EstadoFila = ""
-            EstadoFila_cliente = ""
         End Sub
 
         Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
@@ -301,6 +303,20 @@ Namespace Global.modEntities
         ''' <summary>True when its characteristic FACTURA PRUEBA has that value (test invoices may be made for it).</summary>
         Public Function get_CaractFacturaPrueba(valor As String) As Boolean
             Return lstEntidadCaracteristica.Exists(Function(c) c.Caracteristica.nombre = "FACTURA PRUEBA" AndAlso c.valor = valor)
+        End Function
+
+        ' Issue 14: FrmConvenio
+        ''' <summary>
+        ''' True si en alguna cuenta de convenio (de las formas de pago CTA CTE) lo cobrado al
+        ''' cliente supera lo cargado, con las lineas que vencen de desde a hasta; sin conn, la de la
+        ''' sesion.
+        ''' </summary>
+        Public Function TieneSaldoAFavorEnCtaCte(hasta As Date, conn As MySqlConnection, trn As MySqlTransaction, desde As Date) As Boolean
+            Dim sql = "SELECT COUNT(*) FROM (SELECT l.cuenta_id FROM libro_diario l WHERE l.entidad_id = @p0 AND l.vencimiento BETWEEN @p1 AND @p2" &
+                      " AND l.cuenta_id IN (SELECT cuenta_id FROM forma_pago WHERE tipo = 'CTA CTE') GROUP BY l.cuenta_id HAVING SUM(l.debe - l.haber) < 0) s"
+            Using cmd = ClsDatos.Comando(sql, If(conn, ClsVariablesSesion.Instancia.getConn), trn, {id, desde.Date, hasta.Date})
+                Return CInt(cmd.ExecuteScalar) > 0
+            End Using
         End Function
     End Class
 

@@ -524,6 +524,11 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ''' <summary>The next number of its kind at its own point of sale (the screen passes no other, ""), as the other ReturnLastNro.</summary>
+        Public Function ReturnLastNro(sucursal_id As Integer, tipo As String, conciliado As Boolean, ptoVta As String) As Integer
+            Return ReturnLastNro(sucursal_id, tipo, conciliado, If(ptoVta = "", pto_vta_id, CInt(ptoVta)))
+        End Function
+
         ' Issue 15: the client hub.
         ''' <summary>Reads the invoice again, with its lines, payments and the rest read anew.</summary>
         Public Sub Refresh()

@@ -30,7 +30,8 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "pago_ctacte", conn, trn)
         End Sub
 
-        ' Issue 15: the client hub.
+
+        ' Issue 14: FrmConvenio
         Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
             ClsDatos.Actualizar(Me, "pago_ctacte", conn, trn)
         End Sub

@@ -248,32 +248,33 @@ Namespace Global.modFunciones
             Return Image.FromStream(New IO.MemoryStream(bytes))
         End Function
 
-
-        ' Issue 15: the client hub.
+        ' Issue 14: FrmConvenio
         ''' <summary>
-        ''' Exports the grid's visible columns to an Excel book on the Desktop named by the title
-        ''' (and the time), with the title and subtitle above the rows and the footer below them.
+        ''' Exporta la grilla como DataGridView2Excel(dgv), con el titulo (y el subtitulo y el pie, si
+        ''' los hay) en las filas de arriba y de abajo; nombreArchivo Nothing lo nombra por la grilla.
         ''' </summary>
-        Public Function DataGridView2Excel(dgv As DataGridView, titulo As String, subtitulo As String, pie As String) As Boolean
+        Public Function DataGridView2Excel(titulo As String, dgv As DataGridView, nombreArchivo As String, subtitulo As String, pie As String) As Boolean
+            Dim arriba = {titulo, subtitulo}.Where(Function(t) Not String.IsNullOrEmpty(t)).ToList
             Dim cols = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
             Using pkg As New OfficeOpenXml.ExcelPackage
                 Dim hoja = pkg.Workbook.Worksheets.Add("Hoja1")
-                hoja.Cells(1, 1).Value = titulo
-                hoja.Cells(1, 1).Style.Font.Bold = True
-                hoja.Cells(2, 1).Value = subtitulo
+                For t = 0 To arriba.Count - 1
+                    hoja.Cells(t + 1, 1).Value = arriba(t)
+                    hoja.Cells(t + 1, 1).Style.Font.Bold = True
+                Next
+                Dim fila0 = arriba.Count + If(arriba.Count > 0, 2, 1)
                 For i = 0 To cols.Count - 1
-                    hoja.Cells(4, i + 1).Value = cols(i).HeaderText
-                    hoja.Cells(4, i + 1).Style.Font.Bold = True
+                    hoja.Cells(fila0, i + 1).Value = cols(i).HeaderText
+                    hoja.Cells(fila0, i + 1).Style.Font.Bold = True
                 Next
                 For r = 0 To dgv.Rows.Count - 1
                     For i = 0 To cols.Count - 1
                         Dim valor = dgv.Rows(r).Cells(cols(i).Index).Value
-                        hoja.Cells(r + 5, i + 1).Value = If(TypeOf valor Is String OrElse TypeOf valor Is Date OrElse IsNumeric(valor), valor, Convert.ToString(valor))
+                        hoja.Cells(fila0 + r + 1, i + 1).Value = If(TypeOf valor Is String OrElse TypeOf valor Is Date OrElse IsNumeric(valor), valor, dgv.Rows(r).Cells(cols(i).Index).FormattedValue)
                     Next
                 Next
-                hoja.Cells(dgv.Rows.Count + 6, 1).Value = pie
-                Dim nombre = IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop,
-                                             String.Concat(titulo.Select(Function(c) If(IO.Path.GetInvalidFileNameChars.Contains(c), "_"c, c))) & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"))
+                If Not String.IsNullOrEmpty(pie) Then hoja.Cells(fila0 + dgv.Rows.Count + 2, 1).Value = pie
+                Dim nombre = IO.Path.Combine(Global.base.My.Computer.FileSystem.SpecialDirectories.Desktop, If(String.IsNullOrEmpty(nombreArchivo), dgv.Name & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"), nombreArchivo))
                 Dim n = 1
                 While IO.File.Exists(nombre & If(n = 1, "", "_" & n) & ".xlsx")
                     n += 1
@@ -281,6 +282,25 @@ Namespace Global.modFunciones
                 pkg.SaveAs(New IO.FileInfo(nombre & If(n = 1, "", "_" & n) & ".xlsx"))
             End Using
             Return True
+        End Function
+
+        ''' <summary>Ensancha la lista desplegable hasta el texto de item mas largo (no menos que el control).</summary>
+        Public Sub cbxAjustaAnchoLista(cbx As Telerik.WinControls.UI.RadCheckedDropDownList)
+            Dim ancho = cbx.Items.Select(Function(i) TextRenderer.MeasureText(i.Text, cbx.Font).Width).DefaultIfEmpty(0).Max + SystemInformation.VerticalScrollBarWidth + 24
+            cbx.DropDownListElement.DropDownWidth = Math.Max(cbx.Width, ancho)
+        End Sub
+
+        ''' <summary>Tilda todos los items de la lista.</summary>
+        Public Sub SeleccionarTodosRadCombobox(cbx As Telerik.WinControls.UI.RadCheckedDropDownList)
+            cbx.Items.ForEach(Sub(i) i.Checked = True)
+            cbx.MostrarMarcados()
+        End Sub
+
+
+        ' Issue 15: the client hub.
+        ''' <summary>The titled export above, named by the title (the client hub's grids have no name).</summary>
+        Public Function DataGridView2Excel(dgv As DataGridView, titulo As String, subtitulo As String, pie As String) As Boolean
+            Return DataGridView2Excel(titulo, dgv, titulo & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"), subtitulo, pie)
         End Function
 
         ''' <summary>Widens the combo's drop-down to its longest item (no narrower than the combo).</summary>

@@ -87,6 +87,8 @@ Public Class GestionSucursalTests
         ' The annulled remito's unit is back in the central depot.
         Assert.Equal(True, BD.Escalar("SELECT anulado FROM remito WHERE id = 11001"))
         Assert.Equal(11001, DepositoDe(11013))
+        ' The unit goes back to where the seed has it: other tests read it out of the central depot (xunit runs classes in any order).
+        BD.Escalar("DELETE FROM movimiento WHERE producto_stk_id = 11013 AND id > (SELECT id FROM (SELECT MAX(id) AS id FROM movimiento WHERE producto_stk_id = 11013 AND fechahora = '2026-12-10 10:00:01') m)")
         ' The deleted one's quantities are back where they were.
         Assert.Equal("0.000/0.000", BD.Escalar("SELECT GROUP_CONCAT(cantidad ORDER BY deposito_id SEPARATOR '/') FROM producto_cantidad WHERE producto_id = 11005"))
     End Sub
