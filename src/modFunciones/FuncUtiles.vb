@@ -296,6 +296,31 @@ Namespace Global.modFunciones
             cbx.MostrarMarcados()
         End Sub
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>The titled export above, named by the title (the client hub's grids have no name).</summary>
+        Public Function DataGridView2Excel(dgv As DataGridView, titulo As String, subtitulo As String, pie As String) As Boolean
+            Return DataGridView2Excel(titulo, dgv, titulo & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"), subtitulo, pie)
+        End Function
+
+        ''' <summary>Widens the combo's drop-down to its longest item (no narrower than the combo).</summary>
+        Public Sub cbxAjustaAncho(cbx As ComboBox)
+            Dim ancho = cbx.Items.Cast(Of Object).Select(Function(i) TextRenderer.MeasureText(cbx.GetItemText(i), cbx.Font).Width).DefaultIfEmpty(0).Max + SystemInformation.VerticalScrollBarWidth
+            cbx.DropDownWidth = Math.Max(cbx.Width, ancho)
+        End Sub
+
+        ''' <summary>A card number (ISO/IEC 7812, as ISO 2894 cards carry): 12 to 19 digits whose Luhn check digit is right.</summary>
+        Public Function EsCCValido(numero As String) As Boolean
+            Dim n = If(numero, "").Replace(" ", "").Replace("-", "")
+            If n.Length < 12 OrElse n.Length > 19 OrElse Not n.All(Function(c) Char.IsDigit(c)) Then Return False
+            Dim suma = 0
+            For i = 0 To n.Length - 1
+                Dim d = CInt(n(n.Length - 1 - i).ToString)
+                If i Mod 2 = 1 Then d = If(d * 2 > 9, d * 2 - 9, d * 2)
+                suma += d
+            Next
+            Return suma Mod 10 = 0
+        End Function
     End Module
 
 End Namespace

@@ -229,9 +229,9 @@ Namespace Global.modVentas
             ClsDatos.Ejecutar("UPDATE movimiento SET usuario_id = @p0 WHERE factura_id = @p1", getConn, gettrn, Factura.usuario_id, Factura.id)
         End Sub
 
-        ''' <summary>The lines of the invoice's own instalments paid by other processes (receipts, settlements).</summary>
+        ''' <summary>What other processes (receipts, settlements) paid of the invoice's own instalments, less what annulments gave back.</summary>
         Private Function CobrosDeCuotas(f As factura) As Decimal
-            Return CDec(ClsDatos.Escalar("SELECT IFNULL(SUM(haber), 0) FROM libro_diario WHERE entidad_id = @p0 AND comprobante = @p1 AND cuota > 0 AND proceso_id <> @p2",
+            Return CDec(ClsDatos.Escalar("SELECT IFNULL(SUM(haber - debe), 0) FROM libro_diario WHERE entidad_id = @p0 AND comprobante = @p1 AND cuota > 0 AND proceso_id <> @p2",
                                          getConn, f.entidad_id, f.nro_factura, f.proceso_id))
         End Function
 
@@ -595,6 +595,25 @@ Namespace Global.modVentas
             frm.Show()
         End Sub
 
+
+        ' Issue 15: the client hub.
+        ''' <summary>
+        ''' Makes the invoice's payments add up to its total again: the difference goes on its last
+        ''' payment, and its payments and entry are stored anew; in its own transaction.
+        ''' </summary>
+        Public Sub CorregirPagosFactura()
+            Dim dif = Factura.v_TotalFactura - Factura.lst_Pago.Where(Function(p) Not p.anulado).Sum(Function(p) p.importe)
+            If dif = 0 Then Return
+            Factura.lst_Pago.Last(Function(p) Not p.anulado).importe += dif
+            IniciarTrn()
+            Try
+                PersistirFacturaSoloPagos()
+                gettrn.Commit()
+            Catch
+                gettrn.Rollback()
+                Throw
+            End Try
+        End Sub
     End Class
 
 End Namespace
