@@ -45,7 +45,6 @@ Namespace Global.modTesoreria
             Me.conciliado = conciliado
             Me.sesion = sesion
             Me.imprimir = imprimir
-            modStock.DialogoMdi.Vigilar(Me)
             Cls.Cliente = cli
             Text = "Cobranza a " & cli.AyN & If(conciliado, "", " (prueba)")
             Size = New Size(720, 440)

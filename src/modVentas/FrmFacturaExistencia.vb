@@ -47,7 +47,6 @@ Namespace Global.modVentas
             Me.conciliado = conciliado
             Me.precioConIva = precioConIva
             Me.entidad = ent
-            modStock.DialogoMdi.Vigilar(Me)
             Text = "Factura mayorista" & If(conciliado, "", " (prueba)")
             Size = New Size(760, 460)
             StartPosition = FormStartPosition.CenterParent
