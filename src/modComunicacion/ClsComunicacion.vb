@@ -128,7 +128,7 @@ Namespace Global.modComunicacion
                 Next
                 Dim txt As New TextBox With {.Name = "txtObservaciones", .Multiline = True, .ReadOnly = True, .BorderStyle = BorderStyle.None, .Left = 5, .Top = 40,
                                              .Width = caja.Width - 20, .Text = l.observaciones, .Font = New Font("Verdana", 8)}
-                txt.Height = Math.Max(1, txt.Lines.Length) * 15
+                txt.Height = Math.Max(15, TextRenderer.MeasureText(l.observaciones, txt.Font, New Size(txt.Width, 0), TextFormatFlags.WordBreak).Height + 4)
                 If filtro <> "" AndAlso l.observaciones.ToUpper.Contains(filtro.ToUpper) Then txt.BackColor = resaltado Else txt.BackColor = caja.BackColor
                 caja.Controls.Add(txt)
                 Dim tareas = l.lst_Tarea
