@@ -47,7 +47,7 @@ Namespace Global.modPermisos
             End If
             ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
             If Not esDialogo Then
-                ' Callers turn many of these back into dialogs (MdiParent = Nothing, then ShowDialog).
+                ' Callers may set MdiParent back to Nothing to show it as a dialog (Mono: see DialogoMdi).
                 modStock.DialogoMdi.Vigilar(frm)
                 frm.MdiParent = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.IsMdiContainer)
             End If
