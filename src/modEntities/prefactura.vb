@@ -127,7 +127,7 @@ Namespace Global.modEntities
         Private _lst_PrefacturaLinea As List(Of prefactura_linea)
         Public Property lst_PrefacturaLinea As List(Of prefactura_linea)
             Get
-                If _lst_PrefacturaLinea Is Nothing Then _lst_PrefacturaLinea = ClsDatos.PorColumna(Of prefactura_linea)("prefactura_linea", "prefactura_id", id)
+                If _lst_PrefacturaLinea Is Nothing Then _lst_PrefacturaLinea = If(id = 0, New List(Of prefactura_linea), ClsDatos.PorColumna(Of prefactura_linea)("prefactura_linea", "prefactura_id", id))
                 Return _lst_PrefacturaLinea
             End Get
             Set(value As List(Of prefactura_linea))
@@ -138,7 +138,7 @@ Namespace Global.modEntities
         Private _lst_PrefacturaPago As List(Of prefactura_pago)
         Public Property lst_PrefacturaPago As List(Of prefactura_pago)
             Get
-                If _lst_PrefacturaPago Is Nothing Then _lst_PrefacturaPago = ClsDatos.PorColumna(Of prefactura_pago)("prefactura_pago", "prefactura_id", id)
+                If _lst_PrefacturaPago Is Nothing Then _lst_PrefacturaPago = If(id = 0, New List(Of prefactura_pago), ClsDatos.PorColumna(Of prefactura_pago)("prefactura_pago", "prefactura_id", id))
                 Return _lst_PrefacturaPago
             End Get
             Set(value As List(Of prefactura_pago))

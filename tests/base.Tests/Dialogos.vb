@@ -9,7 +9,7 @@ Public Class Dialogos
     Implements IDisposable
 
     Private ReadOnly respuestas As Queue(Of Object)
-    Private ReadOnly vistos As New HashSet(Of Form)
+    Private ReadOnly vistos As New Dictionary(Of Form, Date)
     Private WithEvents reloj As New Timer With {.Interval = 50}
     Public ReadOnly Mensajes As New List(Of String)
 
@@ -20,8 +20,13 @@ Public Class Dialogos
 
     Private Sub reloj_Tick(sender As Object, e As EventArgs) Handles reloj.Tick
         For Each f In Application.OpenForms.Cast(Of Form).ToList
-            If Not f.Modal OrElse vistos.Contains(f) OrElse Not f.Visible Then Continue For
-            vistos.Add(f)
+            If Not f.Modal OrElse Not f.Visible Then Continue For
+            If vistos.ContainsKey(f) Then
+                ' A dialog still open a minute after its answer (one that failed) is cancelled, so the test fails instead of waiting for ever.
+                If (Date.Now - vistos(f)).TotalSeconds > 60 Then f.DialogResult = DialogResult.Cancel
+                Continue For
+            End If
+            vistos.Add(f, Date.Now)
             Dim texto = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Mensajes.Add(f.Text & ": " & If(texto IsNot Nothing, CStr(texto.GetValue(f)), ""))
             Dim r = If(respuestas.Count > 0, respuestas.Dequeue, DialogResult.OK)
