@@ -124,15 +124,24 @@ Public Class GestionClienteTests
             Dim frm = Abrir(principal, "15100")
             Assert.Equal({fac.id}, Items(Of factura)(frm.dgvFacturas).Select(Function(f) f.id))
             Assert.Equal({pre.Prefactura.id}, Items(Of prefactura)(frm.dgvPrefactura).Select(Function(p) p.id))
-            ' A new invoice is made in FrmFacturaCliente, for the client.
+            ' A new invoice is made in FrmFacturaCliente, for the client: a unit of the diary, paid in cash; saved, the hub lists it.
+            Dim diario = VentasTests.Unidad(13001, 1000)
             Dim abierta As String = ""
-            Using dlg As New Dialogos(CType(Sub(f As Form)
-                                                abierta = f.GetType.Name & ":" & f.Text
-                                                f.Close()
-                                            End Sub, Action(Of Form)))
+            Using dlg As New Dialogos(Clic(Function(f)
+                                               Dim fc = CType(f, FrmFacturaCliente)
+                                               abierta = f.Text
+                                               fc.txtCodigoProducto.Text = CStr(diario.id)
+                                               fc.btnBuscarProducto.PerformClick()
+                                               fc.dgvPago.CurrentCell = fc.dgvPago.Rows(0).Cells(0)
+                                               fc.btnModificarPago.PerformClick()
+                                               Return fc.btnGuardar
+                                           End Function, VentasSociosTests.Pago(13001, "1210"), DialogResult.Yes, DialogResult.OK))
                 frm.btnAgregarFactura.PerformClick()
             End Using
-            Assert.Equal("FrmFacturaCliente:Factura de Cliente: GESTION, 15100 [MINORISTA]", abierta)
+            Assert.Equal("Factura de Cliente: GESTION, 15100 [MINORISTA]", abierta)
+            Dim nueva = CInt(BD.Escalar("SELECT f.id FROM factura f JOIN factura_linea l ON l.factura_id = f.id WHERE l.producto_stk_id = @p0", diario.id))
+            Assert.Equal("C:" & fac.entidad_id & ":13001:1210.00", BD.Escalar("SELECT CONCAT(f.tipo, ':', f.entidad_id, ':', p.forma_pago_id, ':', p.importe) FROM factura f JOIN pago p ON p.factura_id = f.id WHERE f.id = @p0", nueva))
+            Assert.Equal({fac.id, nueva}.OrderBy(Function(x) x), Items(Of factura)(frm.dgvFacturas).Select(Function(f) f.id).OrderBy(Function(x) x))
             ' A wholesale invoice from the stock on hand: two of the three units of a product of the depot.
             Dim producto = CInt(BD.Escalar("INSERT INTO producto (descripcion) VALUES ('MAYORISTA 15100'); SELECT LAST_INSERT_ID()"))
             Dim unidades = Enumerable.Range(1, 3).Select(Function(i) VentasTests.Unidad(producto, 80).id).ToList
@@ -155,7 +164,7 @@ Public Class GestionClienteTests
             End Using
             Assert.Equal("NOTA DE CREDITO:-300.00:BONIFICACION POR DEMORA|NOTA DE DEBITO:150.00:GASTOS DE COBRANZA", BD.Escalar(
                 "SELECT GROUP_CONCAT(f.tipo_factura, ':', p.importe, ':', f.observacion ORDER BY f.id SEPARATOR '|') FROM factura f JOIN pago p ON p.factura_id = f.id WHERE f.entidad_id = @p0 AND f.tipo_factura LIKE 'NOTA%'", fac.entidad_id))
-            Assert.Equal(4, frm.dgvFacturas.Rows.Count)
+            Assert.Equal(5, frm.dgvFacturas.Rows.Count)
             ' Re-posting makes the invoice's entry again: the three instalments and the sale.
             ElegirFactura(frm, fac.id)
             Using dlg As New Dialogos(DialogResult.Yes, DialogResult.OK)
