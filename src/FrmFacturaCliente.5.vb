@@ -141,6 +141,8 @@ Partial Public Class FrmFacturaCliente
             CalcularTotalPago()
 
         End If
+        ' Mono raises no RowsAdded for the rows a binding makes, as .NET does; they are taken as added here.
+        If dgvLineas.RowCount > 0 Then dgvLineas_RowsAdded(dgvLineas, Nothing)
 
     End Sub
 

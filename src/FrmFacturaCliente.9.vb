@@ -44,6 +44,8 @@ Partial Public Class FrmFacturaCliente
             End If
 
         End If
+        ' As for the lines: under Mono the bound payments raise no RowsAdded.
+        If dgvPago.RowCount > 0 Then dgvPago_RowsAdded(dgvPago, Nothing)
     End Sub
 
     Private Sub dgvLineas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvLineas.CellDoubleClick

@@ -37,7 +37,7 @@ Namespace Global.modEntidad
             MaximizeBox = False : MinimizeBox = False
             Size = New Size(360, 250)
             cbxTipo.Items.AddRange({"CAJA DE AHORRO", "CUENTA CORRIENTE"})
-            Dim tabla As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .Padding = New Padding(8)}
+            Dim tabla As New TableLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True, .ColumnCount = 2, .Padding = New Padding(8)}
             Dim fila = 0
             For Each par In {("CBU:", CType(txtCbu, Control)), ("Banco:", lblBanco), ("Tipo:", cbxTipo), ("Titular:", txtDescripcion), ("CUIT:", txtCuit)}
                 tabla.Controls.Add(New Label With {.Text = par.Item1, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, fila)

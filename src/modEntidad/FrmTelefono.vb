@@ -33,7 +33,7 @@ Namespace Global.modEntidad
             MaximizeBox = False : MinimizeBox = False
             Size = New Size(330, 250)
             cbxTipo.Items.AddRange({"PARTICULAR", "CELULAR", "TRABAJO", "OTRO"})
-            Dim tabla As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .Padding = New Padding(8)}
+            Dim tabla As New TableLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True, .ColumnCount = 2, .Padding = New Padding(8)}
             Dim fila = 0
             For Each par In {("Tipo:", CType(cbxTipo, Control)), ("Cód. área:", txtCodArea), ("Número:", txtNumero), ("Horario mañana:", txtManana), ("Horario tarde:", txtTarde)}
                 tabla.Controls.Add(New Label With {.Text = par.Item1, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, fila)

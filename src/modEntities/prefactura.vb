@@ -124,10 +124,11 @@ Namespace Global.modEntities
             End Set
         End Property
 
+        ' An unsaved prefactura (id 0) has no stored lines, payments or taxes: rows left with prefactura_id 0 are none of its own.
         Private _lst_PrefacturaLinea As List(Of prefactura_linea)
         Public Property lst_PrefacturaLinea As List(Of prefactura_linea)
             Get
-                If _lst_PrefacturaLinea Is Nothing Then _lst_PrefacturaLinea = ClsDatos.PorColumna(Of prefactura_linea)("prefactura_linea", "prefactura_id", id)
+                If _lst_PrefacturaLinea Is Nothing Then _lst_PrefacturaLinea = If(id = 0, New List(Of prefactura_linea), ClsDatos.PorColumna(Of prefactura_linea)("prefactura_linea", "prefactura_id", id))
                 Return _lst_PrefacturaLinea
             End Get
             Set(value As List(Of prefactura_linea))
@@ -138,7 +139,7 @@ Namespace Global.modEntities
         Private _lst_PrefacturaPago As List(Of prefactura_pago)
         Public Property lst_PrefacturaPago As List(Of prefactura_pago)
             Get
-                If _lst_PrefacturaPago Is Nothing Then _lst_PrefacturaPago = ClsDatos.PorColumna(Of prefactura_pago)("prefactura_pago", "prefactura_id", id)
+                If _lst_PrefacturaPago Is Nothing Then _lst_PrefacturaPago = If(id = 0, New List(Of prefactura_pago), ClsDatos.PorColumna(Of prefactura_pago)("prefactura_pago", "prefactura_id", id))
                 Return _lst_PrefacturaPago
             End Get
             Set(value As List(Of prefactura_pago))
@@ -149,7 +150,7 @@ Namespace Global.modEntities
         Private _lst_PreFacturaImpuesto As List(Of prefactura_impuesto)
         Public Property lst_PreFacturaImpuesto As List(Of prefactura_impuesto)
             Get
-                If _lst_PreFacturaImpuesto Is Nothing Then _lst_PreFacturaImpuesto = ClsDatos.PorColumna(Of prefactura_impuesto)("prefactura_impuesto", "prefactura_id", id)
+                If _lst_PreFacturaImpuesto Is Nothing Then _lst_PreFacturaImpuesto = If(id = 0, New List(Of prefactura_impuesto), ClsDatos.PorColumna(Of prefactura_impuesto)("prefactura_impuesto", "prefactura_id", id))
                 Return _lst_PreFacturaImpuesto
             End Get
             Set(value As List(Of prefactura_impuesto))

@@ -42,10 +42,11 @@ Namespace Global.modTesoreria
 
         ''' <summary>
         ''' Un pago nuevo de un cliente (esCliente) por el importe, con las cuotas propuestas; el
-        ''' pago dado trae la forma de pago si ya se eligió.
+        ''' pago dado trae la forma de pago si ya se eligió. El pago nuevo queda en Tag (el dado no
+        ''' cambia: quien llama agrega Tag a los pagos).
         ''' </summary>
         Public Sub New(sesion As ClsVariablesSesion, esPrefactura As Boolean, importe As Decimal, pag As pago, fecha As Date, esCliente As Boolean, cuotas As Decimal, cli As cliente)
-            Me.New(pag, importe, fecha, esCliente, cuotas)
+            Me.New(New pago With {.forma_pago_id = pag.forma_pago_id, .PagoCtaCte = New pago_ctacte With {.vencimiento = If(pag.PagoCtaCte Is Nothing, Date.MinValue, pag.PagoCtaCte.vencimiento)}}, importe, fecha, esCliente, cuotas)
         End Sub
 
         ''' <summary>

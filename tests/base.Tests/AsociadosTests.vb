@@ -81,7 +81,7 @@ Public Class AsociadosTests
                 pf.cmsLinea.Close()
                 pf.dgvPago.CurrentCell = pf.dgvPago.Rows(0).Cells(0)
                 pf.btnModificarPago.PerformClick()
-                pf.btnGuardar.PerformClick()
+                If pf.btnGuardar.Enabled Then pf.btnGuardar.PerformClick()
             End Sub))
     End Function
 

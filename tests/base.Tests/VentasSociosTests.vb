@@ -40,6 +40,7 @@ Public Class VentasSociosTests
             modPermisos.ClsPermisos.loadForm(frm, True).Show()
             Application.DoEvents()
             preparar()
+            Assert.True(frm.btnGuardar.Enabled)
             frm.btnGuardar.PerformClick()
             Application.DoEvents()
             If frm.Visible Then frm.Close()
