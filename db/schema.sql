@@ -17,7 +17,9 @@ CREATE TABLE empresa (
   razonsocial VARCHAR(150) NOT NULL,
   cuit VARCHAR(13),
   marca VARCHAR(100),
-  condicion_iva VARCHAR(50)
+  condicion_iva VARCHAR(50),
+  -- "name=value" lines: nombre_campo_cuit.
+  adicionales TEXT NULL
 );
 
 CREATE TABLE sucursal (
@@ -25,7 +27,8 @@ CREATE TABLE sucursal (
   nombre VARCHAR(100) NOT NULL,
   nro INT NOT NULL DEFAULT 1,
   entidad_id INT,
-  empresa_id INT NOT NULL
+  empresa_id INT NOT NULL,
+  pic_icon BLOB NULL
 );
 
 CREATE TABLE usuario (
@@ -35,12 +38,16 @@ CREATE TABLE usuario (
   nombre VARCHAR(100),
   apellido VARCHAR(100),
   activo TINYINT(1) NOT NULL DEFAULT 1,
-  superusuario TINYINT(1) NOT NULL DEFAULT 0
+  superusuario TINYINT(1) NOT NULL DEFAULT 0,
+  -- The password's SHA-1: with it the user authorizes another user's operation (FrmAutorizar).
+  clave VARCHAR(40) NOT NULL DEFAULT ''
 );
 
 CREATE TABLE rol (
   id INT AUTO_INCREMENT PRIMARY KEY,
-  nombre VARCHAR(100) NOT NULL
+  nombre VARCHAR(100) NOT NULL,
+  -- "name=value" lines: PERMISOS, es_vendedor and filtrar_categoria_cliente (category ids).
+  adicionales TEXT NULL
 );
 
 CREATE TABLE usuario_rol (
@@ -72,13 +79,39 @@ CREATE TABLE entidad (
   domicilio VARCHAR(200) NOT NULL DEFAULT '',
   baja TINYINT(1) NOT NULL DEFAULT 0,
   localidad_id INT NOT NULL DEFAULT 0,
+  estado_civil VARCHAR(30) NOT NULL DEFAULT '',
+  sexo VARCHAR(10) NOT NULL DEFAULT '',
+  fecha_nacimiento DATE NULL,
+  mail VARCHAR(150) NOT NULL DEFAULT '',
+  observacion TEXT NULL,
+  foto LONGBLOB NULL,
+  iva VARCHAR(50) NOT NULL DEFAULT 'CONSUMIDOR FINAL',
   KEY ix_entidad_doc (nro_documento),
   KEY ix_entidad_cuil (cuil)
 );
 
+-- A client's row: its entity (entidad_id) with its client data.
 CREATE TABLE cliente (
   id INT AUTO_INCREMENT PRIMARY KEY,
-  entidad_id INT NOT NULL UNIQUE
+  entidad_id INT NOT NULL UNIQUE,
+  -- When the client last changed: the mobile export sends those changed since its last run.
+  fecha_actualizacion DATETIME NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  estado_id INT NOT NULL DEFAULT 0,
+  legajo VARCHAR(30) NOT NULL DEFAULT '',
+  fecha_casamiento DATE NULL,
+  fecha_bloqueo DATE NULL,
+  profesion_id INT NOT NULL DEFAULT 0,
+  ocupacion_id INT NOT NULL DEFAULT 0,
+  cupo DECIMAL(14,2) NOT NULL DEFAULT 0,
+  exdomicilio VARCHAR(200) NOT NULL DEFAULT '',
+  domicilio_laboral VARCHAR(200) NOT NULL DEFAULT '',
+  tienemail TINYINT(1) NOT NULL DEFAULT 0,
+  tienetelefono TINYINT(1) NOT NULL DEFAULT 0,
+  tieneanio TINYINT(1) NOT NULL DEFAULT 0,
+  adicionales TEXT NULL,
+  valora TEXT NULL
 );
 
 -- A client category: its name (categoria) and the code that an agreement knows it by
@@ -86,7 +119,10 @@ CREATE TABLE cliente (
 CREATE TABLE cliente_categoria (
   id INT AUTO_INCREMENT PRIMARY KEY,
   categoria VARCHAR(100) NOT NULL,
-  descripcion VARCHAR(100) NOT NULL DEFAULT ''
+  descripcion VARCHAR(100) NOT NULL DEFAULT '',
+  padre_id INT NOT NULL DEFAULT 0,
+  -- "name=value" lines: mayorista and formas_pago.
+  adicionales TEXT NULL
 );
 
 CREATE TABLE cliente_cliente_cat (
@@ -97,7 +133,8 @@ CREATE TABLE cliente_cliente_cat (
 
 CREATE TABLE provincia (
   id INT AUTO_INCREMENT PRIMARY KEY,
-  nombre VARCHAR(100) NOT NULL
+  nombre VARCHAR(100) NOT NULL,
+  pais_id INT NOT NULL DEFAULT 0
 );
 
 CREATE TABLE localidad (
@@ -130,7 +167,9 @@ CREATE TABLE telefono (
   entidad_id INT NOT NULL,
   cod_area VARCHAR(10) NOT NULL DEFAULT '',
   numero VARCHAR(30) NOT NULL DEFAULT '',
-  tipo VARCHAR(20) NOT NULL DEFAULT ''
+  tipo VARCHAR(20) NOT NULL DEFAULT '',
+  horario_manana VARCHAR(30) NOT NULL DEFAULT '',
+  horario_tarde VARCHAR(30) NOT NULL DEFAULT ''
 );
 
 CREATE TABLE mail (
@@ -142,7 +181,8 @@ CREATE TABLE mail (
 CREATE TABLE moneda (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(50) NOT NULL,
-  simbolo VARCHAR(5) NOT NULL
+  simbolo VARCHAR(5) NOT NULL,
+  cotizacion DECIMAL(14,4) NOT NULL DEFAULT 1
 );
 
 -- An account's id is its code; madre_id groups the child accounts; cta_cte is the current
@@ -153,7 +193,11 @@ CREATE TABLE cuenta (
   descripcion VARCHAR(150) NOT NULL,
   madre_id INT NOT NULL DEFAULT 0,
   cta_cte INT NOT NULL DEFAULT 0,
-  moneda_id INT NOT NULL DEFAULT 1
+  moneda_id INT NOT NULL DEFAULT 1,
+  -- The account's income account (where what is charged on it is credited) and its receivable
+  -- account (a tax's, or the commissions of a Cuenta Digital account).
+  ingreso INT NOT NULL DEFAULT 0,
+  acobrar INT NOT NULL DEFAULT 0
 );
 
 CREATE TABLE forma_pago (
@@ -163,7 +207,12 @@ CREATE TABLE forma_pago (
   cuenta_id INT NOT NULL DEFAULT 0,
   moneda_id INT NOT NULL DEFAULT 1,
   proceso_subgrupo_id INT NOT NULL DEFAULT 0,
-  adicionales TEXT
+  adicionales TEXT,
+  -- Whom the method is offered to (CLIENTE...), its place in the list, and the operations it
+  -- serves: conciliated (SI), not conciliated (NO) or both ('').
+  aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE',
+  orden INT NOT NULL DEFAULT 0,
+  operacion_conciliada VARCHAR(2) NOT NULL DEFAULT ''
 );
 
 CREATE TABLE factura (
@@ -181,6 +230,15 @@ CREATE TABLE factura (
   -- NULL while the invoice stands: the card-migration query asks ISNULL(f.anulado).
   anulado TINYINT(1) NULL DEFAULT NULL,
   ticket_proforma VARCHAR(30),
+  observacion TEXT NULL,
+  prefactura_id INT NOT NULL DEFAULT 0,
+  comunicacion_linea_id INT NOT NULL DEFAULT 0,
+  -- "name=value" lines (fe_cae, fe_vto_cae, fe_nro from the e-invoice authority,
+  -- nro_factura_remito, cliente_sucursal_id, imprimir_observaciones...).
+  adicionales TEXT NULL,
+  fe_request TEXT NULL,
+  fe_response TEXT NULL,
+  vencimiento DATE NULL,
   KEY ix_factura_nro (nro_factura)
 );
 
@@ -188,7 +246,10 @@ CREATE TABLE pago (
   id INT AUTO_INCREMENT PRIMARY KEY,
   factura_id INT NOT NULL,
   forma_pago_id INT NOT NULL,
-  importe DECIMAL(14,2) NOT NULL DEFAULT 0
+  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
+  anulado TINYINT(1) NOT NULL DEFAULT 0,
+  -- The receipt the payment belongs to (0: none).
+  recibo_id INT NOT NULL DEFAULT 0
 );
 
 -- A payment on an agreement's current account: the sale's process and the payment medium's
@@ -197,7 +258,10 @@ CREATE TABLE pago_ctacte (
   id INT AUTO_INCREMENT PRIMARY KEY,
   pago_id INT NOT NULL,
   proceso_id INT NOT NULL DEFAULT 0,
-  comprobante VARCHAR(30) NOT NULL DEFAULT ''
+  comprobante VARCHAR(30) NOT NULL DEFAULT '',
+  cuotas INT NOT NULL DEFAULT 0,
+  interes DECIMAL(8,2) NOT NULL DEFAULT 0,
+  vencimiento DATE NULL
 );
 
 CREATE TABLE proceso (
@@ -220,7 +284,8 @@ CREATE TABLE libro_diario (
   cuenta_id INT NOT NULL,
   debe DECIMAL(14,2) NOT NULL DEFAULT 0,
   haber DECIMAL(14,2) NOT NULL DEFAULT 0,
-  comprobante VARCHAR(30) NOT NULL DEFAULT '',
+  -- Long enough for an advance's "Anticipo por liquidacion de comisión".
+  comprobante VARCHAR(100) NOT NULL DEFAULT '',
   cuota INT NOT NULL DEFAULT 0,
   cuotas INT NOT NULL DEFAULT 0,
   vencimiento DATE,
@@ -266,12 +331,7 @@ CREATE TABLE tarjetavisa (
   Observaciones VARCHAR(255)
 );
 
--- Issue 7: accruals and Cuenta Digital payments
--- An account's income account (where what is charged on it is credited) and its receivable
--- account (a tax's, or the commissions of a Cuenta Digital account).
-ALTER TABLE cuenta ADD COLUMN IF NOT EXISTS ingreso INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS acobrar INT NOT NULL DEFAULT 0;
-ALTER TABLE sucursal ADD COLUMN IF NOT EXISTS pic_icon BLOB NULL;
-
+-- Accruals and Cuenta Digital payments.
 CREATE TABLE impuesto (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(50) NOT NULL,
@@ -303,7 +363,7 @@ CREATE TABLE pago_digital (
   cheksum VARCHAR(64) NOT NULL DEFAULT '',
   KEY ix_pago_digital_cupon (nro_cupon)
 );
--- Issue 9: notices and the mobile-app export
+
 -- A notice shows from fecha_inicio to fecha_fin ('1900-01-01': no end) to its recipients:
 -- users (usuario_id) and roles (rol_id), the other one left at 0.
 CREATE TABLE notificacion (
@@ -321,14 +381,14 @@ CREATE TABLE notificacion_receptor (
   KEY ix_notificacion_receptor (notificacion_id)
 );
 
--- The users of a branch (the notice recipients offered); issue 8 owns this table.
-CREATE TABLE IF NOT EXISTS usuario_sucursal (
+-- The users of a branch (the notice recipients offered).
+CREATE TABLE usuario_sucursal (
   id INT AUTO_INCREMENT PRIMARY KEY,
   usuario_id INT NOT NULL,
   sucursal_id INT NOT NULL
 );
 
--- Issue 8: vendors and suppliers
+-- Vendors and suppliers.
 -- A supplier is an entity (a vendor paid commissions is one too); its current account is kept in
 -- libro_diario on the account that parametro CUENTA_PROVEEDORES names.
 CREATE TABLE proveedor (
@@ -340,9 +400,6 @@ CREATE TABLE proveedor (
   KEY ix_proveedor_entidad (entidad_id)
 );
 
-
--- When a client last changed: the mobile export sends those changed since its last run.
-ALTER TABLE cliente ADD COLUMN IF NOT EXISTS fecha_actualizacion DATETIME NULL;
 -- Commission rules: a percentage for a period, by payment method or by product (combos).
 CREATE TABLE comision (
   id INT AUTO_INCREMENT PRIMARY KEY,
@@ -369,7 +426,8 @@ CREATE TABLE gasto_tipo (
   pertenece VARCHAR(50) NOT NULL DEFAULT ''
 );
 
-CREATE TABLE IF NOT EXISTS servicio (
+-- A service sold on an invoice; cuenta_id is the account its sale is credited to (0: sales).
+CREATE TABLE servicio (
   id INT AUTO_INCREMENT PRIMARY KEY,
   descripcion VARCHAR(150) NOT NULL DEFAULT '',
   detalle VARCHAR(150) NOT NULL DEFAULT '',
@@ -381,7 +439,7 @@ CREATE TABLE IF NOT EXISTS servicio (
   precio DECIMAL(14,2) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS producto (
+CREATE TABLE producto (
   id INT AUTO_INCREMENT PRIMARY KEY,
   descripcion VARCHAR(150) NOT NULL DEFAULT '',
   es_combo TINYINT(1) NOT NULL DEFAULT 0,
@@ -390,11 +448,16 @@ CREATE TABLE IF NOT EXISTS producto (
   rubro_id INT NOT NULL DEFAULT 0,
   marca_id INT NOT NULL DEFAULT 0,
   es_producto_stk TINYINT(1) NOT NULL DEFAULT 1,
-  baja TINYINT(1) NOT NULL DEFAULT 0,
+  -- The retirement date, as the stock and sales classes read it.
+  baja DATETIME NULL,
+  stockminimo INT NOT NULL DEFAULT 0,
+  detalles VARCHAR(255) NOT NULL DEFAULT '',
+  garantia VARCHAR(50) NOT NULL DEFAULT '',
+  padre_producto_id INT NOT NULL DEFAULT 0,
   KEY ix_producto_cod (cod_bar)
 );
 
-CREATE TABLE IF NOT EXISTS producto_stk (
+CREATE TABLE producto_stk (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_id INT NOT NULL,
   descripcion VARCHAR(200) NOT NULL DEFAULT '',
@@ -402,20 +465,28 @@ CREATE TABLE IF NOT EXISTS producto_stk (
   rubro_id INT NOT NULL DEFAULT 0,
   precio DECIMAL(14,2) NOT NULL DEFAULT 0,
   costo DECIMAL(14,2) NOT NULL DEFAULT 0,
-  vendido TINYINT(1) NOT NULL DEFAULT 0
+  vendido TINYINT(1) NOT NULL DEFAULT 0,
+  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
+  marca VARCHAR(100) NOT NULL DEFAULT '',
+  detalles VARCHAR(255) NOT NULL DEFAULT '',
+  stockminimo INT NOT NULL DEFAULT 0,
+  garantia VARCHAR(50) NOT NULL DEFAULT '',
+  utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
+  proveedor_id INT NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS factura_linea (
+-- A sales line: a product unit, a service (tipo REFINANCIACION for a refinancing) or an expense
+-- (gasto_tipo_id); iva is the rate (%) included in the price.
+CREATE TABLE factura_linea (
   id INT AUTO_INCREMENT PRIMARY KEY,
   factura_id INT NOT NULL,
   producto_stk_id INT NOT NULL DEFAULT 0,
   servicio_id INT NOT NULL DEFAULT 0,
   gasto_tipo_id INT NOT NULL DEFAULT 0,
   descripcion VARCHAR(200) NOT NULL DEFAULT '',
-  cantidad INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
   precio DECIMAL(14,2) NOT NULL DEFAULT 0,
   bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0,
-  KEY ix_factura_linea_factura (factura_id),
   producto_id INT NOT NULL DEFAULT 0,
   orden_id INT NOT NULL DEFAULT 0,
   promocion_linea_id INT NOT NULL DEFAULT 0,
@@ -426,33 +497,42 @@ CREATE TABLE IF NOT EXISTS factura_linea (
   interes DECIMAL(14,2) NOT NULL DEFAULT 0,
   iva DECIMAL(5,2) NOT NULL DEFAULT 0,
   suntuario DECIMAL(14,2) NOT NULL DEFAULT 0,
-  adicionales TEXT NULL
+  adicionales TEXT NULL,
+  combo_id INT NOT NULL DEFAULT 0,
+  KEY ix_factura_linea_factura (factura_id)
 );
 
 -- A vendor's mobile is a deposit shared by the vendor and the mobile's own seller entity.
-CREATE TABLE IF NOT EXISTS deposito (
+CREATE TABLE deposito (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(100) NOT NULL,
   nro_deposito INT NOT NULL DEFAULT 0,
   sucursal_id INT NOT NULL DEFAULT 0,
   sector_id INT NOT NULL DEFAULT 0,
-  tipo VARCHAR(30) NOT NULL DEFAULT ''
+  tipo VARCHAR(30) NOT NULL DEFAULT '',
+  descripcion VARCHAR(150) NOT NULL DEFAULT ''
 );
 
-CREATE TABLE IF NOT EXISTS deposito_entidad (
+-- The depots a vendor sells from.
+CREATE TABLE deposito_entidad (
   id INT AUTO_INCREMENT PRIMARY KEY,
   deposito_id INT NOT NULL,
   entidad_id INT NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS remito (
+CREATE TABLE remito (
   id INT AUTO_INCREMENT PRIMARY KEY,
   num_remito VARCHAR(20) NOT NULL DEFAULT '',
   fechahora DATETIME,
   entidad_origen_id INT NOT NULL DEFAULT 0,
   entidad_destino_id INT NOT NULL DEFAULT 0,
   observaciones VARCHAR(500) NOT NULL DEFAULT '',
-  anulado TINYINT(1) NOT NULL DEFAULT 0
+  anulado TINYINT(1) NOT NULL DEFAULT 0,
+  entregado DATETIME NULL,
+  sucursal_origen_id INT NOT NULL DEFAULT 0,
+  sucursal_destino_id INT NOT NULL DEFAULT 0,
+  cliente_sucursal_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0
 );
 
 -- A payment order: forma_pago_id is the method it was settled with (0 until it is).
@@ -476,157 +556,134 @@ CREATE TABLE orden_compra (
   observacion VARCHAR(255) NOT NULL DEFAULT ''
 );
 
--- The columns these screens need where another area makes the table.
-ALTER TABLE servicio ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS observacion VARCHAR(100) NOT NULL DEFAULT '';
-ALTER TABLE producto ADD COLUMN IF NOT EXISTS es_combo TINYINT(1) NOT NULL DEFAULT 0;
-ALTER TABLE factura_linea ADD COLUMN IF NOT EXISTS servicio_id INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS gasto_tipo_id INT NOT NULL DEFAULT 0;
-ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE';
-ALTER TABLE pago_ctacte ADD COLUMN IF NOT EXISTS cuotas INT NOT NULL DEFAULT 0;
--- An advance's ledger line is named "Anticipo por liquidacion de comisión".
-ALTER TABLE libro_diario MODIFY comprobante VARCHAR(100) NOT NULL DEFAULT '';
--- Issue 10: reports. The tables the reports read (products and their units in stock, depots and
--- stock movements, delivery notes, sales and presales lines, services, expense types, points of
--- sale, tasks, commissions), as their owners write them; IF NOT EXISTS, so that one version stands.
-CREATE TABLE IF NOT EXISTS rubro (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, rubro_padre_id INT NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS marca (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100) NOT NULL);
-ALTER TABLE producto ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0;
--- A stock movement moves one unit (producto_stk) into a depot or out of it, as its state's tipo
--- (INGRESO or EGRESO) says.
-CREATE TABLE IF NOT EXISTS movimiento_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(60) NOT NULL, tipo VARCHAR(10) NOT NULL);
-CREATE TABLE IF NOT EXISTS movimiento (
-  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, movimiento_estado_id INT NOT NULL, producto_stk_id INT NOT NULL, deposito_id INT NOT NULL DEFAULT 0,
-  usuario_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0, prefactura_id INT NOT NULL DEFAULT 0,
-  propio TINYINT(1) NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '', KEY ix_movimiento_stk (producto_stk_id, fechahora));
-CREATE TABLE IF NOT EXISTS remito_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY, remito_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0,
-  descripcion VARCHAR(200) NOT NULL DEFAULT '', cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, deposito_origen_id INT NOT NULL DEFAULT 0, deposito_destino_id INT NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS pto_vta (
-  id INT AUTO_INCREMENT PRIMARY KEY, nro INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0,
-  conciliado TINYINT(1) NOT NULL DEFAULT 1, tipo_factura_id INT NOT NULL DEFAULT 0, adicionales TEXT NULL);
--- A sales line: a product unit, a service (tipo REFINANCIACION for a refinancing) or an expense
--- (gasto_tipo_id); iva is the rate (%) included in the price.
-CREATE TABLE IF NOT EXISTS prefactura (
-  id INT AUTO_INCREMENT PRIMARY KEY, nro_prefactura VARCHAR(20) NOT NULL DEFAULT '', fecha DATE NULL, entidad_id INT NOT NULL, usuario_id INT NOT NULL DEFAULT 0,
-  usuario_registra_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
-  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA', conciliado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL, ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
-  comunicacion_linea_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT NULL);
-CREATE TABLE IF NOT EXISTS prefactura_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
-  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0, orden_entrega_linea_id INT NOT NULL DEFAULT 0,
-  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS tarea (
-  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_linea_id INT NOT NULL DEFAULT 0, tarea_categoria_id INT NOT NULL DEFAULT 0,
-  fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
-  descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');
+-- Product categories and brands, stock movements, delivery-note lines, points of sale, presales
+-- and tasks, which the reports read too.
+CREATE TABLE rubro (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(150) NOT NULL,
+  rubro_padre_id INT NOT NULL DEFAULT 0
+);
 
--- Issue 11: stock and branch (depots and sectors, products and their price components, stock
--- units and their movements, remitos, stock counts). A stock unit is in the depot of its last
--- movement (by fechahora, id) when that movement is an INGRESO.
-CREATE TABLE IF NOT EXISTS sector (
+CREATE TABLE marca (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  descripcion VARCHAR(100) NOT NULL
+);
+
+-- A stock movement moves one unit (producto_stk) into a depot or out of it, as its state's tipo
+-- (INGRESO or EGRESO) says. A stock unit is in the depot of its last movement (by fechahora, id)
+-- when that movement is an INGRESO.
+CREATE TABLE movimiento_estado (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nombre VARCHAR(60) NOT NULL,
+  tipo VARCHAR(10) NOT NULL
+);
+
+CREATE TABLE movimiento (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  fechahora DATETIME NOT NULL,
+  movimiento_estado_id INT NOT NULL,
+  producto_stk_id INT NOT NULL,
+  deposito_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0,
+  factura_id INT NOT NULL DEFAULT 0,
+  remito_id INT NOT NULL DEFAULT 0,
+  prefactura_id INT NOT NULL DEFAULT 0,
+  propio TINYINT(1) NOT NULL DEFAULT 0,
+  estado VARCHAR(30) NOT NULL DEFAULT '',
+  KEY ix_movimiento_stk (producto_stk_id, fechahora)
+);
+
+CREATE TABLE remito_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  remito_id INT NOT NULL,
+  producto_id INT NOT NULL DEFAULT 0,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  descripcion VARCHAR(200) NOT NULL DEFAULT '',
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
+  deposito_origen_id INT NOT NULL DEFAULT 0,
+  deposito_destino_id INT NOT NULL DEFAULT 0,
+  factura_linea_id INT NOT NULL DEFAULT 0
+);
+
+-- A point of sale; adicionales: TIPO_FACTURA (FC, E electronic...), PTO_VTA_FISCAL, OBSERVACIONES, FE_WEBSERVICE.
+CREATE TABLE pto_vta (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro INT NOT NULL,
+  nombre VARCHAR(100) NOT NULL DEFAULT '',
+  sucursal_id INT NOT NULL DEFAULT 0,
+  conciliado TINYINT(1) NOT NULL DEFAULT 1,
+  tipo_factura_id INT NOT NULL DEFAULT 0,
+  adicionales TEXT NULL
+);
+
+-- A prefactura (pre-sale) and its lines.
+CREATE TABLE prefactura (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  nro_prefactura VARCHAR(20) NOT NULL DEFAULT '',
+  fecha DATE NULL,
+  entidad_id INT NOT NULL,
+  usuario_id INT NOT NULL DEFAULT 0,
+  usuario_registra_id INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  pto_vta_id INT NOT NULL DEFAULT 0,
+  tipo VARCHAR(5) NOT NULL DEFAULT 'X',
+  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA',
+  conciliado TINYINT(1) NOT NULL DEFAULT 0,
+  observaciones TEXT NULL,
+  ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
+  comunicacion_linea_id INT NOT NULL DEFAULT 0,
+  factura_id INT NOT NULL DEFAULT 0,
+  baja TINYINT(1) NOT NULL DEFAULT 0,
+  adicionales TEXT NULL
+);
+
+CREATE TABLE prefactura_linea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  prefactura_id INT NOT NULL,
+  producto_id INT NOT NULL DEFAULT 0,
+  producto_stk_id INT NOT NULL DEFAULT 0,
+  servicio_id INT NOT NULL DEFAULT 0,
+  orden_id INT NOT NULL DEFAULT 0,
+  promocion_linea_id INT NOT NULL DEFAULT 0,
+  deposito_id INT NOT NULL DEFAULT 0,
+  orden_entrega_linea_id INT NOT NULL DEFAULT 0,
+  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
+  descripcion VARCHAR(255) NOT NULL DEFAULT '',
+  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
+  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
+  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0,
+  iva DECIMAL(5,2) NOT NULL DEFAULT 0,
+  suntuario DECIMAL(14,2) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE tarea (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  entidad_id INT NOT NULL DEFAULT 0,
+  comunicacion_linea_id INT NOT NULL DEFAULT 0,
+  tarea_categoria_id INT NOT NULL DEFAULT 0,
+  fecha_hora DATETIME NULL,
+  fecha_hora_tarea DATETIME NULL,
+  fecha_hora_fin DATETIME NULL,
+  telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
+  descripcion TEXT NULL,
+  usuario_id_registro INT NOT NULL DEFAULT 0,
+  usuario_id_responsable INT NOT NULL DEFAULT 0,
+  estado VARCHAR(30) NOT NULL DEFAULT ''
+);
+
+-- Stock and branch: sectors, products' price components, stock counts, route sheets.
+CREATE TABLE sector (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(100) NOT NULL,
   sucursal_id INT NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS deposito (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  nombre VARCHAR(100) NOT NULL,
-  descripcion VARCHAR(150) NOT NULL DEFAULT '',
-  sucursal_id INT NOT NULL,
-  sector_id INT NOT NULL DEFAULT 0,
-  nro_deposito INT NOT NULL DEFAULT 0,
-  tipo VARCHAR(30) NOT NULL DEFAULT ''
-);
-ALTER TABLE deposito
-  ADD COLUMN IF NOT EXISTS nombre VARCHAR(100) NOT NULL,
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS sucursal_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS sector_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS nro_deposito INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS tipo VARCHAR(30) NOT NULL DEFAULT '';
-
-CREATE TABLE IF NOT EXISTS marca (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  descripcion VARCHAR(100) NOT NULL
-);
-ALTER TABLE marca
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(100) NOT NULL;
-
-CREATE TABLE IF NOT EXISTS rubro (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  descripcion VARCHAR(100) NOT NULL,
-  rubro_padre_id INT NOT NULL DEFAULT 0
-);
-ALTER TABLE rubro
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(100) NOT NULL,
-  ADD COLUMN IF NOT EXISTS rubro_padre_id INT NOT NULL DEFAULT 0;
-
-CREATE TABLE IF NOT EXISTS producto (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  descripcion VARCHAR(200) NOT NULL,
-  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  marca_id INT NOT NULL DEFAULT 0,
-  rubro_id INT NOT NULL DEFAULT 0,
-  detalles VARCHAR(255) NOT NULL DEFAULT '',
-  stockminimo INT NOT NULL DEFAULT 0,
-  garantia VARCHAR(50) NOT NULL DEFAULT '',
-  baja DATETIME NULL,
-  padre_producto_id INT NOT NULL DEFAULT 0,
-  KEY ix_producto_cod_bar (cod_bar),
-  KEY ix_producto_cod_bar_proveedor (cod_bar_proveedor)
-);
-ALTER TABLE producto
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL,
-  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS marca_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS rubro_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS baja DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS padre_producto_id INT NOT NULL DEFAULT 0;
-
-CREATE TABLE IF NOT EXISTS producto_stk (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  producto_id INT NOT NULL,
-  descripcion VARCHAR(200) NOT NULL DEFAULT '',
-  cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  marca VARCHAR(100) NOT NULL DEFAULT '',
-  rubro_id INT NOT NULL DEFAULT 0,
-  detalles VARCHAR(255) NOT NULL DEFAULT '',
-  stockminimo INT NOT NULL DEFAULT 0,
-  garantia VARCHAR(50) NOT NULL DEFAULT '',
-  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  costo DECIMAL(14,2) NOT NULL DEFAULT 0,
-  utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
-  proveedor_id INT NOT NULL DEFAULT 0,
-  KEY ix_producto_stk_producto (producto_id)
-);
-ALTER TABLE producto_stk
-  ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS marca VARCHAR(100) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS rubro_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS costo DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS proveedor_id INT NOT NULL DEFAULT 0;
-
-CREATE TABLE IF NOT EXISTS tipo_producto_calculo (
+CREATE TABLE tipo_producto_calculo (
   id INT AUTO_INCREMENT PRIMARY KEY,
   tipo VARCHAR(50) NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS producto_calculo (
+CREATE TABLE producto_calculo (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_id INT NOT NULL,
   tipo_producto_calculo_id INT NOT NULL,
@@ -637,7 +694,7 @@ CREATE TABLE IF NOT EXISTS producto_calculo (
   KEY ix_producto_calculo_producto (producto_id, empresa_id)
 );
 
-CREATE TABLE IF NOT EXISTS producto_calculo_historico (
+CREATE TABLE producto_calculo_historico (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_id INT NOT NULL,
   tipo_producto_calculo_id INT NOT NULL,
@@ -646,50 +703,14 @@ CREATE TABLE IF NOT EXISTS producto_calculo_historico (
   fechahora DATETIME NULL
 );
 
-CREATE TABLE IF NOT EXISTS producto_cantidad (
+CREATE TABLE producto_cantidad (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_id INT NOT NULL,
   deposito_id INT NOT NULL,
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS movimiento_estado (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  nombre VARCHAR(100) NOT NULL,
-  tipo VARCHAR(20) NOT NULL DEFAULT ''
-);
-ALTER TABLE movimiento_estado
-  ADD COLUMN IF NOT EXISTS nombre VARCHAR(100) NOT NULL,
-  ADD COLUMN IF NOT EXISTS tipo VARCHAR(20) NOT NULL DEFAULT '';
-
-CREATE TABLE IF NOT EXISTS movimiento (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  producto_stk_id INT NOT NULL,
-  deposito_id INT NOT NULL,
-  movimiento_estado_id INT NOT NULL DEFAULT 0,
-  estado VARCHAR(20) NOT NULL DEFAULT '',
-  usuario_id INT NOT NULL DEFAULT 0,
-  remito_id INT NOT NULL DEFAULT 0,
-  factura_id INT NOT NULL DEFAULT 0,
-  prefactura_id INT NOT NULL DEFAULT 0,
-  fechahora DATETIME NOT NULL,
-  propio TINYINT(1) NOT NULL DEFAULT 1,
-  KEY ix_movimiento_unidad (producto_stk_id, fechahora),
-  KEY ix_movimiento_remito (remito_id)
-);
-ALTER TABLE movimiento
-  ADD COLUMN IF NOT EXISTS producto_stk_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS deposito_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS movimiento_estado_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS estado VARCHAR(20) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS remito_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS factura_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS prefactura_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS fechahora DATETIME NOT NULL,
-  ADD COLUMN IF NOT EXISTS propio TINYINT(1) NOT NULL DEFAULT 1;
-
-CREATE TABLE IF NOT EXISTS movimiento_cantidad (
+CREATE TABLE movimiento_cantidad (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_id INT NOT NULL,
   deposito_id INT NOT NULL,
@@ -699,54 +720,7 @@ CREATE TABLE IF NOT EXISTS movimiento_cantidad (
   fechahora DATETIME NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS remito (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  num_remito VARCHAR(20) NOT NULL DEFAULT '',
-  fechahora DATETIME NOT NULL,
-  entregado DATETIME NULL,
-  anulado TINYINT(1) NOT NULL DEFAULT 0,
-  observaciones VARCHAR(255) NOT NULL DEFAULT '',
-  sucursal_origen_id INT NOT NULL DEFAULT 0,
-  sucursal_destino_id INT NOT NULL DEFAULT 0,
-  entidad_origen_id INT NOT NULL DEFAULT 0,
-  entidad_destino_id INT NOT NULL DEFAULT 0,
-  cliente_sucursal_id INT NOT NULL DEFAULT 0,
-  usuario_id INT NOT NULL DEFAULT 0
-);
-ALTER TABLE remito
-  ADD COLUMN IF NOT EXISTS num_remito VARCHAR(20) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS fechahora DATETIME NOT NULL,
-  ADD COLUMN IF NOT EXISTS entregado DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS anulado TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS observaciones VARCHAR(255) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS sucursal_origen_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS sucursal_destino_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS entidad_origen_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS entidad_destino_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS cliente_sucursal_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0;
-
-CREATE TABLE IF NOT EXISTS remito_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  remito_id INT NOT NULL,
-  producto_id INT NOT NULL DEFAULT 0,
-  producto_stk_id INT NOT NULL DEFAULT 0,
-  deposito_origen_id INT NOT NULL DEFAULT 0,
-  deposito_destino_id INT NOT NULL DEFAULT 0,
-  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
-  descripcion VARCHAR(200) NOT NULL DEFAULT '',
-  KEY ix_remito_linea_remito (remito_id)
-);
-ALTER TABLE remito_linea
-  ADD COLUMN IF NOT EXISTS remito_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS producto_stk_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS deposito_origen_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS deposito_destino_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL DEFAULT '';
-
-CREATE TABLE IF NOT EXISTS hoja_ruta (
+CREATE TABLE hoja_ruta (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nro INT NOT NULL DEFAULT 0,
   sucursal_id INT NOT NULL,
@@ -755,21 +729,21 @@ CREATE TABLE IF NOT EXISTS hoja_ruta (
   liquidada DATETIME NULL
 );
 
-CREATE TABLE IF NOT EXISTS hoja_ruta_comprobante (
+CREATE TABLE hoja_ruta_comprobante (
   id INT AUTO_INCREMENT PRIMARY KEY,
   hoja_ruta_id INT NOT NULL,
   remito_id INT NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS gasto (
+CREATE TABLE gasto (
   id INT AUTO_INCREMENT PRIMARY KEY
 );
 
-CREATE TABLE IF NOT EXISTS orden_produccion (
+CREATE TABLE orden_produccion (
   id INT AUTO_INCREMENT PRIMARY KEY
 );
 
-CREATE TABLE IF NOT EXISTS pedido (
+CREATE TABLE pedido (
   id INT AUTO_INCREMENT PRIMARY KEY,
   fecha DATETIME NOT NULL,
   sucursal_origen_id INT NOT NULL DEFAULT 0,
@@ -777,18 +751,18 @@ CREATE TABLE IF NOT EXISTS pedido (
   estado VARCHAR(30) NOT NULL DEFAULT ''
 );
 
-CREATE TABLE IF NOT EXISTS material (
+CREATE TABLE material (
   id INT AUTO_INCREMENT PRIMARY KEY,
   material VARCHAR(100) NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS material_utilidad (
+CREATE TABLE material_utilidad (
   id INT AUTO_INCREMENT PRIMARY KEY,
   material_id INT NOT NULL,
   utilidad DECIMAL(8,2) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS costo_material (
+CREATE TABLE costo_material (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_stk_id INT NOT NULL,
   material_id INT NOT NULL,
@@ -796,7 +770,7 @@ CREATE TABLE IF NOT EXISTS costo_material (
   costo DECIMAL(14,2) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS propiedad (
+CREATE TABLE propiedad (
   id INT AUTO_INCREMENT PRIMARY KEY,
   rubro_id INT NOT NULL,
   nombre VARCHAR(100) NOT NULL,
@@ -806,20 +780,20 @@ CREATE TABLE IF NOT EXISTS propiedad (
   orden INT NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS propiedad_valor (
+CREATE TABLE propiedad_valor (
   id INT AUTO_INCREMENT PRIMARY KEY,
   propiedad_id INT NOT NULL,
   nombre VARCHAR(100) NOT NULL,
   codigo VARCHAR(20) NOT NULL DEFAULT ''
 );
 
-CREATE TABLE IF NOT EXISTS propiedad_producto (
+CREATE TABLE propiedad_producto (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_id INT NOT NULL,
   propiedad_valor_id INT NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS propiedad_producto_stk (
+CREATE TABLE propiedad_producto_stk (
   id INT AUTO_INCREMENT PRIMARY KEY,
   producto_stk_id INT NOT NULL,
   propiedad_id INT NOT NULL DEFAULT 0,
@@ -827,7 +801,7 @@ CREATE TABLE IF NOT EXISTS propiedad_producto_stk (
   fecha_hora DATETIME NULL
 );
 
-CREATE TABLE IF NOT EXISTS inventario_deposito (
+CREATE TABLE inventario_deposito (
   id INT AUTO_INCREMENT PRIMARY KEY,
   deposito_id INT NOT NULL,
   usuario_id INT NOT NULL DEFAULT 0,
@@ -835,7 +809,7 @@ CREATE TABLE IF NOT EXISTS inventario_deposito (
   registrado DECIMAL(14,2) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS inventario_deposito_producto (
+CREATE TABLE inventario_deposito_producto (
   id INT AUTO_INCREMENT PRIMARY KEY,
   inventario_deposito_id INT NOT NULL,
   producto_id INT NOT NULL,
@@ -843,39 +817,24 @@ CREATE TABLE IF NOT EXISTS inventario_deposito_producto (
   fisico DECIMAL(14,3) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS inventario_diferencia (
+CREATE TABLE inventario_diferencia (
   id INT AUTO_INCREMENT PRIMARY KEY,
   inventario_deposito_producto_id INT NOT NULL,
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 0,
   motivo VARCHAR(255) NOT NULL DEFAULT ''
 );
 
--- Tables of other areas that these screens read (made here where missing).
-CREATE TABLE IF NOT EXISTS factura_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  factura_id INT NOT NULL,
-  producto_stk_id INT NOT NULL DEFAULT 0,
-  servicio_id INT NOT NULL DEFAULT 0,
-  gasto_tipo_id INT NOT NULL DEFAULT 0,
-  descripcion VARCHAR(200) NOT NULL DEFAULT '',
-  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
-  precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0
-);
-ALTER TABLE factura_linea ADD COLUMN IF NOT EXISTS deposito_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS promocion_linea_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS combo_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS iva DECIMAL(8,2) NOT NULL DEFAULT 0;
-
-CREATE TABLE IF NOT EXISTS promocion (
+-- Promotions: a line discounts a product, a category (rubro) or, with neither, an invoice's total; for a client or for all (entidad_id 0).
+CREATE TABLE promocion (
   id INT AUTO_INCREMENT PRIMARY KEY,
   descripcion VARCHAR(150) NOT NULL DEFAULT '',
   empresa_id INT NOT NULL DEFAULT 0,
-  baja TINYINT(1) NOT NULL DEFAULT 0
+  baja TINYINT(1) NOT NULL DEFAULT 0,
+  fecha_inicio DATE NOT NULL,
+  fecha_fin DATE NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS promocion_linea (
+CREATE TABLE promocion_linea (
   id INT AUTO_INCREMENT PRIMARY KEY,
   promocion_id INT NOT NULL,
   producto_id INT NOT NULL DEFAULT 0,
@@ -885,10 +844,12 @@ CREATE TABLE IF NOT EXISTS promocion_linea (
   tope DECIMAL(14,2) NOT NULL DEFAULT 0,
   acumulativo TINYINT(1) NOT NULL DEFAULT 0,
   autorizar TINYINT(1) NOT NULL DEFAULT 0,
-  orden INT NOT NULL DEFAULT 0
+  orden INT NOT NULL DEFAULT 0,
+  rubro_id INT NOT NULL DEFAULT 0,
+  entidad_id INT NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS foto (
+CREATE TABLE foto (
   id INT AUTO_INCREMENT PRIMARY KEY,
   entidad_id INT NOT NULL DEFAULT 0,
   producto_id INT NOT NULL DEFAULT 0,
@@ -896,442 +857,162 @@ CREATE TABLE IF NOT EXISTS foto (
   observacion VARCHAR(255) NOT NULL DEFAULT ''
 );
 
-CREATE TABLE IF NOT EXISTS log_categoria (
+CREATE TABLE log_categoria (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(100) NOT NULL
 );
 
-CREATE TABLE IF NOT EXISTS log (
+CREATE TABLE log (
   id INT AUTO_INCREMENT PRIMARY KEY,
   fechahora DATETIME NOT NULL,
   log_categoria_id INT NOT NULL DEFAULT 0,
   usuario_id INT NOT NULL DEFAULT 0,
   tabla VARCHAR(60) NOT NULL DEFAULT '',
   clave INT NOT NULL DEFAULT 0,
-  log TEXT
+  log TEXT,
+  adicionales TEXT NULL
 );
 
-CREATE TABLE IF NOT EXISTS cliente_sucursal (
+CREATE TABLE cliente_sucursal (
   id INT AUTO_INCREMENT PRIMARY KEY,
   cliente_id INT NOT NULL,
   nombre VARCHAR(100) NOT NULL DEFAULT '',
-  domicilio VARCHAR(200) NOT NULL DEFAULT ''
+  domicilio VARCHAR(200) NOT NULL DEFAULT '',
+  localidad_id INT NOT NULL DEFAULT 0,
+  zona_id INT NOT NULL DEFAULT 0,
+  punto VARCHAR(100) NOT NULL DEFAULT '',
+  baja TINYINT(1) NOT NULL DEFAULT 0
 );
 
-CREATE TABLE IF NOT EXISTS orden_entrega (
-  id INT AUTO_INCREMENT PRIMARY KEY
-);
-
-CREATE TABLE IF NOT EXISTS proveedor (
+CREATE TABLE orden_entrega (
   id INT AUTO_INCREMENT PRIMARY KEY,
-  entidad_id INT NOT NULL,
-  razon_social VARCHAR(150) NOT NULL DEFAULT '',
-  legajo VARCHAR(30) NOT NULL DEFAULT '',
-  codigo VARCHAR(30) NOT NULL DEFAULT '',
-  KEY ix_proveedor_entidad (entidad_id)
+  nro_orden VARCHAR(20) NOT NULL DEFAULT '',
+  nro_factura VARCHAR(20) NOT NULL DEFAULT '',
+  entidad_id INT NOT NULL DEFAULT 0,
+  usuario_id INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NULL,
+  fecha_entrega DATETIME NULL,
+  tipo VARCHAR(30) NOT NULL DEFAULT '',
+  estado VARCHAR(30) NOT NULL DEFAULT '',
+  cerrada TINYINT(1) NOT NULL DEFAULT 0,
+  anulada DATETIME NULL
 );
 
-CREATE TABLE IF NOT EXISTS orden_compra (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  nro_orden VARCHAR(20) NOT NULL,
-  proveedor_id INT NOT NULL,
-  fecha DATE NOT NULL,
-  importe DECIMAL(14,2) NOT NULL DEFAULT 0,
-  autorizada TINYINT(1) NOT NULL DEFAULT 0,
-  observacion VARCHAR(255) NOT NULL DEFAULT ''
-);
-
--- (merge) Columns of issue 11's tables that the tables made before (reports, vendors) lack.
-ALTER TABLE deposito ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL DEFAULT '';
-ALTER TABLE producto
-  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS padre_producto_id INT NOT NULL DEFAULT 0;
-ALTER TABLE producto_stk
-  ADD COLUMN IF NOT EXISTS cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS marca VARCHAR(100) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS detalles VARCHAR(255) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS stockminimo INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS garantia VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS utilidad DECIMAL(8,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS proveedor_id INT NOT NULL DEFAULT 0;
-ALTER TABLE remito
-  ADD COLUMN IF NOT EXISTS entregado DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS sucursal_origen_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS sucursal_destino_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS cliente_sucursal_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0;
-
--- Issue 12: clients and sales.
-ALTER TABLE entidad
-  ADD COLUMN IF NOT EXISTS estado_civil VARCHAR(30) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS sexo VARCHAR(10) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS fecha_nacimiento DATE NULL,
-  ADD COLUMN IF NOT EXISTS mail VARCHAR(150) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS observacion TEXT NULL,
-  ADD COLUMN IF NOT EXISTS foto LONGBLOB NULL,
-  ADD COLUMN IF NOT EXISTS iva VARCHAR(50) NOT NULL DEFAULT 'CONSUMIDOR FINAL';
-
--- A client's row: its entity (entidad_id) with its client data.
-ALTER TABLE cliente
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS sucursal_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS estado_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS legajo VARCHAR(30) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS fecha_casamiento DATE NULL,
-  ADD COLUMN IF NOT EXISTS fecha_bloqueo DATE NULL,
-  ADD COLUMN IF NOT EXISTS fecha_actualizacion DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS profesion_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS ocupacion_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS cupo DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS exdomicilio VARCHAR(200) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS domicilio_laboral VARCHAR(200) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS tienemail TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS tienetelefono TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS tieneanio TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-
-ALTER TABLE cliente_categoria ADD COLUMN IF NOT EXISTS padre_id INT NOT NULL DEFAULT 0;
-ALTER TABLE telefono ADD COLUMN IF NOT EXISTS horario_manana VARCHAR(30) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS horario_tarde VARCHAR(30) NOT NULL DEFAULT '';
-ALTER TABLE moneda ADD COLUMN IF NOT EXISTS cotizacion DECIMAL(14,4) NOT NULL DEFAULT 1;
-ALTER TABLE pago ADD COLUMN IF NOT EXISTS anulado TINYINT(1) NOT NULL DEFAULT 0;
-ALTER TABLE pago_ctacte ADD COLUMN IF NOT EXISTS cuotas INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS interes DECIMAL(8,2) NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS vencimiento DATE NULL;
--- adicionales: "name=value" lines (fe_cae, fe_vto_cae, fe_nro from the e-invoice authority,
--- nro_factura_remito, cliente_sucursal_id, imprimir_observaciones...).
-ALTER TABLE factura
-  ADD COLUMN IF NOT EXISTS observacion TEXT NULL,
-  ADD COLUMN IF NOT EXISTS prefactura_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS comunicacion_linea_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS adicionales TEXT NULL,
-  ADD COLUMN IF NOT EXISTS fe_request TEXT NULL,
-  ADD COLUMN IF NOT EXISTS fe_response TEXT NULL;
-
-CREATE TABLE IF NOT EXISTS estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS foto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, foto LONGBLOB NULL, observacion VARCHAR(255) NOT NULL DEFAULT '');
-ALTER TABLE foto
-  ADD COLUMN IF NOT EXISTS entidad_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS foto LONGBLOB NULL,
-  ADD COLUMN IF NOT EXISTS observacion VARCHAR(255) NOT NULL DEFAULT '';
-CREATE TABLE IF NOT EXISTS relacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id_Origen INT NOT NULL, entidad_id_Destino INT NOT NULL, relacion VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS motivacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, fuente_id INT NOT NULL DEFAULT 0, fecha_alta DATE NULL);
-CREATE TABLE IF NOT EXISTS hobbie (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, fecha_celebracion VARCHAR(30) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS cliente_hobbie (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, hobbie_id INT NOT NULL);
-CREATE TABLE IF NOT EXISTS zona (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-CREATE TABLE IF NOT EXISTS cliente_sucursal (
-  id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', domicilio VARCHAR(200) NOT NULL DEFAULT '',
-  localidad_id INT NOT NULL DEFAULT 0, zona_id INT NOT NULL DEFAULT 0, punto VARCHAR(100) NOT NULL DEFAULT '', baja TINYINT(1) NOT NULL DEFAULT 0);
-ALTER TABLE cliente_sucursal
-  ADD COLUMN IF NOT EXISTS cliente_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS nombre VARCHAR(100) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS domicilio VARCHAR(200) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS localidad_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS zona_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS punto VARCHAR(100) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS baja TINYINT(1) NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS cliente_intolerancias (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS cliente_nutricional (
+-- Clients and sales.
+CREATE TABLE estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
+CREATE TABLE relacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id_Origen INT NOT NULL, entidad_id_Destino INT NOT NULL, relacion VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE motivacion (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, fuente_id INT NOT NULL DEFAULT 0, fecha_alta DATE NULL);
+CREATE TABLE hobbie (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, fecha_celebracion VARCHAR(30) NOT NULL DEFAULT '');
+CREATE TABLE cliente_hobbie (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, hobbie_id INT NOT NULL);
+CREATE TABLE zona (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE cliente_intolerancias (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0);
+CREATE TABLE cliente_nutricional (
   cliente_nutricional_id INT PRIMARY KEY, peso DECIMAL(8,2) NOT NULL DEFAULT 0, estatura DECIMAL(8,2) NOT NULL DEFAULT 0,
   diagnostico_nutricional VARCHAR(255) NOT NULL DEFAULT '', diagnostico_medico VARCHAR(255) NOT NULL DEFAULT '', medico_tratante VARCHAR(150) NOT NULL DEFAULT '',
   observaciones TEXT NULL, experiencia_dietas TEXT NULL, ingesta_alimentos_actual TEXT NULL, tipo_dieta VARCHAR(150) NOT NULL DEFAULT '', alimentos_restringidos TEXT NULL);
-CREATE TABLE IF NOT EXISTS dato_crediticio (
+CREATE TABLE dato_crediticio (
   id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, referenciascomerciales TEXT NULL, estado_propiedad VARCHAR(50) NOT NULL DEFAULT '',
   pago_propiedad VARCHAR(50) NOT NULL DEFAULT '', propietario VARCHAR(150) NOT NULL DEFAULT '', habita_desde VARCHAR(50) NOT NULL DEFAULT '',
   relacion_laboral VARCHAR(50) NOT NULL DEFAULT '', lugar_trabajo VARCHAR(150) NOT NULL DEFAULT '', fecha_ingreso DATE NULL, fecha_fin DATE NULL,
   jubilado_caja VARCHAR(100) NOT NULL DEFAULT '', nro_beneficiario VARCHAR(50) NOT NULL DEFAULT '', ingresos DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ingresos_demostrables DECIMAL(14,2) NOT NULL DEFAULT 0, otros_ingresos DECIMAL(14,2) NOT NULL DEFAULT 0, observaciones TEXT NULL);
-CREATE TABLE IF NOT EXISTS caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-CREATE TABLE IF NOT EXISTS entidad_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, caracteristica_id INT NOT NULL, valor VARCHAR(255) NOT NULL DEFAULT '');
+  ingresos_demostrables DECIMAL(14,2) NOT NULL DEFAULT 0, otros_ingresos DECIMAL(14,2) NOT NULL DEFAULT 0, observaciones TEXT NULL,
+  domicilio_propiedad VARCHAR(200) NOT NULL DEFAULT '');
+-- A characteristic's tipo is its kind ("DIAGNOSTICO", "CLIENTE.<group>", "DOCUMENTO CLIENTE").
+CREATE TABLE caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, tipo VARCHAR(100) NOT NULL DEFAULT '');
+CREATE TABLE entidad_caracteristica (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, caracteristica_id INT NOT NULL, valor VARCHAR(255) NOT NULL DEFAULT '');
 -- The web shop's users (symfony sfGuard): password = SHA1(salt + password), salt = MD5(random + username).
-CREATE TABLE IF NOT EXISTS sf_guard_user (
+CREATE TABLE sf_guard_user (
   id INT AUTO_INCREMENT PRIMARY KEY, cliente_id INT NOT NULL DEFAULT 0, username VARCHAR(128) NOT NULL, algorithm VARCHAR(128) NOT NULL DEFAULT 'sha1',
   salt VARCHAR(128) NOT NULL DEFAULT '', password VARCHAR(128) NOT NULL DEFAULT '', is_active TINYINT(1) NOT NULL DEFAULT 1,
   created_at DATETIME NULL, updated_at DATETIME NULL, UNIQUE KEY uq_sf_guard_user (username));
-CREATE TABLE IF NOT EXISTS log_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-ALTER TABLE log_categoria
-  ADD COLUMN IF NOT EXISTS nombre VARCHAR(100) NOT NULL;
-CREATE TABLE IF NOT EXISTS log (
-  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, log_categoria_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
-  tabla VARCHAR(60) NOT NULL DEFAULT '', clave INT NOT NULL DEFAULT 0, log TEXT NULL, adicionales TEXT NULL, KEY ix_log_tabla (tabla, clave));
-ALTER TABLE log
-  ADD COLUMN IF NOT EXISTS fechahora DATETIME NOT NULL,
-  ADD COLUMN IF NOT EXISTS log_categoria_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS tabla VARCHAR(60) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS clave INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS log TEXT NULL,
-  ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-CREATE TABLE IF NOT EXISTS comunicacion_cat (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, tipo VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS comunicacion_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS motivo (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, padre_id INT NOT NULL DEFAULT 0, tipo VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS comunicacion (
+CREATE TABLE comunicacion_cat (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE comunicacion_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50) NOT NULL, baja TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE motivo (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, padre_id INT NOT NULL DEFAULT 0, tipo VARCHAR(50) NOT NULL DEFAULT '');
+CREATE TABLE comunicacion (
   id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_cat_id INT NOT NULL DEFAULT 0, comunicacion_estado_id INT NOT NULL DEFAULT 0, fecha_hora DATETIME NULL);
-CREATE TABLE IF NOT EXISTS comunicacion_linea (
+CREATE TABLE comunicacion_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, comunicacion_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
   motivo_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, observaciones TEXT NULL, valoracion VARCHAR(30) NOT NULL DEFAULT '', respuesta_id INT NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS tarea_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-CREATE TABLE IF NOT EXISTS tarea (
-  id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL DEFAULT 0, comunicacion_linea_id INT NOT NULL DEFAULT 0, tarea_categoria_id INT NOT NULL DEFAULT 0,
-  fecha_hora DATETIME NULL, fecha_hora_tarea DATETIME NULL, fecha_hora_fin DATETIME NULL, telefono_contacto VARCHAR(150) NOT NULL DEFAULT '',
-  descripcion TEXT NULL, usuario_id_registro INT NOT NULL DEFAULT 0, usuario_id_responsable INT NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS tarea_tarea_finalizacion (id INT AUTO_INCREMENT PRIMARY KEY, tarea_id INT NOT NULL, tarea_finalizacion_id INT NOT NULL DEFAULT 0, observacion TEXT NULL);
-CREATE TABLE IF NOT EXISTS planes_financiacion (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', cuota INT NOT NULL, interes DECIMAL(8,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS marketing (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE NULL, descripcion VARCHAR(255) NOT NULL DEFAULT '');
--- A service sold on an invoice; cuenta_id is the account its sale is credited to (0: sales).
-CREATE TABLE IF NOT EXISTS servicio (
-  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, detalle VARCHAR(255) NOT NULL DEFAULT '', tipo VARCHAR(30) NOT NULL DEFAULT '',
-  iva DECIMAL(5,2) NOT NULL DEFAULT 21, cuenta_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0);
--- A point of sale; adicionales: TIPO_FACTURA (FC, E electronic...), PTO_VTA_FISCAL, OBSERVACIONES, FE_WEBSERVICE.
-CREATE TABLE IF NOT EXISTS pto_vta (
-  id INT AUTO_INCREMENT PRIMARY KEY, nro INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', sucursal_id INT NOT NULL DEFAULT 0,
-  conciliado TINYINT(1) NOT NULL DEFAULT 1, tipo_factura_id INT NOT NULL DEFAULT 0, adicionales TEXT NULL);
-CREATE TABLE IF NOT EXISTS fiscal_lote (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE tarea_categoria (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE tarea_tarea_finalizacion (id INT AUTO_INCREMENT PRIMARY KEY, tarea_id INT NOT NULL, tarea_finalizacion_id INT NOT NULL DEFAULT 0, observacion TEXT NULL);
+CREATE TABLE planes_financiacion (id INT AUTO_INCREMENT PRIMARY KEY, empresa_id INT NOT NULL, nombre VARCHAR(100) NOT NULL DEFAULT '', cuota INT NOT NULL, interes DECIMAL(8,2) NOT NULL DEFAULT 0);
+CREATE TABLE marketing (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE NULL, descripcion VARCHAR(255) NOT NULL DEFAULT '');
+CREATE TABLE fiscal_lote (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
 
--- The stock that sales move (issue 11 holds the rest of the stock tables). This block and
--- issue 11's may come in either order: the tables both make are made where missing and given
--- the columns they lack.
-CREATE TABLE IF NOT EXISTS rubro (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, rubro_padre_id INT NOT NULL DEFAULT 0);
-ALTER TABLE rubro
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL,
-  ADD COLUMN IF NOT EXISTS rubro_padre_id INT NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS deposito (
-  id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL, nro_deposito INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0,
-  sector_id INT NOT NULL DEFAULT 0, tipo VARCHAR(30) NOT NULL DEFAULT '');
-ALTER TABLE deposito
-  ADD COLUMN IF NOT EXISTS nombre VARCHAR(100) NOT NULL,
-  ADD COLUMN IF NOT EXISTS nro_deposito INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS sucursal_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS sector_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS tipo VARCHAR(30) NOT NULL DEFAULT '';
-CREATE TABLE IF NOT EXISTS producto (
-  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(200) NOT NULL, cod_bar VARCHAR(50) NOT NULL DEFAULT '', cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  rubro_id INT NOT NULL DEFAULT 0, marca_id INT NOT NULL DEFAULT 0, es_producto_stk TINYINT(1) NOT NULL DEFAULT 1, es_combo TINYINT(1) NOT NULL DEFAULT 0,
-  baja DATETIME NULL, KEY ix_producto_cod (cod_bar));
-ALTER TABLE producto
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL,
-  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cod_bar_proveedor VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS rubro_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS marca_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS es_producto_stk TINYINT(1) NOT NULL DEFAULT 1,
-  ADD COLUMN IF NOT EXISTS es_combo TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS baja DATETIME NULL;
--- (merge) producto.baja is the retirement date, as the stock and sales classes read it.
-ALTER TABLE producto MODIFY COLUMN baja DATETIME NULL;
-CREATE TABLE IF NOT EXISTS producto_stk (
-  id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  rubro_id INT NOT NULL DEFAULT 0, precio DECIMAL(14,2) NOT NULL DEFAULT 0, costo DECIMAL(14,2) NOT NULL DEFAULT 0, vendido TINYINT(1) NOT NULL DEFAULT 0);
-ALTER TABLE producto_stk
-  ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(200) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS rubro_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS costo DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS vendido TINYINT(1) NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS movimiento_estado (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(60) NOT NULL, tipo VARCHAR(10) NOT NULL);
-ALTER TABLE movimiento_estado
-  ADD COLUMN IF NOT EXISTS nombre VARCHAR(60) NOT NULL,
-  ADD COLUMN IF NOT EXISTS tipo VARCHAR(10) NOT NULL;
-CREATE TABLE IF NOT EXISTS movimiento (
-  id INT AUTO_INCREMENT PRIMARY KEY, fechahora DATETIME NOT NULL, movimiento_estado_id INT NOT NULL, producto_stk_id INT NOT NULL, deposito_id INT NOT NULL DEFAULT 0,
-  usuario_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, remito_id INT NOT NULL DEFAULT 0, prefactura_id INT NOT NULL DEFAULT 0,
-  propio TINYINT(1) NOT NULL DEFAULT 0, estado VARCHAR(30) NOT NULL DEFAULT '', KEY ix_movimiento_stk (producto_stk_id, fechahora));
-ALTER TABLE movimiento
-  ADD COLUMN IF NOT EXISTS fechahora DATETIME NOT NULL,
-  ADD COLUMN IF NOT EXISTS movimiento_estado_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS producto_stk_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS deposito_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS factura_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS remito_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS prefactura_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS propio TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS estado VARCHAR(30) NOT NULL DEFAULT '';
-
--- Promotions: a line discounts a product, a category (rubro) or, with neither, an invoice's total; for a client or for all (entidad_id 0).
-CREATE TABLE IF NOT EXISTS promocion (
-  id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(150) NOT NULL, fecha_inicio DATE NOT NULL, fecha_fin DATE NOT NULL, empresa_id INT NOT NULL DEFAULT 0,
-  baja TINYINT(1) NOT NULL DEFAULT 0);
-ALTER TABLE promocion
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL,
-  ADD COLUMN IF NOT EXISTS fecha_inicio DATE NOT NULL,
-  ADD COLUMN IF NOT EXISTS fecha_fin DATE NOT NULL,
-  ADD COLUMN IF NOT EXISTS empresa_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS baja TINYINT(1) NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS promocion_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY, promocion_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, rubro_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0,
-  descripcion VARCHAR(150) NOT NULL DEFAULT '', tipo VARCHAR(20) NOT NULL DEFAULT 'PORCENTAJE', descuento DECIMAL(14,2) NOT NULL DEFAULT 0,
-  tope DECIMAL(14,2) NOT NULL DEFAULT 0, acumulativo TINYINT(1) NOT NULL DEFAULT 0, autorizar TINYINT(1) NOT NULL DEFAULT 0, orden INT NOT NULL DEFAULT 0);
-ALTER TABLE promocion_linea
-  ADD COLUMN IF NOT EXISTS promocion_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS rubro_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS entidad_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(150) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS tipo VARCHAR(20) NOT NULL DEFAULT 'PORCENTAJE',
-  ADD COLUMN IF NOT EXISTS descuento DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS tope DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS acumulativo TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS autorizar TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS orden INT NOT NULL DEFAULT 0;
-
--- A sales document's lines, taxes and returns.
-CREATE TABLE IF NOT EXISTS factura_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
-  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, prefactura_linea_id INT NOT NULL DEFAULT 0, gasto_tipo_id INT NOT NULL DEFAULT 0,
-  deposito_id INT NOT NULL DEFAULT 0, moneda_id INT NOT NULL DEFAULT 1, cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '',
-  cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0, bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, interes DECIMAL(14,2) NOT NULL DEFAULT 0,
-  iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0, adicionales TEXT NULL, KEY ix_factura_linea_factura (factura_id));
-ALTER TABLE factura_linea
-  ADD COLUMN IF NOT EXISTS factura_id INT NOT NULL,
-  ADD COLUMN IF NOT EXISTS producto_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS producto_stk_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS servicio_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS orden_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS promocion_linea_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS prefactura_linea_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS gasto_tipo_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS deposito_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS moneda_id INT NOT NULL DEFAULT 1,
-  ADD COLUMN IF NOT EXISTS cantidad DECIMAL(14,3) NOT NULL DEFAULT 1,
-  ADD COLUMN IF NOT EXISTS descripcion VARCHAR(255) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cod_bar VARCHAR(50) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS interes DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS iva DECIMAL(5,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS suntuario DECIMAL(14,2) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-ALTER TABLE factura_linea MODIFY COLUMN cantidad DECIMAL(14,3) NOT NULL DEFAULT 1;
-CREATE TABLE IF NOT EXISTS factura_impuesto (
+-- A sales document's taxes and returns.
+CREATE TABLE factura_impuesto (
   id INT AUTO_INCREMENT PRIMARY KEY, factura_id INT NOT NULL, descripcion VARCHAR(100) NOT NULL DEFAULT '', alicuota DECIMAL(5,2) NOT NULL DEFAULT 0,
   base_imponible DECIMAL(14,2) NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS cred_deb (id INT AUTO_INCREMENT PRIMARY KEY, factura_linea_id INT NOT NULL, cred_deb_linea_id INT NOT NULL, observaciones TEXT NULL);
+CREATE TABLE cred_deb (id INT AUTO_INCREMENT PRIMARY KEY, factura_linea_id INT NOT NULL, cred_deb_linea_id INT NOT NULL, observaciones TEXT NULL);
 
 -- Payments' card and cheque data.
-CREATE TABLE IF NOT EXISTS pago_tarjeta (
+CREATE TABLE pago_tarjeta (
   id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cupon INT NOT NULL DEFAULT 0, lote VARCHAR(30) NOT NULL DEFAULT '', lote_id INT NOT NULL DEFAULT 0,
   cuotas INT NOT NULL DEFAULT 1, conciliado TINYINT(1) NOT NULL DEFAULT 0, controlado TINYINT(1) NOT NULL DEFAULT 0, fecha DATE NULL, vencimiento DATE NULL,
   porcentaje_comercio DECIMAL(8,2) NOT NULL DEFAULT 0, porcentaje_banco DECIMAL(8,2) NOT NULL DEFAULT 0, porcentaje_tarjeta DECIMAL(8,2) NOT NULL DEFAULT 0,
   tope_cliente DECIMAL(14,2) NOT NULL DEFAULT 0, tarjeta_cobro_id INT NOT NULL DEFAULT 0, tarjeta_banco_id INT NOT NULL DEFAULT 0, tarjeta_promocion_id INT NOT NULL DEFAULT 0,
   KEY ix_pago_tarjeta_cupon (lote_id, cupon));
-CREATE TABLE IF NOT EXISTS cheque (
+CREATE TABLE cheque (
   id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL DEFAULT 0, banco VARCHAR(100) NOT NULL DEFAULT '', nro_cheque VARCHAR(30) NOT NULL DEFAULT '',
   fecha_emision DATE NULL, vencimiento DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, pertenece VARCHAR(150) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS cheque_movimiento (id INT AUTO_INCREMENT PRIMARY KEY, cheque_id INT NOT NULL, pago_id INT NOT NULL DEFAULT 0, pago_prov_id INT NOT NULL DEFAULT 0);
+CREATE TABLE cheque_movimiento (id INT AUTO_INCREMENT PRIMARY KEY, cheque_id INT NOT NULL, pago_id INT NOT NULL DEFAULT 0, pago_prov_id INT NOT NULL DEFAULT 0);
 
--- Prefacturas (pre-sales): lines, planned deliveries, payments and their detail, taxes.
-CREATE TABLE IF NOT EXISTS prefactura (
-  id INT AUTO_INCREMENT PRIMARY KEY, nro_prefactura VARCHAR(20) NOT NULL DEFAULT '', fecha DATE NULL, entidad_id INT NOT NULL, usuario_id INT NOT NULL DEFAULT 0,
-  usuario_registra_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
-  tipo_factura VARCHAR(30) NOT NULL DEFAULT 'VENTA', conciliado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL, ticket_proforma VARCHAR(30) NOT NULL DEFAULT '',
-  comunicacion_linea_id INT NOT NULL DEFAULT 0, factura_id INT NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0, adicionales TEXT NULL);
-CREATE TABLE IF NOT EXISTS prefactura_linea (
-  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, producto_stk_id INT NOT NULL DEFAULT 0, servicio_id INT NOT NULL DEFAULT 0,
-  orden_id INT NOT NULL DEFAULT 0, promocion_linea_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0, orden_entrega_linea_id INT NOT NULL DEFAULT 0,
-  cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, descripcion VARCHAR(255) NOT NULL DEFAULT '', cod_bar VARCHAR(50) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0,
-  bonificacion DECIMAL(14,2) NOT NULL DEFAULT 0, iva DECIMAL(5,2) NOT NULL DEFAULT 0, suntuario DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS preorden_entrega_linea (
+-- A prefactura's planned deliveries, payments and their detail, taxes.
+CREATE TABLE preorden_entrega_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, prefactura_linea_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0,
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS prefactura_pago (
+CREATE TABLE prefactura_pago (
   id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, forma_pago_id INT NOT NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, anulado TINYINT(1) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS prepago_tarjeta LIKE pago_tarjeta;
-CREATE TABLE IF NOT EXISTS precheque (
+CREATE TABLE prepago_tarjeta LIKE pago_tarjeta;
+CREATE TABLE precheque (
   id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL DEFAULT 0, banco VARCHAR(100) NOT NULL DEFAULT '', nro_cheque VARCHAR(30) NOT NULL DEFAULT '',
   fecha_emision DATE NULL, vencimiento DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, pertenece VARCHAR(150) NOT NULL DEFAULT '', pago_prov_id INT NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS prepago_ctacte (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cuotas INT NOT NULL DEFAULT 1, interes DECIMAL(8,2) NOT NULL DEFAULT 0, vencimiento DATE NULL);
-CREATE TABLE IF NOT EXISTS prefactura_impuesto LIKE factura_impuesto;
-ALTER TABLE prefactura_impuesto CHANGE factura_id prefactura_id INT NOT NULL;
+CREATE TABLE prepago_ctacte (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, cuotas INT NOT NULL DEFAULT 1, interes DECIMAL(8,2) NOT NULL DEFAULT 0, vencimiento DATE NULL);
+CREATE TABLE prefactura_impuesto (
+  id INT AUTO_INCREMENT PRIMARY KEY, prefactura_id INT NOT NULL, descripcion VARCHAR(100) NOT NULL DEFAULT '', alicuota DECIMAL(5,2) NOT NULL DEFAULT 0,
+  base_imponible DECIMAL(14,2) NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
 
--- Repair orders, receipts, delivery orders.
-CREATE TABLE IF NOT EXISTS orden (id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL, recibo_id INT NOT NULL DEFAULT 0, fecha DATE NULL, facturada TINYINT(1) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS orden_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_id INT NOT NULL, comunicacion_linea_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(255) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS recibo (
+-- Repair orders, receipts, delivery-order lines, card batches.
+CREATE TABLE orden (id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL, recibo_id INT NOT NULL DEFAULT 0, fecha DATE NULL, facturada TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE orden_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_id INT NOT NULL, comunicacion_linea_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(255) NOT NULL DEFAULT '', precio DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE recibo (
   id INT AUTO_INCREMENT PRIMARY KEY, nro_recibo VARCHAR(20) NOT NULL DEFAULT '', fechahora DATETIME NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0,
   cliente_id INT NOT NULL DEFAULT 0, pto_vta_id INT NOT NULL DEFAULT 0, proceso_id INT NOT NULL DEFAULT 0, tipo VARCHAR(5) NOT NULL DEFAULT 'X',
   tipo_recibo VARCHAR(30) NOT NULL DEFAULT '', conciliado TINYINT(1) NOT NULL DEFAULT 0, anulado TINYINT(1) NOT NULL DEFAULT 0, observaciones TEXT NULL);
-CREATE TABLE IF NOT EXISTS recibo_linea (
+CREATE TABLE recibo_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, recibo_id INT NOT NULL, libro_diario_id INT NOT NULL DEFAULT 0, entidad_id INT NOT NULL DEFAULT 0, cuenta_id INT NOT NULL DEFAULT 0,
   comprobante VARCHAR(30) NOT NULL DEFAULT '', cuota INT NOT NULL DEFAULT 0, importe DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS orden_entrega (
-  id INT AUTO_INCREMENT PRIMARY KEY, nro_orden VARCHAR(20) NOT NULL DEFAULT '', nro_factura VARCHAR(20) NOT NULL DEFAULT '', entidad_id INT NOT NULL DEFAULT 0,
-  usuario_id INT NOT NULL DEFAULT 0, sucursal_id INT NOT NULL DEFAULT 0, fechahora DATETIME NULL, fecha_entrega DATETIME NULL, tipo VARCHAR(30) NOT NULL DEFAULT '',
-  estado VARCHAR(30) NOT NULL DEFAULT '', cerrada TINYINT(1) NOT NULL DEFAULT 0, anulada DATETIME NULL);
-ALTER TABLE orden_entrega
-  ADD COLUMN IF NOT EXISTS nro_orden VARCHAR(20) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS nro_factura VARCHAR(20) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS entidad_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS usuario_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS sucursal_id INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS fechahora DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS fecha_entrega DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS tipo VARCHAR(30) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS estado VARCHAR(30) NOT NULL DEFAULT '',
-  ADD COLUMN IF NOT EXISTS cerrada TINYINT(1) NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS anulada DATETIME NULL;
-CREATE TABLE IF NOT EXISTS orden_entrega_linea (
+CREATE TABLE orden_entrega_linea (
   id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_id INT NOT NULL, factura_linea_id INT NOT NULL DEFAULT 0, producto_id INT NOT NULL DEFAULT 0, deposito_id INT NOT NULL DEFAULT 0,
   cantidad DECIMAL(14,3) NOT NULL DEFAULT 1, cod_bar VARCHAR(50) NOT NULL DEFAULT '', descripcion VARCHAR(255) NOT NULL DEFAULT '', tipo_entrega VARCHAR(50) NOT NULL DEFAULT '',
   fecha_entrega DATETIME NULL, anulada DATETIME NULL);
-CREATE TABLE IF NOT EXISTS orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);
-CREATE TABLE IF NOT EXISTS lote (id INT AUTO_INCREMENT PRIMARY KEY, nro_lote VARCHAR(30) NOT NULL DEFAULT '', forma_pago_id INT NOT NULL DEFAULT 0, fecha DATE NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE orden_entrega_retiro_linea (id INT AUTO_INCREMENT PRIMARY KEY, orden_entrega_linea_id INT NOT NULL, cantidad DECIMAL(14,3) NOT NULL DEFAULT 0, fechahora DATETIME NULL, anulada DATETIME NULL);
+CREATE TABLE lote (id INT AUTO_INCREMENT PRIMARY KEY, nro_lote VARCHAR(30) NOT NULL DEFAULT '', forma_pago_id INT NOT NULL DEFAULT 0, fecha DATE NULL, cerrado TINYINT(1) NOT NULL DEFAULT 0);
 
-
--- Issue 13: members and sales screens (FrmAsociado, FrmFacturaCliente, FrmPrefacturaCliente).
--- Countries over the provinces; a member's profession, occupation and what brought them; the
--- characteristics' kind ("DIAGNOSTICO", "CLIENTE.<group>", "DOCUMENTO CLIENTE").
-CREATE TABLE IF NOT EXISTS pais (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-ALTER TABLE provincia ADD COLUMN IF NOT EXISTS pais_id INT NOT NULL DEFAULT 0;
-CREATE TABLE IF NOT EXISTS profesion (id INT AUTO_INCREMENT PRIMARY KEY, profesion VARCHAR(100) NOT NULL);
-CREATE TABLE IF NOT EXISTS ocupacion (id INT AUTO_INCREMENT PRIMARY KEY, ocupacion VARCHAR(100) NOT NULL);
-CREATE TABLE IF NOT EXISTS fuente (id INT AUTO_INCREMENT PRIMARY KEY, tipo VARCHAR(50) NOT NULL DEFAULT '', nombre VARCHAR(100) NOT NULL);
-ALTER TABLE caracteristica ADD COLUMN IF NOT EXISTS tipo VARCHAR(100) NOT NULL DEFAULT '';
-ALTER TABLE cliente ADD COLUMN IF NOT EXISTS valora TEXT NULL;
-ALTER TABLE dato_crediticio ADD COLUMN IF NOT EXISTS domicilio_propiedad VARCHAR(200) NOT NULL DEFAULT '';
--- adicionales: "name=value" lines. A company's nombre_campo_cuit; a role's PERMISOS, es_vendedor
--- and filtrar_categoria_cliente (category ids); a client category's mayorista and formas_pago.
-ALTER TABLE empresa ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-ALTER TABLE rol ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-ALTER TABLE cliente_categoria ADD COLUMN IF NOT EXISTS adicionales TEXT NULL;
-CREATE TABLE IF NOT EXISTS usuario_autorizado (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL, autorizado_id INT NOT NULL, permiso VARCHAR(100) NOT NULL DEFAULT '', fechahora DATETIME NULL);
--- The branch's users (issue 8 owns it) and the depots a vendor sells from.
-CREATE TABLE IF NOT EXISTS usuario_sucursal (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  usuario_id INT NOT NULL,
-  sucursal_id INT NOT NULL
-);
-CREATE TABLE IF NOT EXISTS deposito_entidad (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  deposito_id INT NOT NULL,
-  entidad_id INT NOT NULL
-);
--- Payment methods offered to clients, in order, conciliated or not, and where they are taken.
-ALTER TABLE forma_pago ADD COLUMN IF NOT EXISTS aplicable VARCHAR(50) NOT NULL DEFAULT 'CLIENTE',
-  ADD COLUMN IF NOT EXISTS orden INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS operacion_conciliada VARCHAR(2) NOT NULL DEFAULT '';
-CREATE TABLE IF NOT EXISTS forma_pago_sucursal (id INT AUTO_INCREMENT PRIMARY KEY, forma_pago_id INT NOT NULL, sucursal_id INT NOT NULL);
-CREATE TABLE IF NOT EXISTS tipo_factura (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(30) NOT NULL);
-ALTER TABLE factura ADD COLUMN IF NOT EXISTS vencimiento DATE NULL;
+-- Members and sales screens (FrmAsociado, FrmFacturaCliente, FrmPrefacturaCliente).
+-- Countries over the provinces; a member's profession, occupation and what brought them.
+CREATE TABLE pais (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE profesion (id INT AUTO_INCREMENT PRIMARY KEY, profesion VARCHAR(100) NOT NULL);
+CREATE TABLE ocupacion (id INT AUTO_INCREMENT PRIMARY KEY, ocupacion VARCHAR(100) NOT NULL);
+CREATE TABLE fuente (id INT AUTO_INCREMENT PRIMARY KEY, tipo VARCHAR(50) NOT NULL DEFAULT '', nombre VARCHAR(100) NOT NULL);
+CREATE TABLE usuario_autorizado (id INT AUTO_INCREMENT PRIMARY KEY, usuario_id INT NOT NULL, autorizado_id INT NOT NULL, permiso VARCHAR(100) NOT NULL DEFAULT '', fechahora DATETIME NULL);
+-- The branches where a payment method is taken.
+CREATE TABLE forma_pago_sucursal (id INT AUTO_INCREMENT PRIMARY KEY, forma_pago_id INT NOT NULL, sucursal_id INT NOT NULL);
+CREATE TABLE tipo_factura (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(30) NOT NULL);
 -- Withholdings and payments credited to an account (QR, PAGOTIC).
-CREATE TABLE IF NOT EXISTS retencion (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
-CREATE TABLE IF NOT EXISTS pago_retencion (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, retencion_id INT NOT NULL, nro_retencion VARCHAR(30) NOT NULL DEFAULT '', importe_neto DECIMAL(14,2) NOT NULL DEFAULT 0);
-CREATE TABLE IF NOT EXISTS pago_cuenta (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, fechahora DATETIME NULL, nro_referencia VARCHAR(60) NOT NULL DEFAULT '');
+CREATE TABLE retencion (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100) NOT NULL);
+CREATE TABLE pago_retencion (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, retencion_id INT NOT NULL, nro_retencion VARCHAR(30) NOT NULL DEFAULT '', importe_neto DECIMAL(14,2) NOT NULL DEFAULT 0);
+CREATE TABLE pago_cuenta (id INT AUTO_INCREMENT PRIMARY KEY, pago_id INT NOT NULL, fechahora DATETIME NULL, nro_referencia VARCHAR(60) NOT NULL DEFAULT '');
 -- Combos (a product made of others) and quotes.
-CREATE TABLE IF NOT EXISTS combo (id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '');
-CREATE TABLE IF NOT EXISTS combo_linea (id INT AUTO_INCREMENT PRIMARY KEY, combo_id INT NOT NULL, producto_id INT NOT NULL, cantidad DECIMAL(14,2) NOT NULL DEFAULT 1);
-CREATE TABLE IF NOT EXISTS presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, fecha DATE NULL, observaciones TEXT NULL);
-CREATE TABLE IF NOT EXISTS presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
+CREATE TABLE combo (id INT AUTO_INCREMENT PRIMARY KEY, producto_id INT NOT NULL, descripcion VARCHAR(200) NOT NULL DEFAULT '');
+CREATE TABLE combo_linea (id INT AUTO_INCREMENT PRIMARY KEY, combo_id INT NOT NULL, producto_id INT NOT NULL, cantidad DECIMAL(14,2) NOT NULL DEFAULT 1);
+CREATE TABLE presupuesto (id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, sucursal_id INT NOT NULL DEFAULT 0, usuario_id INT NOT NULL DEFAULT 0, fecha DATE NULL, observaciones TEXT NULL);
+CREATE TABLE presupuesto_linea (id INT AUTO_INCREMENT PRIMARY KEY, presupuesto_id INT NOT NULL, producto_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
   cantidad DECIMAL(14,2) NOT NULL DEFAULT 1, precio DECIMAL(14,2) NOT NULL DEFAULT 0, descuento DECIMAL(8,2) NOT NULL DEFAULT 0);
-ALTER TABLE remito_linea ADD COLUMN IF NOT EXISTS factura_linea_id INT NOT NULL DEFAULT 0;
 
--- Issue 15: the client hub (FrmGestionCliente)
--- A receipt's payments are pago rows tied to it; a communication state may be retired; a user's
--- password (its SHA-1) lets him authorize another user's operation (FrmAutorizar).
-ALTER TABLE pago ADD COLUMN IF NOT EXISTS recibo_id INT NOT NULL DEFAULT 0;
-ALTER TABLE comunicacion_estado ADD COLUMN IF NOT EXISTS baja TINYINT(1) NOT NULL DEFAULT 0;
-ALTER TABLE usuario ADD COLUMN IF NOT EXISTS clave VARCHAR(40) NOT NULL DEFAULT '';
+-- The client hub (FrmGestionCliente).
 -- A client's contract for a service (a platform's subscription), in force from fecha_inicio to fecha_fin.
-CREATE TABLE IF NOT EXISTS contrato (
+CREATE TABLE contrato (
   id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, servicio_id INT NOT NULL DEFAULT 0, descripcion VARCHAR(200) NOT NULL DEFAULT '',
   fecha_inicio DATE NOT NULL, fecha_fin DATE NULL, importe DECIMAL(14,2) NOT NULL DEFAULT 0, baja TINYINT(1) NOT NULL DEFAULT 0);
