@@ -240,7 +240,7 @@ INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, compro
 SELECT f.proceso_id, f.entidad_id, p.forma_pago_id, 1000, 0, f.nro_factura, c.n, 3, DATE_ADD('2026-10-10', INTERVAL c.n - 1 MONTH), 1, p.forma_pago_id
 FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELECT 2 UNION SELECT 3) c;
 
--- Issue 7: accruals and Cuenta Digital payments
+-- Accruals and Cuenta Digital payments
 -- The accounts: what is charged to clients (with the income account it is credited to), the
 -- loans' capital that the late-payment interest is computed on, the IVA DEBITO tax's account
 -- (with the receivable it is charged to clients on), and Cuenta Digital's coupons, funds and
@@ -293,7 +293,7 @@ INSERT INTO pago_digital (id, pago_id, cuenta_digital_id, nro_cupon, fecha_pago,
   (7001, 7001, 7001, '70010001', NULL, 1000, 0, ''),
   (7002, 7002, 7001, '70010002', NULL, 500, 0, ''),
   (7003, 7003, 7001, '70010003', '2026-10-05', 800, 24, '5f2b9c01');
--- Issue 9: notices and the mobile-app export
+-- Notices and the mobile-app export
 -- Users of the branch (9004 a superuser, never offered as a recipient) and their roles.
 INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido, activo, superusuario) VALUES
   (9001, NULL, 'bvera', 'Bruno', 'Vera', 1, 0),
@@ -320,7 +320,7 @@ INSERT INTO parametro (nombre, valor, descripcion) VALUES
   ('BD_MOVIL_USUARIO', 'movil_ws', 'Config. para la BD que sirve alimentar la App Movil'),
   ('BD_MOVIL_CLAVE', 'movil_clave', 'Config. para la BD que sirve alimentar la App Movil');
 
--- Issue 8: vendors and suppliers
+-- Vendors and suppliers
 -- Accounts: the suppliers' current account, their advances, purchases, payment orders waiting
 -- to be settled and the cash they are settled from.
 INSERT INTO cuenta (id, codigo, descripcion) VALUES
@@ -432,7 +432,7 @@ INSERT INTO remito (id, num_remito, fechahora, entidad_origen_id, entidad_destin
   (8001, '0003-00000555', NOW(), 8003, 1, 'Mercaderia de la factura 0003-00000101');
 INSERT INTO orden_compra (id, nro_orden, proveedor_id, fecha, importe, autorizada, observacion) VALUES
   (8001, '00000010', 8003, CURDATE(), 12000, 0, 'Reposicion de heladeras'), (8002, '00000009', 8003, CURDATE(), 4000, 1, 'Ya autorizada');
--- Issue 10: reports. Each report has rows of its own in January and February 2025 (ids 10000+).
+-- Reports. Each report has rows of its own in January and February 2025 (ids 10000+).
 -- Ledger: a cash sale, a bank deposit, another sale, a bank charge and a sale paid to the bank.
 INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
   (10101, '10101', 'CAJA REPORTES', 0, 0), (10102, '10102', 'BANCO REPORTES', 0, 0), (10103, '10103', 'VENTAS REPORTES', 0, 0),
@@ -522,7 +522,7 @@ INSERT INTO tarea (fecha_hora, fecha_hora_tarea, descripcion, usuario_id_registr
 INSERT INTO comision (id, descripcion, periodo, porcentaje) VALUES (10001, 'REVENDEDOR TV', 'REVENDEDOR', 10), (10002, 'REVENDEDOR COLCHONES', 'REVENDEDOR', 5);
 INSERT INTO comision_producto (comision_id, producto_id) VALUES (10001, 10001), (10002, 10002);
 
--- Issue 11: stock and branch. A second branch; sectors and depots (DEPOSITO CENTRAL and SALON
+-- Stock and branch. A second branch; sectors and depots (DEPOSITO CENTRAL and SALON
 -- DE VENTAS of the session branch for transfers, DEPOSITO INVENTARIO for stock counts, a
 -- RESERVADO one that holds no stock, DEPOSITO NORTE of the other branch); products with bar and
 -- supplier codes and their price components; stock units with the movements that place them;
@@ -626,7 +626,7 @@ INSERT IGNORE INTO permiso (nombre, descripcion, grupo) VALUES ('FrmAutorizarOrd
 INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, p.id FROM permiso p
   WHERE p.nombre IN ('FrmAutorizarOrdenesCompraNuevo', 'FrmRemitoCantidad') AND NOT EXISTS (SELECT 1 FROM rol_permiso rp WHERE rp.rol_id = 1 AND rp.permiso_id = p.id);
 
--- Issue 12: clients and sales.
+-- Clients and sales.
 -- Accounts of a sale: cash, cards to collect, sales and the VAT on them; the parameters name them.
 INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES
   (12001, '1.1.1.01', 'CAJA', 0, 0),
@@ -719,7 +719,7 @@ INSERT INTO permiso (nombre, descripcion, grupo) VALUES ('ANULAR FACTURA', 'Anul
 INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nombre = 'ANULAR FACTURA';
 
 
--- Issue 13: members and sales screens.
+-- Members and sales screens.
 -- The country of the provinces; professions, occupations, sources and characteristics a member
 -- is given; the members' category (shown in the member's screen).
 INSERT INTO pais (id, nombre) VALUES (13001, 'ARGENTINA'), (13002, 'PARAGUAY');
@@ -776,7 +776,7 @@ INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, domici
 INSERT INTO cliente (entidad_id, estado_id) VALUES (13002, 12001);
 INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (13002, 13001);
 
--- Issue 14: the bank-debit screen (FrmConvenio)
+-- The bank-debit screen (FrmConvenio)
 -- Its own agreements, each payment method with the id of its account, on a point of sale whose
 -- forma_pago extra offers them: Corrientes DA by its name; Nacion Inteligente, Columbia (a
 -- spreadsheet), Patagonia split in lots, a credit card and the finance company (account 11410031)
@@ -843,7 +843,7 @@ FROM factura f JOIN pago p ON p.factura_id = f.id JOIN (SELECT 1 AS n UNION SELE
 INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, comprobante, cuota, cuotas, vencimiento, sucursal_id, forma_pago_id)
 VALUES (14004, 14004, 14001, 0, 2500, '', 0, 0, '2026-10-30', 1, 14001);
 
--- Issue 15: the client hub. A client (15001) with a sale on a bank-debit agreement in three
+-- The client hub. A client (15001) with a sale on a bank-debit agreement in three
 -- instalments (the first debited by the bank, the second paid in part by a receipt), a cash
 -- sale, an open prefactura, an agenda entry and a contract; a second agreement for changing it;
 -- a supervisor (password 1234) who authorizes what the session's user may not do; a salesman.

@@ -58,7 +58,7 @@ Public Class FrmIngresar
     End Sub
 
 
-    ' Issue 13: elegir un elemento de una lista (el depósito de una devolución).
+    ' Para elegir un elemento de una lista (el depósito de una devolución).
     Friend WithEvents cbxValor As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
 
     ''' <summary>

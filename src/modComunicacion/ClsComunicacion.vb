@@ -61,7 +61,6 @@ Namespace Global.modComunicacion
         End Sub
 
 
-        ' Issue 15: the client hub's agenda.
         Private colorFondo, colorTexto, colorLink, colorResaltado As Color
 
         ''' <summary>The colours the dialogs are drawn with; Color.Empty leaves the panel's own.</summary>

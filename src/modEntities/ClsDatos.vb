@@ -161,7 +161,6 @@ Namespace Global.modEntities
         End Function
 
 
-        ' Issue 15: the client hub.
         ''' <summary>
         ''' Reads obj's row again with the query given (by its id, @p0) and forgets the related rows
         ''' and lists it had read, so that they are read again on their next use.

@@ -54,7 +54,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 7: devengamientos y Cuenta Digital.
         Private _lst_impuesto As List(Of impuesto)
         Public ReadOnly Property lst_impuesto As List(Of impuesto)
             Get
@@ -71,7 +70,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 12: clients and sales.
         Private _Estados As List(Of estado)
         Public ReadOnly Property Estados As List(Of estado)
             Get
@@ -209,14 +207,12 @@ Namespace Global.modEntities
         End Property
 
 
-        ' Issue 11: stock.
         ''' <summary>Que depositos ofrece el dialogo de depositos: los de stock (no los RESERVADO) o todos.</summary>
         Public Enum PermisoDeposito
             SoloStock
             Todos
             PorFormula
         End Enum
-        ' Issue 13: las pantallas de socios y de venta.
         Private _lstCaracteristica As List(Of caracteristica)
         Public ReadOnly Property lstCaracteristica As List(Of caracteristica)
             Get
@@ -359,7 +355,6 @@ Namespace Global.modEntities
                                                ClsVariablesSesion.Instancia.getConn, tabla, columna), 0))
         End Function
 
-        ' Issue 15: the client hub.
         ''' <summary>The payment methods the session offers (every one recorded).</summary>
         Public ReadOnly Property lstFormasPagoSesion As List(Of forma_pago)
             Get

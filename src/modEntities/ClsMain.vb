@@ -51,7 +51,6 @@ Namespace Global.modEntities
         Public Function LastDay(Optional fecha As Date = Nothing) As Date
             Return FirstDay(fecha).AddMonths(1).AddDays(-1)
         End Function
-        ' Issue 12: the month's first and last days, for date filters.
         Public Function get_FirstDay() As Date
             Return FirstDay(FechaHoy)
         End Function
@@ -61,7 +60,6 @@ Namespace Global.modEntities
         End Function
 
 
-        ' Issue 13: la pantalla del socio y la de venta.
         ''' <summary>El cliente tiene una fecha de bloqueo y ya llegó.</summary>
         Public Shared Function EstaBloqueado(cli As cliente) As Boolean
             Return cli.vTieneFechaBloqueo AndAlso cli.fecha_bloqueo.Date <= FechaHoy

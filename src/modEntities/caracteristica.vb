@@ -28,7 +28,7 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM caracteristica WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 13: el tipo de la característica ("DIAGNOSTICO", "CLIENTE.HOBBIES", "DOCUMENTO CLIENTE"...).
+        ''' <summary>El tipo de la característica ("DIAGNOSTICO", "CLIENTE.HOBBIES", "DOCUMENTO CLIENTE"...).</summary>
         Public Property tipo As String = ""
 
         ''' <summary>El prefijo del tipo hasta su primer punto, con el punto ("CLIENTE." de "CLIENTE.HOBBIES"); vacío si no tiene.</summary>

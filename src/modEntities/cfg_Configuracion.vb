@@ -69,14 +69,12 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 12: clients and sales.
         Public Shared ReadOnly Property Param_INDICAR_MOTIVO_DEVOLUCION_NOTA_DE_CREDITO As Boolean
             Get
                 Return parametro.GetValor("INDICAR_MOTIVO_DEVOLUCION_NOTA_DE_CREDITO", "0", "PEDIR EL MOTIVO DE LA DEVOLUCION DE CADA PRODUCTO EN LAS NOTAS DE CREDITO (1) O NO (0)") = "1"
             End Get
         End Property
 
-        ' Issue 14: FrmConvenio
         ''' <summary>Las categorias de cliente (ids separados por coma) que se ofrecen al generar un archivo; vacio, sin filtro.</summary>
         Public Shared ReadOnly Property Param_CAT_CLIENTE_IDS_GENERACION_ARCHIVO_BANCO As String
             Get

@@ -34,7 +34,6 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM cheque WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 13: los pagos en la pantalla de la factura.
         ''' <summary>Tiene los datos que pide un cheque: banco, número, fechas e importe.</summary>
         Public ReadOnly Property vDatosCargados As Boolean
             Get

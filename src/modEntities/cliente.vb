@@ -36,13 +36,10 @@ Namespace Global.modEntities
                                               conn, ids.Cast(Of Object).ToArray)
         End Function
 
-        ' Issue 7: devengamientos.
         ''' <summary>Todos los clientes.</summary>
         Public Shared Function FillList(conn As MySqlConnection) As List(Of cliente)
             Return ClsDatos.Lista(Of cliente)("SELECT e.*, c.entidad_id FROM cliente c JOIN entidad e ON e.id = c.entidad_id ORDER BY e.apellido, e.nombre", conn)
         End Function
-
-        ' Issue 9 (exportacion a la aplicacion movil).
 
         ''' <summary>La primera categoria del cliente; Nothing si no tiene.</summary>
         Public ReadOnly Property vPrimerCliCategoria As cliente_cliente_cat
@@ -60,8 +57,8 @@ Namespace Global.modEntities
                                               " WHERE NOT e.baja AND (@p0 IS NULL OR c.fecha_actualizacion > @p0) ORDER BY c.entidad_id",
                                               ClsVariablesSesion.Instancia.getConn, If(fecha = Date.MinValue, Nothing, CObj(fecha)))
         End Function
-        ' Issue 12: clients and sales. Client columns (the entity's in entidad): a client's id is
-        ' its entity's id, and its row in cliente is found by entidad_id.
+        ' Columnas del cliente (las de la entidad están en entidad): el id de un cliente es el de su
+        ' entidad, y su fila en cliente se busca por entidad_id.
         Public Property usuario_id As Integer
         Public Property sucursal_id As Integer
         Public Property estado_id As Integer
@@ -233,7 +230,6 @@ Namespace Global.modEntities
             End If
         End Sub
 
-        ' Issue 11: branch management.
         ''' <summary>La primera categoria del cliente (Nothing si no tiene).</summary>
         Public ReadOnly Property cliente_categoria As cliente_categoria
             Get
@@ -241,7 +237,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 13: la pantalla del socio y la de venta.
         ''' <summary>Lo que el cliente valora (fidelización).</summary>
         Public Property valora As String = ""
 
@@ -283,7 +278,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 15: the client hub.
         ''' <summary>Reads the client again, with its lists read anew.</summary>
         Public Shadows Sub Refresh()
             ClsDatos.Releer(Me, "SELECT c.*, e.* FROM cliente c JOIN entidad e ON e.id = c.entidad_id WHERE c.entidad_id = @p0", id)
@@ -305,7 +299,6 @@ Namespace Global.modEntities
             Return lstEntidadCaracteristica.Exists(Function(c) c.Caracteristica.nombre = "FACTURA PRUEBA" AndAlso c.valor = valor)
         End Function
 
-        ' Issue 14: FrmConvenio
         ''' <summary>
         ''' True si en alguna cuenta de convenio (de las formas de pago CTA CTE) lo cobrado al
         ''' cliente supera lo cargado, con las lineas que vencen de desde a hasta; sin conn, la de la

@@ -14,7 +14,6 @@ Namespace Global.modEntities
         Public Sub FillBycliente_categoria(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM cliente_categoria WHERE id = @p0", conn, id)
         End Sub
-        ' Issue 12: the category tree and its administration.
         Public Property padre_id As Integer
         Public Property EstadoFila As String = ""
         ''' <summary>The category with its path in the tree, for lists ("A -> B").</summary>
@@ -34,7 +33,7 @@ Namespace Global.modEntities
         End Sub
 
 
-        ' Issue 11: branch management (a category is the same category wherever it was read).
+        ' Una categoría es la misma dondequiera que se haya leído: se comparan por id.
         Public Overrides Function Equals(obj As Object) As Boolean
             Return TypeOf obj Is cliente_categoria AndAlso CType(obj, cliente_categoria).id = id
         End Function
@@ -43,7 +42,6 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        ' Issue 13: categorías mayoristas, sus madres y sus formas de pago.
         ''' <summary>Datos adicionales, como "nombre=valor" por línea (mayorista, formas_pago).</summary>
         Public Property adicionales As String = ""
 
@@ -78,7 +76,6 @@ Namespace Global.modEntities
             Return id = categoria_id OrElse (conPadres AndAlso vLstPadres.Exists(Function(c) c.id = categoria_id))
         End Function
 
-        ' Issue 14: FrmConvenio
         ''' <summary>La categoria con las de arriba en el arbol ("A -> B"); sola si no tiene padre.</summary>
         Public ReadOnly Property vNombreCompleto As String
             Get

@@ -25,7 +25,6 @@ Namespace Global.modEntities
                                                           conn, ids.Cast(Of Object).ToArray)
         End Function
 
-        ' Issue 12: a client's categories as the client screen keeps them.
         Public Property EstadoFila As String = ""
 
         ''' <summary>La entidad del cliente (el id de un cliente es el de su entidad).</summary>
@@ -52,7 +51,6 @@ Namespace Global.modEntities
         End Sub
 
 
-        ' Issue 13: la categoría como la tiene la lista de categorías.
         Public ReadOnly Property vCategoria As cliente_categoria
             Get
                 Return ClsEnumerados.Instancia.lstClienteCategoria.Find(Function(c) c.id = cliente_categoria_id)

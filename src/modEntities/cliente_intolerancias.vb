@@ -36,7 +36,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 13: la pestaña nutricional del socio.
         ''' <summary>El producto que no tolera (el id como lo muestra la grilla).</summary>
         Public ReadOnly Property cliente_intolerancia_producto_id As Integer
             Get

@@ -65,7 +65,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 15: the client hub.
         Public ReadOnly Property Comunicacion_estado As comunicacion_estado
             Get
                 Return ClsDatos.PorId(Of comunicacion_estado)("comunicacion_estado", comunicacion_estado_id)

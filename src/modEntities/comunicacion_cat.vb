@@ -34,7 +34,6 @@ Namespace Global.modEntities
             Return ClsDatos.IdPorNombre("comunicacion_cat", "nombre", nombre, "tipo", tipo)
         End Function
 
-        ' Issue 15: the client hub.
         Public ReadOnly Property descripcion As String
             Get
                 Return nombre

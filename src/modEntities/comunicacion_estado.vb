@@ -28,7 +28,6 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM comunicacion_estado WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 15: the client hub.
         Public Property baja As Boolean
 
         Public ReadOnly Property vDadaDeBaja As Boolean

@@ -80,7 +80,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 15: the client hub.
         Public ReadOnly Property Motivo As motivo
             Get
                 Return ClsDatos.PorId(Of motivo)("motivo", motivo_id)

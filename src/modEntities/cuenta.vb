@@ -19,7 +19,6 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM cuenta WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 7: devengamientos y Cuenta Digital.
         ''' <summary>La cuenta de ingreso donde se acredita lo que se carga a los clientes en esta.</summary>
         Public Property ingreso As Integer
         ''' <summary>La cuenta a cobrar que corresponde a esta (la de un impuesto, la de las comisiones).</summary>

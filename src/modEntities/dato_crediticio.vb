@@ -44,7 +44,7 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM dato_crediticio WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 13: el domicilio de la propiedad donde vive.
+        ''' <summary>The address of the property the client lives in.</summary>
         Public Property domicilio_propiedad As String = ""
     End Class
 

@@ -46,17 +46,14 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM deposito WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 11: stock.
         Public Property descripcion As String = ""
 
-        ' Issue 13: el sector (y por él la sucursal) del depósito.
         Public ReadOnly Property Sector As sector
             Get
                 Return ClsDatos.PorId(Of sector)("sector", sector_id)
             End Get
         End Property
 
-        ' Issue 13: el depósito en los combos de la venta.
         ''' <summary>El número y el nombre del depósito ("1 - DEPOSITO CENTRAL").</summary>
         Public ReadOnly Property v_NombreDesc As String
             Get

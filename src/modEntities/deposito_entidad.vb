@@ -36,7 +36,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 13: los depósitos por los que vende un vendedor.
         Public Shared Function FillListByEntidadIds(ids As List(Of Integer), conn As MySqlConnection) As List(Of deposito_entidad)
             If ids.Count = 0 Then Return New List(Of deposito_entidad)
             Return ClsDatos.Lista(Of deposito_entidad)("SELECT * FROM deposito_entidad WHERE entidad_id IN (" & String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY id",

@@ -13,14 +13,13 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM empresa WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 13: datos adicionales de la empresa (nombre_campo_cuit).
+        ''' <summary>Datos adicionales, como "nombre=valor" por línea (nombre_campo_cuit).</summary>
         Public Property adicionales As String = ""
 
         Public Function getAdicional(nombre As String) As String
             Return ClsDatos.LeerAdicional(adicionales, nombre)
         End Function
 
-        ' Issue 15: the client hub.
         ''' <summary>True if the extra has that value, alone or among others separated by commas.</summary>
         Public Function hasAdicional(nombre As String, valor As Object) As Boolean
             Return getAdicional(nombre).Split(","c).Any(Function(v) v.Trim = CStr(valor))

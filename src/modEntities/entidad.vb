@@ -195,7 +195,6 @@ Namespace Global.modEntities
                 _lst_DepositoEntidad = value
             End Set
         End Property
-        ' Issue 12: clients and sales.
         Public Property estado_civil As String = ""
         Public Property sexo As String = ""
         Public Property fecha_nacimiento As Date = New Date(1900, 1, 1)
@@ -276,7 +275,6 @@ Namespace Global.modEntities
         End Function
 
 
-        ' Issue 13: la pantalla del socio y la de venta.
         Private _lstDepositoEntidad As List(Of deposito_entidad)
         Public Property lstDepositoEntidad As List(Of deposito_entidad)
             Get
@@ -314,7 +312,6 @@ Namespace Global.modEntities
             _lst_Intolerancias = Nothing
         End Sub
 
-        ' Issue 15: the client hub.
         ''' <summary>The name with the document, as the client hub's title shows it ("PEREZ, JUAN (20123456)").</summary>
         Public ReadOnly Property AyNCliente As String
             Get

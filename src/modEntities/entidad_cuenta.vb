@@ -82,7 +82,6 @@ Namespace Global.modEntities
         Public Shared Function FillByCBU(cbu As String) As entidad_cuenta
             Return ClsDatos.Lista(Of entidad_cuenta)("SELECT * FROM entidad_cuenta WHERE cbu = @p0 ORDER BY id", ClsVariablesSesion.Instancia.getConn, cbu.Trim).FirstOrDefault
         End Function
-        ' Issue 12: the accounts as the client screen keeps them.
         Public Property EstadoFila As String = ""
 
         Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)

@@ -96,7 +96,6 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of factura)(sql, conn, If(nro_factura, ""), nroExacto, If(desde = Date.MinValue, Nothing, CObj(desde)), If(hasta = Date.MinValue, Nothing, CObj(hasta)),
                                               entidad_id, If(tipoEntidad, ""), usuario_id, If(conciliacion, ""), conciliado, pventa_id)
         End Function
-        ' Issue 12: sales documents.
         Public Property ticket_proforma As String = ""
         Public Property observacion As String = ""
         Public Property prefactura_id As Integer
@@ -167,7 +166,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 9 (exportacion a la aplicacion movil): las cuotas del comprobante, su estado y sus cobros.
         Private _lst_RendicionProceso As List(Of rendicion_proceso)
         ''' <summary>Las respuestas de los bancos para el comprobante.</summary>
         Public Property lst_RendicionProceso As List(Of rendicion_proceso)
@@ -310,7 +308,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 11: branch management.
         ''' <summary>El cliente del comprobante (su entidad).</summary>
         Public ReadOnly Property AyNentidad As String
             Get
@@ -458,8 +455,6 @@ Namespace Global.modEntities
             Return lst
         End Function
 
-        ' Issue 11: branch management.
-
         ''' <summary>Las lineas del libro diario del comprobante y su entidad (las asigna quien las lee de una vez).</summary>
         Public Property v_LstLibroDiarioComprobanteEntidad As New List(Of libro_diario)
 
@@ -482,7 +477,6 @@ Namespace Global.modEntities
                                               conn, entidad_id, tipo, porFecha, desde, hasta)
         End Function
 
-        ' Issue 13: la pantalla de la factura.
         Public Property vencimiento As Date
 
         ''' <summary>La forma de pago de la promoción especial elegida en la pantalla.</summary>
@@ -529,7 +523,6 @@ Namespace Global.modEntities
             Return ReturnLastNro(sucursal_id, tipo, conciliado, If(ptoVta = "", pto_vta_id, CInt(ptoVta)))
         End Function
 
-        ' Issue 15: the client hub.
         ''' <summary>Reads the invoice again, with its lines, payments and the rest read anew.</summary>
         Public Sub Refresh()
             ClsDatos.Releer(Me, "SELECT * FROM factura WHERE id = @p0", id)

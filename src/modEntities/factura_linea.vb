@@ -260,7 +260,6 @@ Namespace Global.modEntities
                                                     conn, ids.Cast(Of Object).ToArray)
         End Function
 
-        ' Issue 11: stock.
         Public Property combo_id As Integer
 
         ''' <summary>El deposito de donde salio la unidad.</summary>
@@ -269,7 +268,6 @@ Namespace Global.modEntities
                 Return If(ClsEnumerados.Instancia.lst_Deposito.Find(Function(d) d.id = deposito_id)?.nombre, "")
             End Get
         End Property
-        ' Issue 13: la pantalla de la factura.
         ''' <summary>La bonificación por unidad.</summary>
         Public ReadOnly Property vBonificacionUnitaria As Decimal
             Get

@@ -46,7 +46,6 @@ Namespace Global.modEntities
                 Return _Cuenta
             End Get
         End Property
-        ' Issue 12: sales.
         ''' <summary>Ticked in a list of payment methods to choose from.</summary>
         Public Property v_Seleccionada As Boolean
 
@@ -59,7 +58,6 @@ Namespace Global.modEntities
         End Property
 
 
-        ' Issue 13: las formas de pago que ofrece la venta.
         ''' <summary>El orden en que se ofrece.</summary>
         Public Property orden As Integer
         ''' <summary>"SI" si sus operaciones son conciliadas, "NO" si no lo son; vacío, las dos.</summary>

@@ -258,7 +258,6 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE cuenta_id = @p0 AND vencimiento = @p1", ClsVariablesSesion.Instancia.getConn, cuenta_id, fecha.Date)
         End Function
 
-        ' Issue 7: devengamientos.
         Public ReadOnly Property vEntidadAyN As String
             Get
                 Return Entidad.AyN
@@ -278,7 +277,6 @@ Namespace Global.modEntities
                                                    " WHERE l.entidad_id = @p0 AND l.cuenta_id = @p1 AND DATE(p.fechahora) <= @p2 ORDER BY p.fechahora, l.id",
                                                    conn, entidad_id, cuenta_id, hasta)
         End Function
-        ' Issue 12: sales.
         Public Sub FillBylibro_diario(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM libro_diario WHERE id = @p0", conn, id)
         End Sub
@@ -307,7 +305,6 @@ Namespace Global.modEntities
         End Function
 
 
-        ' Issue 13: los anticipos del cliente.
         ''' <summary>Lo que la línea tiene a favor (haber menos debe).</summary>
         Public ReadOnly Property v_ImporteAcreedor As Decimal
             Get
@@ -315,7 +312,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 14: FrmConvenio
         ''' <summary>El CBU de la primera cuenta bancaria de la entidad; "0" si no tiene.</summary>
         Public ReadOnly Property vCbuEntidad As String
             Get

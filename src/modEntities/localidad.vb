@@ -18,7 +18,6 @@ Namespace Global.modEntities
                 Return CStr(If(ClsDatos.Escalar("SELECT nombre FROM provincia WHERE id = @p0", ClsVariablesSesion.Instancia.getConn, provincia_id), ""))
             End Get
         End Property
-        ' Issue 13: los combos de país, provincia y localidad.
         Private _Provincia As provincia
         Public ReadOnly Property Provincia As provincia
             Get

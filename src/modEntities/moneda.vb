@@ -5,7 +5,6 @@ Namespace Global.modEntities
         Public Property nombre As String = ""
         Public Property simbolo As String = ""
 
-        ' Issue 12: sales.
         ''' <summary>Pesos for one unit of the currency.</summary>
         Public Property cotizacion As Decimal = 1
 
@@ -17,7 +16,6 @@ Namespace Global.modEntities
         End Sub
 
 
-        ' Issue 13: los pagos en otra moneda.
         ''' <summary>El importe en pesos llevado a esta moneda, a su cotización.</summary>
         Public Function CotizarDePeso(importe As Decimal) As Decimal
             Return If(cotizacion = 0, importe, importe / cotizacion)

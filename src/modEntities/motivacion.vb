@@ -31,7 +31,6 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM motivacion WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 13: la fuente en la pantalla del socio.
         Private _Fuente As fuente
         Public Property Fuente As fuente
             Get

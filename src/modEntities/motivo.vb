@@ -35,7 +35,6 @@ Namespace Global.modEntities
             Return ClsDatos.IdPorNombre("motivo", "nombre", nombre, "padre_id", padre_id, "tipo", If(tipo, ""))
         End Function
 
-        ' Issue 15: the client hub.
         Public ReadOnly Property descripcion As String
             Get
                 Return nombre

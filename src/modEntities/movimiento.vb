@@ -66,7 +66,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 11: stock.
         Private _Remito As remito
         Public Property Remito As remito
             Get

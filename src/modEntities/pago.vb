@@ -40,7 +40,6 @@ Namespace Global.modEntities
                                            conn, ids.Cast(Of Object).ToArray)
         End Function
 
-        ' Issue 7: Cuenta Digital. Issue 12: sales.
         Public Property anulado As Boolean
 
         Private _Factura As factura
@@ -115,7 +114,6 @@ Namespace Global.modEntities
         End Sub
 
 
-        ' Issue 13: los pagos en la pantalla de la factura.
         ''' <summary>El pago es el vuelto que se le da al cliente.</summary>
         Public Property vuelto As Boolean
 
@@ -178,7 +176,6 @@ Namespace Global.modEntities
             Return New pago With {.factura_id = factura_id, .forma_pago_id = forma_pago_id, .importe = importe, .Factura = Factura}
         End Function
 
-        ' Issue 15: the client hub.
         ''' <summary>The receipt it pays (0 for an invoice's payment).</summary>
         Public Property recibo_id As Integer
     End Class

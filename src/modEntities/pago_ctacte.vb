@@ -20,7 +20,6 @@ Namespace Global.modEntities
 
         ' Vendedores y proveedores
         Public Property cuotas As Integer
-        ' Issue 12: the terms of a sale on an agreement.
         ''' <summary>The interest rate (percent) of the instalments.</summary>
         Public Property interes As Decimal
         ''' <summary>The first instalment's due date; the others fall month by month.</summary>
@@ -31,7 +30,6 @@ Namespace Global.modEntities
         End Sub
 
 
-        ' Issue 14: FrmConvenio
         Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
             ClsDatos.Actualizar(Me, "pago_ctacte", conn, trn)
         End Sub

@@ -57,7 +57,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 13: el lote y la anulación de cupones en la pantalla de la factura.
         Private _Lote_ As Global.modEntities.lote
         ''' <summary>El lote del cupón; Nothing mientras no se indique.</summary>
         Public Property Lote_ As Global.modEntities.lote

@@ -31,7 +31,6 @@ Namespace Global.modEntities
             Return valorPorDefecto
         End Function
 
-        ' Issue 15: the client hub.
         ''' <summary>
         ''' The dates a screen's search starts with: from as many months back as the parameter
         ''' "BUSQUEDA INICIAL MESES " and the screen's name says (meses, where missing) to today.

@@ -203,7 +203,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 13: la pantalla de la prefactura.
         Private _Sucursal As sucursal
         Public Property Sucursal As sucursal
             Get
@@ -225,7 +224,6 @@ Namespace Global.modEntities
             Return If(IsDBNull(n), 0, CInt(n)) + 1
         End Function
 
-        ' Issue 15: the client hub.
         ''' <summary>Reads the prefactura again, with its lines, payments and the rest read anew.</summary>
         Public Sub Refresh()
             ClsDatos.Releer(Me, "SELECT * FROM prefactura WHERE id = @p0", id)

@@ -88,7 +88,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 15: the client hub.
         Public ReadOnly Property Promocion_linea As promocion_linea
             Get
                 Return ClsDatos.PorId(Of promocion_linea)("promocion_linea", promocion_linea_id)

@@ -60,7 +60,6 @@ Namespace Global.modEntities
             If usuario_id = 0 Then usuario_id = ClsVariablesSesion.Instancia.Usuario.id
             id = ClsDatos.Insertar(Me, "proceso", conn, trn)
         End Sub
-        ' Issue 12: sales.
         Private _lst_libro_diario As List(Of libro_diario)
         ''' <summary>The ledger lines of the process.</summary>
         Public Property lst_libro_diario As List(Of libro_diario)
@@ -74,7 +73,6 @@ Namespace Global.modEntities
         End Property
 
 
-        ' Issue 15: the client hub.
         ''' <summary>Saves the process with the date and time it has now (an invoice's new date).</summary>
         Public Sub UpdateConFecha(conn As MySqlConnection, trn As MySqlTransaction)
             ClsDatos.Actualizar(Me, "proceso", conn, trn)

@@ -73,7 +73,6 @@ Namespace Global.modEntities
                                                " AND (@p1 = '' OR cod_bar = @p1 OR cod_bar_proveedor = @p1) ORDER BY descripcion", conn, If(descripcion, ""), If(cod_bar, "").Trim)
         End Function
 
-        ' Issue 11: stock.
         Public Property detalles As String = ""
 
         Public Property garantia As String = ""
@@ -243,7 +242,6 @@ Namespace Global.modEntities
             Return ClsDatos.Lista(Of producto)(sql & " ORDER BY descripcion, id", conn, valores.ToArray)
         End Function
 
-        ' Issue 13: el precio y el IVA de la venta.
         ''' <summary>La alícuota de IVA del producto (su componente IVA; 0 si no lo tiene). Los demás datos no cambian la alícuota.</summary>
         Public Function ObtenerIVA(lst As List(Of producto_calculo), conciliado As Boolean, p3 As Decimal, fecha As Date, p5 As Decimal, p6 As Decimal) As Decimal
             Return If(lst.Find(Function(c) c.Tipo_producto_calculo.tipo = "IVA")?.importe, 0D)

@@ -106,7 +106,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 11: stock.
         Public Property cod_bar_proveedor As String = ""
 
         Public Property marca As String = ""
@@ -265,7 +264,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 13: la venta de la unidad.
         ''' <summary>En stock en ese depósito; 0, en cualquiera.</summary>
         Public Function isStock(deposito_id As Integer) As Boolean
             Return isStock(If(deposito_id = 0, Nothing, New deposito With {.id = deposito_id}))

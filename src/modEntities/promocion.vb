@@ -44,7 +44,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 11: stock.
         ''' <summary>Las promociones vigentes de la empresa de la sesion, que se aplican por categoria de cliente.</summary>
         Public Shared Function FillListAplicableCliente_categoria(conn As MySqlConnection) As List(Of promocion)
             Return ClsDatos.Lista(Of promocion)("SELECT * FROM promocion WHERE NOT baja AND empresa_id IN (0, @p0) ORDER BY id", conn, ClsVariablesSesion.Instancia.Empresa.id)

@@ -131,7 +131,6 @@ Namespace Global.modEntities
                                                       String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY l.orden, l.id", conn, ids.ToArray)
         End Function
 
-        ' Issue 11: stock.
         Private Const DE_LA_EMPRESA As String = "SELECT pl.* FROM promocion_linea pl JOIN promocion p ON p.id = pl.promocion_id WHERE pl.producto_id = @p0 AND p.empresa_id IN (0, @p1) AND (@p2 = 0 OR p.id = @p2) ORDER BY pl.id"
 
         ''' <summary>Las lineas del producto en las promociones de la empresa de la sesion.</summary>

@@ -74,7 +74,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 14: FrmConvenio
         ''' <summary>El numero (de cuatro cifras) y el nombre: "0002 - MOSTRADOR".</summary>
         Public ReadOnly Property vDescripcionNro As String
             Get

@@ -66,7 +66,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 15: the client hub.
         Private _lst_Pago As List(Of pago)
         ''' <summary>How the client paid it.</summary>
         Public Property lst_Pago As List(Of pago)

@@ -220,7 +220,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 15: the client hub.
         ''' <summary>The number after the last remito numbered at that point of sale (its number before the dash).</summary>
         Public Function ReturnLastNro(pto_vta_id As Integer, conciliado As Boolean) As Integer
             Dim pto = ClsDatos.PorId(Of pto_vta)("pto_vta", pto_vta_id)

@@ -81,7 +81,6 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        ' Issue 13: las líneas de remito de una línea de factura.
         ''' <summary>La línea de factura que entrega (0 si no entrega una venta).</summary>
         Public Property factura_linea_id As Integer
 

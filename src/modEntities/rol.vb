@@ -5,7 +5,6 @@ Namespace Global.modEntities
         Public Property id As Integer
         Public Property nombre As String = ""
 
-        ' Issue 13: los vendedores y las categorías de clientes de un rol.
         ''' <summary>Datos adicionales, como "nombre=valor" por línea (PERMISOS, es_vendedor, filtrar_categoria_cliente).</summary>
         Public Property adicionales As String = ""
 

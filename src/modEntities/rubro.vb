@@ -47,7 +47,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 11: stock.
         ''' <summary>Los padres del rubro, desde la raiz.</summary>
         Public ReadOnly Property RubrosPadres As List(Of rubro)
             Get

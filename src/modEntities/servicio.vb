@@ -40,7 +40,6 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM servicio WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 13: el importe con que se factura el servicio.
         Public ReadOnly Property importe As Decimal
             Get
                 Return precio

@@ -13,10 +13,9 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM sucursal WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 7: el icono de las pantallas de la sucursal.
+        ''' <summary>El icono de las pantallas de la sucursal.</summary>
         Public Property pic_icon As Byte()
 
-        ' Issue 11: stock.
         Public ReadOnly Property lst_Sector As List(Of sector)
             Get
                 Return ClsDatos.Lista(Of sector)("SELECT * FROM sector WHERE sucursal_id = @p0 ORDER BY nombre", ClsVariablesSesion.Instancia.getConn, id)
@@ -46,7 +45,6 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Issue 13: la localidad y la empresa de la sucursal.
         ''' <summary>La localidad de la sucursal (la de su entidad).</summary>
         Public ReadOnly Property Localidad As localidad
             Get

@@ -21,7 +21,6 @@ Namespace Global.modEntities
             ClsDatos.Llenar(Me, "SELECT * FROM usuario WHERE id = @p0", conn, id)
         End Sub
 
-        ' Issue 11: branch management.
         ''' <summary>Las categorias de clientes que ve el usuario.</summary>
         Public ReadOnly Property vLstClienteCategoria As List(Of cliente_categoria)
             Get
@@ -68,7 +67,6 @@ Namespace Global.modEntities
             Return Global.modPermisos.ClsPermisos.EstaAutorizadoPara(Me, permiso)
         End Function
 
-        ' Issue 13: los depósitos de un vendedor.
         Private _lstDepositoEntidad As List(Of deposito_entidad)
         ''' <summary>Los depósitos por los que vende (los de su entidad).</summary>
         Public Property lstDepositoEntidad As List(Of deposito_entidad)
@@ -87,7 +85,6 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ' Issue 15: the client hub.
         Public ReadOnly Property AyN As String
             Get
                 Return ApeyNom

@@ -8,7 +8,6 @@ Namespace Global.modEntities
         Public Property permiso As String = ""
         Public Property fechahora As DateTime
 
-        ' Issue 15: the client hub.
         ''' <summary>
         ''' True when the user (0: the session's) holds the permission; a permission not yet known is
         ''' recorded with its description, as ClsPermisos does.

@@ -146,7 +146,6 @@ Namespace Global.modFunciones
             Return New String(descompuesto.Where(Function(c) Globalization.CharUnicodeInfo.GetUnicodeCategory(c) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray).Normalize(Text.NormalizationForm.FormC)
         End Function
 
-        ' Issue 7: el icono de la sucursal en FrmPagosCtaDigital.
         ''' <summary>El icono guardado en esos bytes; Nothing si no hay bytes.</summary>
         Public Function Bytes2Icon(bytes As Byte()) As Icon
             If bytes Is Nothing OrElse bytes.Length = 0 Then Return Nothing
@@ -174,7 +173,6 @@ Namespace Global.modFunciones
         End Function
 
 
-        ' Issue 11: stock and price import.
         ''' <summary>
         ''' Lee la primera hoja de un libro de Excel (.xls o .xlsx, la primera fila como nombres de
         ''' columnas) con ClsRendiciones.CargarExcelConJet; sin ruta, la pide. Nothing si se cancela
@@ -220,7 +218,6 @@ Namespace Global.modFunciones
                 Return ms.ToArray
             End Using
         End Function
-        ' Issue 13: socios y ventas.
         ''' <summary>Un CUIT/CUIL de 11 dígitos (con o sin guiones) con su dígito verificador (módulo 11, pesos 5432765432).</summary>
         Public Function CuitValido(cuit As String) As Boolean
             Dim digitos = New String(If(cuit, "").Where(Function(c) Char.IsDigit(c)).ToArray)
@@ -248,7 +245,6 @@ Namespace Global.modFunciones
             Return Image.FromStream(New IO.MemoryStream(bytes))
         End Function
 
-        ' Issue 14: FrmConvenio
         ''' <summary>
         ''' Exporta la grilla como DataGridView2Excel(dgv), con el titulo (y el subtitulo y el pie, si
         ''' los hay) en las filas de arriba y de abajo; nombreArchivo Nothing lo nombra por la grilla.
@@ -297,7 +293,6 @@ Namespace Global.modFunciones
         End Sub
 
 
-        ' Issue 15: the client hub.
         ''' <summary>The titled export above, named by the title (the client hub's grids have no name).</summary>
         Public Function DataGridView2Excel(dgv As DataGridView, titulo As String, subtitulo As String, pie As String) As Boolean
             Return DataGridView2Excel(titulo, dgv, titulo & "_" & Date.Now.ToString("yyyyMMdd_HHmmss"), subtitulo, pie)

@@ -197,7 +197,6 @@ Namespace Global.modReportes
         End Function
 
 
-        ' Issue 15: the client hub.
         ''' <summary>
         ''' Shows in a report window the ledger entry of an operation (an invoice, a receipt: what
         ''' has a proceso_id): each line's account, voucher, instalment, debit and credit.

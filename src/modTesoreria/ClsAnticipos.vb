@@ -27,7 +27,7 @@ Public Class ClsAnticipos
     End Function
 
 
-    ' Issue 15: a client's advances (señas), for the client hub.
+    ''' <summary>El cliente de las señas (anticipos) que lee CargarAnticipos.</summary>
     Public Property Cliente As cliente
 
     ''' <summary>The advance lines CargarAnticipos read.</summary>

@@ -76,7 +76,6 @@ Namespace Global.modTesoreria
         End Sub
 
 
-        ' Issue 13: la refinanciación de cuotas en la factura.
         Private _lst_LibroDiarioBlack As List(Of libro_diario)
         ''' <summary>Las cuotas ya puestas en la factura, que no se vuelven a ofrecer.</summary>
         Public Property lst_LibroDiarioBlack As List(Of libro_diario)
@@ -105,7 +104,6 @@ Namespace Global.modTesoreria
             Next
         End Sub
 
-        ' Issue 15: the client hub's receipts.
         ''' <summary>
         ''' In the open transaction, annuls the receipt: a process ANULACION RECIBO that reverses its
         ''' entry (the instalments it paid are owed again), the receipt and its payments marked

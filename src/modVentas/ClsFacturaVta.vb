@@ -596,7 +596,6 @@ Namespace Global.modVentas
         End Sub
 
 
-        ' Issue 15: the client hub.
         ''' <summary>
         ''' Makes the invoice's payments add up to its total again: the difference goes on its last
         ''' payment, and its payments and entry are stored anew; in its own transaction.

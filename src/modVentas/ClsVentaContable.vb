@@ -57,7 +57,6 @@ Namespace Global.modVentas
         End Sub
 
 
-        ' Issue 15: the client hub.
         ''' <summary>
         ''' The client's payments with the credit-note payment method (parameter FORMA PAGO NOTA DE
         ''' CREDITO), on documents not annulled: with debe, the credit used to pay (positive);

@@ -3,7 +3,7 @@ Imports modEntities
 Imports Telerik.WinControls.UI
 
 ''' <summary>
-''' FrmConvenio, the bank-debit screen, as the main window opens it, on issue 14's seed rows: point
+''' FrmConvenio, the bank-debit screen, as the main window opens it, on its seed rows: point
 ''' of sale 14001 with agreements 14001-14007 and their members 14001-14011 (categories 1 and 2
 ''' offered); the agreement accounts 114100xx are not touched.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports modEntities
 
 ''' <summary>
 ''' Vendors and suppliers: FrmPagoComisiones (ClsVendedor), DlgProveedor with FrmGestionProveedor,
-''' DlgVendedor, opened from the main window's menu; seed rows of issue 8 (vendors GARCIA 8001 and
+''' DlgVendedor, opened from the main window's menu; seed rows (vendors GARCIA 8001 and
 ''' MORENO 8002, suppliers DISTRIBUIDORA NORTE 8003 and SUR 8004).
 ''' </summary>
 Public Class VendedoresTests
