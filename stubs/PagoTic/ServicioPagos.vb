@@ -1,7 +1,7 @@
 ' Stand-in for PAGOTIC (paypertic), the remote payment service that the program's
 ' modWebServices.paypertic client charges invoices through. It keeps the payment requests it is
-' given on this machine. A payment service stand-in answers that nothing was paid: a request
-' stays "pending" until a test's own call to MarcarPagada approves it.
+' given on this machine. A payment service stand-in answers that nothing was paid: every
+' request stays "pending".
 Namespace PagoTic
 
     ''' <summary>The payment requests, as the remote service keeps them.</summary>
@@ -43,13 +43,6 @@ Namespace PagoTic
                 Return True
             End SyncLock
         End Function
-
-        ''' <summary>For tests only: the payer pays the request.</summary>
-        Public Shared Sub MarcarPagada(id As String)
-            SyncLock Solicitudes
-                If Solicitudes.ContainsKey(id) Then Solicitudes(id).Estado = "approved"
-            End SyncLock
-        End Sub
 
     End Class
 

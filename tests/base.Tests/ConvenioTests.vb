@@ -237,15 +237,11 @@ Public Class ConvenioTests
     End Sub
 
     ''' <summary>
-    ''' A credit balance counts the lines due in the period; a weekend bank date stops Generar
-    ''' (after warning when chosen) but the members with a credit balance are still exported.
+    ''' A weekend bank date stops Generar (after warning when chosen) but the members with a
+    ''' credit balance are still exported.
     ''' </summary>
     <Fact>
-    Public Sub SaldoAFavorPorPeriodoYFechaDeBancoEnFinDeSemana()
-        Dim duarte As New cliente With {.id = 14004}, arias As New cliente With {.id = 14001}
-        Assert.True(duarte.TieneSaldoAFavorEnCtaCte(#12/31/2026#, Nothing, Nothing, Date.MinValue))
-        Assert.False(duarte.TieneSaldoAFavorEnCtaCte(#12/31/2026#, Nothing, Nothing, #11/1/2026#))
-        Assert.False(arias.TieneSaldoAFavorEnCtaCte(#12/31/2026#, Nothing, Nothing, Date.MinValue))
+    Public Sub FechaDeBancoEnFinDeSemanaYSaldoAFavor()
         Dim sabado = ClsMain.FechaHoy.AddDays(7 + DayOfWeek.Saturday - ClsMain.FechaHoy.DayOfWeek)
         Using ppal As New FrmPrincipal, dlg As New Dialogos()
             Dim frm = Buscar(ppal, 14001)

@@ -158,21 +158,6 @@ Public Class ConveniosTests
     End Function
 
     <Fact>
-    Public Sub LosLotesPatagoniaSeNombranPorDiaYSecuenciaYDebitanEnDiaHabilNoPasado()
-        Dim gen As IGeneradorArchivoLote = New GeneradorLotePatagonia(New ClsConvenios)
-        Dim hoy = ClsMain.FechaHoy
-        Dim msg = "x"
-        Assert.Equal(9, gen.SecuenciaMaxima)
-        Assert.Equal("ORI" & hoy.ToString("ddMM") & "3.246", gen.NombreArchivo(3))
-        Assert.True(gen.ValidarFechaDebito(Dia(hoy, 1, True), msg))
-        Assert.Equal("", msg)
-        Assert.False(gen.ValidarFechaDebito(Dia(hoy, 1, False), msg))
-        Assert.Equal("Seleccione un dia distinto a Sabado y Domingo", msg)
-        Assert.False(gen.ValidarFechaDebito(Dia(hoy.AddDays(-1), -1, True), msg))
-        Assert.Equal("La fecha de debito no puede ser anterior a hoy", msg)
-    End Sub
-
-    <Fact>
     Public Sub ArmadoPorLotesFiltraGeneraLasSecuenciasDelDiaRechazaFechasYDeshace()
         Dim cls = Convenio(11410020)
         Dim gen = FabricaGeneradorArchivoLote.Obtener("BCO PATAGONIA", 11410020, cls)

@@ -2,7 +2,7 @@ Imports modEntities
 
 ''' <summary>
 ''' Sales at the members' counter through FrmFacturaCliente, opened as the client hub opens it:
-''' an invoice from a prefactura, a QR charge left unpaid, a credit note and a payments-only edit.
+''' an invoice from a prefactura, a QR charge left unpaid and one paid, a credit note and a payments-only edit.
 ''' </summary>
 Public Class VentasSociosTests
 
@@ -146,6 +146,44 @@ Public Class VentasSociosTests
         Assert.Equal(antes, CLng(BD.Escalar("SELECT COUNT(*) FROM factura")))
         Assert.Equal(12001, DepositoDe(u.id))
         Assert.DoesNotContain(mensajes, Function(m) m.Contains("Alta exitosa"))
+    End Sub
+
+    ''' <summary>The number of the newest order on the branch's QR box: the stand-in numbers them CAJA-13001-1, -2, ...</summary>
+    Private Shared Function UltimaOrdenQR() As Integer
+        Dim n = 0
+        Do While MercadoPago.ServicioQR.Estado("CAJA-13001-" & (n + 1)) <> "not_found"
+            n += 1
+        Loop
+        Return n
+    End Function
+
+    <Fact>
+    Public Sub UnQRPagadoMientrasElFormularioEsperaGuardaLaFactura()
+        Dim u = VentasTests.Unidad(13001, 1000)
+        Dim cli As New cliente
+        cli.FillBycliente(13002, ClsVariablesSesion.Instancia.getConn)
+        Dim frm As New FrmFacturaCliente(cli, True)
+        Dim orden = "CAJA-13001-" & (UltimaOrdenQR() + 1)
+        ' The buyer pays the order once the form has placed it and waits for the payment.
+        Using paga As New Timer With {.Interval = 100}
+            AddHandler paga.Tick, Sub()
+                                      If MercadoPago.ServicioQR.Estado(orden) = "pending" Then MercadoPago.ServicioQR.MarcarPagada(orden)
+                                  End Sub
+            paga.Start()
+            ' The unit by its id, the QR payment of the total, a save.
+            Dim mensajes = Guardar(frm, Sub()
+                                            frm.txtCodigoProducto.Text = CStr(u.id)
+                                            frm.btnBuscarProducto.PerformClick()
+                                            frm.dgvPago.CurrentCell = frm.dgvPago.Rows(0).Cells(0)
+                                            frm.btnModificarPago.PerformClick()
+                                        End Sub, Pago(13002, "1210"), DialogResult.Yes, DialogResult.OK)
+            Assert.Contains(mensajes, Function(m) m.Contains("Alta exitosa"))
+        End Using
+        Dim f = CInt(BD.Escalar("SELECT MAX(factura_id) FROM factura_linea WHERE producto_stk_id = @p0", u.id))
+        ' Paid by QR, the order kept paid; the QR account is debited and the sale and its VAT credited.
+        Assert.Equal("13002:1210.00", BD.Escalar("SELECT GROUP_CONCAT(forma_pago_id, ':', importe) FROM pago WHERE factura_id = @p0", f))
+        Assert.Equal("approved", MercadoPago.ServicioQR.Estado(orden))
+        Assert.Equal("12003:0.00:1000.00,12004:0.00:210.00,13001:1210.00:0.00", Asiento(CInt(BD.Escalar("SELECT proceso_id FROM factura WHERE id = @p0", f))))
     End Sub
 
 End Class

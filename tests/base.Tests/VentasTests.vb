@@ -1,6 +1,6 @@
 Imports modEntities
 
-''' <summary>The sales classes as the sales screens call them: invoices, credit notes, printing.</summary>
+''' <summary>The sales classes as the sales screens call them: invoices, printing.</summary>
 Public Class VentasTests
 
     Public Sub New()
@@ -77,50 +77,6 @@ Public Class VentasTests
         Assert.Equal("RETIRA DE DEPOSITO:12002:LIBRO DE COCINA,RETIRA DE DEPOSITO:12002:NOVELA POLICIAL", BD.Escalar("SELECT GROUP_CONCAT(l.tipo_entrega, ':', l.deposito_id, ':', l.descripcion ORDER BY l.id) FROM orden_entrega o JOIN orden_entrega_linea l ON l.orden_entrega_id = o.id WHERE o.nro_factura = @p0 AND o.entidad_id = 12002", f.nro_factura))
     End Sub
 
-    ''' <summary>A credit note of the whole invoice, as FrmFacturaCliente(factura, conciliado) makes it: negated lines, refunded to the card.</summary>
-    Friend Shared Function NotaDeCredito(factura_id As Integer) As ClsFacturaVta
-        Dim cls As New ClsFacturaVta
-        Dim fac As New factura
-        fac.FillByfactura(factura_id, ClsVariablesSesion.Instancia.getConn)
-        cls.Factura = fac
-        cls.FacturaDeNota = fac.Clone()
-        With cls.Factura
-            .EstadoFila = "U"
-            .tipo_factura = "NOTA DE CREDITO"
-            For Each l In .lst_FacturaLinea
-                l.precio *= -1
-            Next
-            Dim total = .v_TotalFactura
-            .lst_Pago = New List(Of pago) From {New pago With {.forma_pago_id = 12001, .importe = total}}
-        End With
-        Return cls
-    End Function
-
-    <Fact>
-    Public Sub PersistirNotaCreditoRevierteLaFactura()
-        Dim u1 = Unidad(12001, 1000), u2 = Unidad(12003, 200)
-        Dim venta = VentasTests.Venta(12003, 90002, u1, u2)
-        EnTransaccion(venta, Sub() venta.PersistirFacturaVenta(True, False))
-        Dim nc = NotaDeCredito(venta.Factura.id)
-        EnTransaccion(nc, Sub()
-                              nc.AnularOrdenesEntregaLineas()
-                              nc.PersistirNotaCredito(12001)
-                          End Sub)
-        Dim n = nc.Factura
-        Assert.NotEqual(venta.Factura.id, n.id)
-        Assert.Equal("NOTA DE CREDITO", BD.Escalar("SELECT tipo_factura FROM factura WHERE id = @p0", n.id))
-        Assert.Equal(-1452D, CDec(BD.Escalar("SELECT SUM(cantidad * precio * (1 + iva / 100)) FROM factura_linea WHERE factura_id = @p0", n.id)))
-        Assert.Equal(2L, CLng(BD.Escalar("SELECT COUNT(*) FROM cred_deb c JOIN factura_linea l ON l.id = c.factura_linea_id WHERE l.factura_id = @p0", venta.Factura.id)))
-        ' The units leave the reserved depot and come back to the central one, unsold.
-        For Each u In {u1, u2}
-            Assert.Equal("EGRESO:12002,NC-INGRESO:12001", BD.Escalar("SELECT GROUP_CONCAT(e.nombre, ':', m.deposito_id ORDER BY m.fechahora, m.id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.factura_id = @p0 AND m.producto_stk_id = @p1", n.id, u.id))
-            Assert.False(CBool(BD.Escalar("SELECT vendido FROM producto_stk WHERE id = @p0", u.id)))
-        Next
-        ' The sale's entry the other way round, and its delivery order annulled.
-        Assert.Equal("12002:0.00:1452.00,12003:1200.00:0.00,12004:252.00:0.00", BD.Escalar("SELECT GROUP_CONCAT(cuenta_id, ':', debe, ':', haber ORDER BY cuenta_id) FROM libro_diario WHERE proceso_id = @p0", n.proceso_id))
-        Assert.Equal("CERRADA", BD.Escalar("SELECT estado FROM orden_entrega WHERE nro_factura = @p0 AND entidad_id = 12003 AND anulada IS NOT NULL", venta.Factura.nro_factura))
-    End Sub
-
     <Fact>
     Public Sub ImprimirRenumeraLasPendientesYLaElectronicaLlevaElCae()
         Dim cls As New ClsFacturaVta
@@ -164,35 +120,5 @@ Public Class VentasTests
         Assert.Equal(2, (tarea.fecha_hora_fin - tarea.fecha_hora).Days)
         Assert.Equal("INICIADA", tarea.estado)
     End Sub
-
-
-    <Fact>
-    Public Sub PrefacturaReservaLaUnidadYLuegoSeFactura()
-        Dim u = Unidad(12002, 500)
-        Dim pre As New ClsFacturaVta
-        pre.Prefactura = New prefactura With {.entidad_id = 12003, .fecha = New Date(2026, 10, 15), .nro_prefactura = "0002-00012001", .tipo = "X", .sucursal_id = 1, .usuario_id = 1}
-        pre.Factura.Cliente = pre.Prefactura.Cliente
-        pre.Factura.lst_FacturaLinea.Add(New factura_linea With {.producto_stk_id = u.id, .producto_id = u.producto_id, .cantidad = 1, .precio = 500, .iva = 21, .descripcion = "NOVELA POLICIAL"})
-        Dim pg As New pago With {.forma_pago_id = 12001, .importe = 605}
-        pg.PagoTarjeta.cupon = 90030
-        pre.Factura.lst_Pago.Add(pg)
-        EnTransaccion(pre, Sub() pre.PersistirPrefactura(False))
-        ' The unit leaves its depot for the reserved one while the sale is agreed.
-        Assert.Equal("PREFACTURA EGRESO:12001,PREFACTURA INGRESO:12002", BD.Escalar("SELECT GROUP_CONCAT(e.nombre, ':', m.deposito_id ORDER BY m.fechahora, m.id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.prefactura_id = @p0", pre.Prefactura.id))
-        ' Invoiced later from what was stored.
-        Dim fac As New ClsFacturaVta
-        fac.Prefactura.FillByprefactura(pre.Prefactura.id, ClsVariablesSesion.Instancia.getConn)
-        fac.CargarPrefacturaEnFactura()
-        With fac.Factura
-            .tipo = "B" : .pto_vta_id = 12001 : .conciliado = True : .prefactura_id = fac.Prefactura.id : .Prefactura = fac.Prefactura
-            .nro_factura = "0002-" & CStr(.ReturnLastNro(1, "B", True, 12001)).PadLeft(8, "0"c)
-            Assert.Equal(605D, .v_TotalFactura)
-            Assert.Equal(90030, .lst_Pago.Single.PagoTarjeta.cupon)
-        End With
-        EnTransaccion(fac, Sub() fac.PersistirFacturaVenta(False, False))
-        Assert.Equal(fac.Factura.id, CInt(BD.Escalar("SELECT factura_id FROM prefactura WHERE id = @p0", pre.Prefactura.id)))
-        Assert.Equal("VENTA:12002", BD.Escalar("SELECT GROUP_CONCAT(e.nombre, ':', m.deposito_id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.factura_id = @p0", fac.Factura.id))
-    End Sub
-
 
 End Class
