@@ -203,7 +203,8 @@ Namespace Global.modEntities
                 sql &= " AND c.sucursal_id IN (" & String.Join(", ", sucursales.Select(Function(s, i) "@p" & (valores.Count + i))) & ")"
                 valores.AddRange(sucursales.Select(Function(s) CObj(s.id)))
             End If
-            sql &= " ORDER BY e.apellido, e.nombre" & If(limite > 0, " LIMIT " & limite, "")
+            sql &= " ORDER BY e.apellido, e.nombre" & If(limite > 0, " LIMIT @p" & valores.Count, "")
+            If limite > 0 Then valores.Add(limite)
             Return ClsDatos.Lista(Of cliente)(sql, conn, valores.ToArray)
         End Function
 
