@@ -10,9 +10,6 @@ Namespace Global.modEntities
         Private _propiedad As PropertyDescriptor
         Private _direccion As ListSortDirection
 
-        Public Sub New()
-        End Sub
-
         ''' <summary>Sobre la lista dada, sin copiarla.</summary>
         Public Sub New(lista As List(Of T))
             MyBase.New(lista)

@@ -1,32 +1,9 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     Public Class caracteristica
         Public Property id As Integer
         Public Property nombre As String = ""
         Public Property EstadoFila As String = ""
-
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "caracteristica", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "caracteristica", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("caracteristica", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycaracteristica(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM caracteristica WHERE id = @p0", conn, id)
-        End Sub
 
         ' Issue 13: el tipo de la característica ("DIAGNOSTICO", "CLIENTE.HOBBIES", "DOCUMENTO CLIENTE"...).
         Public Property tipo As String = ""

@@ -18,22 +18,6 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "cheque", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("cheque", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycheque(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM cheque WHERE id = @p0", conn, id)
-        End Sub
-
         ' Issue 13: los pagos en la pantalla de la factura.
         ''' <summary>Tiene los datos que pide un cheque: banco, número, fechas e importe.</summary>
         Public ReadOnly Property vDatosCargados As Boolean

@@ -15,18 +15,6 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "cheque_movimiento", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("cheque_movimiento", id, conn, trn)
-        End Sub
-
         Private _Cheque As cheque
         Public Property Cheque As cheque
             Get

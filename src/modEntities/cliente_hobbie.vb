@@ -13,20 +13,8 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "cliente_hobbie", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("cliente_hobbie", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycliente_hobbie(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM cliente_hobbie WHERE id = @p0", conn, id)
         End Sub
     End Class
 

@@ -26,10 +26,6 @@ Namespace Global.modEntities
             If id <> 0 Then ClsDatos.Borrar("cliente_intolerancias", id, conn, trn)
         End Sub
 
-        Public Sub FillBycliente_intolerancias(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM cliente_intolerancias WHERE id = @p0", conn, id)
-        End Sub
-
         Public ReadOnly Property Producto As producto
             Get
                 Return ClsDatos.PorId(Of producto)("producto", producto_id)

@@ -27,14 +27,6 @@ Namespace Global.modEntities
             If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
         End Sub
 
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("cliente_sucursal", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycliente_sucursal(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM cliente_sucursal WHERE id = @p0", conn, id)
-        End Sub
-
         ''' <summary>Retires the branch.</summary>
         Public Sub UpdateBaja(conn As MySqlConnection, trn As MySqlTransaction)
             baja = True

@@ -20,18 +20,6 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "comunicacion", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("comunicacion", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycomunicacion(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM comunicacion WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Entidad As entidad
         Public Property Entidad As entidad
             Get

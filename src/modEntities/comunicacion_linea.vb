@@ -24,18 +24,6 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "comunicacion_linea", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("comunicacion_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycomunicacion_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM comunicacion_linea WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Comunicacion As comunicacion
         Public Property Comunicacion As comunicacion
             Get

@@ -15,22 +15,6 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "cred_deb", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("cred_deb", id, conn, trn)
-        End Sub
-
-        Public Sub FillBycred_deb(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM cred_deb WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Factura_linea As factura_linea
         Public ReadOnly Property Factura_linea As factura_linea
             Get

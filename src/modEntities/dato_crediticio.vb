@@ -36,14 +36,6 @@ Namespace Global.modEntities
             If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
         End Sub
 
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("dato_crediticio", id, conn, trn)
-        End Sub
-
-        Public Sub FillBydato_crediticio(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM dato_crediticio WHERE id = @p0", conn, id)
-        End Sub
-
         ' Issue 13: el domicilio de la propiedad donde vive.
         Public Property domicilio_propiedad As String = ""
     End Class

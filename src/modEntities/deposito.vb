@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     ''' <summary>Un deposito de una sucursal (tambien el movil de un vendedor, por su nro_deposito), con las entidades que lo usan.</summary>
@@ -24,27 +22,6 @@ Namespace Global.modEntities
                 _lst_DepositoEntidad = value
             End Set
         End Property
-
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "deposito", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "deposito", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("deposito", id, conn, trn)
-        End Sub
-
-        Public Sub FillBydeposito(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM deposito WHERE id = @p0", conn, id)
-        End Sub
 
         ' Issue 11: stock.
         Public Property descripcion As String = ""

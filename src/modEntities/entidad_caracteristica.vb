@@ -27,10 +27,6 @@ Namespace Global.modEntities
             If id <> 0 Then ClsDatos.Borrar("entidad_caracteristica", id, conn, trn)
         End Sub
 
-        Public Sub FillByentidad_caracteristica(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM entidad_caracteristica WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Caracteristica As caracteristica
         Public Property Caracteristica As caracteristica
             Get

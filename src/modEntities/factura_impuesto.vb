@@ -16,22 +16,6 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "factura_impuesto", conn, trn)
             Return id
         End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "factura_impuesto", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("factura_impuesto", id, conn, trn)
-        End Sub
-
-        Public Sub FillByfactura_impuesto(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM factura_impuesto WHERE id = @p0", conn, id)
-        End Sub
     End Class
 
 End Namespace

@@ -39,18 +39,6 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "factura_linea", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("factura_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillByfactura_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM factura_linea WHERE id = @p0", conn, id)
-        End Sub
-
         Public Const vNombreAdicImporteFinanciado As String = "importe_financiado"
         Public Const vNombreAdicPorcPromocion As String = "porcentaje_promocion"
         Public Const vNombreAdicPorcInteres As String = "porcentaje_interes"

@@ -22,14 +22,6 @@ Namespace Global.modEntities
         Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
             If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
         End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("fiscal_lote", id, conn, trn)
-        End Sub
-
-        Public Sub FillByfiscal_lote(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM fiscal_lote WHERE id = @p0", conn, id)
-        End Sub
     End Class
 
 End Namespace

@@ -27,10 +27,6 @@ Namespace Global.modEntities
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("foto", id, conn, trn)
         End Sub
-
-        Public Sub FillByfoto(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM foto WHERE id = @p0", conn, id)
-        End Sub
     End Class
 
 End Namespace

@@ -287,10 +287,6 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "libro_diario", conn, trn)
         End Sub
 
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Borrar("libro_diario", id, conn, trn)
-        End Sub
-
         ''' <summary>The lines of those vouchers (of the entity, where one is given).</summary>
         Public Shared Function FillListByComprobantes(comprobantes As List(Of String), conn As MySqlConnection, Optional entidad_id As Integer = 0) As List(Of libro_diario)
             If comprobantes.Count = 0 Then Return New List(Of libro_diario)

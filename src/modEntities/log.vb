@@ -14,10 +14,6 @@ Namespace Global.modEntities
         Public Property adicionales As String = ""
         Public Property EstadoFila As String = ""
 
-        Public Sub FillBylog(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM log WHERE id = @p0", conn, id)
-        End Sub
-
         Public Sub New()
         End Sub
 
@@ -47,10 +43,6 @@ Namespace Global.modEntities
         Public Sub setAdicional(nombre As String, valor As Object)
             adicionales = ClsDatos.PonerAdicional(adicionales, nombre, valor)
         End Sub
-
-        Public Function getAdicional(nombre As String) As String
-            Return ClsDatos.LeerAdicional(adicionales, nombre)
-        End Function
 
         ''' <summary>Inserts the entry, at the server's time and by the session's user where it has none.</summary>
         Public Sub Insert(conn As MySqlConnection, trn As MySqlTransaction)

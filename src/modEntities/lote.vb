@@ -15,22 +15,6 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "lote", conn, trn)
             Return id
         End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "lote", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("lote", id, conn, trn)
-        End Sub
-
-        Public Sub FillBylote(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM lote WHERE id = @p0", conn, id)
-        End Sub
     End Class
 
 End Namespace

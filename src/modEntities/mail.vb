@@ -14,20 +14,8 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "mail", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("mail", id, conn, trn)
-        End Sub
-
-        Public Sub FillBymail(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM mail WHERE id = @p0", conn, id)
         End Sub
 
         Public Shared Function FillListByEntidad(entidad_id As Integer, conn As MySqlConnection) As List(Of mail)

@@ -18,16 +18,8 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "marketing", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("marketing", id, conn, trn)
-        End Sub
-
-        Public Sub FillBymarketing(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM marketing WHERE id = @p0", conn, id)
         End Sub
     End Class
 

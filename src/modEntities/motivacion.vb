@@ -19,16 +19,8 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "motivacion", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("motivacion", id, conn, trn)
-        End Sub
-
-        Public Sub FillBymotivacion(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM motivacion WHERE id = @p0", conn, id)
         End Sub
 
         ' Issue 13: la fuente en la pantalla del socio.

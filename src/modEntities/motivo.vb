@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     ''' <summary>A reason for a communication, in a tree (padre_id).</summary>
@@ -9,27 +7,6 @@ Namespace Global.modEntities
         Public Property padre_id As Integer
         Public Property tipo As String = ""
         Public Property EstadoFila As String = ""
-
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "motivo", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "motivo", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("motivo", id, conn, trn)
-        End Sub
-
-        Public Sub FillBymotivo(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM motivo WHERE id = @p0", conn, id)
-        End Sub
 
         Public Shared Function getMotivoId(nombre As String, padre_id As Integer, tipo As String) As Integer
             Return ClsDatos.IdPorNombre("motivo", "nombre", nombre, "padre_id", padre_id, "tipo", If(tipo, ""))

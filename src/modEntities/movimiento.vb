@@ -17,20 +17,8 @@ Namespace Global.modEntities
         Public Property estado As String = ""
         Public Property EstadoFila As String = ""
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "movimiento", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("movimiento", id, conn, trn)
-        End Sub
-
-        Public Sub FillBymovimiento(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM movimiento WHERE id = @p0", conn, id)
         End Sub
 
         ''' <summary>INGRESO or EGRESO, as read with the unit's movements.</summary>

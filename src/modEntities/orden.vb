@@ -12,25 +12,8 @@ Namespace Global.modEntities
         Public Property facturada As Boolean
         Public Property EstadoFila As String = ""
 
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "orden", conn, trn)
-            Return id
-        End Function
-
         Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
             ClsDatos.Actualizar(Me, "orden", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("orden", id, conn, trn)
-        End Sub
-
-        Public Sub FillByorden(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM orden WHERE id = @p0", conn, id)
         End Sub
 
         Private _Cliente As cliente

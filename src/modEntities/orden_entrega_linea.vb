@@ -26,18 +26,6 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "orden_entrega_linea", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("orden_entrega_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillByorden_entrega_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM orden_entrega_linea WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Producto As producto
         Public Property Producto As producto
             Get

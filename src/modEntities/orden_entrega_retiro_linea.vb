@@ -16,20 +16,8 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "orden_entrega_retiro_linea", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("orden_entrega_retiro_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillByorden_entrega_retiro_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM orden_entrega_retiro_linea WHERE id = @p0", conn, id)
         End Sub
 
         Public Shared Function FillListByOrden_entrega_linea(orden_entrega_linea_id As Integer, conn As MySqlConnection) As List(Of orden_entrega_retiro_linea)

@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     ''' <summary>A line of a repair order, with the communication it came from.</summary>
@@ -10,27 +8,6 @@ Namespace Global.modEntities
         Public Property descripcion As String = ""
         Public Property precio As Decimal
         Public Property EstadoFila As String = ""
-
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "orden_linea", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "orden_linea", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("orden_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillByorden_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM orden_linea WHERE id = @p0", conn, id)
-        End Sub
 
         Private _Comunicacion_Linea As comunicacion_linea
         Public Property Comunicacion_Linea As comunicacion_linea

@@ -28,22 +28,6 @@ Namespace Global.modEntities
             Return id
         End Function
 
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "pago_tarjeta", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("pago_tarjeta", id, conn, trn)
-        End Sub
-
-        Public Sub FillBypago_tarjeta(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM pago_tarjeta WHERE id = @p0", conn, id)
-        End Sub
-
         ''' <summary>Fills with the card payment of that lot and coupon (empty if none).</summary>
         Public Sub FillByCupon(lote_id As Integer, cupon As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM pago_tarjeta WHERE lote_id = @p0 AND cupon = @p1 ORDER BY id LIMIT 1", conn, lote_id, cupon)

@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     ''' <summary>A delivery line planned on a prefactura line.</summary>
@@ -13,27 +11,6 @@ Namespace Global.modEntities
         Public Property descripcion As String = ""
         Public Property tipo_entrega As String = ""
         Public Property EstadoFila As String = ""
-
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "preorden_entrega_linea", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "preorden_entrega_linea", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("preorden_entrega_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillBypreorden_entrega_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM preorden_entrega_linea WHERE id = @p0", conn, id)
-        End Sub
 
         Private _Producto As producto
         Public Property Producto As producto

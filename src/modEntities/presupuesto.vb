@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     ''' <summary>Un presupuesto a un cliente, con sus líneas.</summary>
@@ -26,10 +24,6 @@ Namespace Global.modEntities
                 Return _Cliente
             End Get
         End Property
-
-        Public Sub FillBypresupuesto(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM presupuesto WHERE id = @p0", conn, id)
-        End Sub
     End Class
 
 End Namespace

@@ -25,14 +25,6 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "producto", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("producto", id, conn, trn)
-        End Sub
-
         Public Sub FillByproducto(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM producto WHERE id = @p0", conn, id)
         End Sub

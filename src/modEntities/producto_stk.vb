@@ -30,14 +30,6 @@ Namespace Global.modEntities
             If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
         End Sub
 
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("producto_stk", id, conn, trn)
-        End Sub
-
-        Public Sub FillByproducto_stk(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM producto_stk WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Producto As producto
         Public Property Producto As producto
             Get

@@ -25,14 +25,6 @@ Namespace Global.modEntities
             If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
         End Sub
 
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("promocion", id, conn, trn)
-        End Sub
-
-        Public Sub FillBypromocion(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM promocion WHERE id = @p0", conn, id)
-        End Sub
-
         Private _lstPromocionLinea As List(Of promocion_linea)
         Public Property lstPromocionLinea As List(Of promocion_linea)
             Get

@@ -38,10 +38,6 @@ Namespace Global.modEntities
             If id <> 0 Then ClsDatos.Borrar("promocion_linea", id, conn, trn)
         End Sub
 
-        Public Sub FillBypromocion_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM promocion_linea WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Producto As producto
         Public Property Producto As producto
             Get

@@ -1,5 +1,3 @@
-Imports MySql.Data.MySqlClient
-
 Namespace Global.modEntities
 
     ''' <summary>
@@ -16,27 +14,6 @@ Namespace Global.modEntities
         Public Property tipo_factura_id As Integer
         Public Property adicionales As String = ""
         Public Property EstadoFila As String = ""
-
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "pto_vta", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "pto_vta", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("pto_vta", id, conn, trn)
-        End Sub
-
-        Public Sub FillBypto_vta(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM pto_vta WHERE id = @p0", conn, id)
-        End Sub
 
         Public Function getAdicional(nombre As String) As String
             Return ClsDatos.LeerAdicional(adicionales, nombre)

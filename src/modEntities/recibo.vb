@@ -28,16 +28,8 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "recibo", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("recibo", id, conn, trn)
-        End Sub
-
-        Public Sub FillByrecibo(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM recibo WHERE id = @p0", conn, id)
         End Sub
 
         Private _lst_ReciboLinea As List(Of recibo_linea)

@@ -18,22 +18,6 @@ Namespace Global.modEntities
             id = ClsDatos.Insertar(Me, "recibo_linea", conn, trn)
             Return id
         End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "recibo_linea", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("recibo_linea", id, conn, trn)
-        End Sub
-
-        Public Sub FillByrecibo_linea(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM recibo_linea WHERE id = @p0", conn, id)
-        End Sub
     End Class
 
 End Namespace

@@ -27,10 +27,6 @@ Namespace Global.modEntities
             If id <> 0 Then ClsDatos.Borrar("relacion", id, conn, trn)
         End Sub
 
-        Public Sub FillByrelacion(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM relacion WHERE id = @p0", conn, id)
-        End Sub
-
         Private _Entidad_destino As entidad
         Public Property Entidad_destino As entidad
             Get

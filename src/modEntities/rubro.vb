@@ -18,16 +18,8 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "rubro", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("rubro", id, conn, trn)
-        End Sub
-
-        Public Sub FillByrubro(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM rubro WHERE id = @p0", conn, id)
         End Sub
 
         ''' <summary>The category with its path in the tree, for lists ("A -> B").</summary>

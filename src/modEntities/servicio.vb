@@ -19,23 +19,6 @@ Namespace Global.modEntities
         Public Property precio As Decimal
         Public Property EstadoFila As String = ""
 
-        Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
-            id = ClsDatos.Insertar(Me, "servicio", conn, trn)
-            Return id
-        End Function
-
-        Public Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
-            ClsDatos.Actualizar(Me, "servicio", conn, trn)
-        End Sub
-
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("servicio", id, conn, trn)
-        End Sub
-
         Public Sub FillByservicio(id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM servicio WHERE id = @p0", conn, id)
         End Sub

@@ -28,14 +28,6 @@ Namespace Global.modEntities
             If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
         End Sub
 
-        Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
-            If id <> 0 Then ClsDatos.Borrar("sf_guard_user", id, conn, trn)
-        End Sub
-
-        Public Sub FillBysf_guard_user(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM sf_guard_user WHERE id = @p0", conn, id)
-        End Sub
-
         Public Sub FillByCliente(cliente_id As Integer, conn As MySqlConnection)
             ClsDatos.Llenar(Me, "SELECT * FROM sf_guard_user WHERE cliente_id = @p0 ORDER BY id LIMIT 1", conn, cliente_id)
         End Sub

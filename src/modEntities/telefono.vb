@@ -22,16 +22,8 @@ Namespace Global.modEntities
             ClsDatos.Actualizar(Me, "telefono", conn, trn)
         End Sub
 
-        Public Sub InsertUpdate(conn As MySqlConnection, trn As MySqlTransaction)
-            If id = 0 Then Insert(conn, trn) Else Update(conn, trn)
-        End Sub
-
         Public Sub Delete(conn As MySqlConnection, trn As MySqlTransaction)
             If id <> 0 Then ClsDatos.Borrar("telefono", id, conn, trn)
-        End Sub
-
-        Public Sub FillBytelefono(id As Integer, conn As MySqlConnection)
-            ClsDatos.Llenar(Me, "SELECT * FROM telefono WHERE id = @p0", conn, id)
         End Sub
 
         ''' <summary>A client that has the same phone: its document and name.</summary>

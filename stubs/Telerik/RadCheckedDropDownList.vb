@@ -8,9 +8,6 @@ Imports System.Windows.Forms
 Namespace Telerik.WinControls.UI
 
     Public Enum SizingMode
-        None
-        RightBottom
-        UpDown
         UpDownAndRightBottom
     End Enum
 

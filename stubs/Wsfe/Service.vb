@@ -26,7 +26,6 @@ Namespace wsfev1
         Public Property PtoVta As Integer
         Public Property CbteTipo As Integer
         Public Property CbteNro As Integer
-        Public Property Errors As Err()
     End Class
 
     Public Class AlicIva
