@@ -44,6 +44,7 @@ Class ClsProcesoEcom
             Dim linea As String = ""
             Dim sLine As String = My.Computer.FileSystem.ReadAllText(fd.FileName)
             Progress.Minimum = 0
+            Progress.Value = 0
             ' The maximum counts every character including line breaks, while progress only adds
             ' line lengths, so the bar stays short of full until it is forced to the maximum after
             ' the loop.
@@ -101,6 +102,7 @@ Class ClsProcesoEcom
             Dim linea As String = ""
             Dim sLine As String = My.Computer.FileSystem.ReadAllText(fd.FileName)
             Progress.Minimum = 0
+            Progress.Value = 0
             Progress.Maximum = sLine.Length
             While Not linea Is Nothing
                 Dim Ecom As New ArchivoEcom

@@ -461,8 +461,31 @@ Public Class ClsVendedor
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The percentages the user changed in this payment are stored on the period's commission
+    ''' tied to the payment method or product, the one buscarComision reads, so the next search of
+    ''' the period offers them. Lines left as offered write nothing.
+    ''' </summary>
     Public Sub ActualizarComisiones(periodo As String)
-
+        IniciarTrn()
+        Try
+            For Each fp In LstFormaPagoComision.FindAll(Function(x) x.porcentajeEditado)
+                For Each cfp In comision_forma_pago.FillList(getConn).Where(Function(c) c.forma_pago_id = fp.ID And c.Comision.periodo = periodo)
+                    cfp.Comision.porcentaje = fp.comisionPorcentaje
+                    cfp.Comision.Update(getConn, gettrn)
+                Next
+            Next
+            For Each combo In LstComboPagoComision.FindAll(Function(x) x.porcentajeEditado)
+                For Each cp In comision_producto.FillList(getConn).Where(Function(c) c.producto_id = combo.ID And c.Comision.periodo = periodo)
+                    cp.Comision.porcentaje = combo.comisionPorcentaje
+                    cp.Comision.Update(getConn, gettrn)
+                Next
+            Next
+            gettrn.Commit()
+        Catch ex As Exception
+            gettrn.Rollback()
+            Throw New Exception(ex.Message)
+        End Try
     End Sub
 
 #End Region

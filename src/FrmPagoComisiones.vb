@@ -114,11 +114,11 @@ Public Class FrmPagoComisiones
 
     Private Sub btnQuitarGasto_Click(sender As Object, e As EventArgs) Handles btnQuitarGasto.Click
         ' The grid is bound to a filtered copy of the list, but the copy holds the same line
-        ' objects, so Remove finds the selected one. The context menu disables this action when
-        ' the grid is empty.
+        ' objects, so Remove finds the selected one and RemoveCurrent drops its row (rebinding to
+        ' the shorter list breaks Mono's grid when the last row is current). The context menu
+        ' disables this action when the grid is empty.
         Cls.Factura.lst_FacturaLinea.Remove(bgsGasto(bgsGasto.Position))
-        bgsGasto.DataSource = Cls.Factura.lst_FacturaLinea.Where(Function(fl) fl.gasto_tipo_id > 0).ToList
-        bgsGasto.ResetBindings(False)
+        bgsGasto.RemoveCurrent()
         CalcularTotales()
     End Sub
 
@@ -223,8 +223,9 @@ Public Class FrmPagoComisiones
     ''' This serves both sales grids, told apart by the sender's name. Only the percentage is
     ''' edited, and the amount is recomputed from it.
     ''' </summary>
-    Private Sub dgvVentasFormasPago_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
-
+    Private Sub dgvVentasFormasPago_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvVentasFormasPago.CellDoubleClick, dgvVentasCombo.CellDoubleClick
+        ' A double-click on the header row (the only one an empty grid has) edits nothing.
+        If e.RowIndex < 0 Then Return
         Dim etiquetaTxt As String = ""
         Dim Valor As Decimal = Nothing
         etiquetaTxt = "porcentaje"
@@ -241,6 +242,7 @@ Public Class FrmPagoComisiones
             If etiquetaTxt = "porcentaje" Then
                 Cls.PagoComsision.comisionPorcentaje = frm.Tag
                 Cls.PagoComsision.comisionImporte = calcularComision("I", Cls.PagoComsision.totalAComisionar, frm.Tag)
+                Cls.PagoComsision.porcentajeEditado = True
             End If
 
             bgsFormaPago.ResetBindings(False)

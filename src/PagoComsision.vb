@@ -11,4 +11,6 @@ Public Class PagoComsision
     Public Property totalAComisionar As Decimal
     Public Property comisionPorcentaje As Decimal
     Public Property comisionImporte As Decimal
+    ''' <summary>El usuario cambio el porcentaje ofrecido; ClsVendedor.ActualizarComisiones lo guarda.</summary>
+    Public Property porcentajeEditado As Boolean
 End Class

@@ -41,4 +41,35 @@ Public Class ProcesoEcomTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CadaImportacionEnLaMismaVentanaLeeSuArchivo()
+        Dim carpeta = Rendicion.Carpeta("ecom_dos")
+        Dim linea = Function(dni As String) "01" & "0000000000001" & ("SOCIO " & dni).PadRight(23) & "1" & dni & "00010000" & "1" & "00140000" & "001" & New String(" "c, 11) & "N" & vbCrLf
+        ' The bank's layout: document at 82 (11), name at 234 (30), jurisdiction at 298, amount in cents at 346 (15).
+        Dim banco = Function(dni As String) New String(" "c, 82) & dni.PadLeft(11, "0"c) & New String(" "c, 141) & ("BANCO " & dni).PadRight(30) & New String(" "c, 34) & "01" &
+                                            New String(" "c, 46) & "000000000050000" & New String(" "c, 9) & vbCrLf
+        File.WriteAllText(Path.Combine(carpeta, "uno.txt"), linea("31000901"))
+        File.WriteAllText(Path.Combine(carpeta, "dos.txt"), linea("31000902") & linea("31000903"))
+        File.WriteAllText(Path.Combine(carpeta, "banco.txt"), banco("31000904"))
+        Using frm As New FrmProcesoEcom
+            frm.Show()
+            ' Each import answers its file dialog with the file; what it shows: any error, then the documents read.
+            Dim importar = Function(boton As Button, archivo As String)
+                               Using dlg As New Dialogos(Path.Combine(carpeta, archivo))
+                                   boton.PerformClick()
+                                   Return String.Join(",", dlg.Mensajes.Where(Function(m) m.StartsWith("Error")).Concat(
+                                                      frm.dgvArchivo.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value))))
+                               End Using
+                           End Function
+            Assert.Equal("31000901", importar(frm.btnImportar, "uno.txt"))
+            ' The second import starts where the first left the bar (full) and still reads its own file.
+            Assert.Equal("31000902,31000903", importar(frm.btnImportar, "dos.txt"))
+            Assert.Equal("100%", frm.lblProgreso.Text)
+            Assert.Equal("31000904", importar(frm.btnImportarBcoCtes, "banco.txt"))
+            Assert.Equal("31000904", importar(frm.btnImportarBcoCtes, "banco.txt"))
+            Assert.Equal(500D, CDec(frm.dgvArchivo.Rows(0).Cells(3).Value))
+            Assert.True(frm.btnProcesar.Enabled)
+        End Using
+    End Sub
+
 End Class

@@ -206,7 +206,7 @@ Public Class VendedoresTests
         Dim saldo = Function() CDec(BD.Escalar("SELECT IFNULL(SUM(haber - debe), 0) FROM libro_diario WHERE entidad_id = 8002 AND cuenta_id = 8001"))
         Dim ordenes = Function() CInt(BD.Escalar("SELECT COUNT(*) FROM orden_pago WHERE proveedor_id = 8002"))
         Dim anticipoAntes = Anticipos(8002), saldoAntes = saldo(), ordenesAntes = ordenes()
-        Using ppal As New FrmPrincipal, dlg As New Respuestas(250D, -100D, DialogResult.Yes, DialogResult.No, DialogResult.Yes, DialogResult.No)
+        Using ppal As New FrmPrincipal, dlg As New Respuestas(250D, -100D, 30D, DialogResult.Yes, DialogResult.No, DialogResult.Yes, DialogResult.No)
             Dim frm = Abrir(Of FrmPagoComisiones)(ppal, ppal.mnuPagoComisiones)
             ' Enter with no vendor does not search: it clears.
             frm.cbxVendedor.ComboBox.SelectedIndex = -1
@@ -219,6 +219,12 @@ Public Class VendedoresTests
             Assert.Equal({"COMBUSTIBLE", "TELEFONIA", "VIATICOS"}, frm.btnAgregarGasto.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
             frm.btnAgregarGasto.DropDownItems(0).PerformClick()
             frm.btnAgregarGasto.DropDownItems(1).PerformClick()
+            frm.btnAgregarGasto.DropDownItems(2).PerformClick()
+            Assert.Equal(C2(180), frm.lblTotalGastos.Text)
+            ' The last row removed: the grid keeps the other two and the totals follow.
+            frm.dgvGastos.CurrentCell = frm.dgvGastos.Rows(2).Cells(0)
+            frm.btnQuitarGasto.PerformClick()
+            Assert.Equal({"COMBUSTIBLE", "TELEFONIA"}, Filas(Of factura_linea)(frm.dgvGastos).Select(Function(l) l.descripcion))
             Assert.Equal(C2(150), frm.lblTotalGastos.Text)
             Assert.Equal(C2(830), frm.lblTotal.Text)
             frm.dgvGastos.CurrentCell = frm.dgvGastos.Rows(0).Cells(0)
@@ -245,6 +251,34 @@ Public Class VendedoresTests
         Assert.Equal(saldoAntes + 180D, saldo())
         Assert.Equal(ordenesAntes + 2, ordenes())
         Assert.Equal("1000.00/0,500.00/0", BD.Escalar("SELECT GROUP_CONCAT(importe, '/', forma_pago_id ORDER BY id) FROM (SELECT * FROM orden_pago WHERE proveedor_id = 8002 ORDER BY id DESC LIMIT 2) o"))
+    End Sub
+
+    <Fact>
+    Public Sub ElPorcentajeEditadoSeGuardaEnSuComisionYSeOfreceEnLaProximaBusqueda()
+        Dim porcentajes = Function() BD.Escalar("SELECT GROUP_CONCAT(id, ':', porcentaje ORDER BY id) FROM comision WHERE id IN (1, 3)")
+        Try
+            Using ppal As New FrmPrincipal, dlg As New Respuestas(7D, DialogResult.Yes, DialogResult.No)
+                Dim frm = Abrir(Of FrmPagoComisiones)(ppal, ppal.mnuPagoComisiones)
+                Buscar(frm, "MORENO, LUCIA", Semana, Semana.AddDays(6))
+                ' A double-click on cash asks for its percentage: 7% of 10000; the totals follow.
+                frm.dgvVentasFormasPago.CurrentCell = frm.dgvVentasFormasPago.Rows(0).Cells(0)
+                Disparar(frm.dgvVentasFormasPago, "OnCellDoubleClick", New DataGridViewCellEventArgs(4, 0))
+                Assert.Equal("EFECTIVO (0 cuotas):7:700", Filas(Of PagoComsision)(frm.dgvVentasFormasPago).Select(Function(x) x.descripcion & ":" & N(x.comisionPorcentaje) & ":" & N(x.comisionImporte)).First)
+                Assert.Equal(C2(880), frm.lblTotalComisiones.Text)
+                Assert.Equal(C2(880), frm.lblTotal.Text)
+                ' The NBCH rule changed meanwhile; this payment kept its 9%, so it does not write it back.
+                BD.Escalar("UPDATE comision SET porcentaje = 9.5 WHERE id = 3")
+                frm.btnRecalcular.PerformClick()
+                frm.btnConfirmar.PerformClick()
+                Assert.False(frm.btnConfirmar.Enabled)
+                Assert.Equal("1:7.00,3:9.50", porcentajes())
+                Buscar(frm, "MORENO, LUCIA", Semana, Semana.AddDays(6))
+                Assert.Equal({"EFECTIVO (0 cuotas):7:700", "NBCH (18 cuotas):9.5:190"},
+                             Filas(Of PagoComsision)(frm.dgvVentasFormasPago).Select(Function(x) x.descripcion & ":" & N(x.comisionPorcentaje) & ":" & N(x.comisionImporte)))
+            End Using
+        Finally
+            BD.Escalar("UPDATE comision SET porcentaje = CASE id WHEN 1 THEN 5 ELSE 9 END WHERE id IN (1, 3)")
+        End Try
     End Sub
 
 End Class
