@@ -12,7 +12,7 @@ INSERT INTO sucursal (id, nombre, nro, entidad_id, empresa_id) VALUES
   (1, 'CASA CENTRAL', 1, 1, 1);
 
 INSERT INTO usuario (id, entidad_id, usuario, nombre, apellido, activo, superusuario) VALUES
-  (1, NULL, 'admin', 'Ana', 'Administradora', 1, 0);
+  (1, 1, 'admin', 'Ana', 'Administradora', 1, 0);
 
 INSERT INTO rol (id, nombre) VALUES (1, 'ADMINISTRACION');
 INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (1, 1);
@@ -387,10 +387,10 @@ INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucur
   (8003, '0001-00008003', 'B', '2026-09-09', 8103, 8001, 1), (8004, '0001-00008004', 'B', '2026-09-10', 8101, 8002, 1),
   (8005, '0001-00008005', 'B', '2026-09-10', 8102, 8104, 1), (8006, '0001-00008006', 'B', '2026-09-12', 8103, 8002, 1),
   (8007, '0001-00008007', 'B', '2026-09-20', 8101, 8002, 1);
-INSERT INTO factura_linea (factura_id, producto_stk_id, servicio_id, descripcion, cantidad, precio) VALUES
-  (8001, 8001, 0, 'HELADERA', 1, 8000), (8002, 8001, 0, 'HELADERA', 2, 3000), (8002, 0, 8001, 'REFINANCIACION DE DEUDA', 1, 1000),
-  (8003, 8002, 0, 'COMBO DORMITORIO', 1, 4000), (8004, 8001, 0, 'HELADERA', 1, 10000), (8005, 8001, 0, 'HELADERA', 1, 6000),
-  (8006, 8001, 0, 'HELADERA', 1, 2000), (8007, 8001, 0, 'HELADERA', 9, 10000);
+INSERT INTO factura_linea (factura_id, producto_id, producto_stk_id, servicio_id, descripcion, cantidad, precio) VALUES
+  (8001, 8001, 8001, 0, 'HELADERA', 1, 8000), (8002, 8001, 8001, 0, 'HELADERA', 2, 3000), (8002, 0, 0, 8001, 'REFINANCIACION DE DEUDA', 1, 1000),
+  (8003, 8002, 8002, 0, 'COMBO DORMITORIO', 1, 4000), (8004, 8001, 8001, 0, 'HELADERA', 1, 10000), (8005, 8001, 8001, 0, 'HELADERA', 1, 6000),
+  (8006, 8001, 8001, 0, 'HELADERA', 1, 2000), (8007, 8001, 8001, 0, 'HELADERA', 9, 10000);
 INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES
   (8001, 8001, 1, 8000), (8002, 8002, 11410003, 7000), (8003, 8003, 10, 4000), (8004, 8004, 1, 10000),
   (8005, 8005, 1, 6000), (8006, 8006, 11410003, 2000), (8007, 8007, 1, 90000);
@@ -615,9 +615,9 @@ INSERT INTO remito_linea (remito_id, producto_id, producto_stk_id, deposito_orig
 INSERT INTO factura (id, nro_factura, tipo, tipo_factura, fecha, entidad_id, usuario_id, sucursal_id) VALUES
   (11001, '0001-00011001', 'B', 'VENTA', '2026-12-12', 11001, 1, 1),
   (11002, '0001-00011002', 'B', 'VENTA', '2026-12-12', 11001, 1, 1);
-INSERT INTO factura_linea (factura_id, producto_stk_id, deposito_id, descripcion, cod_bar, cantidad, precio, iva) VALUES
-  (11001, 11017, 11001, 'CAFETERA', '7791100110042', 1, 25000, 21),
-  (11002, 11018, 11001, 'CAFETERA', '7791100110042', 1, 25000, 21);
+INSERT INTO factura_linea (factura_id, producto_id, producto_stk_id, deposito_id, descripcion, cod_bar, cantidad, precio, iva) VALUES
+  (11001, 11004, 11017, 11001, 'CAFETERA', '7791100110042', 1, 25000, 21),
+  (11002, 11004, 11018, 11001, 'CAFETERA', '7791100110042', 1, 25000, 21);
 INSERT INTO pago (factura_id, forma_pago_id, importe) VALUES (11001, 1, 25000), (11002, 1, 25000);
 
 INSERT INTO proveedor (id, entidad_id, razon_social, codigo) VALUES (11001, 11003, 'ACME SA', '110');
@@ -658,6 +658,8 @@ INSERT INTO estado (id, nombre) VALUES (12001, 'ACTIVO');
 INSERT INTO comunicacion_estado (id, nombre) VALUES (12001, 'INICIADA'), (12002, 'FINALIZADA');
 INSERT INTO planes_financiacion (id, empresa_id, nombre, cuota, interes) VALUES (12001, 1, 'CONTADO', 1, 0), (12002, 1, '3 CUOTAS', 3, 10);
 INSERT INTO servicio (id, descripcion, tipo, iva, cuenta_id) VALUES (12001, 'SEÑA', 'SENA', 0, 0), (12002, 'REFINANCIACION DE DEUDA', 'REFINANCIACION', 0, 0);
+-- The adjustment line that FrmFacturaCliente adds for a gap between payments and total (SERVICIO_SALDO_VARIABLE_DIFERENCIA).
+INSERT INTO servicio (id, descripcion, tipo, iva, cuenta_id) VALUES (1, 'AJUSTE POR DIFERENCIA', 'AJUSTE', 0, 0);
 INSERT INTO cliente_categoria (id, categoria, descripcion, padre_id) VALUES
   (12001, 'MAYORISTA', 'MAY', 0), (12002, 'MINORISTA', 'MIN', 0), (12003, 'LIBRERIAS', 'LIB', 12001);
 INSERT INTO hobbie (id, nombre, fecha_celebracion) VALUES (12001, 'LECTURA', '23/04');
@@ -746,16 +748,17 @@ INSERT INTO usuario_rol (usuario_id, rol_id) VALUES (13001, 13001);
 INSERT INTO usuario_sucursal (id, usuario_id, sucursal_id) VALUES (13001, 13001, 1);
 INSERT INTO deposito_entidad (id, deposito_id, entidad_id) VALUES (13001, 12001, 13001);
 
--- The counter's payment methods (cash and MercadoPago QR), its point of sale for invoices (FC)
--- and the accounts the sale is posted on.
-INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES (13001, '1.1.3.13', 'MERCADOPAGO A COBRAR', 0, 0);
+-- The counter's payment methods (cash, MercadoPago QR and PAGOTIC), the invoice type (FC) of the
+-- point of sale that numbers its invoices (TIPO_FACTURA=FC) and the accounts the sale is posted on.
+INSERT INTO cuenta (id, codigo, descripcion, madre_id, cta_cte) VALUES (13001, '1.1.3.13', 'MERCADOPAGO A COBRAR', 0, 0), (13002, '1.1.3.14', 'PAGOTIC A COBRAR', 0, 0);
 INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable, orden, adicionales) VALUES
   (13001, 'EFECTIVO MOSTRADOR', 'EFECTIVO', 12001, 'CLIENTE', 1, 'comprobante=FACTURA'),
   (13002, 'MERCADOPAGO QR', 'MERCADOPAGO QR', 13001, 'CLIENTE', 2, 'comprobante=FACTURA'),
-  (13003, 'TRANSFERENCIA', 'TRANSFERENCIA', 11210003, 'CLIENTE', 3, 'comprobante=FACTURA');
-INSERT INTO forma_pago_sucursal (forma_pago_id, sucursal_id) VALUES (13001, 1), (13002, 1), (13003, 1);
+  (13003, 'TRANSFERENCIA', 'TRANSFERENCIA', 11210003, 'CLIENTE', 3, 'comprobante=FACTURA'),
+  (13004, 'PAGOTIC', 'PAGOTIC', 13002, 'CLIENTE', 4, 'comprobante=FACTURA');
+INSERT INTO forma_pago_sucursal (forma_pago_id, sucursal_id) VALUES (13001, 1), (13002, 1), (13003, 1), (13004, 1);
 INSERT INTO tipo_factura (id, nombre) VALUES (13001, 'FC');
-INSERT INTO pto_vta (id, nro, nombre, sucursal_id, conciliado, tipo_factura_id, adicionales) VALUES (13001, 13, 'MOSTRADOR SOCIOS', 1, 1, 13001, '');
+UPDATE pto_vta SET tipo_factura_id = 13001 WHERE id = 12001;
 INSERT INTO retencion (id, nombre) VALUES (13001, 'RETENCION IIBB');
 
 -- Products sold at the members' counter, with their sale price and VAT, and two stock units each

@@ -44,7 +44,10 @@ Partial Public Class FrmFacturaCliente
             End If
 
         End If
-        ' As for the lines: under Mono the bound payments raise no RowsAdded.
+    End Sub
+
+    Private Sub dgvPago_CurrentCellChanged(sender As Object, e As EventArgs) Handles dgvPago.CurrentCellChanged
+        ' As for the lines: under Mono the payments a binding makes, or a reset of it makes again, raise no RowsAdded.
         If dgvPago.RowCount > 0 Then dgvPago_RowsAdded(dgvPago, Nothing)
     End Sub
 

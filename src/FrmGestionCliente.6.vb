@@ -291,7 +291,7 @@ Partial Public Class FrmGestionCliente
         If Not ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "MODIFICAR TIPO FACTURA VENTA", True, "", "Creado dinamicamente, agregar descripcion") Then Exit Sub
 
         Dim frm As New FrmIngresar("Ingrese el Nuevo Tipo de Factura:", "TIPO",
-                                   factura.getTipoDeFactura(ClsVariablesSesion.Instancia.Sucursal.Empresa.condicion_iva, CType(Cls.Factura.Cliente, entidad).iva, False, False, True, True).ToList,
+                                   factura.getTipoDeFactura(ClsVariablesSesion.Instancia.Sucursal.Empresa.condicion_iva, CType(cFactura.Factura.Cliente, entidad).iva, False, False, True, True).ToList,
                                    "", "", "",
                                    "Tipo Factura")
         If CType(frm, Form).ShowDialog = DialogResult.OK Then

@@ -63,11 +63,14 @@ Public Class FrmIngresar
 
     ''' <summary>
     ''' Elige un elemento de la lista, mostrado por displayMember (valor elige el que tiene ese
-    ''' valueMember); con Aceptar el elemento queda en Tag.
+    ''' valueMember; etiqueta nombra lo que se elige: un texto, que un Boolean no puede ser, asi
+    ''' las llamadas de siete argumentos del primer constructor no caen en este); con Aceptar el
+    ''' elemento queda en Tag.
     ''' </summary>
-    Public Sub New(mensaje As String, titulo As String, lista As IList, Optional valueMember As String = "", Optional displayMember As String = "", Optional valor As Object = Nothing)
+    Public Sub New(mensaje As String, titulo As String, lista As IList, Optional valueMember As String = "", Optional displayMember As String = "", Optional valor As Object = Nothing, Optional etiqueta As IEnumerable(Of Char) = Nothing)
         Me.New(mensaje, titulo, Nothing, "S"c, 0, False, True)
         txtValor.Visible = False
+        cbxValor.AccessibleName = If(etiqueta Is Nothing, "", String.Concat(etiqueta))
         cbxValor.DisplayMember = displayMember
         cbxValor.ValueMember = valueMember
         Controls.Add(cbxValor)

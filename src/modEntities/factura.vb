@@ -180,12 +180,13 @@ Namespace Global.modEntities
             End Set
         End Property
 
-        ' Las cuotas del comprobante: sus lineas en el libro diario (entidad y numero de comprobante),
-        ' una fila por cuota con lo cargado, lo cobrado y el vencimiento.
+        ' Las cuotas del comprobante: sus lineas en el libro diario (entidad y numero de comprobante,
+        ' sin las de otro comprobante de su numero: una nota de otro tipo), una fila por cuota con
+        ' lo cargado, lo cobrado y el vencimiento.
         Private Function Cuotas() As List(Of libro_diario)
             Return ClsDatos.Lista(Of libro_diario)("SELECT cuota, MAX(cuotas) AS cuotas, SUM(debe) AS debe, SUM(haber) AS haber, SUM(debe - haber) AS saldo," &
                                                    " MIN(IF(debe > 0, vencimiento, NULL)) AS vencimiento FROM libro_diario WHERE entidad_id = @p0 AND comprobante = @p1" &
-                                                   " AND cuota > 0 GROUP BY cuota ORDER BY cuota", ClsVariablesSesion.Instancia.getConn, entidad_id, nro_factura)
+                                                   " AND factura_id IN (0, @p2) AND cuota > 0 GROUP BY cuota ORDER BY cuota", ClsVariablesSesion.Instancia.getConn, entidad_id, nro_factura, id)
         End Function
 
         ''' <summary>Lo que el cliente aun debe del comprobante en su cuenta corriente.</summary>

@@ -9,6 +9,13 @@ Namespace Global.modEntities
         Public Property mail As String = ""
         Public Property EstadoFila As String = ""
 
+        ''' <summary>The address, as the member's list of mails shows it.</summary>
+        Public ReadOnly Property v_email As String
+            Get
+                Return mail
+            End Get
+        End Property
+
         Public Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
             id = ClsDatos.Insertar(Me, "mail", conn, trn)
             Return id

@@ -121,6 +121,8 @@ Namespace Global.modTesoreria
                 l.debe = l.haber
                 l.haber = debe
                 l.proceso_id = p.id
+                ' An instalment's line is dated at its due date, not the receipt's, so the instalment keeps it.
+                If l.cuota > 0 Then l.vencimiento = libro_diario.FillListByCuotasCliente(getConn, l.entidad_id, Nothing, False, l.comprobante, Nothing).Find(Function(c) c.cuenta_id = l.cuenta_id AndAlso c.cuota = l.cuota).vencimiento
             Next
             libro_diario.AsientoContable(lineas, getConn, gettrn)
             Recibo.anulado = True

@@ -127,11 +127,13 @@ Public Class GestionClienteTests
             ' A new invoice is made in FrmFacturaCliente, for the client: a unit of the diary, paid in cash; saved, the hub lists it.
             Dim diario = VentasTests.Unidad(13001, 1000)
             Dim abierta As String = ""
+            Dim rapido As Boolean = True
             Using dlg As New Dialogos(Clic(Function(f)
                                                Dim fc = CType(f, FrmFacturaCliente)
                                                abierta = f.Text
                                                fc.txtCodigoProducto.Text = CStr(diario.id)
                                                fc.btnBuscarProducto.PerformClick()
+                                               rapido = fc.btnAddPago.Enabled
                                                fc.dgvPago.CurrentCell = fc.dgvPago.Rows(0).Cells(0)
                                                fc.btnModificarPago.PerformClick()
                                                Return fc.btnGuardar
@@ -139,6 +141,8 @@ Public Class GestionClienteTests
                 frm.btnAgregarFactura.PerformClick()
             End Using
             Assert.Equal("Factura de Cliente: GESTION, 15100 [MINORISTA]", abierta)
+            ' With its current-account payment already there, the quick-add payment button is off.
+            Assert.False(rapido)
             Dim nueva = CInt(BD.Escalar("SELECT f.id FROM factura f JOIN factura_linea l ON l.factura_id = f.id WHERE l.producto_stk_id = @p0", diario.id))
             Assert.Equal("C:" & fac.entidad_id & ":13001:1210.00", BD.Escalar("SELECT CONCAT(f.tipo, ':', f.entidad_id, ':', p.forma_pago_id, ':', p.importe) FROM factura f JOIN pago p ON p.factura_id = f.id WHERE f.id = @p0", nueva))
             Assert.Equal({fac.id, nueva}.OrderBy(Function(x) x), Items(Of factura)(frm.dgvFacturas).Select(Function(f) f.id).OrderBy(Function(x) x))
@@ -181,6 +185,26 @@ Public Class GestionClienteTests
                 frm.UnificarConvenioToolStripMenuItem.PerformClick()
             End Using
             Assert.Equal("15001", BD.Escalar("SELECT GROUP_CONCAT(DISTINCT cuenta_id) FROM libro_diario WHERE comprobante = @p0 AND cuota > 0", fac.nro_factura))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CadaComprobanteTieneSusCuotasAunqueOtroDeOtroTipoTengaSuNumero()
+        Dim fac = ClienteConVenta("15107")
+        ' Numbers run per document type: the invoice takes the one the next debit note of its point of sale gets.
+        Dim nd As New factura With {.tipo_factura = "NOTA DE DEBITO"}
+        Dim nro = "0002-" & CStr(nd.ReturnLastNro(1, "C", True, 12001)).PadLeft(8, "0"c)
+        BD.Escalar("UPDATE factura SET nro_factura = @p0 WHERE id = @p1; UPDATE libro_diario SET comprobante = @p0 WHERE comprobante = @p2 AND entidad_id = @p3", nro, fac.id, fac.nro_factura, fac.entidad_id)
+        Using principal As New FrmPrincipal
+            Dim frm = Abrir(principal, "15107")
+            ElegirFactura(frm, fac.id)
+            ' A debit note by concept on the invoice, on its agreement's account: one instalment of 150.
+            Using dlg As New Dialogos(Nota("GASTOS DE COBRANZA", "150"))
+                Manejar(frm, "btnNotaDeDébito_Click", Nothing, Nothing)
+            End Using
+            ' The grid shows each document's own instalments and debt.
+            Assert.Equal({"VENTA:" & nro & ":3:3000.00", "NOTA DE DEBITO:" & nro & ":1:150.00"},
+                         Items(Of factura)(frm.dgvFacturas).OrderBy(Function(f) f.id).Select(Function(f) f.tipo_factura & ":" & f.nro_factura & ":" & f.v_NroCuotas & ":" & f.v_DeudaTotal.ToString("0.00", Globalization.CultureInfo.InvariantCulture)))
         End Using
     End Sub
 
@@ -439,6 +463,31 @@ Public Class GestionClienteTests
             Assert.Equal("1:0.00,2:500.00,3:1000.00", String.Join(",", libro_diario.FillListByCuotasCliente(ClsVariablesSesion.Instancia.getConn, fac.entidad_id, Nothing, False, fac.nro_factura, Nothing).
                                                                        Select(Function(c) c.cuota & ":" & c.saldo.ToString("0.00", Globalization.CultureInfo.InvariantCulture))))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnularUnReciboDejaCadaCuotaConSuVencimiento()
+        Dim fac = ClienteConVenta("15108")
+        Dim cuotas = Function() String.Join(",", libro_diario.FillListByCuotasCliente(ClsVariablesSesion.Instancia.getConn, fac.entidad_id, Nothing, False, fac.nro_factura, Nothing).
+                                                 OrderBy(Function(c) c.cuota).Select(Function(c) c.cuota & ":" & c.vencimiento.ToString("d") & ":" & c.saldo.ToString("0.00", Globalization.CultureInfo.InvariantCulture)))
+        Dim antes = cuotas()
+        Using principal As New FrmPrincipal
+            Dim frm = Abrir(principal, "15108")
+            frm.tabGestion.SelectedTab = frm.tbpRecibos
+            ' 2500 pays the first two instalments and half of the third, which is not yet due; then the receipt is annulled.
+            Using dlg As New Dialogos(Cobro("2500"))
+                frm.btnNuevoRecibo.PerformClick()
+            End Using
+            Assert.Equal({"1|1000.00", "2|1000.00", "3|500.00"}, Informe("cuota", "importe"))
+            Dim r = Items(Of recibo)(frm.dgvRecibos).Single
+            Elegir(Of recibo)(frm.dgvRecibos, Function(x) x.id = r.id)
+            Using dlg As New Dialogos(DialogResult.OK, DialogResult.OK)
+                frm.btnAnularRecibo.PerformClick()
+            End Using
+            Assert.True(CBool(BD.Escalar("SELECT anulado FROM recibo WHERE id = @p0", r.id)))
+        End Using
+        ' Owed again as before, each due when it was.
+        Assert.Equal(antes, cuotas())
     End Sub
 
 End Class
