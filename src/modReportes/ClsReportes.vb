@@ -183,7 +183,7 @@ Namespace Global.modReportes
         ''' </summary>
         Public Shared Function VentasPorVendedor(prefacturas As Boolean, desde As Date, hasta As Date, sucursal_id As Integer, conciliado As String, importes As Boolean) As DataTable
             Dim valores As New List(Of Object)
-            Dim sql = "SELECT IFNULL(CONCAT_WS(', ', u.apellido, u.nombre), 'SIN VENDEDOR') AS Vendedor, COUNT(DISTINCT c.id) AS Comprobantes, COUNT(DISTINCT c.entidad_id) AS Clientes," &
+            Dim sql = "SELECT IFNULL(NULLIF(CONCAT_WS(', ', u.apellido, u.nombre), ''), 'SIN VENDEDOR') AS Vendedor, COUNT(DISTINCT c.id) AS Comprobantes, COUNT(DISTINCT c.entidad_id) AS Clientes," &
                       " SUM" & ImporteLinea & " AS Importe, SUM(IF(s.tipo = 'REFINANCIACION', " & ImporteLinea & ", 0)) AS Refinanciado" &
                       LineasVendidas(prefacturas, desde, hasta, sucursal_id, conciliado, valores) & " GROUP BY c.usuario_id ORDER BY Importe DESC, Vendedor"
             Dim dt = Consultar(sql, valores)

@@ -18,7 +18,7 @@ Namespace Global.modReportes
 
         Public Sub CargarDatos(mayorista As Boolean)
             Dim dias = CInt(parametro.GetValor("DIAS INCOBRABLE", "90", "Dias de atraso desde los que una cuota se cuenta como incobrable"))
-            Dim sql = "SELECT IFNULL(CONCAT_WS(', ', u.apellido, u.nombre), 'SIN VENDEDOR') AS Vendedor, COUNT(DISTINCT q.entidad_id) AS Clientes, COUNT(*) AS Cuotas, SUM(q.saldo) AS Deuda" &
+            Dim sql = "SELECT IFNULL(NULLIF(CONCAT_WS(', ', u.apellido, u.nombre), ''), 'SIN VENDEDOR') AS Vendedor, COUNT(DISTINCT q.entidad_id) AS Clientes, COUNT(*) AS Cuotas, SUM(q.saldo) AS Deuda" &
                       " FROM " & ClsReportes.CuotasVencidas & " LEFT JOIN factura f ON f.id = IF(q.factura_id > 0, q.factura_id," &
                       " (SELECT MIN(x.id) FROM factura x WHERE x.nro_factura = q.comprobante AND x.entidad_id = q.entidad_id)) LEFT JOIN usuario u ON u.id = f.usuario_id" &
                       " WHERE TRUE" & ClsReportes.CondicionMayorista("q.entidad_id", mayorista) & " GROUP BY f.usuario_id ORDER BY Deuda DESC, Vendedor"
