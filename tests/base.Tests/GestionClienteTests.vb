@@ -184,7 +184,7 @@ Public Class GestionClienteTests
                                            End Function, DialogResult.Yes, DialogResult.OK))
                 frm.UnificarConvenioToolStripMenuItem.PerformClick()
             End Using
-            Assert.Equal("15001", BD.Escalar("SELECT GROUP_CONCAT(DISTINCT cuenta_id) FROM libro_diario WHERE comprobante = @p0 AND cuota > 0", fac.nro_factura))
+            Assert.Equal("15001", BD.Escalar("SELECT GROUP_CONCAT(DISTINCT cuenta_id) FROM libro_diario WHERE comprobante = @p0 AND cuota > 0 AND entidad_id = @p1", fac.nro_factura, fac.entidad_id))
         End Using
     End Sub
 
@@ -408,7 +408,7 @@ Public Class GestionClienteTests
             End Using
             ' It is owed again, on its account, against the account the bank credited.
             Assert.Equal("12001:0.00:1000.00,15001:1000.00:0.00", BD.Escalar("SELECT GROUP_CONCAT(l.cuenta_id, ':', l.debe, ':', l.haber ORDER BY l.cuenta_id) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id" &
-                                                                            " WHERE p.operacion = 'REVERSION CUOTA DEBITADA' AND l.comprobante = @p0", fac.nro_factura))
+                                                                            " WHERE p.operacion = 'REVERSION CUOTA DEBITADA' AND l.comprobante = @p0 AND p.id IN (SELECT proceso_id FROM libro_diario WHERE entidad_id = @p1)", fac.nro_factura, fac.entidad_id))
             Assert.False(ClsDatos.PorId(Of factura)("factura", fac.id).vTieneCuotasDebitadas)
             ' The last instalment: due a month later, and 1200 instead of 1000; the 200 posted against sales.
             Dim vence = ClsDatos.Lista(Of libro_diario)("SELECT * FROM libro_diario WHERE proceso_id = @p0 AND cuota = 3", ClsVariablesSesion.Instancia.getConn, fac.proceso_id).Single.vencimiento.AddMonths(1)
@@ -424,7 +424,7 @@ Public Class GestionClienteTests
             Dim cuota3 = libro_diario.FillListByCuotasCliente(ClsVariablesSesion.Instancia.getConn, fac.entidad_id, Nothing, False, fac.nro_factura, Nothing).Single(Function(c) c.cuota = 3)
             Assert.Equal({vence.ToString("d"), "1200.00"}, {cuota3.vencimiento.ToString("d"), cuota3.saldo.ToString("0.00", Globalization.CultureInfo.InvariantCulture)})
             Assert.Equal("12003:0.00:200.00,15001:200.00:0.00", BD.Escalar("SELECT GROUP_CONCAT(l.cuenta_id, ':', l.debe, ':', l.haber ORDER BY l.cuenta_id) FROM libro_diario l JOIN proceso p ON p.id = l.proceso_id" &
-                                                                           " WHERE p.operacion = 'MODIFICACION CUOTAS' AND l.comprobante = @p0", fac.nro_factura))
+                                                                           " WHERE p.operacion = 'MODIFICACION CUOTAS' AND l.comprobante = @p0 AND p.id IN (SELECT proceso_id FROM libro_diario WHERE entidad_id = @p1)", fac.nro_factura, fac.entidad_id))
         End Using
     End Sub
 

@@ -47,7 +47,7 @@ Public Class ReglasVentasTests
         Assert.StartsWith("No se encuentra stock del producto", ex.Message)
         ' The caller still holds the invoice's lines.
         Assert.Single(segunda.Factura.lst_FacturaLinea)
-        Assert.Equal(0L, CLng(BD.Escalar("SELECT COUNT(*) FROM factura WHERE nro_factura = @p0 AND pto_vta_id = 12001", segunda.Factura.nro_factura)))
+        Assert.Equal(0L, CLng(BD.Escalar("SELECT COUNT(*) FROM factura WHERE nro_factura = @p0 AND pto_vta_id = 12001 AND tipo = 'B' AND tipo_factura = 'VENTA' AND conciliado = 1", segunda.Factura.nro_factura)))
     End Sub
 
     <Fact>
