@@ -519,9 +519,13 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ''' <summary>The next number of its kind at its own point of sale (the screen passes no other, ""), as the other ReturnLastNro.</summary>
+        ''' <summary>
+        ''' The next number of its kind at its own point of sale (the screen passes no other, ""), as the other ReturnLastNro;
+        ''' while it has none, at the branch's invoicing one (TIPO_FACTURA=FC), where the screen stores it.
+        ''' </summary>
         Public Function ReturnLastNro(sucursal_id As Integer, tipo As String, conciliado As Boolean, ptoVta As String) As Integer
-            Return ReturnLastNro(sucursal_id, tipo, conciliado, If(ptoVta = "", pto_vta_id, CInt(ptoVta)))
+            Dim facturacion = ClsEnumerados.Instancia.lstPtoVta.Find(Function(x) x.conciliado AndAlso x.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id AndAlso x.hasAdicional("TIPO_FACTURA", "FC"))
+            Return ReturnLastNro(sucursal_id, tipo, conciliado, If(ptoVta <> "", CInt(ptoVta), If(pto_vta_id = 0 AndAlso facturacion IsNot Nothing, facturacion.id, pto_vta_id)))
         End Function
 
         ''' <summary>Reads the invoice again, with its lines, payments and the rest read anew.</summary>

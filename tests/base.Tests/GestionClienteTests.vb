@@ -128,9 +128,12 @@ Public Class GestionClienteTests
             Dim diario = VentasTests.Unidad(13001, 1000)
             Dim abierta As String = ""
             Dim rapido As Boolean = True
+            Dim numero As String = ""
+            Dim siguiente = New factura With {.tipo_factura = "VENTA"}.ReturnLastNro(1, "C", True, 12001)
             Using dlg As New Dialogos(Clic(Function(f)
                                                Dim fc = CType(f, FrmFacturaCliente)
                                                abierta = f.Text
+                                               numero = fc.txtNroFact.Text
                                                fc.txtCodigoProducto.Text = CStr(diario.id)
                                                fc.btnBuscarProducto.PerformClick()
                                                rapido = fc.btnAddPago.Enabled
@@ -143,6 +146,8 @@ Public Class GestionClienteTests
             Assert.Equal("Factura de Cliente: GESTION, 15100 [MINORISTA]", abierta)
             ' With its current-account payment already there, the quick-add payment button is off.
             Assert.False(rapido)
+            ' Numbered in the series of the point of sale it is stored on.
+            Assert.Equal(CStr(siguiente).PadLeft(8, "0"c), numero)
             Dim nueva = CInt(BD.Escalar("SELECT f.id FROM factura f JOIN factura_linea l ON l.factura_id = f.id WHERE l.producto_stk_id = @p0", diario.id))
             Assert.Equal("C:" & fac.entidad_id & ":13001:1210.00", BD.Escalar("SELECT CONCAT(f.tipo, ':', f.entidad_id, ':', p.forma_pago_id, ':', p.importe) FROM factura f JOIN pago p ON p.factura_id = f.id WHERE f.id = @p0", nueva))
             Assert.Equal({fac.id, nueva}.OrderBy(Function(x) x), Items(Of factura)(frm.dgvFacturas).Select(Function(f) f.id).OrderBy(Function(x) x))
