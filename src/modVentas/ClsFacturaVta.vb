@@ -180,6 +180,11 @@ Namespace Global.modVentas
                     p.PagoCtaCte.proceso_id = Factura.proceso_id
                     p.PagoCtaCte.Insert(getConn, gettrn)
                 End If
+                ' A payment credited to an account (the QR order) keeps the service's reference.
+                If p.PagoCuenta.nro_referencia <> "" Then
+                    p.PagoCuenta.pago_id = p.id
+                    p.PagoCuenta.id = ClsDatos.Insertar(p.PagoCuenta, "pago_cuenta", getConn, gettrn)
+                End If
             Next
         End Sub
 

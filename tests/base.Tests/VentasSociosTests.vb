@@ -180,8 +180,8 @@ Public Class VentasSociosTests
             Assert.Contains(mensajes, Function(m) m.Contains("Alta exitosa"))
         End Using
         Dim f = CInt(BD.Escalar("SELECT MAX(factura_id) FROM factura_linea WHERE producto_stk_id = @p0", u.id))
-        ' Paid by QR, the order kept paid; the QR account is debited and the sale and its VAT credited.
-        Assert.Equal("13002:1210.00", BD.Escalar("SELECT GROUP_CONCAT(forma_pago_id, ':', importe) FROM pago WHERE factura_id = @p0", f))
+        ' Paid by QR, with the order's reference, the order kept paid; the QR account is debited and the sale and its VAT credited.
+        Assert.Equal("13002:1210.00:" & orden, BD.Escalar("SELECT GROUP_CONCAT(p.forma_pago_id, ':', p.importe, ':', c.nro_referencia) FROM pago p JOIN pago_cuenta c ON c.pago_id = p.id WHERE p.factura_id = @p0", f))
         Assert.Equal("approved", MercadoPago.ServicioQR.Estado(orden))
         Assert.Equal("12003:0.00:1000.00,12004:0.00:210.00,13001:1210.00:0.00", Asiento(CInt(BD.Escalar("SELECT proceso_id FROM factura WHERE id = @p0", f))))
     End Sub
