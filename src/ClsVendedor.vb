@@ -467,16 +467,18 @@ Public Class ClsVendedor
     ''' the period offers them. Lines left as offered write nothing.
     ''' </summary>
     Public Sub ActualizarComisiones(periodo As String)
+        Dim porFormaPago = comision_forma_pago.FillList(getConn)
+        Dim porProducto = comision_producto.FillList(getConn)
         IniciarTrn()
         Try
             For Each fp In LstFormaPagoComision.FindAll(Function(x) x.porcentajeEditado)
-                For Each cfp In comision_forma_pago.FillList(getConn).Where(Function(c) c.forma_pago_id = fp.ID And c.Comision.periodo = periodo)
+                For Each cfp In porFormaPago.Where(Function(c) c.forma_pago_id = fp.ID And c.Comision.periodo = periodo)
                     cfp.Comision.porcentaje = fp.comisionPorcentaje
                     cfp.Comision.Update(getConn, gettrn)
                 Next
             Next
             For Each combo In LstComboPagoComision.FindAll(Function(x) x.porcentajeEditado)
-                For Each cp In comision_producto.FillList(getConn).Where(Function(c) c.producto_id = combo.ID And c.Comision.periodo = periodo)
+                For Each cp In porProducto.Where(Function(c) c.producto_id = combo.ID And c.Comision.periodo = periodo)
                     cp.Comision.porcentaje = combo.comisionPorcentaje
                     cp.Comision.Update(getConn, gettrn)
                 Next

@@ -524,8 +524,12 @@ Namespace Global.modEntities
         ''' while it has none, at the branch's invoicing one (TIPO_FACTURA=FC), where the screen stores it.
         ''' </summary>
         Public Function ReturnLastNro(sucursal_id As Integer, tipo As String, conciliado As Boolean, ptoVta As String) As Integer
-            Dim facturacion = ClsEnumerados.Instancia.lstPtoVta.Find(Function(x) x.conciliado AndAlso x.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id AndAlso x.hasAdicional("TIPO_FACTURA", "FC"))
-            Return ReturnLastNro(sucursal_id, tipo, conciliado, If(ptoVta <> "", CInt(ptoVta), If(pto_vta_id = 0 AndAlso facturacion IsNot Nothing, facturacion.id, pto_vta_id)))
+            If ptoVta <> "" Then Return ReturnLastNro(sucursal_id, tipo, conciliado, CInt(ptoVta))
+            If pto_vta_id = 0 Then
+                Dim facturacion = ClsEnumerados.Instancia.lstPtoVta.Find(Function(x) x.conciliado AndAlso x.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id AndAlso x.hasAdicional("TIPO_FACTURA", "FC"))
+                If facturacion IsNot Nothing Then Return ReturnLastNro(sucursal_id, tipo, conciliado, facturacion.id)
+            End If
+            Return ReturnLastNro(sucursal_id, tipo, conciliado, pto_vta_id)
         End Function
 
         ''' <summary>Reads the invoice again, with its lines, payments and the rest read anew.</summary>
