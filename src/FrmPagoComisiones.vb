@@ -102,8 +102,11 @@ Public Class FrmPagoComisiones
             Cls.FacturaLinea.precio = CType(_frm.Tag, Decimal)
             Cls.Factura.lst_FacturaLinea.Add(Cls.FacturaLinea)
             ' The grid shows only expense lines (gasto_tipo_id > 0). The invoice may hold other
-            ' lines.
+            ' lines. It is unbound first: Mono's grid throws when its current row lies past the
+            ' end of the new list (another vendor's rows may still be shown).
+            dgvGastos.DataSource = Nothing
             bgsGasto.DataSource = Cls.Factura.lst_FacturaLinea.Where(Function(fl) fl.gasto_tipo_id > 0).ToList
+            dgvGastos.DataSource = bgsGasto
             bgsGasto.ResetBindings(False)
             CalcularTotales()
         End If
