@@ -272,7 +272,11 @@ Public Class FrmArmadoArchivoLotes
         Dim lst = Filtrados()
         ' Each filter pass binds a new list, but the RegistroLote objects are shared. Incluir and
         ' FechaDebito therefore survive refiltering and keep their values when rows reappear.
+        ' The grid is unbound first: Mono's grid throws when its current row lies past the end
+        ' of the new list.
+        dgvPendientes.DataSource = Nothing
         bgsPendientes.DataSource = New modEntities.SortList(Of RegistroLote)(lst)
+        dgvPendientes.DataSource = bgsPendientes
         bgsPendientes.ResetBindings(False)
         ActualizarResumen()
     End Sub
