@@ -913,7 +913,7 @@ CREATE TABLE cliente_nutricional (
   observaciones TEXT NULL, experiencia_dietas TEXT NULL, ingesta_alimentos_actual TEXT NULL, tipo_dieta VARCHAR(150) NOT NULL DEFAULT '', alimentos_restringidos TEXT NULL);
 CREATE TABLE dato_crediticio (
   id INT AUTO_INCREMENT PRIMARY KEY, entidad_id INT NOT NULL, referenciascomerciales TEXT NULL, estado_propiedad VARCHAR(50) NOT NULL DEFAULT '',
-  pago_propiedad VARCHAR(50) NOT NULL DEFAULT '', propietario VARCHAR(150) NOT NULL DEFAULT '', habita_desde VARCHAR(50) NOT NULL DEFAULT '',
+  pago_propiedad VARCHAR(50) NOT NULL DEFAULT '', propietario VARCHAR(150) NOT NULL DEFAULT '', habita_desde DATE NULL,
   relacion_laboral VARCHAR(50) NOT NULL DEFAULT '', lugar_trabajo VARCHAR(150) NOT NULL DEFAULT '', fecha_ingreso DATE NULL, fecha_fin DATE NULL,
   jubilado_caja VARCHAR(100) NOT NULL DEFAULT '', nro_beneficiario VARCHAR(50) NOT NULL DEFAULT '', ingresos DECIMAL(14,2) NOT NULL DEFAULT 0,
   ingresos_demostrables DECIMAL(14,2) NOT NULL DEFAULT 0, otros_ingresos DECIMAL(14,2) NOT NULL DEFAULT 0, observaciones TEXT NULL,

@@ -433,6 +433,8 @@ Partial Public Class FrmAsociado
             End If
 
         End With
+        ' An existing member's credit data is shown, so that saving keeps what is not changed.
+        If Cls.Cliente.entidad_id <> 0 Then CargarDatoCrediticio()
     End Sub
 
     Private Sub btnAutorizarBloquearCliente_Click(sender As Object, e As EventArgs) Handles btnAutorizarBloquearCliente.Click

@@ -10,11 +10,12 @@ Namespace Global.modEntities
         Public Property estado_propiedad As String = ""
         Public Property pago_propiedad As String = ""
         Public Property propietario As String = ""
-        Public Property habita_desde As String = ""
+        ' The dates start at 1900-01-01, the screens' "no date" and their pickers' MinDate.
+        Public Property habita_desde As Date = #1/1/1900#
         Public Property relacion_laboral As String = ""
         Public Property lugar_trabajo As String = ""
-        Public Property fecha_ingreso As Date
-        Public Property fecha_fin As Date
+        Public Property fecha_ingreso As Date = #1/1/1900#
+        Public Property fecha_fin As Date = #1/1/1900#
         Public Property jubilado_caja As String = ""
         Public Property nro_beneficiario As String = ""
         Public Property ingresos As Decimal

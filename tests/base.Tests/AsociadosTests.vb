@@ -117,6 +117,27 @@ Public Class AsociadosTests
     End Sub
 
     <Fact>
+    Public Sub EditarUnSocioConservaSusDatosCrediticios()
+        NuevoSocio("13000103", "SOCIO CREDITO", DialogResult.Yes, DialogResult.OK, DialogResult.No)
+        Dim id = CInt(BD.Escalar("SELECT id FROM entidad WHERE nro_documento = '13000103'"))
+        BD.Escalar("UPDATE dato_crediticio SET lugar_trabajo = 'HOSPITAL PERRANDO', estado_propiedad = 'Alquilada', habita_desde = '2020-03-01', fecha_fin = '2027-03-01', ingresos = 850000 WHERE entidad_id = @p0", id)
+        Dim cli As New cliente
+        cli.FillBycliente(id, ClsVariablesSesion.Instancia.getConn)
+        ' Opened as the client hub opens it; a phone added, and saved.
+        Using frm = CType(modPermisos.ClsPermisos.loadForm(New FrmAsociado(cli), True), FrmAsociado), dlg As New Dialogos(DialogResult.Yes, DialogResult.OK)
+            frm.Show()
+            frm.txtCorAreaTel.Text = "362"
+            frm.txtNroTel.Text = "4130002"
+            frm.btnAgregarTel.PerformClick()
+            frm.btnGuardarCliente.PerformClick()
+            Application.DoEvents()
+            Assert.Contains(dlg.Mensajes, Function(m) m.Contains("El Cliente se ha guardado con éxito"))
+        End Using
+        Assert.Equal("HOSPITAL PERRANDO|Alquilada|2020-03-01|2027-03-01|850000.00|2", BD.Escalar(
+            "SELECT CONCAT_WS('|', lugar_trabajo, estado_propiedad, habita_desde, fecha_fin, ingresos, (SELECT COUNT(*) FROM telefono WHERE entidad_id = @p0)) FROM dato_crediticio WHERE entidad_id = @p0", id))
+    End Sub
+
+    <Fact>
     Public Sub SinApellidoNoSeGuardaYLoDiceElCampo()
         Using principal As New FrmPrincipal, dlg As New Dialogos()
             principal.Show()
