@@ -280,8 +280,8 @@ Public Class ClsFacturaVta
 
     ''' <summary>
     ''' With facturar True, the prefactura is closed and its communication line notes the invoice
-    ''' number. Otherwise its stored child rows are deleted and reinserted. The line, reservation
-    ''' and payment copy below runs in both modes.
+    ''' number; the invoice moves its units out of stock. Otherwise its stored child rows are
+    ''' deleted and reinserted by the line, reservation and payment copy below.
     ''' </summary>
     Public Sub PersistirPrefactura(ByVal facturar As Boolean)
         Dim prefOrig As New prefactura
@@ -335,6 +335,7 @@ Public Class ClsFacturaVta
             If Prefactura.Cliente.lst_Cliente_sucursal.Count > 0 Then _
                 Prefactura.setAdicional("cliente_sucursal_id", Prefactura.Cliente.lst_Cliente_sucursal.First.id)
         End If
+        If facturar Then Return
         For Each fl As factura_linea In Factura.lst_FacturaLinea
             Dim pl As New prefactura_linea
             With pl

@@ -64,6 +64,22 @@ Public Class VentasSociosTests
         Assert.Equal(1L, CLng(BD.Escalar("SELECT COUNT(*) FROM orden_entrega_linea l JOIN factura_linea fl ON fl.id = l.factura_linea_id WHERE fl.factura_id = @p0 AND fl.producto_stk_id = @p1", f, unidad)))
     End Sub
 
+    <Fact>
+    Public Sub FacturarLaPrefacturaLaCierraYSacaSusUnidadesDelStockSinCopiarlaBajoElIdCero()
+        Dim pf = PrefacturaGuardada()
+        Dim unidad = pf.lst_PrefacturaLinea.Single.producto_stk_id
+        ' The prefactura was made an hour before the sale.
+        BD.Escalar("UPDATE movimiento SET fechahora = fechahora - INTERVAL 1 HOUR WHERE producto_stk_id = @p0", unidad)
+        Dim mensajes = Guardar(New FrmFacturaCliente(pf, True), Sub()
+                                                                 End Sub, DialogResult.Yes, DialogResult.OK)
+        Assert.Contains(mensajes, Function(m) m.Contains("Alta exitosa"))
+        Assert.True(CBool(BD.Escalar("SELECT baja FROM prefactura WHERE id = @p0", pf.id)))
+        ' Reserved by the prefactura, then sold: the last movement takes the unit out of stock.
+        Assert.Equal("INGRESO,PREFACTURA EGRESO,PREFACTURA INGRESO,VENTA", BD.Escalar("SELECT GROUP_CONCAT(e.nombre ORDER BY m.fechahora, m.id) FROM movimiento m JOIN movimiento_estado e ON e.id = m.movimiento_estado_id WHERE m.producto_stk_id = @p0", unidad))
+        Assert.False(ClsDatos.PorId(Of producto_stk)("producto_stk", unidad).isStock())
+        Assert.Equal(0L, CLng(BD.Escalar("SELECT (SELECT COUNT(*) FROM prefactura_linea WHERE prefactura_id = 0) + (SELECT COUNT(*) FROM prefactura_pago WHERE prefactura_id = 0)")))
+    End Sub
+
     ''' <summary>A sale of a new unit of the diary to the counter's member, paid in cash, as FrmFacturaCliente records it; the invoice as stored.</summary>
     Private Shared Function FacturaGuardada() As factura
         Dim cls = VentasTests.Venta(13002, 0, VentasTests.Unidad(13001, 1000))
