@@ -491,7 +491,7 @@ Partial Class FrmGestionSucursal
         Me.gbxLineasCompras.Text = "Items de la Factura Nro: "
         Me.gbxLineasCompras.Dock = DockStyle.Fill
         Me.gbxLineasCompras.Controls.Add(Me.dgvLineasFacturaVenta)
-        Grilla(Me.dgvPagosFacturaVenta, Nothing, Col(Me.formapagoDataGridView, "Forma de pago", "forma_pago_id", 90), Col(Me.importeDataGridView, "Importe", "importe", 90),
+        Grilla(Me.dgvPagosFacturaVenta, Nothing, Col(Me.formapagoDataGridView, "Forma de pago", "vFormaPago", 90), Col(Me.importeDataGridView, "Importe", "importe", 90),
                Col(Me.ImportePesos, "Importe $", "importe", 90))
         Me.gbxPagos.Text = "Pagos de la Factura Nro: "
         Me.gbxPagos.Dock = DockStyle.Fill
