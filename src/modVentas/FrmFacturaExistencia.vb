@@ -106,7 +106,7 @@ Namespace Global.modVentas
                 Return
             End If
             Dim sesion = ClsVariablesSesion.Instancia
-            Dim ptoVta = ClsEnumerados.Instancia.lstPtoVtaSucursal.Find(Function(p) p.conciliado = conciliado AndAlso Not p.vEsFiscal AndAlso p.getAdicional("TIPO_FACTURA") <> "P")
+            Dim ptoVta = ClsEnumerados.Instancia.lstPtoVtaSucursal.Find(Function(p) p.conciliado AndAlso p.hasAdicional("TIPO_FACTURA", "FC"))
             If ptoVta Is Nothing Then
                 MessageBox.Show("La sucursal no tiene un punto de venta para esta factura.", Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
