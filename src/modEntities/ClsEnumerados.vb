@@ -109,6 +109,13 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        ''' <summary>The session branch's invoicing point of sale (TIPO_FACTURA=FC); Nothing where it has none.</summary>
+        Public ReadOnly Property PtoVtaFacturacion As pto_vta
+            Get
+                Return lstPtoVtaSucursal.Find(Function(p) p.conciliado AndAlso p.hasAdicional("TIPO_FACTURA", "FC"))
+            End Get
+        End Property
+
         Private _lst_ComunicacionEstado As List(Of comunicacion_estado)
         Public ReadOnly Property lst_ComunicacionEstado As List(Of comunicacion_estado)
             Get

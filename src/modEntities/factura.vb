@@ -526,7 +526,7 @@ Namespace Global.modEntities
         Public Function ReturnLastNro(sucursal_id As Integer, tipo As String, conciliado As Boolean, ptoVta As String) As Integer
             If ptoVta <> "" Then Return ReturnLastNro(sucursal_id, tipo, conciliado, CInt(ptoVta))
             If pto_vta_id = 0 Then
-                Dim facturacion = ClsEnumerados.Instancia.lstPtoVta.Find(Function(x) x.conciliado AndAlso x.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id AndAlso x.hasAdicional("TIPO_FACTURA", "FC"))
+                Dim facturacion = ClsEnumerados.Instancia.PtoVtaFacturacion
                 If facturacion IsNot Nothing Then Return ReturnLastNro(sucursal_id, tipo, conciliado, facturacion.id)
             End If
             Return ReturnLastNro(sucursal_id, tipo, conciliado, pto_vta_id)

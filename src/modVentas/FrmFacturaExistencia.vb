@@ -106,7 +106,7 @@ Namespace Global.modVentas
                 Return
             End If
             Dim sesion = ClsVariablesSesion.Instancia
-            Dim ptoVta = ClsEnumerados.Instancia.lstPtoVtaSucursal.Find(Function(p) p.conciliado AndAlso p.hasAdicional("TIPO_FACTURA", "FC"))
+            Dim ptoVta = ClsEnumerados.Instancia.PtoVtaFacturacion
             If ptoVta Is Nothing Then
                 MessageBox.Show("La sucursal no tiene un punto de venta para esta factura.", Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return

@@ -119,7 +119,7 @@ Namespace Global.modVentas
                 f = origen.Clone
                 f.lst_FacturaLinea = New List(Of factura_linea)
             Else
-                Dim pto = ClsEnumerados.Instancia.lstPtoVtaSucursal.Find(Function(p) p.conciliado AndAlso p.hasAdicional("TIPO_FACTURA", "FC"))
+                Dim pto = ClsEnumerados.Instancia.PtoVtaFacturacion
                 If pto Is Nothing Then
                     MessageBox.Show("La sucursal no tiene un punto de venta para la nota.", Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return
