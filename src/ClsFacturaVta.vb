@@ -168,7 +168,7 @@ Public Class ClsFacturaVta
                 Dim fl As New factura_linea
 
                 fl.vNPPrefacturaLinea = pl
-                fl.producto_id = pl.Producto_stk.producto_id
+                fl.producto_id = If(pl.Producto_stk.producto_id > 0, pl.Producto_stk.producto_id, pl.producto_id)
                 fl.promocion_linea_id = pl.promocion_linea_id
                 fl.precio = pl.precio
                 fl.cantidad = pl.cantidad

@@ -138,6 +138,27 @@ Public Class AsociadosTests
     End Sub
 
     <Fact>
+    Public Sub ModificarUnaPrefacturaConservaElProductoDeSuLineaSinUnidad()
+        Dim pre As New ClsFacturaVta
+        pre.Prefactura = New prefactura With {.entidad_id = 13002, .fecha = ClsMain.FechaHoy, .nro_prefactura = "0001-00013900", .sucursal_id = 1, .usuario_id = 13001}
+        pre.Factura.Cliente = pre.Prefactura.Cliente
+        pre.Factura.lst_FacturaLinea.Add(New factura_linea With {.producto_id = 13002, .cantidad = 1, .precio = 1000, .iva = 21, .descripcion = "LIBRO DEL SOCIO", .deposito_id = 12001})
+        pre.Factura.lst_Pago.Add(New pago With {.forma_pago_id = 13001, .importe = 1210})
+        VentasTests.EnTransaccion(pre, Sub() pre.PersistirPrefactura(False))
+        Dim pf As New prefactura
+        pf.FillByprefactura(pre.Prefactura.id, ClsVariablesSesion.Instancia.getConn)
+        ' Opened as the client hub's Modificar Prefactura opens it, and saved again.
+        Using frm = modPermisos.ClsPermisos.loadForm(New FrmPrefacturaCliente(pf, ClsVariablesSesion.Instancia), True), dlg As New Dialogos(DialogResult.Yes, DialogResult.OK)
+            frm.MdiParent = Nothing
+            frm.Show()
+            CType(frm, FrmPrefacturaCliente).btnGuardar.PerformClick()
+            Application.DoEvents()
+            Assert.Contains(dlg.Mensajes, Function(m) m.Contains("La prefactura se ha guardado con éxito."))
+        End Using
+        Assert.Equal("13002:0", BD.Escalar("SELECT GROUP_CONCAT(producto_id, ':', producto_stk_id) FROM prefactura_linea WHERE prefactura_id = @p0", pf.id))
+    End Sub
+
+    <Fact>
     Public Sub SinApellidoNoSeGuardaYLoDiceElCampo()
         Using principal As New FrmPrincipal, dlg As New Dialogos()
             principal.Show()
