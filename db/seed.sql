@@ -3,10 +3,10 @@
 -- jobs ask for. Each screen's permission is named as its class.
 
 INSERT INTO empresa (id, razonsocial, cuit, marca, condicion_iva) VALUES
-  (1, 'MUTUAL EJEMPLO', '30712345678', 'EJEMPLO', 'EXENTO');
+  (1, 'MUTUAL EJEMPLO', '30712345671', 'EJEMPLO', 'EXENTO');
 
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
-  (1, 'MUTUAL EJEMPLO', 'CASA CENTRAL', '', '30712345678');
+  (1, 'MUTUAL EJEMPLO', 'CASA CENTRAL', '', '30712345671');
 
 INSERT INTO sucursal (id, nombre, nro, entidad_id, empresa_id) VALUES
   (1, 'CASA CENTRAL', 1, 1, 1);
@@ -167,9 +167,9 @@ INSERT INTO parametro (nombre, valor, descripcion) VALUES
 -- Members who owe instalments: each bought on an agreement, in three monthly instalments.
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
   (2, 'PEREZ', 'JUAN', '20111222', '20201112223'),
-  (3, 'GOMEZ', 'MARIA', '27333444', '27273334441'),
-  (4, 'LOPEZ', 'CARLOS', '23555666', '20235556669'),
-  (5, 'DIAZ', 'ANA', '30777888', '27307778885');
+  (3, 'GOMEZ', 'MARIA', '27333444', '27273334446'),
+  (4, 'LOPEZ', 'CARLOS', '23555666', '23235556669'),
+  (5, 'DIAZ', 'ANA', '30777888', '27307778888');
 INSERT INTO cliente (entidad_id) VALUES (2), (3), (4), (5);
 INSERT INTO entidad_cuenta (entidad_id, cbu, tipo) VALUES
   (2, '3110001811000001234567', 'CA'),
@@ -186,12 +186,12 @@ INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES
 -- Members for the debit files: with a CBU at a bank (6 Corrientes, 8 Nacion, 9 Macro,
 -- 10 Patagonia, 11 Nuevo Banco del Chaco and a card), and one without (7).
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil, domicilio, localidad_id) VALUES
-  (6, 'RUIZ', 'PEDRO', '25111222', '20251112223', 'JUNIN 120', 2),
-  (7, 'SOSA', 'LAURA', '26222333', '27262223334', 'SALTA 45', 1),
-  (8, 'ACOSTA', 'JORGE', '28333444', '20283334449', 'MITRE 300', 1),
-  (9, 'BENITEZ', 'ROSA', '29444555', '27294445552', 'LAPRIDA 77', 2),
-  (10, 'ROMERO', 'LUIS', '31555666', '20315556661', 'PELLEGRINI 900', 1),
-  (11, 'MEDINA', 'SILVIA', '32666777', '27326667776', 'BELGRANO 15', 1);
+  (6, 'RUIZ', 'PEDRO', '25111222', '20251112224', 'JUNIN 120', 2),
+  (7, 'SOSA', 'LAURA', '26222333', '27262223332', 'SALTA 45', 1),
+  (8, 'ACOSTA', 'JORGE', '28333444', '23283334449', 'MITRE 300', 1),
+  (9, 'BENITEZ', 'ROSA', '29444555', '27294445558', 'LAPRIDA 77', 2),
+  (10, 'ROMERO', 'LUIS', '31555666', '20315556660', 'PELLEGRINI 900', 1),
+  (11, 'MEDINA', 'SILVIA', '32666777', '27326667779', 'BELGRANO 15', 1);
 INSERT INTO cliente (entidad_id) VALUES (6), (7), (8), (9), (10), (11);
 INSERT INTO entidad_cuenta (entidad_id, cbu, tipo) VALUES
   (6, '0940099310000012345671', 'CA'),
@@ -269,10 +269,10 @@ INSERT INTO forma_pago (id, nombre, tipo, cuenta_id) VALUES (7001, 'CUENTA DIGIT
 -- account (7001 owes two, 7002 paid 400 of one, 7003's falls due in December) and a coupon each
 -- for a payment; 7003's coupon is already registered.
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
-  (7000, 'CUENTA DIGITAL', 'SERVICIO DE COBRANZA', '', '30700070007'),
-  (7001, 'ALVAREZ', 'MARTA', '70000001', '27700000011'),
-  (7002, 'BRITEZ', 'RAUL', '70000002', '20700000022'),
-  (7003, 'CABRERA', 'INES', '70000003', '27700000033');
+  (7000, 'CUENTA DIGITAL', 'SERVICIO DE COBRANZA', '', '30700070006'),
+  (7001, 'ALVAREZ', 'MARTA', '70000001', '27700000015'),
+  (7002, 'BRITEZ', 'RAUL', '70000002', '20700000029'),
+  (7003, 'CABRERA', 'INES', '70000003', '27700000031');
 INSERT INTO cliente (id, entidad_id) VALUES (7001, 7001), (7002, 7002), (7003, 7003);
 INSERT INTO proceso (id, operacion, comprobante, observacion, fechahora, sucursal_id, usuario_id) VALUES
   (7001, 'FACTURACION VENTA', '', 'Prestamos y pagos de ejemplo', '2026-10-01 10:00:00', 1, 1);
@@ -349,8 +349,8 @@ INSERT INTO rol_permiso (rol_id, permiso_id) SELECT 1, id FROM permiso WHERE nom
 -- previous advance and shares the mobile deposit 8001 with MOVIL UNO, whose sales count toward
 -- her threshold.
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
-  (8001, 'GARCIA', 'PABLO', '30.111.222', '20301112223'), (8002, 'MORENO', 'LUCIA', '28999111', '27289991114'),
-  (8003, 'DISTRIBUIDORA NORTE SA', '', '', '30711111119'), (8004, 'DISTRIBUIDORA SUR SRL', '', '', '30722222228'),
+  (8001, 'GARCIA', 'PABLO', '30.111.222', '20301112220'), (8002, 'MORENO', 'LUCIA', '28999111', '27289991110'),
+  (8003, 'DISTRIBUIDORA NORTE SA', '', '', '30711111111'), (8004, 'DISTRIBUIDORA SUR SRL', '', '', '30722222225'),
   (8101, 'TORRES', 'ELENA', '33111222', ''), (8102, 'VEGA', 'RAUL', '34222333', ''), (8103, 'RIOS', 'NORA', '35333444', ''),
   (8104, 'MOVIL UNO', '', '', '');
 INSERT INTO cliente (id, entidad_id) VALUES (8101, 8101), (8102, 8102), (8103, 8103);
@@ -452,8 +452,8 @@ INSERT INTO libro_diario (proceso_id, entidad_id, cuenta_id, debe, haber, compro
 
 -- Clients (10002 a wholesaler), a bank, a salesman, and the point of sale of the invoices.
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil, localidad_id) VALUES
-  (10001, 'REPORTE', 'CLIENTE UNO', '40100001', '20401000011', 1), (10002, 'REPORTE', 'MAYORISTA DOS', '40100002', '30401000021', 1),
-  (10003, 'REPORTE', 'MOROSO TRES', '40100003', '', 2), (10004, 'BANCO REPORTES', '', '', '30401000041', 1);
+  (10001, 'REPORTE', 'CLIENTE UNO', '40100001', '20401000012', 1), (10002, 'REPORTE', 'MAYORISTA DOS', '40100002', '30401000026', 1),
+  (10003, 'REPORTE', 'MOROSO TRES', '40100003', '', 2), (10004, 'BANCO REPORTES', '', '', '30401000042', 1);
 INSERT INTO cliente (id, entidad_id) VALUES (10001, 10001), (10002, 10002), (10003, 10003);
 INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES (10001, 'MAYORISTA', 'MA');
 INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (10002, 10001);
@@ -530,8 +530,8 @@ INSERT INTO comision_producto (comision_id, producto_id) VALUES (10001, 10001), 
 -- sales of the branch; a supplier's order waiting to be authorised.
 INSERT INTO entidad (id, apellido, nombre, nro_documento, cuil) VALUES
   (11001, 'CLIENTE STOCK', 'CARLOS', '31100110', ''),
-  (11002, 'MUTUAL EJEMPLO', 'SUCURSAL NORTE', '', '30712345678'),
-  (11003, 'ACME SA', '', '', '30711000119');
+  (11002, 'MUTUAL EJEMPLO', 'SUCURSAL NORTE', '', '30712345671'),
+  (11003, 'ACME SA', '', '', '30711000115');
 INSERT INTO sucursal (id, nombre, nro, entidad_id, empresa_id) VALUES (11002, 'SUCURSAL NORTE', 2, 11002, 1);
 INSERT INTO cliente (entidad_id) VALUES (11001);
 INSERT INTO cliente_categoria (id, categoria, descripcion) VALUES (11001, 'CLIENTES STOCK', '');
@@ -688,9 +688,9 @@ INSERT INTO promocion_linea (id, promocion_id, producto_id, rubro_id, entidad_id
 
 -- Clients with their categories, phones, mails and bank accounts.
 INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, cuil, domicilio, localidad_id, iva) VALUES
-  (12001, 'LIBRERIA DEL CENTRO', 'SRL', 'CUIT', '', '30712001005', 'SARMIENTO 250', 1, 'RESPONSABLE INSCRIPTO'),
-  (12002, 'FERNANDEZ', 'LUCIA', 'DNI', '28120002', '27281200024', 'MORENO 1200', 1, 'CONSUMIDOR FINAL'),
-  (12003, 'GARCIA', 'MARTIN', 'DNI', '30120003', '20301200035', 'ITALIA 75', 2, 'CONSUMIDOR FINAL');
+  (12001, 'LIBRERIA DEL CENTRO', 'SRL', 'CUIT', '', '33712001009', 'SARMIENTO 250', 1, 'RESPONSABLE INSCRIPTO'),
+  (12002, 'FERNANDEZ', 'LUCIA', 'DNI', '28120002', '27281200025', 'MORENO 1200', 1, 'CONSUMIDOR FINAL'),
+  (12003, 'GARCIA', 'MARTIN', 'DNI', '30120003', '20301200030', 'ITALIA 75', 2, 'CONSUMIDOR FINAL');
 INSERT INTO cliente (entidad_id, estado_id, legajo) VALUES (12001, 12001, 'L-12001'), (12002, 12001, 'L-12002'), (12003, 12001, 'L-12003');
 INSERT INTO cliente_cliente_cat (cliente_id, cliente_categoria_id) VALUES (12001, 12001), (12001, 12003), (12002, 12002), (12003, 12002);
 INSERT INTO telefono (entidad_id, cod_area, numero, tipo) VALUES (12001, '362', '4412001', 'FIJO'), (12002, '362', '154412002', 'CELULAR');
@@ -856,8 +856,8 @@ INSERT INTO forma_pago (id, nombre, tipo, cuenta_id, aplicable, adicionales) VAL
   (15001, 'CONVENIO BCO CORRIENTES', 'CTA CTE', 15001, 'CLIENTE', 'comprobante=FACTURA\ncodigo_banco=094'),
   (15002, 'CONVENIO BCO NACION', 'CTA CTE', 15002, 'CLIENTE', 'comprobante=FACTURA\ncodigo_banco=011');
 INSERT INTO entidad (id, apellido, nombre, tipo_documento, nro_documento, cuil, domicilio, localidad_id, iva) VALUES
-  (15001, 'SOSA', 'ROBERTO', 'DNI', '25150001', '20251500013', 'JUNIN 150', 1, 'CONSUMIDOR FINAL'),
-  (15002, 'SOSA', 'MARIA', 'DNI', '27150002', '27271500024', 'JUNIN 150', 1, 'CONSUMIDOR FINAL');
+  (15001, 'SOSA', 'ROBERTO', 'DNI', '25150001', '20251500011', 'JUNIN 150', 1, 'CONSUMIDOR FINAL'),
+  (15002, 'SOSA', 'MARIA', 'DNI', '27150002', '27271500020', 'JUNIN 150', 1, 'CONSUMIDOR FINAL');
 INSERT INTO cliente (id, entidad_id, sucursal_id, legajo) VALUES (15001, 15001, 1, 'L-15001');
 INSERT INTO entidad_cuenta (entidad_id, cbu, tipo, banco_id) SELECT 15001, '0110150030015000150011', 'CA', id FROM banco WHERE codigo = '011';
 INSERT INTO relacion (entidad_id_Origen, entidad_id_Destino, relacion) VALUES (15001, 15002, 'CONYUGE');

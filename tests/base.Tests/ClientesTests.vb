@@ -82,7 +82,7 @@ Public Class ClientesTests
         Dim t = Pestanias(False)
         Assert.True(cls.SaveCliente(t.Item1, t.Item2, t.Item3))
         Assert.Equal("ITALIA 80", BD.Escalar("SELECT domicilio FROM entidad WHERE id = 12003"))
-        Assert.Equal("GARCIA, MARTIN 20301200035: domicilio: ITALIA 75 -> ITALIA 80", BD.Escalar("SELECT l.log FROM log l JOIN log_categoria c ON c.id = l.log_categoria_id WHERE c.nombre = 'ACTUALIZACION CLIENTE' AND l.adicionales = 'id=12003'"))
+        Assert.Equal("GARCIA, MARTIN 20301200030: domicilio: ITALIA 75 -> ITALIA 80", BD.Escalar("SELECT l.log FROM log l JOIN log_categoria c ON c.id = l.log_categoria_id WHERE c.nombre = 'ACTUALIZACION CLIENTE' AND l.adicionales = 'id=12003'"))
         Assert.Equal(0L, CLng(BD.Escalar("SELECT COUNT(*) FROM dato_crediticio WHERE entidad_id = 12003")))
     End Sub
 

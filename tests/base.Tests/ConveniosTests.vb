@@ -69,11 +69,11 @@ Public Class ConveniosTests
     <InlineData("CtesDD", 11410002, "RUIZPEDRO", 0)>
     <InlineData("NacionDD", 11410015, "0000000000000028333444", 0)>
     <InlineData("NacionInt", 11410016, "0599CA00001234567", 0)>
-    <InlineData("NbchDA", 11410014, "000027326667776", 1)>
+    <InlineData("NbchDA", 11410014, "000027326667779", 1)>
     <InlineData("NbchDD", 11410014, "3110002811000055555553", 1)>
     <InlineData("Rio", 11410025, "0110599520000012345678", 1)>
     <InlineData("EntreRios", 11410037, "0340123400012345678904", 0)>
-    <InlineData("Macro", 11410028, "27294445552", 0)>
+    <InlineData("Macro", 11410028, "27294445558", 0)>
     <InlineData("Galicia", 11410033, "2850590940090418135201", 0)>
     <InlineData("Naranja", 11410029, "5895620000001234", 0)>
     <InlineData("Comafi", 11410034, "MEDINA;SILVIA;silvia.medina@example.com;14", 0)>

@@ -87,7 +87,7 @@ Public Class ReglasVentasTests
         Assert.Null(fiscal.oFiscalElectronica.Errmensaje)
         Assert.Equal("0005-" & nc.getAdicional("fe_nro").PadLeft(8, "0"c), nro)
         Assert.StartsWith("PtoVta=5;CbteTipo=13;", nc.fe_request)
-        Assert.Contains("DocTipo=80;DocNro=20301200035;ImpTotal=121.00", nc.fe_request)
+        Assert.Contains("DocTipo=80;DocNro=20301200030;ImpTotal=121.00", nc.fe_request)
         ' A point of sale with no number at the authority cannot ask.
         Assert.False(fiscal.ControlarSiTieneFiscal("0"))
         Assert.Equal("El punto de venta no tiene número de punto de venta fiscal.", fiscal.oFiscalElectronica.Errmensaje)

@@ -101,7 +101,7 @@ Public Class VentasTests
             Dim guardada = ClsDatos.PorId(Of factura)("factura", 12003)
             Assert.Equal(14, guardada.getAdicional("fe_cae").Length)
             Assert.Equal("0005-" & guardada.getAdicional("fe_nro").PadLeft(8, "0"c), guardada.nro_factura)
-            Assert.Contains("DocTipo=80;DocNro=27281200024;ImpTotal=1210.00;ImpNeto=1210.00;ImpIVA=0.00", guardada.fe_request)
+            Assert.Contains("DocTipo=80;DocNro=27281200025;ImpTotal=1210.00;ImpNeto=1210.00;ImpIVA=0.00", guardada.fe_request)
         End Using
     End Sub
 
