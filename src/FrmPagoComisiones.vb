@@ -376,4 +376,10 @@ Public Class FrmPagoComisiones
             e.KeyChar = contDecimal(txtTotalPago, e.KeyChar, False, 2)
         End If
     End Sub
+
+    Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
+        If MessageBox.Show("¿Esta seguro que desea salir?", "Salir", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+            Me.Close()
+        End If
+    End Sub
 End Class
