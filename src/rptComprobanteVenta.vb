@@ -17,7 +17,7 @@ Public Class rptComprobanteVenta
         ElseIf pf IsNot Nothing Then
             DataSource = (From l In pf.lst_PrefacturaLinea
                           Select Comprobante = "PREVENTA " & pf.v_PrefijoNro, pf.fecha, Cliente = pf.v_ClienteAyN, l.cantidad, l.descripcion,
-                                 precio = If(sinPrecios, CType(Nothing, Decimal?), l.precio), Subtotal = If(sinPrecios, CType(Nothing, Decimal?), l.v_Subtotal),
+                                 precio = If(sinPrecios, CType(Nothing, Decimal?), l.precio), Subtotal = If(sinPrecios, CType(Nothing, Decimal?), l.v_Subtotal + l.vImporteIva),
                                  Total = If(sinPrecios, CType(Nothing, Decimal?), pf.v_Total)).ToList
         End If
     End Sub

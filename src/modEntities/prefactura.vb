@@ -192,7 +192,7 @@ Namespace Global.modEntities
 
         Public ReadOnly Property v_Total As Decimal
             Get
-                Return lst_PrefacturaLinea.Sum(Function(l) l.v_Subtotal)
+                Return lst_PrefacturaLinea.Sum(Function(l) l.v_Subtotal + l.vImporteIva)
             End Get
         End Property
 

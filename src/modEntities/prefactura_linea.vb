@@ -76,6 +76,12 @@ Namespace Global.modEntities
             End Get
         End Property
 
+        Public ReadOnly Property vImporteIva As Decimal
+            Get
+                Return Math.Round(v_Subtotal * iva / 100, 2)
+            End Get
+        End Property
+
         Public ReadOnly Property Promocion_linea As promocion_linea
             Get
                 Return ClsDatos.PorId(Of promocion_linea)("promocion_linea", promocion_linea_id)

@@ -156,6 +156,9 @@ Public Class AsociadosTests
             Assert.Contains(dlg.Mensajes, Function(m) m.Contains("La prefactura se ha guardado con éxito."))
         End Using
         Assert.Equal("13002:0", BD.Escalar("SELECT GROUP_CONCAT(producto_id, ':', producto_stk_id) FROM prefactura_linea WHERE prefactura_id = @p0", pf.id))
+        Dim guardada As New prefactura
+        guardada.FillByprefactura(pf.id, ClsVariablesSesion.Instancia.getConn)
+        Assert.Equal(1210D, guardada.v_Total)
     End Sub
 
     <Fact>
