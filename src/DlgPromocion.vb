@@ -114,6 +114,11 @@ Public Class DlgPromocion
         End If
     End Sub
 
+    Private Sub DlgPromocion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono validates every child control on Close; a failing Validating must not keep the screen open.
+        e.Cancel = False
+    End Sub
+
     Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()

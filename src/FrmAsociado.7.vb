@@ -166,6 +166,11 @@ Partial Public Class FrmAsociado
         End If
     End Sub
 
+    Private Sub FrmAsociado_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono validates every child control on Close; a failing Validating must not keep the screen open.
+        e.Cancel = False
+    End Sub
+
 
     Private Sub NavegarConEnter(sender As Object, e As KeyPressEventArgs)
         If e.KeyChar = Chr(13) Then

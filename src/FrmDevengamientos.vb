@@ -143,6 +143,11 @@ Public Class FrmDevengamientos
 
     End Sub
 
+    Private Sub FrmDevengamientos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono validates every child control on Close; a failing Validating must not keep the screen open.
+        e.Cancel = False
+    End Sub
+
     Private Sub cbxProceso_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbxProceso.SelectedIndexChanged
 
     End Sub

@@ -151,6 +151,11 @@ Partial Public Class FrmFacturaCliente
         ClsEnumerados.Instancia.lst_Posnet = Nothing
     End Sub
 
+    Private Sub FrmFacturaCliente_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono validates every child control on Close; a failing Validating must not keep the screen open.
+        e.Cancel = False
+    End Sub
+
     Private Sub dgvPago_SelectionChanged(sender As System.Object, e As System.EventArgs) Handles dgvPago.SelectionChanged
         If (dgvPago.CurrentRow IsNot Nothing) Then
             ' Keeps Cls.Pago on the selected row; modify, delete, annul and the context menu all

@@ -160,6 +160,11 @@ Namespace Global.modReportes
             errFiltros.SetError(txtDeudaMinima, If(e.Cancel, "Ingrese un importe válido", ""))
         End Sub
 
+        Private Sub FrmReportes_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+            ' Mono validates every child control on Close; a failing Validating must not keep the screen open.
+            e.Cancel = False
+        End Sub
+
         Protected ReadOnly Property getFiltrosClientesBelvitix As FiltrosClientesBelvitix
             Get
                 Dim clb As CheckedListBox = ClsRep.getControl(spcIzq.Panel1, "clbClienteCat2", GetType(CheckedListBox))

@@ -162,6 +162,20 @@ Public Class AsociadosTests
     End Sub
 
     <Fact>
+    Public Sub LaPrefacturaDeUnClienteSinVendedorSeCierraConVolver()
+        Dim cli As New cliente
+        cli.FillBycliente(3, ClsVariablesSesion.Instancia.getConn)
+        ' Opened as the client hub's Prefactura button opens it, for a client whose category no seller covers.
+        Using frm = CType(modPermisos.ClsPermisos.loadForm(New FrmPrefacturaCliente(cli), True), FrmPrefacturaCliente), dlg As New Dialogos(DialogResult.Yes)
+            frm.MdiParent = Nothing
+            frm.Show()
+            frm.btnSalir.PerformClick()
+            Application.DoEvents()
+            Assert.True(frm.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SinApellidoNoSeGuardaYLoDiceElCampo()
         Using principal As New FrmPrincipal, dlg As New Dialogos()
             principal.Show()
