@@ -249,10 +249,10 @@ Namespace Global.modEntities
             End Get
         End Property
 
-        ''' <summary>How many times it was changed (its MODIFICACION PREVENTA logs).</summary>
+        ''' <summary>How many times it was changed (its MODIFICACION PREVENTA logs, which hold its id in adicionales).</summary>
         Public ReadOnly Property vModificaciones As Integer
             Get
-                Return CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM log WHERE tabla = 'prefactura' AND clave = @p0 AND log_categoria_id = (SELECT id FROM log_categoria WHERE nombre = 'MODIFICACION PREVENTA')",
+                Return CInt(ClsDatos.Escalar("SELECT COUNT(*) FROM log WHERE tabla = 'prefactura' AND CONCAT(CHAR(10), adicionales, CHAR(10)) LIKE CONCAT('%', CHAR(10), 'id=', @p0, CHAR(10), '%') AND log_categoria_id = (SELECT id FROM log_categoria WHERE nombre = 'MODIFICACION PREVENTA')",
                                              ClsVariablesSesion.Instancia.getConn, id))
             End Get
         End Property

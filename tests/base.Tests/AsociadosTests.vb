@@ -159,6 +159,7 @@ Public Class AsociadosTests
         Dim guardada As New prefactura
         guardada.FillByprefactura(pf.id, ClsVariablesSesion.Instancia.getConn)
         Assert.Equal(1210D, guardada.v_Total)
+        Assert.Equal(1, guardada.vModificaciones)
     End Sub
 
     <Fact>
