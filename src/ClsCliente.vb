@@ -644,15 +644,28 @@ Public Class ClsCliente
         End With
     End Sub
     Public Sub CargarCategoriasCliente(trv As TreeView)
-        Cliente.lst_ClienteClienteCat.Clear()
-        For Each nodo As TreeNode In CType(trv.Nodes, IEnumerable)
+        Cliente.lst_ClienteClienteCat.RemoveAll(Function(x) x.EstadoFila = "N")
+        For Each cc As cliente_cliente_cat In Cliente.lst_ClienteClienteCat
+            cc.EstadoFila = "D"
+        Next
+        CargarCategoriasNodos(trv.Nodes)
+    End Sub
+    Private Sub CargarCategoriasNodos(nodos As TreeNodeCollection)
+        For Each nodo As TreeNode In CType(nodos, IEnumerable)
             If nodo.Checked Then
-                ClienteClienteCat = New cliente_cliente_cat
-                ClienteClienteCat.EstadoFila = "N"
-                ClienteClienteCat.entidad_id = Cliente.entidad_id
-                ClienteClienteCat.cliente_categoria_id = nodo.Tag.id
-                Cliente.lst_ClienteClienteCat.Add(ClienteClienteCat)
+                Dim idcat As Integer = nodo.Tag.id
+                Dim existente As cliente_cliente_cat = Cliente.lst_ClienteClienteCat.Find(Function(x) x.cliente_categoria_id = idcat)
+                If IsNothing(existente) Then
+                    ClienteClienteCat = New cliente_cliente_cat
+                    ClienteClienteCat.EstadoFila = "N"
+                    ClienteClienteCat.entidad_id = Cliente.entidad_id
+                    ClienteClienteCat.cliente_categoria_id = idcat
+                    Cliente.lst_ClienteClienteCat.Add(ClienteClienteCat)
+                ElseIf existente.EstadoFila = "D" Then
+                    existente.EstadoFila = "U"
+                End If
             End If
+            CargarCategoriasNodos(nodo.Nodes)
         Next
     End Sub
     Public Sub ControlarCheckCategoria(ByRef Nodo As TreeNode)
@@ -668,6 +681,10 @@ Public Class ClsCliente
             Else
                 cccat.EstadoFila = "U"
             End If
+        ElseIf IsNothing(cccat) Then
+            ' A child unchecked along with its parent may have no row to mark.
+        ElseIf cccat.EstadoFila = "N" Then
+            Cliente.lst_ClienteClienteCat.Remove(cccat)
         Else
             cccat.EstadoFila = "D"
         End If
@@ -687,6 +704,8 @@ Public Class ClsCliente
             Else
                 cchobbie.EstadoFila = "U"
             End If
+        ElseIf cchobbie.EstadoFila = "N" Then
+            Cliente.lst_ClienteHobbie.Remove(cchobbie)
         Else
             cchobbie.EstadoFila = "D"
         End If
@@ -699,6 +718,7 @@ Public Class ClsCliente
             nCategoriaCliente.Tag = catcli
             nCategoriaCliente.Text = catcli.categoria
             nCategoriaCliente.ToolTipText = catcli.descripcion
+            nCategoriaCliente.Checked = Cliente.lst_ClienteClienteCat.Find(Function(c) c.cliente_categoria_id = idcategoriacliente) IsNot Nothing
             TrV.Nodes.Add(nCategoriaCliente)
             Call crearClienteCategorias(nCategoriaCliente)
         Next
