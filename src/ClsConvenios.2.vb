@@ -12,6 +12,7 @@ Partial Public Class ClsConvenios
         Dim linea As String
         Dim limiteImporte As String = modEntities.parametro.GetValor("LIMIT ARCHIVO BCO CTES", "99000000", "Importe en millones limite para el banco de Corrientes")
         Dim TotalImporte As Decimal = lstLibroDiario.Sum(Function(l) l.v_Importe)
+        Dim f As Form = Nothing
         Try
             Dim sf As New SaveFileDialog
             sf.CheckPathExists = True
@@ -37,7 +38,7 @@ Partial Public Class ClsConvenios
                 Dim ImporteCuota As Decimal = modEntities.parametro.GetValor("IMPORTE CUOTA DIVIDIDO", "100", "Importe de la cuota cuando voy a dividir")
                 Dim MesesUltCobro As Integer = modEntities.parametro.GetValor("MESES ULTIMO COBRO", "3", "Cantidad de meses que miro para calcular si debo dividir la cuota")
 
-                Dim f As New Form
+                f = New Form
                 Dim pb As New ProgressBar
                 Dim lblPB As New Label
                 f = modFunciones.FuncUtiles.FormularioProgreso(pb, lblPB)
@@ -262,6 +263,7 @@ Partial Public Class ClsConvenios
             End If
             sf = Nothing
         Catch ex As Exception
+            If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Close()
             MessageBox.Show(ex.Message)
         End Try
         Return 0
