@@ -11,6 +11,7 @@ Partial Public Class ClsConvenios
     Function ArchBancoCtesDD(fechaGeneracion As Date, ByRef cantErr As Integer, ByRef msjError As String) As Integer
         Dim limiteImporte = parametro.GetValor("LIMIT ARCHIVO BCO CTES", "99000000", "Importe en millones limite para el banco de Corrientes")
         Dim impLibro = lstLibroDiario.Sum(Function(l) l.v_Importe)
+        Dim formuProg As Form = Nothing
         Try
             Dim archivo As String
             Dim fileOut As SaveFileDialog = New SaveFileDialog
@@ -33,7 +34,7 @@ Partial Public Class ClsConvenios
                         vueltas = Math.Ceiling(Convert.ToDouble(impLibro) / limiteImporte)
                     End If
                 End If
-                Dim formuProg As New Form
+                formuProg = New Form
                 Dim barraProg As New ProgressBar
                 Dim lblProg As New Label
 
@@ -231,6 +232,7 @@ Partial Public Class ClsConvenios
                 Return r
             End If
         Catch ex As Exception
+            If formuProg IsNot Nothing Then formuProg.Close()
             MessageBox.Show(ex.Message)
         End Try
         Return 0
@@ -358,12 +360,12 @@ Partial Public Class ClsConvenios
                             .PNroLote = nroLote
                         End With
                         archivo = archivo & registroP.PIDRegistro & registroP.PCantRegistro & registroP.PSumaTotal & registroP.PFiller1 & registroP.PFechaVto & registroP.PFiller2 & registroP.PNombreEmpresa & registroP.PNroLote
-                        My.Computer.FileSystem.WriteAllText(.FileName, archivo, True, System.Text.Encoding.ASCII)
+                        My.Computer.FileSystem.WriteAllText(.FileName, archivo, False, System.Text.Encoding.ASCII)
                     End If
                     cantErr = lstLibroDiarioErrores.Count
+                    MessageBox.Show("Son " & lstLibroDiario.Count - lstLibroDiarioErrores.Count & " registros" & vbCrLf & "Importe total: " & String.Format("{0:c}", importeTotal), "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End With
-            MessageBox.Show("Son " & lstLibroDiario.Count - lstLibroDiarioErrores.Count & " registros" & vbCrLf & "Importe total: " & String.Format("{0:c}", importeTotal), "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             formuProg.Close()
             MessageBox.Show(ex.Message)
