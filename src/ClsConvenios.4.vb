@@ -147,10 +147,10 @@ Partial Public Class ClsConvenios
 
                     ' cantErr is set only when the dialog is accepted.
                     cantErr = lstLibroDiarioErrores.Count
+
+                    MessageBox.Show("Son " & lstLibroDiario.Count - lstLibroDiarioErrores.Count & " registros" & vbNewLine & "Importe total: " & String.Format("{0:c}", Importe_Total), "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End With
-
-            MessageBox.Show("Son " & lstLibroDiario.Count - lstLibroDiarioErrores.Count & " registros" & vbNewLine & "Importe total: " & String.Format("{0:c}", Importe_Total), "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             fBarraDeProgreso.Close()
             MessageBox.Show(ex.Message)
