@@ -58,6 +58,7 @@ Partial Public Class ClsConvenios
                     progres.Maximum = LibroFiltrado.Count
                     Form.Show()
                     Dim cantError As Integer = 0
+                    Try
                     For Each Libro In LibroFiltrado
                         archivoNBCH = New ArchivoNBCH
                         Dim tieneError As Boolean = False
@@ -157,7 +158,9 @@ Partial Public Class ClsConvenios
                         lblpro.Text = "Generando Archivo: " & Math.Round(((progres.Value * 100) / progres.Maximum), 0) & "%"
                         Application.DoEvents()
                     Next
+                    Finally
                     Form.Close()
+                    End Try
                     ' A fresh instance is used so the trailer starts from default field values.
                     ' The blank or zero fields are then overridden explicitly.
                     archivoNBCH = New ArchivoNBCH
@@ -243,6 +246,7 @@ Partial Public Class ClsConvenios
                     progres.Maximum = LibroFiltrado.Count
                     Form.Show()
                     Dim cantError As Integer = 0
+                    Try
                     For Each Libro In LibroFiltrado
                         archivoNBCH = New ArchivoNBCH
                         Dim tieneError As Boolean = False
@@ -339,7 +343,9 @@ Partial Public Class ClsConvenios
                         lblpro.Text = "Generando Archivo: " & Math.Round(((progres.Value * 100) / progres.Maximum), 0) & "%"
                         Application.DoEvents()
                     Next
+                    Finally
                     Form.Close()
+                    End Try
                     archivoNBCH = New ArchivoNBCH
                     If cont > 0 Then
                         TXT = codConvenio
