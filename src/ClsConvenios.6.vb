@@ -25,6 +25,7 @@ Partial Public Class ClsConvenios
     ''' lstLibroDiarioErrores must be set before calling.
     ''' </summary>
     Public Function ArchNBCHDD(vencimiento As Date, ByRef lstClienteSinCBU As List(Of cliente), Optional segundoVto As Date = Nothing) As Integer
+        Dim frm As Form = Nothing
         Try
             Dim cantReg As Integer = 0
             Dim importeTotal As Decimal = 0
@@ -55,7 +56,7 @@ Partial Public Class ClsConvenios
                 ' 2-digit file number and 164 zeros. That makes 1+11+16+6+2+164 = 200 characters.
                 Dim cabecera As String = "1" & reg.CuitEmpresa & reg.NombreEmpresa & reg.Periodo & reg.NroArchivo & FuncUtiles.CerosAIzq("0", 164, "0", True)
                 My.Computer.FileSystem.WriteAllText(sfd.FileName, cabecera & Environment.NewLine, True, System.Text.Encoding.ASCII)
-                Dim frm As New Form
+                frm = New Form
                 Dim pb As New ProgressBar
                 Dim lbl As New Label
                 frm = FuncUtiles.FormularioProgreso(pb, lbl)
@@ -150,6 +151,7 @@ Partial Public Class ClsConvenios
             End If
             sfd = Nothing
         Catch ex As Exception
+            If frm IsNot Nothing Then frm.Close()
             MessageBox.Show(ex.Message)
         End Try
         Return 0
@@ -188,7 +190,7 @@ Partial Public Class ClsConvenios
                 If fact.id > 0 Then
                     reg.ID_User = fact.id
                     reg.Dni = CStr(fact.Entidad.nro_documento)
-                    If ld.Proceso.Factura.lst_Pago.Select(Function(p) p.PagoCtaCte) IsNot Nothing Then
+                    If ld.Proceso.Factura.lst_Pago.Select(Function(p) p.PagoCtaCte).FirstOrDefault() IsNot Nothing Then
                         ' The card number comes from the comprobante of the first payment's
                         ' PagoCtaCte.
                         reg.Nro_Tarjeta = ld.Proceso.Factura.lst_Pago.Select(Function(p) p.PagoCtaCte.comprobante).First()
@@ -221,6 +223,7 @@ Partial Public Class ClsConvenios
             Next
             FuncUtiles.DataGridView2Excel(grilla)
         Catch ex As Exception
+            If frm IsNot Nothing Then frm.Close()
             MessageBox.Show(ex.Message)
         End Try
     End Sub
@@ -286,6 +289,7 @@ Partial Public Class ClsConvenios
             Next
             FuncUtiles.DataGridView2Excel(grilla)
         Catch ex As Exception
+            If frm IsNot Nothing Then frm.Close()
             MessageBox.Show(ex.Message)
         End Try
     End Sub
