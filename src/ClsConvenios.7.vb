@@ -102,10 +102,10 @@ Partial Public Class ClsConvenios
                     Texto += cab.CabFechaCompensacion + cab.CabReservado + cab.CabDigitoVerifCuil + cab.CabIdEntidadOriginante + cab.CabNroLote
                 End With
                 Dim contenido As String = Texto + Environment.NewLine + Text
-                ' Append is True, so an existing file picked in the dialog gets this content added
-                ' at its end rather than replaced. ASCII encoding turns any non-ASCII character,
+                ' Append is False, so an existing file picked in the dialog is replaced by this
+                ' content. ASCII encoding turns any non-ASCII character,
                 ' such as an accented letter in the company name, into "?".
-                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, contenido, True, System.Text.Encoding.ASCII)
+                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, contenido, False, System.Text.Encoding.ASCII)
                 ' Hands the error count back to the caller through the ByRef parameter.
                 cantErr = lstLibroDiarioErrores.Count
                 ' The record count is the list size minus the error-list size, and the total is
@@ -205,7 +205,7 @@ Partial Public Class ClsConvenios
                     Text2 = .PieTipoRegistro + .PieCantidadRegistros + .PieSinUso1 + .PieMontoTotal + .PieSinUso2
                 End With
                 Dim contenido As String = Texto + Environment.NewLine + Text + Text2
-                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, contenido, True, System.Text.Encoding.ASCII)
+                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, contenido, False, System.Text.Encoding.ASCII)
                 cantErr = lstLibroDiarioErrores.Count
 
                 MessageBox.Show("Son " & (lstLibroDiario.Count - lstLibroDiarioErrores.Count) & " registros" & vbCrLf & "Importe total: " & String.Format("{0:c}", importeTotal), "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -313,7 +313,7 @@ Partial Public Class ClsConvenios
                 cab = Nothing
                 ' The header goes first in the file even though it is built last.
                 Dim contenido As String = Texto + Environment.NewLine + Text
-                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, contenido, True, System.Text.Encoding.ASCII)
+                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, contenido, False, System.Text.Encoding.ASCII)
                 cantErr = lstLibroDiarioErrores.Count
 
                 MessageBox.Show("Son " & (lstLibroDiario.Count - lstLibroDiarioErrores.Count) & " registros" & vbCrLf & "Importe total: " & String.Format("{0:c}", importeTotal), "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -18,10 +18,12 @@ Public Class ConveniosTests
 
     ''' <summary>
     ''' Runs a generator as FrmConvenio does, answering its save dialog with a path in a fresh
-    ''' folder; returns the file it wrote and the rows left out (errors and clients without CBU).
+    ''' folder, which may hold an earlier file there; returns the file it wrote and the rows left
+    ''' out (errors and clients without CBU).
     ''' </summary>
-    Private Shared Function Generar(nombre As String, cuenta As Integer, Optional ByRef errores As Integer = 0) As String
+    Private Shared Function Generar(nombre As String, cuenta As Integer, Optional ByRef errores As Integer = 0, Optional anterior As String = Nothing) As String
         Dim ruta = Path.Combine(Rendicion.Carpeta("conv_" & nombre), nombre & If(nombre = "Columbia", ".xls", ".txt"))
+        If anterior IsNot Nothing Then File.WriteAllText(ruta, anterior)
         Dim cls = Convenio(cuenta)
         Dim n As Integer, msg As String = "", sinCbu As New List(Of cliente)
         Dim enGrilla = nombre = "Tarjeta" OrElse nombre = "CF"
@@ -94,7 +96,8 @@ Public Class ConveniosTests
 
     ''' <summary>
     ''' Every record of a fixed-width file has its layout's width, and a detail field shows the
-    ''' padding: CBU parts, amounts in cents with leading zeros, dates, blank-filled texts.
+    ''' padding: CBU parts, amounts in cents with leading zeros, dates, blank-filled texts. The
+    ''' path chosen holds an earlier batch, which the new file replaces.
     ''' </summary>
     <Theory>
     <InlineData("CtesDA", 11410001, "250,250", 0, 33, "0940099300010000012345671")>
@@ -110,7 +113,7 @@ Public Class ConveniosTests
     <InlineData("Tuya", 11410040, "85,85,85", 1, 48, "000000010000011/261@@@")>
     <InlineData("Patagonia", 11410020, "200,200,200,200,200,200,200,200,200,200,200,200", 1, 56, "30112026CUOTA VTA ")>
     Public Sub CadaRegistroTieneElAnchoYLosCamposRellenosDelDiseno(nombre As String, cuenta As Integer, anchos As String, detalle As Integer, desde As Integer, campo As String)
-        Dim lineas = File.ReadAllLines(Generar(nombre, cuenta))
+        Dim lineas = File.ReadAllLines(Generar(nombre, cuenta, anterior:="LOTE ANTERIOR" & Environment.NewLine))
         Assert.Equal(anchos, String.Join(",", lineas.Select(Function(l) l.Length)))
         Assert.Equal(campo, lineas(detalle).Substring(desde, campo.Length))
     End Sub

@@ -38,7 +38,8 @@ Public Class Dialogos
                 f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
             ElseIf TypeOf r Is String Then
                 f.Controls.OfType(Of ComboBox).Last(Function(c) c.GetType Is GetType(ComboBox)).Text = CStr(r)
-                f.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                ' Clicked after this tick, so that a prompt it raises (overwrite?) is answered by the next one.
+                f.BeginInvoke(New Action(AddressOf f.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick))
             Else
                 f.DialogResult = CType(r, DialogResult)
             End If
