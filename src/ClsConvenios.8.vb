@@ -139,10 +139,10 @@ Partial Public Class ClsConvenios
                 ' Every detail line ends in a newline, so the trailer follows directly. The file
                 ' has no trailing newline.
                 todoElTexto = (ArchivoHeader & Environment.NewLine & ArchivoDetalle & ArchivoTrailer)
-                ' With append set to True, a file that already exists under the chosen name gets
-                ' this text added after its old content. ASCII encoding writes any non-ASCII
+                ' With append set to False, a file that already exists under the chosen name is
+                ' overwritten. ASCII encoding writes any non-ASCII
                 ' character, such as an accented letter in a name, as "?".
-                My.Computer.FileSystem.WriteAllText(sfd.FileName, todoElTexto, True, System.Text.Encoding.ASCII)
+                My.Computer.FileSystem.WriteAllText(sfd.FileName, todoElTexto, False, System.Text.Encoding.ASCII)
                 ' cantErr takes the whole error list count, so entries already in the list before
                 ' this call are included.
                 cantErr = lstLibroDiarioErrores.Count
@@ -176,13 +176,13 @@ Partial Public Class ClsConvenios
                 fila.columnaNombre = "first_name"
                 fila.columnaOrden = 0
                 fila.filaOrden = filaActual
-                fila.valor = item.Entidad.apellido
+                fila.valor = item.Entidad.nombre
                 Dim ofc = fila
                 listaFilas.Add(fila.Clone)
                 ofc.columnaNombre = "last_name"
                 ofc.columnaOrden = 1
                 ofc.filaOrden = filaActual
-                ofc.valor = item.Entidad.nombre
+                ofc.valor = item.Entidad.apellido
                 listaFilas.Add(fila.Clone)
                 ofc.columnaNombre = "email"
                 ofc.columnaOrden = 2
@@ -197,7 +197,7 @@ Partial Public Class ClsConvenios
                 ofc.columnaNombre = "tax_id"
                 ofc.columnaOrden = 4
                 ofc.filaOrden = filaActual
-                ofc.valor = item.Proceso.Factura.id
+                ofc.valor = item.Entidad.cuitOdni
                 listaFilas.Add(fila.Clone)
                 ofc.columnaNombre = "address_line_1"
                 ofc.columnaOrden = 5
@@ -248,13 +248,13 @@ Partial Public Class ClsConvenios
     ''' as a .txt file.
     ''' </summary>
     Public Sub GenerarArchivoCABAL(vencimiento As Date, ByRef cantErr As Integer, ByRef msjError As String, grilla As DataGridView)
+        Dim frm As New Form, pb As New ProgressBar, lbl As New Label
         Try
             Dim importeTotal As Decimal = 0.0
             Dim cantReg As Integer = 0
             ' Recreated on each call so the grid shows only this run's rows.
             lstArchivoCABAL = New List(Of ArchivoCABAL)
 
-            Dim frm As New Form, pb As New ProgressBar, lbl As New Label
             frm = FormularioProgreso(pb, lbl)
             pb.Maximum = lstLibroDiario.Count
             frm.Show()
@@ -283,9 +283,9 @@ Partial Public Class ClsConvenios
                         msjError = "Falta Nº Tarjeta del Cliente"
                     End If
 
-                    ' Only commas are removed. Under a culture that uses a dot as the decimal
-                    ' separator, the dot stays in the amount.
-                    Dim _myimporte As String = Math.Round(item.v_Importe, 2).ToString.Replace(",", "")
+                    ' The amount is formatted with two decimals in the invariant culture and the
+                    ' decimal separator is removed, so it is sent in cents.
+                    Dim _myimporte As String = Math.Round(item.v_Importe, 2).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Replace(".", "")
                     filaCABAL.ImporteDebito = CerosAIzq(_myimporte, 11, "0", True)
                     filaCABAL.Filler1 = CerosAIzq(filaCABAL.Filler1, 82, " ", True)
                     filaCABAL.ResumenUsuario = CerosAIzq(filaCABAL.ResumenUsuario, 25, " ", True)
@@ -337,6 +337,7 @@ Partial Public Class ClsConvenios
             Dim nombre = String.Format("COM_001_{0}_{1}", cfg_Configuracion.Param_NRO_COMERCIO_CONVENIO, vencimiento.ToShortDateString.Replace("/", ""))
             CrearArchivoCsv(grilla, "", True, "", nombre, False, ".txt")
         Catch ex As Exception
+            frm.Close()
             MessageBox.Show(ex.Message)
         End Try
     End Sub

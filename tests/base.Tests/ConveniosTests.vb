@@ -78,7 +78,7 @@ Public Class ConveniosTests
     <InlineData("Macro", 11410028, "27294445558", 0)>
     <InlineData("Galicia", 11410033, "2850590940090418135201", 0)>
     <InlineData("Naranja", 11410029, "5895620000001234", 0)>
-    <InlineData("Comafi", 11410034, "MEDINA;SILVIA;silvia.medina@example.com;14", 0)>
+    <InlineData("Comafi", 11410034, "SILVIA;MEDINA;silvia.medina@example.com;14;27326667779", 0)>
     <InlineData("Cabal", 11410043, "6042010000005678", 0)>
     <InlineData("Tarjeta", 11410043, "6042010000005678", 0)>
     <InlineData("CF", 11410041, "LOPEZ, CARLOS", 0)>
