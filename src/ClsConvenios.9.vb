@@ -6,6 +6,7 @@ Partial Public Class ClsConvenios
     Inherits modEntities.ClsMain
 
     Public Function ArchTarjetaCreditoNBCH(ByVal vencimiento As Date) As Integer
+        Dim Loading As Form = Nothing
         Try
             Dim cantidad As Integer = 0
             Dim importe As Decimal = 0
@@ -43,7 +44,7 @@ Partial Public Class ClsConvenios
                 line = header.NumrComrc & header.TipoRegst & header.FechPresn & header.Denom & header.Filler1 & header.TipoDebit & header.Filler2
                 My.Computer.FileSystem.WriteAllText(sfd.FileName, line & Environment.NewLine, True, System.Text.Encoding.ASCII)
 
-                Dim Loading As New Form
+                Loading = New Form
                 Dim ProgressBar1 As New ProgressBar
                 Dim Label1 As New Label
 
@@ -153,6 +154,7 @@ Partial Public Class ClsConvenios
             End If
             sfd = Nothing
         Catch ex As Exception
+            If Loading IsNot Nothing Then Loading.Close()
             MessageBox.Show(ex.Message)
         End Try
         Return 0
@@ -273,6 +275,7 @@ Partial Public Class ClsConvenios
     ''' lstClienteSinCBU, which is created if the caller passes Nothing.
     ''' </summary>
     Public Function ArchDebitoDirectoColumbia(ByVal vencimiento As Date, ByRef lstClienteSinCBU As List(Of cliente)) As Integer
+        Dim Loading As Form = Nothing
         Try
             Dim cantidad As Integer = 0
             Dim importe As Decimal = 0
@@ -310,7 +313,7 @@ Partial Public Class ClsConvenios
 
                 Dim lineas As New List(Of LineArchDebitoDirectoColumbia)
 
-                Dim Loading As New Form
+                Loading = New Form
                 Dim ProgressBar1 As New ProgressBar
                 Dim Label1 As New Label
 
@@ -330,6 +333,7 @@ Partial Public Class ClsConvenios
                     Dim busquedaCli As modEntities.entidad_cuenta = d.Entidad.lstEntidadCuenta.Find(Function(c) c.banco.codigo.Trim.PadLeft(3, "0") = codigoBanco)
                     If Not busquedaCli Is Nothing AndAlso busquedaCli.id > 0 Then
                         detail.CBU = busquedaCli.cbu.Trim
+                        If Not EsCbuValidoColumbia(detail.CBU) Then error_flag = True
                     Else
                         ' A customer with several ledger entries is added once per entry.
                         lstClienteSinCBU.Add(d.Entidad.Cliente)
@@ -403,6 +407,7 @@ Partial Public Class ClsConvenios
             End If
             sfd = Nothing
         Catch ex As Exception
+            If Loading IsNot Nothing Then Loading.Close()
             MessageBox.Show(ex.Message)
         End Try
         Return 0
