@@ -166,6 +166,7 @@ Partial Public Class ClsConvenios
         lstPagos = pago.FillListByFacturaIds(lstFact.Select(Function(f) f.id).Distinct.ToList, getConn)
         lstPagosCtaCte = pago_ctacte.FillListByPagoIds(lstPagos.Select(Function(p) p.id).Distinct.ToList, getConn)
 
+        Try
         For Each ld As libro_diario In lstLibroDiario
             ' Each ledger row needs a loaded entity, client, process and invoice, because the
             ' following lines use them without checking.
@@ -193,7 +194,9 @@ Partial Public Class ClsConvenios
             ' Lets the progress window repaint while the loop holds the UI thread.
             Application.DoEvents()
         Next
-        frmProgres.Close()
+        Finally
+            frmProgres.Close()
+        End Try
 
     End Sub
 
