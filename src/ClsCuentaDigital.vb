@@ -80,6 +80,7 @@ Public Class ClsCuentaDigital
             gettrn.Commit()
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
+            gettrn.Rollback()
         End Try
     End Sub
 
