@@ -505,7 +505,7 @@ Public Class ClsFacturaVta
             log.log += "Líneas Modificadas:"
             For Each newItem As prefactura_linea In modif
                 Dim oldItem As prefactura_linea = prefOrig.lst_PrefacturaLinea.Find(Function(x) x.id = newItem.id)
-                log.log += String.Format("{0} {1} Subtotal: {2}->{3} {4} Subtotal: {5}.{6}", newItem.cantidad, newItem.descripcion, String.Format("{0:c}", newItem.v_Subtotal), oldItem.cantidad, oldItem.descripcion, String.Format("{0:c}", oldItem.v_Subtotal), vbNewLine)
+                log.log += String.Format("{0} {1} Subtotal: {2}->{3} {4} Subtotal: {5}.{6}", oldItem.cantidad, oldItem.descripcion, String.Format("{0:c}", oldItem.v_Subtotal), newItem.cantidad, newItem.descripcion, String.Format("{0:c}", newItem.v_Subtotal), vbNewLine)
             Next
         End If
         Dim elim As List(Of prefactura_linea) = prefOrig.lst_PrefacturaLinea.FindAll(Function(x) Not Prefactura.lst_PrefacturaLinea.Exists(Function(y) y.id = x.id)).ToList
@@ -562,7 +562,7 @@ Public Class ClsFacturaVta
         Dim msg As String = "No hay stock en el deposito seleccionado de los siguientes productos:" & vbNewLine
         For Each i In (From pr As producto In lst_ProductosQueNoSeCargaron Group By id = pr.id Into Group
                        Select cantidad = Group.Count, First = Group.First).ToList
-            msg &= "(" + CStr(i.cantidad) + ") " + i.First.vCodDesc
+            msg &= "(" + CStr(i.cantidad) + ") " + i.First.vCodDesc + vbNewLine
         Next
         Return msg & vbNewLine & "Pudo haber ocurrido un movimiento entre depositos o una venta mientras se realizaba el proceso actual."
     End Function
@@ -640,12 +640,12 @@ Public Class ClsFacturaVta
                 ' Installments are loaded after the credit notes were persisted, so their ledger
                 ' entries are already in lst_LibroDiario for the lookups below.
                 tes.CargarCuotas(sucVta:=Nothing, conciliado:=Factura.conciliado)
+                ' TotalNC starts from the negated sum of all credit notes built above and is
+                ' used up installment by installment. Example: credit notes totalling -1500
+                ' against installments of 1000 and 800 add the first in full, add the second
+                ' with importe 500, and skip any later one.
+                Dim TotalNC = -1 * lst_fileNotaCredito.Sum(Function(x) x.v_TotalFactura)
                 For Each fa In lst_FactConCta
-                    ' TotalNC starts from the negated sum of all credit notes built above and is
-                    ' used up installment by installment. Example: credit notes totalling -1500
-                    ' against installments of 1000 and 800 add the first in full, add the second
-                    ' with importe 500, and skip any later one.
-                    Dim TotalNC = -1 * lst_fileNotaCredito.Sum(Function(x) x.v_TotalFactura)
                     For Each itemld In tes.lst_LibroDiario.FindAll(Function(x) x.comprobante = fa.nro_factura)
                         If TotalNC > 0 Then
                             If TotalNC > itemld.v_Importe Then
@@ -678,8 +678,8 @@ Public Class ClsFacturaVta
                 tes.PersistirCobranza(conliado:=True)
                 For Each itemFat In lst_FactConCta
                     Dim flNewSerRef As New factura_linea
-                    flNewSerRef.descripcion = Factura.lst_FacturaLinea.Where(Function(ln) ln.Servicio.tipo = "REFINANCIACION" AndAlso ln.libro_diario_tmp.comprobante = itemFat.nro_factura).First.Servicio.descripcion & ". Comprobante " & itemFat.nro_factura
-                    flNewSerRef.servicio_id = Factura.lst_FacturaLinea.Where(Function(ln) ln.Servicio.tipo = "REFINANCIACION" AndAlso ln.libro_diario_tmp.comprobante = itemFat.nro_factura).First.servicio_id
+                    flNewSerRef.descripcion = Factura.lst_FacturaLinea.Where(Function(ln) ln.Servicio.tipo = "REFINANCIACION" AndAlso ln.libro_diario_tmp IsNot Nothing AndAlso ln.libro_diario_tmp.comprobante = itemFat.nro_factura).First.Servicio.descripcion & ". Comprobante " & itemFat.nro_factura
+                    flNewSerRef.servicio_id = Factura.lst_FacturaLinea.Where(Function(ln) ln.Servicio.tipo = "REFINANCIACION" AndAlso ln.libro_diario_tmp IsNot Nothing AndAlso ln.libro_diario_tmp.comprobante = itemFat.nro_factura).First.servicio_id
                     flNewSerRef.cantidad = 1
                     flNewSerRef.precio = Factura.lst_FacturaLinea.Where(Function(ln) ln.Servicio.tipo = "REFINANCIACION" AndAlso ln.libro_diario_tmp IsNot Nothing AndAlso ln.libro_diario_tmp.comprobante = itemFat.nro_factura).ToList.Sum(Function(ln) ln.precio)
                     ' The refinancing lines of this comprobante are replaced by one line whose
