@@ -164,7 +164,9 @@ Public Class ClsPromocion
 
             If .id = 0 Then
                 .id = .Insert(getConn, gettrn)
-                Me.lst_marketing.Add(Me.Marketing)
+                If Not Object.ReferenceEquals(Me.lst_marketing, ClsEnumerados.Instancia.lst_marketing) Then
+                    Me.lst_marketing.Add(Me.Marketing)
+                End If
                 ClsEnumerados.Instancia.lst_marketing.Add(Me.Marketing)
             ElseIf .id > 0 Then
                 If .EstadoFila = "D" Then
