@@ -208,7 +208,9 @@ Public Class ClsRemito
 
         Dim lst As List(Of modEntities.producto_stk) = New List(Of modEntities.producto_stk)
 
-        Return ProductoStk.lst_CostoMaterial
+        Dim ps As New modEntities.producto_stk
+        ps.id = prodStk
+        Return ps.lst_CostoMaterial
 
     End Function
 
