@@ -52,6 +52,7 @@ Partial Class ClsRendiciones
                         .FacturaId = CStr(PropFila.Item("ID User"))
 
                         vFactu.FillByfactura(CInt(.FacturaId), ClsVariablesSesion.Instancia.getConn)
+                        .Factura = vFactu
                         ' The agreement account comes from the invoice's first payment. First
                         ' throws if the invoice has no payments.
                         .CuentaConvenio = vFactu.lst_Pago.First.Forma_pago.cuenta_id
