@@ -154,7 +154,7 @@ Partial Class ClsRendiciones
                 ' The presentation code at positions 15-24 chooses the convenio account. An
                 ' unknown code only sets ErrorPresentacion, and the line is still added with no
                 ' convenio account.
-                Select Case linea.Substring(15, 10)
+                Select Case linea.Substring(15, 10).Trim
                     Case presentacionCtes_DA
                         ' The parameter key ends with the company cuit, so each company keeps its
                         ' own account for this convenio.
@@ -262,7 +262,7 @@ Partial Class ClsRendiciones
                     lstArchivoRespBco.Add(archivo)
                 End If
             Else
-                Dim msg As String = "Falta dar de alta el cliente CBU Nº: " & archivo.Cbu
+                Dim msg As String = "Falta dar de alta el cliente CBU Nº: " & linea.Substring(4, 3) & linea.Substring(7, 4) & linea.Substring(16, 13)
                 archivo.ErrorEntidad = "SI"
                 My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.Desktop & "/" & "Errores_" & FechaHoy.ToString.Replace("/", "-").ToString.Replace(":", "") & ".txt", msg & vbNewLine & linea & vbNewLine & vbNewLine, True)
             End If
@@ -286,9 +286,10 @@ Partial Class ClsRendiciones
             Dim idsList As New List(Of Integer)
             idsList.Add(CInt(linea.Substring(72, 10)))
             Dim facturasList = modEntities.factura.FillListByIds(idsList, ClsVariablesSesion.Instancia.getConn)
-            ' Only invoices whose entity id starts with the same three digits as cta_convenio are
-            ' kept; when none remain, the line is logged as an invoice not found.
-            facturasList = facturasList.Where(Function(f) toInt(f.entidad_id.ToString.Substring(0, 3)) = cta_convenio).ToList
+            ' Only invoices paid through the agreement's account (a payment whose method has
+            ' cuenta_id cta_convenio) are kept; when none remain, the line is logged as an invoice
+            ' not found.
+            facturasList = facturasList.Where(Function(f) f.lst_Pago.Any(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.cuenta_id = cta_convenio)).ToList
 
             If facturasList.Count > 0 Then
                 facturaOk = New factura

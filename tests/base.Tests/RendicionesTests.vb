@@ -46,6 +46,20 @@ Public Class RendicionesTests
     End Sub
 
     <Fact>
+    Public Sub ElDebitoInteligenteDelBancoNacionConfirmaLaFacturaPagadaPorSuConvenio()
+        ' A header, then the detail of invoice 8, paid through the agreement 11410016.
+        File.WriteAllLines(Path.Combine(Rendicion.Carpeta("rend_bna_int"), "bna.txt"),
+                           {("11630100000000000PD").PadRight(128), ("20599CA00001234567" & "000000000100000" & Vencimiento.ToString("yyyyMMdd") & "0" & "".PadRight(30) & "0000000008").PadRight(128)})
+        Using frm As New FrmRendiciones, dlg As New Dialogos("rend_bna_int")
+            frm.Show()
+            frm.btnSeleArchivo.PerformClick()
+            Dim fila = Filas(frm).Single
+            Assert.Equal({"8", "SI", "11410016"}, {fila.FacturaId, fila.Confirmado, fila.CuentaConvenio})
+            Assert.Equal(1000D, fila.Importe)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConfirmarAsientaLaLiquidacionYRenombraLosArchivos()
         Dim ruta = CarpetaConRespuestas("rend_confirmar")
         Dim procesosAntes = CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'"))
