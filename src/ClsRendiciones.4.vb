@@ -201,8 +201,13 @@ Partial Class ClsRendiciones
                 Else
                     .FacturaId = ""
                 End If
-                ' The payment account is taken from the first payment of the matched invoice.
-                .CuentaConvenio = CurrFactura.lst_Pago.First().Forma_pago.cuenta_id
+                ' The payment account is taken from the first payment of the matched invoice, when it has one.
+                Dim primerPago = CurrFactura.lst_Pago.FirstOrDefault()
+                If primerPago IsNot Nothing Then
+                    .CuentaConvenio = primerPago.Forma_pago.cuenta_id
+                Else
+                    .ErrorEntidad = "SI"
+                End If
                 .CuentaCredito = parametro.GetValor("CTA_CREDITO_TARJETA", "11210002", "CUENTA CREDITO DONDE LE DEPOSITAN LAS RENDICIONES DE LAS TARJETAS")
                 .NroTarjeta = fila.Item("Nro Tarjeta")
                 .Importe = fila.Item("Importe")
@@ -214,8 +219,8 @@ Partial Class ClsRendiciones
                     .DescripcionConfirmacion = ""
                 End If
                 ' Only the exact text "Yes" counts as confirmed. Any other value, including "yes"
-                ' or "Y", is stored as "NO".
-                .Confirmado = IIf(fila.Item("Aplicado") = "Yes", "SI", "NO")
+                ' or "Y", is stored as "NO", and so is a row with no payment account.
+                .Confirmado = IIf(fila.Item("Aplicado") = "Yes" AndAlso .CuentaConvenio <> "", "SI", "NO")
                 ' Depends on .Factura having been set from the matched invoice above.
                 .Entidad.FillByEntidad(.Factura.entidad_id, ClsVariablesSesion.Instancia.getConn)
             End With
