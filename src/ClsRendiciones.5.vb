@@ -159,6 +159,9 @@ Partial Class ClsRendiciones
 
                         huboErrores = True
 
+                        lstArchivoRespBco.Add(archivoResp)
+
+                        Continue For
                     End If
                     .CuentaCredito = parametro.GetValor("CTA_CREDITO_NBCH", "11210001", "CUENTA CREDITO BANCO NUEVO BANCO DEL CHACO PARA LA RENDICION")
 
