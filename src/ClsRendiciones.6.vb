@@ -230,7 +230,7 @@ Partial Class ClsRendiciones
             If Not IsNothing(EntidadCliente) AndAlso EntidadCliente.id > 0 Then
                 .Entidad = EntidadCliente
                 'busco el cbu del cliente
-                .Cbu = .Entidad.lstEntidadCuenta.First.cbu
+                If .Entidad.lstEntidadCuenta.Any Then .Cbu = .Entidad.lstEntidadCuenta.First.cbu
 
                 .CuentaConvenio = parametro.GetValor("CTA_CONVENIO_BCO_PATAGONIA", "11410020", "CUENTA CONVENIO BCO PATAGONIA PARA CTA CTE")
 
@@ -253,9 +253,9 @@ Partial Class ClsRendiciones
 
                     .CodigoConfirmacion = linea.Substring(151, 3)
 
-                    Dim diaFR As String = linea.Substring(172, 2)
-                    Dim mesFR As String = linea.Substring(174, 2)
-                    Dim anioFR As String = linea.Substring(176, 4)
+                    Dim diaFR As String = linea.Substring(172, 2).Trim
+                    Dim mesFR As String = linea.Substring(174, 2).Trim
+                    Dim anioFR As String = linea.Substring(176, 4).Trim
                     If diaFR.Length > 0 And mesFR.Length > 0 And anioFR.Length > 0 Then
                         .FechaRendicion = DateSerial(anioFR, mesFR, diaFR)
                     Else
@@ -280,7 +280,7 @@ Partial Class ClsRendiciones
                 ' the error file alone.
                 Me.lstArchivoRespBco.Add(ArchivoRespBco)
             Else
-                Dim cbu As String = "Falta dar de alta el cliente CBU Nº: " & .Cbu
+                Dim cbu As String = "Falta dar de alta el cliente CBU Nº: " & linea.Substring(12, 22)
 
                 .ErrorEntidad = "SI"
                 ' The file name comes from FechaHoy with "/" and ":" removed so it is a valid file
@@ -370,7 +370,7 @@ Partial Class ClsRendiciones
                     My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.Desktop & "/" & Texto, recha & vbNewLine & linea & vbNewLine & vbNewLine, True)
                 End If
             Else
-                Dim cbu As String = "Falta dar de alta el cliente CBU Nº: " & .Cbu
+                Dim cbu As String = "Falta dar de alta el cliente CBU Nº: " & linea.Substring(3, 22)
                 .ErrorEntidad = "SI"
                 Dim Texto As String = "Errores_" & FechaHoy.ToString.Replace("/", "-").ToString.Replace(":", "") & ".txt"
                 My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.Desktop & "/" & Texto, cbu & vbNewLine & linea & vbNewLine & vbNewLine, True)
@@ -418,9 +418,9 @@ Partial Class ClsRendiciones
 
                 ' The date is stored as YYYYMMDD at offsets 56 to 63, so the day and month are
                 ' read from the end.
-                Dim diaFR As String = linea.Substring(62, 2)
-                Dim mesFR As String = linea.Substring(60, 2)
-                Dim anioFR As String = linea.Substring(56, 4)
+                Dim diaFR As String = linea.Substring(62, 2).Trim
+                Dim mesFR As String = linea.Substring(60, 2).Trim
+                Dim anioFR As String = linea.Substring(56, 4).Trim
                 If diaFR.Length > 0 And mesFR.Length > 0 And anioFR.Length > 0 Then
                     .FechaRendicion = DateSerial(anioFR, mesFR, diaFR)
                 Else
@@ -438,7 +438,7 @@ Partial Class ClsRendiciones
                 .CodigoConfirmacion = "R999"
                 .Confirmado = "NO"
                 .DescripcionConfirmacion = SeleccionarErrorBcos(.CodigoConfirmacion) & " (" & facturaID & ")"
-            ElseIf IsNothing(Cuenta) Or Cuenta.id = 0 Then
+            ElseIf IsNothing(Cuenta) OrElse Cuenta.id = 0 Then
                 .CodigoConfirmacion = "R998"
                 .Confirmado = "NO"
                 .DescripcionConfirmacion = SeleccionarErrorBcos(.CodigoConfirmacion) & " (" & CBU & ")"
