@@ -83,10 +83,10 @@ Partial Class ClsRendiciones
 
                     Dim vTarjetaCredito_NBCH = modEntities.cfg_Configuracion.Param_NUMERO_COMERCIO_TARJETA_CREDITO_NBCH
                     ' The prefix is "D" plus the last seven characters of the configured commerce
-                    ' number, so that number must have at least seven characters. For example, a
+                    ' number. A number shorter than seven characters gives no prefix. For example, a
                     ' number of 0012345678 gives the prefix D2345678. File names starting with
                     ' this prefix go to the Tuya NBCH branch.
-                    Dim PrefijoArchivoNBCH_DD As String = "D" & vTarjetaCredito_NBCH.Substring(vTarjetaCredito_NBCH.Length - 7)
+                    Dim PrefijoArchivoNBCH_DD As String = If(vTarjetaCredito_NBCH.Length >= 7, "D" & vTarjetaCredito_NBCH.Substring(vTarjetaCredito_NBCH.Length - 7), Nothing)
                     Dim ctaCreditoTarjetaTuyaNBCH As Int32 = modEntities.cfg_Configuracion.Param_CTA_CREDITO_TARJETA_TUYA_NBCH
 
                     For Each item As String In Me.ArchivosAProcesar
@@ -97,7 +97,7 @@ Partial Class ClsRendiciones
                         '####### IMPORTACION DE ARCHIVOS BANCO NACION ############
                         '########################################################
                         'DEBITO DIRECTO INTELIGENTE...EL ARCHIVO DE VUELTA
-                        If elExt.ToLower.Contains(".txt") Or elExt.ToLower.Contains(".rendi") And elNombre.Substring(0, 5).ToUpper <> "DCURU" Then
+                        If elExt.ToLower.Contains(".txt") OrElse elExt.ToLower.Contains(".rendi") AndAlso elNombre.Substring(0, 5).ToUpper <> "DCURU" Then
                             ' The CUIT is padded to 11 characters and used in the parameter keys,
                             ' so each company has its own Banco Corrientes prefixes. The fallback
                             ' prefixes passed here are "D" or "R" plus the padded CUIT.
@@ -133,7 +133,7 @@ Partial Class ClsRendiciones
                                     AvisarErroresRendicionColumbia(errorRendicionColumbia)
                                 Else
 
-                                Dim objReader As New StreamReader(item, System.Text.Encoding.Default)
+                                Using objReader As New StreamReader(item, System.Text.Encoding.Default)
                                 Dim sLine As String = ""
                                 ' The whole text is read only to set the progress bar's maximum.
                                 ' Each line then adds its own length, without line breaks, so the
@@ -170,15 +170,16 @@ Partial Class ClsRendiciones
                                             ElseIf bDetalleCNAZ = True AndAlso sLine.Substring(0, 1) = "6" Then
                                                 ImportarArchivoBancoEntreRios(sLine, item)
                                             End If
-                                        Else
-                                            ' Before any flag is set, every line is tested in this
+                                        ElseIf sLine.Length >= 12 Then
+                                            ' Before any flag is set, every line of 12 characters
+                                            ' or more is tested in this
                                             ' order: NBCH, Chaco SRL, Banco Corrientes, then the
                                             ' BNA and CNAZ markers, then the Cabal file name.
                                             ' Changing the order changes which importer wins when
-                                            ' a line matches more than one test. These substrings
-                                            ' need a line of at least 19 characters for the BNA
-                                            ' detail check. A shorter line throws, and the outer
-                                            ' Catch then stops the remaining files.
+                                            ' a line matches more than one test. Shorter lines are
+                                            ' skipped. The BNA detail check needs a line of at least
+                                            ' 19 characters; a shorter line reaching it throws, and
+                                            ' the outer Catch then stops the remaining files.
                                             Dim nombreBanco As String = sLine.Substring(0, 12)
                                             nombreBanco = nombreBanco.Trim
                                             Dim identificaID As String = sLine.Substring(0, 6).TrimStart("0").Trim
@@ -239,13 +240,13 @@ Partial Class ClsRendiciones
                                     sLine = objReader.ReadLine()
 
                                 Loop
-                                objReader.Dispose()
+                                End Using
                                 frmWait.Close()
                                 End If
 
                             End If
 
-                        ElseIf elNombre.StartsWith(PrefijoArchivoNBCH_DD) Then
+                        ElseIf PrefijoArchivoNBCH_DD IsNot Nothing AndAlso elNombre.StartsWith(PrefijoArchivoNBCH_DD) Then
 
                             If (Not Procesado And Not item.ToLower.Contains("procesado")) Or (Procesado And item.ToLower.Contains("procesado")) Then
 
@@ -253,13 +254,13 @@ Partial Class ClsRendiciones
                                 ' the file is skipped with a message and nothing is read.
                                 If ctaCreditoTarjetaTuyaNBCH > 0 Then
 
-                                    Dim objReader As New StreamReader(item, System.Text.Encoding.Default)
+                                    Dim huboErroresTuyaNbch As Boolean = False
+                                    Using objReader As New StreamReader(item, System.Text.Encoding.Default)
                                     Dim elTexto As String = My.Computer.FileSystem.ReadAllText(item)
                                     frmWait = modFunciones.FuncUtiles.FormularioProgreso(Barra, Label)
                                     Barra.Maximum = elTexto.Length
                                     frmWait.Show()
                                     Dim sLine As String = ""
-                                    Dim huboErroresTuyaNbch As Boolean = False
 
                                     Do While (sLine IsNot Nothing)
                                         If sLine.Length > 1 Then
@@ -270,7 +271,7 @@ Partial Class ClsRendiciones
                                         Application.DoEvents()
                                         sLine = objReader.ReadLine()
                                     Loop
-                                    objReader.Dispose()
+                                    End Using
                                     frmWait.Close()
 
                                     ' The flag is read only after the whole file is done, so one
@@ -405,9 +406,9 @@ Partial Class ClsRendiciones
                             End If
 
 
-                        ElseIf (elExt.Contains(".246") Or elExt.Contains(".023")) And elNombre.Substring(0, 3).ToUpper = "ORI" Then
+                        ElseIf (elExt.Contains(".246") Or elExt.Contains(".023")) AndAlso elNombre.Substring(0, 3).ToUpper = "ORI" Then
 
-                            Dim objReader As New StreamReader(item, System.Text.Encoding.Default)
+                            Using objReader As New StreamReader(item, System.Text.Encoding.Default)
                             Dim sLine As String = ""
                             Dim elTexto As String = My.Computer.FileSystem.ReadAllText(item)
                             frmWait = modFunciones.FuncUtiles.FormularioProgreso(Barra, Label)
@@ -433,12 +434,12 @@ Partial Class ClsRendiciones
                                 sLine = objReader.ReadLine()
 
                             Loop
-                            objReader.Dispose()
+                            End Using
                             frmWait.Close()
 
                         ElseIf elExt.Contains(".deb") Then
 
-                            Dim objReader As New StreamReader(item, System.Text.Encoding.Default)
+                            Using objReader As New StreamReader(item, System.Text.Encoding.Default)
                             Dim sLine As String = ""
                             Dim elTexto As String = My.Computer.FileSystem.ReadAllText(item)
                             frmWait = modFunciones.FuncUtiles.FormularioProgreso(Barra, Label)
@@ -464,7 +465,7 @@ Partial Class ClsRendiciones
                                 sLine = objReader.ReadLine()
 
                             Loop
-                            objReader.Dispose()
+                            End Using
                             frmWait.Close()
 
 
@@ -474,7 +475,7 @@ Partial Class ClsRendiciones
                             ' their D lines are imported.
                             If elNombre.Substring(0, 5).ToUpper = "DCURU" Then
 
-                                Dim objReader As New StreamReader(item, System.Text.Encoding.Default)
+                                Using objReader As New StreamReader(item, System.Text.Encoding.Default)
                                 Dim sLine As String = ""
                                 Dim elTexto As String = My.Computer.FileSystem.ReadAllText(item)
                                 frmWait = modFunciones.FuncUtiles.FormularioProgreso(Barra, Label)
@@ -498,7 +499,7 @@ Partial Class ClsRendiciones
                                     sLine = objReader.ReadLine()
 
                                 Loop
-                                objReader.Dispose()
+                                End Using
                                 frmWait.Close()
 
                             End If
