@@ -349,6 +349,7 @@ Public Class ClsVendedor
             gettrn.Commit()
         Catch ex As Exception
             gettrn.Rollback()
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -357,6 +358,8 @@ Public Class ClsVendedor
     ''' </summary>
     Public Sub GenerarOrdenPago(Vendedor As usuario, totalPago As Decimal)
         IniciarTrn()
+        ' The screen's expense lines stay; commission lines left by a failed attempt go.
+        Factura.lst_FacturaLinea.RemoveAll(Function(fl) fl.gasto_tipo_id = 0)
         Try
             If LstComboPagoComision.Count > 0 Then
                 Dim servicioComision As New servicio
