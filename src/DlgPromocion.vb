@@ -140,7 +140,7 @@ Public Class DlgPromocion
     End Sub
 
     Private Sub txtDescuento_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDescuento.Leave
-        If PromoSeleccionada.tipo = "Porcentaje" Then
+        If PromoSeleccionada() IsNot Nothing AndAlso PromoSeleccionada.tipo = "Porcentaje" Then
             ' Val gives the typed number, which is shown as a percentage; 15 becomes 0.15 and
             ' displays as "15.00%".
             Me.txtDescuento.Text = Format(Val(Me.txtDescuento.Text) / 100, "0.00%")
@@ -202,6 +202,7 @@ Public Class DlgPromocion
             Cls.Promocion_linea.producto_id = Cls.Producto.id
             txtProducto.Text = Cls.Producto.DescMarc
         End If
+        f.Dispose()
         f = Nothing
     End Sub
 
