@@ -50,24 +50,24 @@ Partial Public Class FrmAsociado
         dtpFechaFin.Value = DatoC.fecha_fin
         cbxRelacionLaboral.Text = DatoC.relacion_laboral
         txtObservacionesDatosLaborales.Text = DatoC.observaciones
-        ' The references are read as fixed-width slices. Any non-empty value must be at least 269
-        ' characters, since the last read starts at 239 and takes 30. A shorter value makes
+        ' The references are read as fixed-width slices. Any non-empty value must be at least 270
+        ' characters, since the last read starts at 240 and takes 30. A shorter value makes
         ' Substring throw ArgumentOutOfRangeException.
         If DatoC.referenciascomerciales.Length > 0 Then
-            ' Each reference is read as four slices of 10, 30, 20 and 30 characters. The second
-            ' and third references start at 89 and 179.
+            ' Each reference is read as four slices of 10, 30, 20 and 30 characters, the lengths
+            ' of its boxes. The second and third references start at 90 and 180.
             txtCasa1.Text = DatoC.referenciascomerciales.Substring(0, 10)
-            txtDomicilio1.Text = DatoC.referenciascomerciales.Substring(9, 30)
-            txtTEParticular1.Text = DatoC.referenciascomerciales.Substring(39, 20)
-            txtContacto1.Text = DatoC.referenciascomerciales.Substring(59, 30)
-            txtCasa2.Text = DatoC.referenciascomerciales.Substring(89, 10)
-            txtDomicilio2.Text = DatoC.referenciascomerciales.Substring(99, 30)
-            txtTEParticular2.Text = DatoC.referenciascomerciales.Substring(129, 20)
-            txtContacto2.Text = DatoC.referenciascomerciales.Substring(149, 30)
-            txtCasa3.Text = DatoC.referenciascomerciales.Substring(179, 10)
-            txtDomicilio3.Text = DatoC.referenciascomerciales.Substring(189, 30)
-            txtTEParticular3.Text = DatoC.referenciascomerciales.Substring(219, 20)
-            txtContacto3.Text = DatoC.referenciascomerciales.Substring(239, 30)
+            txtDomicilio1.Text = DatoC.referenciascomerciales.Substring(10, 30)
+            txtTEParticular1.Text = DatoC.referenciascomerciales.Substring(40, 20)
+            txtContacto1.Text = DatoC.referenciascomerciales.Substring(60, 30)
+            txtCasa2.Text = DatoC.referenciascomerciales.Substring(90, 10)
+            txtDomicilio2.Text = DatoC.referenciascomerciales.Substring(100, 30)
+            txtTEParticular2.Text = DatoC.referenciascomerciales.Substring(130, 20)
+            txtContacto2.Text = DatoC.referenciascomerciales.Substring(150, 30)
+            txtCasa3.Text = DatoC.referenciascomerciales.Substring(180, 10)
+            txtDomicilio3.Text = DatoC.referenciascomerciales.Substring(190, 30)
+            txtTEParticular3.Text = DatoC.referenciascomerciales.Substring(220, 20)
+            txtContacto3.Text = DatoC.referenciascomerciales.Substring(240, 30)
         End If
 
     End Sub
@@ -163,11 +163,11 @@ Partial Public Class FrmAsociado
         If cbxSucursal.SelectedItem IsNot Nothing Then
             Dim s As sucursal = CType(cbxSucursal.SelectedItem, sucursal)
 
-            ' The branch join matches u.entidad_id, while the role join matches u.id. Only active
+            ' The branch join and the role join both match u.id. Only active
             ' users with the role named exactly "VENDEDOR" are kept.
             Dim consultaUsuario = From u As usuario In ClsEnumerados.Instancia.lst_Usuario
                                   Join us As usuario_sucursal In s.lst_UsuarioSucursal
-                        On u.entidad_id Equals us.usuario_id
+                        On u.id Equals us.usuario_id
                                   Join ur As usuario_rol In ClsEnumerados.Instancia.Usuario_Roles
                         On u.id Equals ur.usuario_id
                                   Where u.activo And ur.Rol.nombre = "VENDEDOR"
