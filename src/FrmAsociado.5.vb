@@ -471,8 +471,11 @@ Partial Public Class FrmAsociado
         Dim frmmail As New FrmMail(ClsVariablesSesion.Instancia)
         If frmmail.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Cls.Cliente.lstMail.Add(frmmail.Tag)
+            bgsEmail.DataSource = (From em1 As mail In Cls.Cliente.lstMail
+                                   Where (Not em1.EstadoFila Like "D")).ToList
             bgsEmail.ResetBindings(False)
         End If
+        frmmail.Dispose()
     End Sub
 
     ''' <summary>
@@ -484,11 +487,11 @@ Partial Public Class FrmAsociado
             Dim em As mail = lstMail.SelectedItem
             If em.id > 0 Then
                 em.EstadoFila = "D"
-                bgsEmail.DataSource = (From em1 As mail In Cls.Cliente.lstMail
-                                       Where (Not em1.EstadoFila Like "D")).ToList
             Else
                 Cls.Cliente.lstMail.Remove(lstMail.SelectedItem)
             End If
+            bgsEmail.DataSource = (From em1 As mail In Cls.Cliente.lstMail
+                                   Where (Not em1.EstadoFila Like "D")).ToList
             bgsEmail.ResetBindings(False)
         End If
     End Sub
@@ -509,7 +512,7 @@ Partial Public Class FrmAsociado
                                                                 "UNLOCK_SUC", True, "",
                                                                 "Creado dinamicamente, agregar descripcion")
 
-        If ua.autorizado_id > 0 Then
+        If ua.autorizado_id > 0 Or tenpermiso Then
             cbxSucursal.Enabled = True
         Else
             MessageBox.Show("Ud. No esta autorizado a la operacion que desea realizar", "Cancelado",
