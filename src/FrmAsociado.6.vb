@@ -59,22 +59,25 @@ Partial Public Class FrmAsociado
             ' repeated number is not accepted.
             Dim nro_Previo As String = frm.ObjTelefono.numero
             Dim cod_Previo As String = frm.ObjTelefono.cod_area
+            Dim estado_Previo As String = frm.ObjTelefono.EstadoFila
 
-            frm.ObjTelefono.EstadoFila = "U"
+            If estado_Previo <> "N" Then
+                frm.ObjTelefono.EstadoFila = "U"
+            End If
 
             If frm.ShowDialog = DialogResult.OK Then
 
                 If frm.ObjTelefono.Repetido Then
                     If MessageBox.Show(Cls.MensajeTelRepetidos(frm.ObjTelefono) & vbCrLf & "Desea guardarlo de toda maneras? (Se necesita autorizacion)", "Teléfono Repetido", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                         If Not ClsPermisos.EstaAutorizadoPara(ClsVariablesSesion.Instancia.Usuario, "GUARDAR TELEFONOS REPETIDOS", True, "", "Creado dinamicamente, agregar descripcion") Then
-                            frm.ObjTelefono.EstadoFila = Nothing
+                            frm.ObjTelefono.EstadoFila = estado_Previo
                             ' When the repeated number is refused, the old values come back and
-                            ' EstadoFila, set to "U" above, is cleared to Nothing.
+                            ' EstadoFila returns to the state it had before the edit.
                             frm.ObjTelefono.numero = nro_Previo
                             frm.ObjTelefono.cod_area = cod_Previo
                         End If
                     Else
-                        frm.ObjTelefono.EstadoFila = Nothing
+                        frm.ObjTelefono.EstadoFila = estado_Previo
                         frm.ObjTelefono.numero = nro_Previo
                         frm.ObjTelefono.cod_area = cod_Previo
                     End If
@@ -170,7 +173,7 @@ Partial Public Class FrmAsociado
     End Sub
 
     Private Sub lblFotoQuitar_Click(sender As Object, e As EventArgs) Handles lblFotoQuitar.Click
-        If nroFoto > 0 AndAlso MessageBox.Show("¿Está seguro de que desea eliminar la foto?", "Atención", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+        If nroFoto > 0 AndAlso nroFoto <= Cls.Cliente.lstFoto.FindAll(Function(x As foto) x.EstadoFila <> "D").Count AndAlso MessageBox.Show("¿Está seguro de que desea eliminar la foto?", "Atención", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
             ' Indexes the filtered list, so nroFoto must be between 1 and the number of photos not
             ' marked "D".
             Dim Foto As foto = Cls.Cliente.lstFoto.FindAll(Function(x As foto) x.EstadoFila <> "D")(nroFoto - 1)
@@ -248,7 +251,7 @@ Partial Public Class FrmAsociado
         ' navigation is disabled.
         If HayFotos And nroFoto <= Cls.Cliente.lstFoto.FindAll(Function(x As foto) x.EstadoFila <> "D").Count Then
             pbFoto.Image = modFunciones.FuncUtiles.Bytes2Image(Cls.Cliente.lstFoto.FindAll(Function(x As foto) x.EstadoFila <> "D")(nroFoto - 1).foto)
-            pbxFotoNext.Enabled = nroFoto < Cls.Cliente.lstFoto.Count
+            pbxFotoNext.Enabled = nroFoto < Cls.Cliente.lstFoto.FindAll(Function(x As foto) x.EstadoFila <> "D").Count
             pbxFotoPrev.Enabled = nroFoto > 1
         Else
             pbFoto.Image = My.Resources.Resources.persona
