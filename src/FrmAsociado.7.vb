@@ -218,7 +218,9 @@ Partial Public Class FrmAsociado
 
     Private Sub btnCopiar_Click(sender As Object, e As EventArgs) Handles btnCopiar.Click
         ' Hyphens are stripped before copying, so "12-345-6" is copied as "123456".
-        My.Computer.Clipboard.SetText(Me.dgvCuenta.CurrentCell.Value.ToString().Replace("-", ""))
+        If Me.dgvCuenta.CurrentCell IsNot Nothing AndAlso Me.dgvCuenta.CurrentCell.Value IsNot Nothing Then
+            My.Computer.Clipboard.SetText(Me.dgvCuenta.CurrentCell.Value.ToString().Replace("-", ""))
+        End If
     End Sub
 
     Private Sub btnHabilitarCategoria_Click(sender As Object, e As EventArgs) Handles btnHabilitarCategoria.Click
