@@ -130,12 +130,12 @@ Partial Public Class FrmFacturaCliente
                         'Los datos se vera si es correcto en cantidad del modulo de stock Movimientos ya que las prefacturas no afecta stock
                         Dim frm = New FrmIngresar("Ingrese la cantidad de productos sin stock", "Cantidad", 1, "I", 0, True, True)
                         AplicarEstilo(frm, Instancia)
-                        ' Cancelling or entering 0 leaves the whole method, so later items are not
-                        ' added and the refresh at the end does not run for lines already added.
+                        ' Cancelling or entering 0 skips only this item; the remaining items are
+                        ' still added and the refresh at the end still runs.
                         If frm.ShowDialog = DialogResult.OK AndAlso CInt(frm.Tag) <> 0 Then
                             .cantidad = CInt(frm.Tag)
                         Else
-                            Exit Sub
+                            Continue For
                         End If
                     End If
                     .vTipoIvaAdic = ProdStk.Producto.vTipoIvaAdic
@@ -187,6 +187,7 @@ Partial Public Class FrmFacturaCliente
         ' The same button removes the promotion of a line that has one and otherwise offers one
         ' for the product.
         If dgvLineas.CurrentRow.DataBoundItem.promocion_linea_id > 0 Then
+            Cls.FacturaLinea = CType(dgvLineas.CurrentRow.DataBoundItem.lstFacturaLinea, List(Of factura_linea)).First
             QuitarPromo()
         Else
             BuscarPromo(True)
@@ -227,19 +228,19 @@ Partial Public Class FrmFacturaCliente
             Cls.PromocionLinea = frm.Tag
             Cls.lst_PromocionesSeleccionada.Add(Cls.PromocionLinea)
             ' For an invoice-wide promotion a new line is built below. For a product promotion the
-            ' existing line is looked up by its stock item.
+            ' existing line is taken from the selected grid row.
             Cls.FacturaLinea = Nothing
 
             If prod Then
-                Cls.FacturaLinea = Cls.Factura.lst_FacturaLinea.Find(Function(x) x.producto_stk_id = dgvLineas.CurrentRow.DataBoundItem.producto_stk_id)
+                Cls.FacturaLinea = CType(dgvLineas.CurrentRow.DataBoundItem.lstFacturaLinea, List(Of factura_linea)).First
             End If
             With Cls.FacturaLinea
                 .Factura = Cls.Factura
                 .promocion_linea_id = Cls.PromocionLinea.id
                 .Promocion_linea = Cls.PromocionLinea
-                ' A line tied to a stock item gets the discount on itself. Any other line is
-                ' filled in as a promotion line and appended to the invoice.
-                If .producto_stk_id > 0 Then
+                ' A product promotion puts the discount on the selected line. An invoice-wide one
+                ' is filled in as a promotion line and appended to the invoice.
+                If prod Then
                     If Cls.PromocionLinea.tipo = "PORCENTAJE" Then
                         ' Example: price 150, quantity 2 and 10 percent give a discount of 30.00.
                         .bonificacion = Math.Round(.precio * .cantidad * Cls.PromocionLinea.descuento / 100, 2)
@@ -286,9 +287,6 @@ Partial Public Class FrmFacturaCliente
             Cls.FacturaLinea = Cls.Factura.lst_FacturaLinea.Find(Function(x) x.servicio_id = dataLinea.servicio_id)
         ElseIf dataLinea.promocion_linea_id > 0 Then
             Cls.FacturaLinea = Cls.Factura.lst_FacturaLinea.Find(Function(x) x.promocion_linea_id = dataLinea.promocion_linea_id)
-            ' Selecting a promotion line also drops its promotion from
-            ' lst_PromocionesSeleccionada, whichever caller did the selecting.
-            Cls.lst_PromocionesSeleccionada.Remove(Cls.FacturaLinea.Promocion_linea)
         End If
     End Sub
 
@@ -338,6 +336,7 @@ Partial Public Class FrmFacturaCliente
                 End If
             Else
                 ' Lines with neither a stock item nor a product are removed whole.
+                Cls.lst_PromocionesSeleccionada.Remove(Cls.FacturaLinea.Promocion_linea)
                 Cls.Factura.lst_FacturaLinea.Remove(Cls.FacturaLinea)
             End If
 
@@ -380,8 +379,18 @@ Partial Public Class FrmFacturaCliente
         dgvLineas.CurrentCell = dgvLineas.Rows(Fila.Index).Cells(0)
         dgvLineas.Rows(Fila.Index).Selected = True
         SeleccionarLinea()
+        If Cls.FacturaLinea.promocion_linea_id > 0 AndAlso Cls.FacturaLinea.producto_id = 0 Then
+            Cls.lst_PromocionesSeleccionada.Remove(Cls.FacturaLinea.Promocion_linea)
+        End If
         'Con el elemento ya seleccionado, Eliminar segun el producto_id del producto stock
-        Cls.Factura.lst_FacturaLinea.RemoveAll(Function(x) x.Producto_stk.producto_id = Cls.FacturaLinea.Producto_stk.producto_id)
+        If Cls.FacturaLinea.producto_stk_id > 0 Then
+            Cls.Factura.lst_FacturaLinea.RemoveAll(Function(x) x.Producto_stk.producto_id = Cls.FacturaLinea.Producto_stk.producto_id)
+        Else
+            ' A line with no stock unit goes with the lines of its own row only.
+            For Each l As factura_linea In CType(Fila.DataBoundItem.lstFacturaLinea, List(Of factura_linea))
+                Cls.Factura.lst_FacturaLinea.Remove(l)
+            Next
+        End If
 
         'EN EL CASO DE QUE LA LINEA A ELIMINAR SEA DE UN SERVICIO TIPO REFINANCIACION 
         'HAY QUE ELIMINAR LA LINEA QUE ADICIONO EN LasClsCob.lst_LibroDiarioBlack
