@@ -56,7 +56,7 @@ Partial Public Class FrmFacturaCliente
                 ' Interest is the financed total minus the peso amount; for example v_total 1150
                 ' and ImportePesos 1000 give 150. Only CTA CTE payments with interest above zero
                 ' count.
-                Me.TotalIntereses = pay.v_total - pay.ImportePesos
+                Me.TotalIntereses += pay.v_total - pay.ImportePesos
                 ' This runs before Me.TotalPago is updated below, so the difference it shows uses
                 ' the previous payment total until the later CalcularDiferencia call.
                 Me.CalcularTotalFactura()
