@@ -88,9 +88,9 @@ Partial Public Class FrmFacturaCliente
 
 
                             ' Takes the first point of sale tied to the invoice type named exactly
-                            ' FC. If no such type exists, reading .id on Nothing throws before the
-                            ' check below.
-                            Dim v_ptoVtaObj As pto_vta = ClsEnumerados.Instancia.lstPtoVta.Find(Function(r) r.tipo_factura_id.Equals(ClsEnumerados.Instancia.lstTipoFactura.Find(Function(x) x.nombre.Equals("FC")).id))
+                            ' FC. If no such type exists, no point of sale is found and the check
+                            ' below reports it.
+                            Dim v_ptoVtaObj As pto_vta = ClsEnumerados.Instancia.lstPtoVta.Find(Function(r) ClsEnumerados.Instancia.lstTipoFactura.Where(Function(x) x.nombre.Equals("FC")).Take(1).Any(Function(x) r.tipo_factura_id.Equals(x.id)))
                             If v_ptoVtaObj IsNot Nothing AndAlso v_ptoVtaObj.id > 0 Then
                                 Cls.Factura.pto_vta_id = v_ptoVtaObj.id
                             Else
@@ -200,18 +200,20 @@ Partial Public Class FrmFacturaCliente
                                 ' succeeded. Any failure inside it must refund them in the Catch,
                                 ' because those charges are not part of the rollback.
                                 Cls.IniciarTrn()
+                                Dim _lotes As New List(Of lote)
+                                Dim _pagosLote As New List(Of pago)
+                                Dim v_loteFiscalNuevo As Boolean = False
 
                                 Try
                                     With Cls.Factura
                                         Dim _lote As New ClsLote
-                                        Dim _lotes As New List(Of lote)
                                         Dim _lote_ As lote
                                         For Each pago As pago In .lst_Pago.Where(Function(pag) pag.Forma_pago.tipo.ToLower.Contains("tarjeta"))
                                             ' Only card payments without a lot id get one. Lots
                                             ' are persisted inside the transaction, so a rollback
                                             ' discards them too.
                                             If pago.PagoTarjeta.lote_id = 0 Then
-                                                _lote_ = _lotes.Find(Function(lot) lot.id.Equals(pago.PagoTarjeta.lote_id))
+                                                _lote_ = _lotes.Find(Function(lot) lot.forma_pago_id = pago.PagoTarjeta.Lote_.forma_pago_id AndAlso lot.nro_lote.Equals(pago.PagoTarjeta.Lote_.nro_lote))
                                                 If _lote_ Is Nothing Then
                                                     _lote.Lote = pago.PagoTarjeta.Lote_
                                                     _lote.PersistirLote(Cls.getConn, Cls.gettrn)
@@ -220,6 +222,7 @@ Partial Public Class FrmFacturaCliente
                                                     _lote.Lote = _lote_
                                                 End If
                                                 pago.PagoTarjeta.lote_id = _lote.Lote.id
+                                                _pagosLote.Add(pago)
                                                 pago.PagoTarjeta.lote = _lote.Lote.nro_lote
                                             End If
                                         Next
@@ -233,6 +236,7 @@ Partial Public Class FrmFacturaCliente
                                                 Dim loteFiscal As New ClsFiscal
                                                 Cls.FiscalLote.usuario_id = ClsVariablesSesion.Instancia.Usuario.id
                                                 loteFiscal.FiscalLote = Cls.FiscalLote
+                                                v_loteFiscalNuevo = True
                                                 loteFiscal.PersistirLote(Cls.getConn, Cls.gettrn)
                                                 Cls.FiscalLote.id = loteFiscal.FiscalLote.id
                                             End If
@@ -273,6 +277,15 @@ Partial Public Class FrmFacturaCliente
                                     lOK = True
                                 Catch ex As Exception
                                     Cls.gettrn.Rollback()
+                                    For Each pagoLote As pago In _pagosLote
+                                        pagoLote.PagoTarjeta.lote_id = 0
+                                    Next
+                                    For Each lot As lote In _lotes
+                                        lot.id = 0
+                                    Next
+                                    If v_loteFiscalNuevo Then
+                                        Cls.FiscalLote.id = 0
+                                    End If
                                     ' The rollback leaves in-memory objects untouched, so the
                                     ' prefactura's link to the invoice is cleared by hand.
                                     If Cls.Factura.Prefactura.id > 0 Then
