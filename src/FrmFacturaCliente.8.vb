@@ -149,7 +149,7 @@ Partial Public Class FrmFacturaCliente
             ' The "t" shortcut adds a card payment only while no payment exists. It uses the first
             ' card form for clients that has comprobante FACTURA, with the installments from
             ' nudCuotas and coupon 0.
-            If dgvPago.RowCount = 0 Then
+            If dgvPago.RowCount = 0 AndAlso IsNumeric(txtMonto.Text) Then
                 If ClsEnumerados.Instancia.Formas_Pago.Exists(Function(f) f.aplicable.ToLower.Contains("cliente") And f.tipo = "TARJETA" And f.hasAdicional("comprobante", "FACTURA")) Then
                     Cls.Pago = Nothing
                     With Cls.Pago
@@ -368,7 +368,8 @@ Partial Public Class FrmFacturaCliente
                         Dim lstPS As List(Of producto_stk) = dlg.Tag
 
                         Dim cantAQuitar = 0,
-                            cantQuitadas = 0
+                            cantQuitadas = 0,
+                            cantAgregadas = 0
                         For Each fl In lstFl.Where(Function(x) Not lstPS.Exists(Function(p) p.id = x.producto_stk_id)).ToList
                             ' A line whose lot was not chosen is removed only if its lot belongs
                             ' to one of the deposits that were searched.
@@ -386,10 +387,11 @@ Partial Public Class FrmFacturaCliente
                             newFl.Producto_stk = prod
                             newFl.Factura = Cls.Factura
                             Cls.Factura.lst_FacturaLinea.Add(newFl)
+                            cantAgregadas += 1
                         Next
                         ' Counts lines, not quantities. Each removed line counts as one unit.
-                        ' Example: 3 lines removed and 1 lot chosen reports 2 units dropped.
-                        cantAQuitar = cantQuitadas - lstPS.Count
+                        ' Example: 3 lines removed and 1 new lot added reports 2 units dropped.
+                        cantAQuitar = cantQuitadas - cantAgregadas
                         If cantAQuitar > 0 Then
                             MessageBox.Show("Se quitaron " & cantAQuitar & " unidades porque no indicó el stock.")
                         End If
