@@ -77,6 +77,9 @@ Partial Public Class FrmGestionCliente
                 If Cls.EliminarPrefactura(CType(dgvPrefactura.CurrentRow.DataBoundItem, prefactura)) Then
                     Cls.gettrn.Commit()
                     bndEliminado = True
+                Else
+                    Cls.gettrn.Rollback()
+                    MessageBox.Show("No se eliminó la Prefactura", "Error Descripcion", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             Catch ex As Exception
                 Cls.gettrn.Rollback()
@@ -448,12 +451,14 @@ Partial Public Class FrmGestionCliente
                         Case "txtObservaciones"
                             itm.width = ctrl.Width - separacion * 2
                             Dim f As Integer = itm.Lines.Length
-                            For Each line In itm.Lines
-                                If Me.CreateGraphics.MeasureString(line, New Font("Verdana", 8)).Width > itm.Width Then
-                                    f = f + Int(Me.CreateGraphics.MeasureString(line, New Font("Verdana", 8)).Width / itm.Width)
-                                End If
-                                itm.Height = f * 15
-                            Next
+                            Using g As Graphics = Me.CreateGraphics, fnt As New Font("Verdana", 8)
+                                For Each line In itm.Lines
+                                    If g.MeasureString(line, fnt).Width > itm.Width Then
+                                        f = f + Int(g.MeasureString(line, fnt).Width / itm.Width)
+                                    End If
+                                    itm.Height = f * 15
+                                Next
+                            End Using
                     End Select
                 Next
                 lblPara.Left = ctrl.Width - lblPara.Width - separacion
@@ -494,7 +499,7 @@ Partial Public Class FrmGestionCliente
         btnResponder.Text = "Agregar"
         btnResponder.ForeColor = Color.Maroon
         dgvComunicacion.Enabled = True
-        ErrorProvider1.Dispose()
+        ErrorProvider1.Clear()
         For x As Integer = 1 To 4
             PintarEstrella(x, False)
         Next
