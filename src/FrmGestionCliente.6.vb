@@ -316,6 +316,7 @@ Partial Public Class FrmGestionCliente
 
     Private Sub btnModificarFormaPago_Click(sender As Object, e As EventArgs) Handles btnModificarFormaPago.Click
 
+        If dgvFacturas.CurrentRow Is Nothing OrElse dgvFacturas.CurrentRow.DataBoundItem Is Nothing Then Exit Sub
         If Not VerificarFacturaSinCambios(dgvFacturas.CurrentRow.DataBoundItem) Then Exit Sub
 
 
