@@ -21,7 +21,7 @@ Partial Public Class FrmGestionCliente
                                                                              btnImprimirChequera.Click,
                                                                              btnImprimirRemitoSinValor.Click,
                                                                              btnImprimirRemitoFactura.Click
-        If dgvFacturas.CurrentRow.DataBoundItem Is Nothing Then Exit Sub
+        If dgvFacturas.CurrentRow Is Nothing OrElse dgvFacturas.CurrentRow.DataBoundItem Is Nothing Then Exit Sub
         Dim Fac As New factura
         Fac = dgvFacturas.CurrentRow.DataBoundItem
         Dim frm As New modReportes.FrmConsultaReports
