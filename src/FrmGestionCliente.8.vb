@@ -35,7 +35,7 @@ Partial Public Class FrmGestionCliente
                 If usr_act IsNot Nothing AndAlso Not lst_usr.Exists(Function(u) usr_act.Equals(u)) Then
                     lst_usr.Add(usr_act)
                 End If
-                Dim f As Form = ClsPermisos.loadForm(New FrmIngresar("Indique el vendedor de la factura:", "Vendedor", lst_usr, "id", "AyN", ClsFacVta.Factura.usuario_id), True)
+                Using f As Form = ClsPermisos.loadForm(New FrmIngresar("Indique el vendedor de la factura:", "Vendedor", lst_usr, "id", "AyN", ClsFacVta.Factura.usuario_id), True)
                 ClsEstilo.AplicarEstilo(f, ClsVariablesSesion.Instancia)
                 If f.ShowDialog = DialogResult.OK Then
                     With ClsFacVta.Factura
@@ -61,6 +61,7 @@ Partial Public Class FrmGestionCliente
                         BuscarVentas()
                     End If
                 End If
+                End Using
             End If
         End If
 
