@@ -42,11 +42,11 @@ Public Class FrmGestionProveedor
 	Private Sub ConfigurarFormulario()
 
 		'----------------------- permisos
-		Dim PermisoRemito As Boolean = ClsPermisos.getPermisoForm(New modCompras.FrmRemitosProveedor(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia))
-		Dim PermisoFactura As Boolean = ClsPermisos.getPermisoForm(New modCompras.FrmFacturasCompra(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia))
-		Dim PermisoOrdenDepago As Boolean = ClsPermisos.getPermisoForm(New modCompras.FrmOrdenesDePago(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia))
-		Dim PermisosCta As Boolean = ClsPermisos.getPermisoForm(New modCompras.FrmCuentaProveedor(modEntities.ClsVariablesSesion.Instancia, Cls.Proveedor, Cls.FirstDay, Cls.LastDay))
-		Dim PermisosOrdenesDeCompra As Boolean = ClsPermisos.getPermisoForm(New modCompras.FrmAutorizarOrdenesCompraNuevo(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia, True))
+		Dim PermisoRemito As Boolean = PermisoDe(New modCompras.FrmRemitosProveedor(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia))
+		Dim PermisoFactura As Boolean = PermisoDe(New modCompras.FrmFacturasCompra(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia))
+		Dim PermisoOrdenDepago As Boolean = PermisoDe(New modCompras.FrmOrdenesDePago(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia))
+		Dim PermisosCta As Boolean = PermisoDe(New modCompras.FrmCuentaProveedor(modEntities.ClsVariablesSesion.Instancia, Cls.Proveedor, Cls.FirstDay, Cls.LastDay))
+		Dim PermisosOrdenesDeCompra As Boolean = PermisoDe(New modCompras.FrmAutorizarOrdenesCompraNuevo(Cls.Proveedor, modEntities.ClsVariablesSesion.Instancia, True))
 		'---------------------------------------------
 
 		If PermisoRemito Then
@@ -183,6 +183,7 @@ Public Class FrmGestionProveedor
 		If Not strPestañaActual Is Nothing Then
 			Select Case strPestañaActual.ToUpper
 				Case "FACTURAS"
+					If frmFacturas Is Nothing Then Exit Sub
 					Me.tabProveedor.SelectedTab = frmFacturas.Pestaña
 					' The type test is exact, so a subclass of factura is not located. An id of 0
 					' or less only selects the tab.
@@ -191,11 +192,11 @@ Public Class FrmGestionProveedor
 						If factura.id > 0 Then frmFacturas.UbicarFactura(factura)
 					End If
 				Case "REMITOS"
-					Me.tabProveedor.SelectedTab = frmRemitos.Pestaña
+					If frmRemitos IsNot Nothing Then Me.tabProveedor.SelectedTab = frmRemitos.Pestaña
 				Case "ORDENES DE PAGO"
-					Me.tabProveedor.SelectedTab = frmOP.tbpPageOrdenesDePago
+					If frmOP IsNot Nothing Then Me.tabProveedor.SelectedTab = frmOP.tbpPageOrdenesDePago
 				Case "CUENTA"
-					Me.tabProveedor.SelectedTab = frmCuenta.tbpCuenta
+					If frmCuenta IsNot Nothing Then Me.tabProveedor.SelectedTab = frmCuenta.tbpCuenta
 			End Select
 		End If
 	End Sub
@@ -206,5 +207,13 @@ Public Class FrmGestionProveedor
 			If frmFacturas IsNot Nothing Then frmFacturas.GridFinder1.Visible = True
 		End If
 	End Sub
+
+	Private Shared Function PermisoDe(frm As Form) As Boolean
+		Try
+			Return ClsPermisos.getPermisoForm(frm)
+		Finally
+			frm.Dispose()
+		End Try
+	End Function
 
 End Class
