@@ -321,12 +321,12 @@ Partial Public Class FrmGestionSucursal
     Private Sub dgvFacturasVenta_SelectionChanged(sender As Object, e As EventArgs) Handles dgvFacturasVenta.SelectionChanged
         If dgvFacturasVenta.SelectedRows.Count = 1 Then
             ' In a Visual Basic anonymous type only Key members take part in equality, so these
-            ' lines are grouped by producto_id alone, and precio, cod_bar, promocion_linea_id and
-            ' descuento come from the first line of each group. cant counts lines, not quantities,
-            ' while bonificacion and vSubtotal are summed. For example, three lines of one product
+            ' lines are grouped by producto_id, precio, cod_bar, promocion_linea_id and
+            ' descuento together. cant counts lines, not quantities,
+            ' while bonificacion and vSubtotal are summed. For example, three equal lines of one product
             ' give one row with cant 3 and the three subtotals added. The grid columns bind to
             ' these property names, so renaming one empties its column.
-            Me.dgvLineasFacturaVenta.DataSource = CType(Me.dgvFacturasVenta.CurrentRow.DataBoundItem, factura).lst_FacturaLinea.GroupBy(Function(l) New With {Key .producto_id = l.Producto_stk.producto_id, l.precio, l.cod_bar, l.promocion_linea_id, .descuento = l.Promocion_linea.descuento}, Function(l) l, Function(a, b) New With {Key .producto_id = a.producto_id, Key a.precio, Key a.cod_bar, Key a.promocion_linea_id, Key a.descuento, Key .Group = b}) _
+            Me.dgvLineasFacturaVenta.DataSource = CType(Me.dgvFacturasVenta.CurrentRow.DataBoundItem, factura).lst_FacturaLinea.GroupBy(Function(l) New With {Key .producto_id = l.Producto_stk.producto_id, Key l.precio, Key l.cod_bar, Key l.promocion_linea_id, Key .descuento = l.Promocion_linea.descuento}, Function(l) l, Function(a, b) New With {Key .producto_id = a.producto_id, Key a.precio, Key a.cod_bar, Key a.promocion_linea_id, Key a.descuento, Key .Group = b}) _
             .Select(Function(x) New With {
                                 .cant = x.Group.Count,
                                 .descrip = IIf(x.Group.First.descripcion = CType(x.Group.First.Producto_stk, producto).descripcion, x.Group.First.descripcion, x.Group.First.descripcion + " / " + CType(x.Group.First.Producto_stk, producto).descripcion),
