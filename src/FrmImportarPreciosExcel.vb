@@ -46,6 +46,8 @@ Public Class FrmImportarPreciosExcel
     Private Sub btnImportar_Click(sender As Object, e As EventArgs) Handles btnImportar.Click
         LstTablaExcel = New List(Of TablaExcel)
         LstProductoNoEncontrado = New List(Of producto)
+        ' The previous sheet's rows are gone, so there is nothing to update until this one matches.
+        btnActualizarPrecios.Enabled = False
         Dim dt As New DataTable
         Dim ds As New DataSet
 
@@ -79,7 +81,7 @@ Public Class FrmImportarPreciosExcel
                             .codigoProveedor = IIf(IsDBNull(r("Codigo_Proveedor")), "", r("Codigo_Proveedor"))
                             .precioVenta = IIf(IsDBNull(r("Precio_Venta")), 0, r("Precio_Venta"))
 
-                            .MayoristaBase = IIf(IsDBNull(r("Mayorista")), 0, r("Mayorista"))
+                            .MayoristaBase = If(Not r.Table.Columns.Contains("Mayorista") OrElse IsDBNull(r("Mayorista")), 0, r("Mayorista"))
 
                             ' Duplicates are only compared against rows already matched to a
                             ' product, since unmatched rows never enter LstTablaExcel. A repeated
@@ -277,6 +279,7 @@ Public Class FrmImportarPreciosExcel
                         End With
 
                         t.Producto.lstProductoCalculo.Add(nProductoCalculoMay)
+                        lstProducto_calculo.Add(nProductoCalculoMay)
 
                     End If
 

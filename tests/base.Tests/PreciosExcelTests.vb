@@ -7,13 +7,13 @@ Public Class PreciosExcelTests
         BD.Iniciar()
     End Sub
 
-    ''' <summary>A sheet in the template's layout with the rows given (bar code, supplier code, sale price, wholesale).</summary>
+    ''' <summary>A sheet in the template's layout with the rows given (bar code, supplier code, sale price, wholesale, which may be left out).</summary>
     Private Shared Function Hoja(nombre As String, ParamArray filas()() As Object) As String
         Dim ruta = Path.Combine(Rendicion.Escritorio, nombre & ".xlsx")
         Using pkg As New ExcelPackage
             Dim h = pkg.Workbook.Worksheets.Add("Hoja1")
             Dim titulos = {"Codigo_Barra", "Codigo_Proveedor", "Precio_Venta", "Mayorista"}
-            For c = 0 To 3
+            For c = 0 To filas(0).Length - 1
                 h.Cells(1, c + 1).Value = titulos(c)
                 For r = 0 To filas.Length - 1
                     h.Cells(r + 2, c + 1).Value = filas(r)(c)
@@ -59,6 +59,18 @@ Public Class PreciosExcelTests
         Assert.Equal("90000.00", BD.Escalar("SELECT GROUP_CONCAT(CAST(importe AS CHAR)) FROM producto_calculo_historico WHERE producto_id = 11005 AND tipo_producto_calculo_id = 11004"))
         Assert.Equal("11005,11006", BD.Escalar("SELECT GROUP_CONCAT(l.clave ORDER BY l.clave) FROM log l JOIN log_categoria c ON c.id = l.log_categoria_id " &
                                                "WHERE c.nombre = 'ACTUALIZAR PRECIO VENTA DESDE EXCEL'"))
+    End Sub
+
+    <Fact>
+    Public Sub UnaHojaSinLaColumnaMayoristaSeImporta()
+        Dim libro = Hoja("precios_sin_mayorista", {"7791100110059", "", 96000})
+        Using principal As New FrmPrincipal, dlg As New Dialogos(libro)
+            Dim frm = Abrir(principal)
+            frm.btnImportar.PerformClick()
+            Assert.Equal({11005}, frm.dgvExcelProcesado.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem.Producto, producto).id))
+            Assert.True(frm.btnActualizarPrecios.Enabled)
+            frm.Close()
+        End Using
     End Sub
 
     <Fact>
