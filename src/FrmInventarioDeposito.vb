@@ -30,12 +30,13 @@ Public Class FrmInventarioDeposito
         pnlProductos.Controls.Clear()
         topFila = 17
 
-        Cls.InventarioDeposito.lst_InventarioDepositoProducto.OrderBy(Function(x) x.v_Producto)
+        Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sort(Function(a, b) String.Compare(a.v_Producto, b.v_Producto))
         For Each p In Cls.InventarioDeposito.lst_InventarioDepositoProducto
             DibujarLinea(p)
         Next
         DibujarAgregarProducto()
-        lblCantProd.Text = "Productos: "
+        lblCantProd.Text = "Productos: " & Cls.InventarioDeposito.lst_InventarioDepositoProducto.Count
+        NUD_ValueChanged(Nothing, Nothing)
         lblTotSistema.Text = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sum(Function(x) x.sistema).ToString
     End Sub
     Private Sub DibujarLinea(p As inventario_deposito_producto)
@@ -152,22 +153,30 @@ Public Class FrmInventarioDeposito
         pnlProductos.Controls.Add(btnAgregarProducto)
     End Sub
     Private Sub BorrarLinea(p As inventario_deposito_producto)
-        pnlProductos.Controls.RemoveByKey("btnQuitarProducto" & p.producto_id.ToString.Trim)
-        pnlProductos.Controls.RemoveByKey("lblProducto" & p.producto_id.ToString.Trim)
-        pnlProductos.Controls.RemoveByKey("lblSistema" & p.producto_id.ToString.Trim)
-        pnlProductos.Controls.RemoveByKey("nudFisico" & p.producto_id.ToString.Trim)
+        QuitarControl("btnQuitarProducto" & p.producto_id.ToString.Trim)
+        QuitarControl("lblProducto" & p.producto_id.ToString.Trim)
+        QuitarControl("lblSistema" & p.producto_id.ToString.Trim)
+        QuitarControl("nudFisico" & p.producto_id.ToString.Trim)
         Dim btn() = pnlProductos.Controls.Find("btnDiferencias" & p.producto_id.ToString.Trim, False)
         Dim posTop As Integer = 0
         If btn IsNot Nothing Then
             posTop = btn.First.Top
         End If
-        pnlProductos.Controls.RemoveByKey("btnDiferencias" & p.producto_id.ToString.Trim)
+        QuitarControl("btnDiferencias" & p.producto_id.ToString.Trim)
         ' Every control at or below the removed row moves up one row step, including the add
         ' button. The removed row's own controls are already gone at this point.
         For Each x In pnlProductos.Controls
             If DirectCast(x, Control).Top >= posTop Then x.Top -= 43
         Next
         topFila -= 43
+    End Sub
+    Private Sub QuitarControl(nombre As String)
+        For Each c As Control In pnlProductos.Controls.Find(nombre, False)
+            Dim f As Font = c.Font
+            pnlProductos.Controls.Remove(c)
+            c.Dispose()
+            If f IsNot pnlProductos.Font Then f.Dispose()
+        Next
     End Sub
     ''' <summary>
     ''' Also runs on form resize, because the header labels that the rows align to are anchored to
@@ -176,7 +185,7 @@ Public Class FrmInventarioDeposito
     Private Sub pnlProductos_SizeChanged(sender As Object, e As EventArgs) Handles pnlProductos.SizeChanged, Me.SizeChanged
         For Each c As Control In pnlProductos.Controls
             If c.Name.ToLower.Contains("lblproducto") Then
-                c.Width = lblTitSistema.Left - lblTitProducto.Left
+                c.Width = lblTitSistema.Left - pnlProductos.Left - c.Left
             ElseIf c.Name.ToLower.Contains("lblsistema") Then
                 c.Left = lblTitSistema.Left - pnlProductos.Left
             ElseIf c.Name.ToLower.Contains("nudfisico") Then
@@ -214,7 +223,7 @@ Public Class FrmInventarioDeposito
             sender.tag = Cls.InventarioDepositoProducto
             ToolTip1.SetToolTip(sender, Cls.InventarioDepositoProducto.v_Diferencias)
         End If
-        If Cls.InventarioDepositoProducto.lst_InventarioDiferencia.Count > 0 Then
+        If CType(sender.tag, inventario_deposito_producto).lst_InventarioDiferencia.Count > 0 Then
             DirectCast(sender, Button).Image = My.Resources.notificaciones
         Else
             DirectCast(sender, Button).Image = My.Resources.buscar
@@ -229,6 +238,10 @@ Public Class FrmInventarioDeposito
             With Cls.InventarioDepositoProducto
                 .Producto = frm.Tag
                 .producto_id = .Producto.id
+                If Cls.InventarioDeposito.lst_InventarioDepositoProducto.Exists(Function(x) x.producto_id = Cls.InventarioDepositoProducto.producto_id) Then
+                    MessageBox.Show("El producto ya se encuentra en el inventario.", "Atención")
+                    Exit Sub
+                End If
                 .InventarioDeposito = Cls.InventarioDeposito
                 ' A newly added product starts with one counted unit.
                 .fisico = 1
@@ -254,6 +267,8 @@ Public Class FrmInventarioDeposito
                     ' Keeps the add button just under the new last row.
                     DirectCast(sender, Button).Top = topFila - 5
                     lblTotSistema.Text = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sum(Function(x) x.sistema).ToString
+                    NUD_ValueChanged(Nothing, Nothing)
+                    lblCantProd.Text = "Productos: " & Cls.InventarioDeposito.lst_InventarioDepositoProducto.Count
                 End If
             End With
         End If
@@ -264,6 +279,8 @@ Public Class FrmInventarioDeposito
             Cls.InventarioDeposito.lst_InventarioDepositoProducto.Remove(Cls.InventarioDepositoProducto)
             BorrarLinea(Cls.InventarioDepositoProducto)
             lblTotSistema.Text = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sum(Function(x) x.sistema).ToString
+            NUD_ValueChanged(Nothing, Nothing)
+            lblCantProd.Text = "Productos: " & Cls.InventarioDeposito.lst_InventarioDepositoProducto.Count
         End If
     End Sub
     Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
@@ -295,16 +312,16 @@ Public Class FrmInventarioDeposito
     Private Sub ObtenerDatos()
         Cls.InventarioDeposito.registrado = nudRegistrado.Value
         For Each c As Control In pnlProductos.Controls
+            Dim ip As inventario_deposito_producto = c.Tag
             If c.GetType Is GetType(NumericUpDown) Then
-                Dim ip As inventario_deposito_producto = c.Tag
 
                 If c.Name.ToLower.Contains("fisico") Then
                     ' Find returns the first entry with this producto_id.
                     Cls.InventarioDeposito.lst_InventarioDepositoProducto.Find(Function(x) x.producto_id = ip.producto_id).fisico = CType(c, NumericUpDown).Value
                 End If
-                If c.Name.ToLower.Contains("diferencias") Then
-                    Cls.InventarioDeposito.lst_InventarioDepositoProducto.Find(Function(x) x.producto_id = ip.producto_id).lst_InventarioDiferencia = CType(CType(c, Button).Tag, inventario_deposito_producto).lst_InventarioDiferencia
-                End If
+            End If
+            If c.Name.ToLower.Contains("diferencias") Then
+                Cls.InventarioDeposito.lst_InventarioDepositoProducto.Find(Function(x) x.producto_id = ip.producto_id).lst_InventarioDiferencia = CType(CType(c, Button).Tag, inventario_deposito_producto).lst_InventarioDiferencia
             End If
         Next
     End Sub
@@ -331,7 +348,7 @@ Public Class FrmInventarioDeposito
                         With CType(c, NumericUpDown)
                             ' This fires NUD_ValueChanged, which refreshes the total. Going past
                             ' 1000 throws.
-                            .Value += 1
+                            If .Value < .Maximum Then .Value += 1
                         End With
                     End If
                 End If
