@@ -62,6 +62,9 @@ Public Class FrmNotificaciones
         splPrincipal.Panel2Collapsed = False
         Cls.Notificacion = Nothing
         Cls.Notificacion.EstadoFila = "N"c
+        chkFin.Checked = False
+        For Each unTreeNode As TreeNode In trvUsuariosEdicion.Nodes : unTreeNode.Checked = False : Next
+        For Each unTreeNode As TreeNode In trvRolesEdicion.Nodes : unTreeNode.Checked = False : Next
     End Sub
 
     Private Sub btnModificarNotif_Click(sender As Object, e As EventArgs) Handles btnModificarNotif.Click
@@ -74,11 +77,15 @@ Public Class FrmNotificaciones
             If .fecha_fin <> CDate("1900-01-01") Then
                 dtpFin.Value = .fecha_fin
                 chkFin.Checked = True
+            Else
+                chkFin.Checked = False
             End If
             .EstadoFila = "U"c
             ' Needs the editor page loaded in webNuevo, which also has to expose SetContent (and
             ' GetContent for saving).
             webNuevo.Document.InvokeScript("SetContent", {.mensaje})
+            For Each unTreeNode As TreeNode In trvUsuariosEdicion.Nodes : unTreeNode.Checked = False : Next
+            For Each unTreeNode As TreeNode In trvRolesEdicion.Nodes : unTreeNode.Checked = False : Next
             For Each unRec As notificacion_receptor In .lstNotificacionReceptor
                 ' A recipient counts as a user when usuario_id is positive; rol_id is only checked
                 ' otherwise. Tree node tags must be usuario and rol objects or DirectCast throws.
@@ -104,8 +111,8 @@ Public Class FrmNotificaciones
         With Cls.Notificacion
             .mensaje = CStr(str)
             .fecha_inicio = dtpInicio.Value
-            ' When the end box is unchecked, fecha_fin keeps whatever value it already had.
-            If chkFin.Checked Then .fecha_fin = dtpFin.Value
+            ' When the end box is unchecked, fecha_fin is set to 1900-01-01, meaning "no end date".
+            If chkFin.Checked Then .fecha_fin = dtpFin.Value Else .fecha_fin = CDate("1900-01-01")
         End With
         Try
             Cls.IniciarTrn()
