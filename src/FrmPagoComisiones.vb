@@ -153,6 +153,11 @@ Public Class FrmPagoComisiones
 
     Private Sub btnBuscar_Click(sender As Object, e As EventArgs) Handles btnBuscar.Click
 
+        If cbxVendedor.ComboBox.SelectedItem Is Nothing Then
+            MessageBox.Show("Seleccione un vendedor", "Vendedor", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+
         If dtpDesde.Value <= dtpHasta.Value Then
 
             Cls.CargarListasPagoComision(dtpDesde.Value, dtpHasta.Value, CType(cbxVendedor.ComboBox.SelectedItem, usuario_sucursal).Usuario.Entidad, cbxPeriodoComision.ComboBox.Text)
@@ -175,6 +180,9 @@ Public Class FrmPagoComisiones
 
     End Sub
     Private Sub CalcularTotales()
+        ' Totals belong to a search, which also picks the vendor; before one there is nothing to
+        ' total (leaving the amount box, Recalcular or an expense added first).
+        If Not btnConfirmar.Enabled Then Exit Sub
 
         ' The vendor needs a supplier record before advances are loaded, because .First below
         ' throws on an empty list.
@@ -189,7 +197,7 @@ Public Class FrmPagoComisiones
         Dim totalComision As Decimal = Cls.LstComboPagoComision.Sum(Function(x) x.comisionImporte) + Cls.LstFormaPagoComision.Sum(Function(x) x.comisionImporte)
         lblTotalComisiones.Text = String.Format("{0:C2}", totalComision)
 
-        Dim totalGasto As Decimal = Cls.Factura.lst_FacturaLinea.Sum(Function(x) x.precio)
+        Dim totalGasto As Decimal = Cls.Factura.lst_FacturaLinea.Where(Function(fl) fl.gasto_tipo_id > 0).Sum(Function(x) x.precio)
         lblTotalGastos.Text = String.Format("{0:C2}", totalGasto)
 
         ' An empty box means no override, so the amount to pay defaults to commissions plus

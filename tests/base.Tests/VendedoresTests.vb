@@ -213,6 +213,8 @@ Public Class VendedoresTests
             Disparar(frm.cbxVendedor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
             Assert.Equal(0, frm.dgvVentasFormasPago.Rows.Count)
             Assert.False(frm.btnConfirmar.Enabled)
+            ' Before a search there is nothing to total: Recalcular does nothing.
+            frm.btnRecalcular.PerformClick()
             Buscar(frm, "MORENO, LUCIA", Semana, Semana.AddDays(6))
             Assert.Equal(C2(anticipoAntes), frm.lblAnticiposAnteriores.Text)
             ' Only the "GASTOS VENTA" types are offered; an expense adds, a negative one deducts, and one can be removed.
