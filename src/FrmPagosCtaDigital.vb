@@ -151,7 +151,7 @@ Public Class FrmPagosCtaDigital
                     Me.lblCantValor.Text = datos.Item(0)
                     Me.lblPagosValor.Text = datos.Item(1)
                     Me.lblTotalComision.Text = datos.Item(2)
-                    Me.lblTotalValor.Text = CDbl(datos.Item(1)) - CDbl(datos.Item(2))
+                    Me.lblTotalValor.Text = CDbl(datos.Item(1).Replace(".", ",")) - CDbl(datos.Item(2).Replace(".", ","))
 
                 End If
             Next
