@@ -258,7 +258,7 @@ Partial Public Class FrmRendiciones
                         End Try
                     End If
 
-                    lblTotalCobrados.Text = String.Format("Total Rendiciones: {0:c}", Math.Round(totalCobrado, 2))
+                    lblTotalCobrados.Text = String.Format("Total Cobrados: {0:c}", Math.Round(totalCobrado, 2))
 
                     'Habilitar exportación (el botón queda activo si hay saldos a favor, o si había no confirmados exportables)
                     btnExportar.Visible = True
@@ -636,6 +636,7 @@ Partial Public Class FrmRendiciones
 
             Next
 
+            EnlazarGrilla()
             ActualizarTotales()
             ' Set after the removal, so the clipboard holds the list of rows that were removed.
             My.Computer.Clipboard.SetText(msg)

@@ -71,7 +71,7 @@ Public Class RendicionesTests
             frm.btnSeleArchivo.PerformClick()
             frm.btnConfirmar.PerformClick()
             Assert.False(frm.btnConfirmar.Enabled)
-            Assert.Equal(String.Format("Total Rendiciones: {0:c}", 4500D), frm.lblTotalCobrados.Text)
+            Assert.Equal(String.Format("Total Cobrados: {0:c}", 4500D), frm.lblTotalCobrados.Text)
         End Using
         ' One settlement for each agreement account and date.
         Assert.Equal(procesosAntes + 4, CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'")))
