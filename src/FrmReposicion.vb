@@ -472,7 +472,7 @@ Public Class FrmReposicion
             End If
         End If
 
-        btnConfirmar.Enabled = Not (Cls.DepositoOrigenSeleccionado.id = Cls.DepositoDestinoSeleccionado.id)
+        btnConfirmar.Enabled = Not (Cls.DepositoOrigenSeleccionado.id = Cls.DepositoDestinoSeleccionado.id) And Cls.DepositoOrigenSeleccionado.id > 0 AndAlso Cls.DepositoDestinoSeleccionado.id > 0
 
     End Sub
 
