@@ -494,6 +494,9 @@ Public Class ClsProducto
                 Return True
             Catch ex As Exception
                 gettrn.Rollback()
+                Producto.id = 0
+                For Each U As modEntities.foto In Producto.lst_Foto : U.id = 0 : Next
+                For Each ppp As propiedad_producto In Producto.lst_PropiedadProducto : ppp.id = 0 : Next
                 MessageBox.Show(ex.Message)
                 Return False
             End Try
@@ -713,8 +716,8 @@ Public Class ClsProducto
         For Each Rub As modEntities.rubro In LstRubHijos
             ' Only categories without children are added, but the walk still descends through
             ' every category.
+            Rub.DescripcionModif = Separador & Rub.descripcion
             If Rub.v_lst_Hijos.Count = 0 Then
-                Rub.DescripcionModif = Separador & Rub.descripcion
                 LstRetorno.Add(Rub)
             End If
             LstRetorno.AddRange(GetArbolRubrosHojas(Rub.id, Rub.DescripcionModif & " -> "))
@@ -1243,12 +1246,12 @@ Public Class ClsProducto
                 codigo = fr("Codigo")
                 Dim pro As New producto
                 pro.FillproductoByCodBar(codigo, modEntities.ClsVariablesSesion.Instancia.getConn)
+                If pro.id = 0 Then
+                    Throw New Exception("No se encontró el producto con el codigo de barra " & codigo & ". Por favor corregir para poder procesar.")
+                End If
                 ' Rows whose product has no v_UltimoProductoStock are skipped without error and
                 ' never reach lst_Producto.
                 If Not pro.v_UltimoProductoStock Is Nothing Then
-                    If pro.id = 0 Then
-                        Throw New Exception("No se encontró el producto con el codigo de barra " & codigo & ". Por favor corregir para poder procesar.")
-                    End If
                     ' v_PrecioModificado is set only when the cell is filled and differs from the
                     ' current price, so unchanged rows keep it at its default.
                     If Not fr.IsNull("Precio") AndAlso pro.v_Precio <> fr("Precio") Then pro.v_PrecioModificado = fr("Precio")
@@ -1317,7 +1320,7 @@ Public Class ClsProducto
             texto = CType(fila.DataBoundItem, modEntities.producto).DescMarc
             mensaje &= texto & vbNewLine
             If i = 20 Then
-                mensaje &= "y " & filas.Count - 20 & " mas... "
+                If filas.Count > 20 Then mensaje &= "y " & filas.Count - 20 & " mas... "
                 Exit For
             End If
         Next
