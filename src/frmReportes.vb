@@ -56,6 +56,8 @@ Public Class FrmReportes
     Private Sub btnAceptar_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         Try
             SeleccionarFuncion()
+        Catch ex As Reflection.TargetInvocationException When ex.InnerException IsNot Nothing
+            MessageBox.Show("ocurrió un error, por favor verifique los datos ingresados" + Microsoft.VisualBasic.vbCr + "detalle: " + ex.InnerException.Message, "atencion", MessageBoxButtons.OK)
         Catch ex As Exception
             MessageBox.Show("ocurrió un error, por favor verifique los datos ingresados" + Microsoft.VisualBasic.vbCr + "detalle: " + ex.Message, "atencion", MessageBoxButtons.OK)
         End Try
@@ -75,6 +77,7 @@ Public Class FrmReportes
                 End If
             Next
         End If
+        dlg.Dispose()
     End Sub
 
 #Region "Agregar Controles"
@@ -179,6 +182,7 @@ Public Class FrmReportes
                 If dlg.ShowDialog() = DialogResult.OK Then
                     lstCtasSel = dlg.Tag
                 End If
+                dlg.Dispose()
 
                 ' chk is the checkbox added by CheckConSaldoArrastre in the first phase.
                 rptSyS.CargarDatos(fecha1, fecha2, lstCtasSel, chk.Checked, getConciliado, Nothing, Nothing)
@@ -208,6 +212,7 @@ Public Class FrmReportes
                 If dlg.ShowDialog() = DialogResult.OK Then
                     lstCtasSel = dlg.Tag
                 End If
+                dlg.Dispose()
 
                 ' Unlike BalanceSumasYSaldos, this passes the combo's text while the combo is
                 ' visible, and "SI" when it is hidden.
