@@ -317,6 +317,7 @@ Partial Public Class FrmFacturaCliente
         ' balance.
         If Me.ValidateChildren = True AndAlso Me.CalcularDiferencia = 0 AndAlso Me.ControlarPagos(sender, e) Then
             Cls.IniciarTrn()
+            Dim sinLote = Cls.Factura.lst_Pago.FindAll(Function(x) x.Forma_pago IsNot Nothing AndAlso x.Forma_pago.tipo.ToLower.Contains("tarjeta") AndAlso x.PagoTarjeta.lote_id = 0)
 
             Try
                 ' Card lots are saved in the same transaction before the payments that use them.
@@ -327,8 +328,10 @@ Partial Public Class FrmFacturaCliente
                 hecho = True
 
             Catch ex As Exception
-                ' Any failure rolls back both the lots and the payments.
+                ' Any failure rolls back both the lots and the payments, so the payments lose
+                ' the ids of the lots just rolled back.
                 Cls.gettrn.Rollback()
+                sinLote.ForEach(Sub(x) x.PagoTarjeta.lote_id = 0)
                 MessageBox.Show("Ha ocurrido un error al intentar guardar los datos." & vbCrLf & ex.Message)
             End Try
 
