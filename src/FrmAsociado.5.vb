@@ -75,7 +75,6 @@ Partial Public Class FrmAsociado
                     .fecha_nacimiento = dtpFechaNacimiento.Value
                 Else
                     .fecha_nacimiento = CDate(dbCOLUMNS.getDefaultValue(.fecha_nacimiento.GetType))
-                    '21/10/2022 #TICKET 3930
                     .tieneanio = True
                 End If
                 If chkBloquearCliente.Checked = True Then
