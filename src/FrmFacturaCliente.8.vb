@@ -333,7 +333,7 @@ Partial Public Class FrmFacturaCliente
 
     Private Sub btnBuscarStockActual_Click(sender As Object, e As EventArgs) Handles btnBuscarStockActual.Click
         If dgvLineas.CurrentRow IsNot Nothing Then
-            Dim lstFl As List(Of factura_linea) = CType(dgvLineas.CurrentRow.DataBoundItem, Object).lstFacturaLinea
+            Dim lstFl As List(Of factura_linea) = dgvLineas.CurrentRow.DataBoundItem.lstFacturaLinea
             If lstFl IsNot Nothing AndAlso lstFl.Count <> 0 Then
                 Dim clsProductoStk As New ClsProductoStkExt,
                     lstDepId As New List(Of Integer)
@@ -351,7 +351,7 @@ Partial Public Class FrmFacturaCliente
 
                 Dim lstExistMostrar As New List(Of producto_stk)
                 For Each depId As Integer In lstDepId
-                    lstExistMostrar.AddRange(clsProductoStk.getStockActualProducto(CType(dgvLineas.CurrentRow.DataBoundItem, Object).producto_id, depId))
+                    lstExistMostrar.AddRange(clsProductoStk.getStockActualProducto(dgvLineas.CurrentRow.DataBoundItem.producto_id, depId))
                 Next
 
                 ' Lots already on a line of this row are excluded from the offer.
@@ -359,9 +359,9 @@ Partial Public Class FrmFacturaCliente
 
                 If lstExistMostrar.Count > 0 Then
 
-                    Dim cantidad = CType(dgvLineas.CurrentRow.DataBoundItem, Object).cant
+                    Dim cantidad = dgvLineas.CurrentRow.DataBoundItem.cant
                     Dim dlg As New DlgProductoStkDetalle(lstExistMostrar, cantidad, False)
-                    Dim lstProductoStkDef As List(Of producto_stk) = CType(dgvLineas.CurrentRow.DataBoundItem, Object).lstProductoStk
+                    Dim lstProductoStkDef As List(Of producto_stk) = dgvLineas.CurrentRow.DataBoundItem.lstProductoStk
                     dlg.ProductosStkSeleccionarPorDefecto(lstProductoStkDef)
                     dlg.MdiParent = Nothing
                     If dlg.ShowDialog = DialogResult.OK Then
@@ -407,7 +407,7 @@ Partial Public Class FrmFacturaCliente
     Private Function ListaProductoStk() As List(Of producto_stk)
         SeleccionarLinea()
         ' Lines without a stock lot (id 0 or less) are left out.
-        Return CType(CType(dgvLineas.CurrentRow.DataBoundItem, Object).lstFacturaLinea, List(Of factura_linea)).FindAll(Function(x) x.producto_stk_id > 0).Select(Function(x) x.Producto_stk).ToList
+        Return CType(dgvLineas.CurrentRow.DataBoundItem.lstFacturaLinea, List(Of factura_linea)).FindAll(Function(x) x.producto_stk_id > 0).Select(Function(x) x.Producto_stk).ToList
     End Function
 
     Private Sub FrmFacturaCliente_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
