@@ -37,7 +37,7 @@ Partial Public Class ClsConvenios
                     ' An instalment whose entity has no account is not written and goes to
                     ' lstLibroDiarioErrores.
                     If i.Entidad.lstEntidadCuenta.Count > 0 Then
-                        Dim ec As New entidad_cuenta
+                        Dim ec As entidad_cuenta
                         ec = i.Entidad.lstEntidadCuenta.First
                         'det
                         CV.DetCBU = FuncUtiles.CerosAIzq(ec.cbu, 22, "0", True)

@@ -125,7 +125,7 @@ Public Class ClsExportarMovil : Inherits ClsMain
         ' One step per sale, so the bar reaches exactly Maximum when the loop ends.
         progres.Maximum = lstVentaMovil.Count
         For Each lu As modEntities.Movil.venta In lstVentaMovil
-            Dim unaFactura As New modEntities.factura
+            Dim unaFactura As modEntities.factura
             unaFactura = lstFactura.Find(Function(f) f.id = lu.factura_id)
             ' A zero balance means the invoice is fully paid, so its sale is marked for removal
             ' from the app instead of being compared.

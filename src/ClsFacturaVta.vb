@@ -267,7 +267,7 @@ Public Class ClsFacturaVta
                 pg.forma_pago_id = ClsEnumerados.Instancia.Formas_Pago.Find(Function(x) x.nombre.ToLower.Contains("cta cte")).id
                 .lst_Pago.Add(pg)
 
-                Dim pf As New planes_financiacion
+                Dim pf As planes_financiacion
                 pf = ClsEnumerados.Instancia.lst_PlanesFinanciacion.Find(Function(x) x.empresa_id = ClsVariablesSesion.Instancia.Empresa.id And x.cuota = 1)
                 With pg.PagoCtaCte
                     .cuotas = pf.cuota
@@ -600,7 +600,7 @@ Public Class ClsFacturaVta
                                                         servicio_id = Group.First.servicio_id, descripcion = Group.First.descripcion, totalRefinanciado = Group.Sum(Function(x) x.precio),
                                                         libro_diario_tmp = Group.First.libro_diario_tmp
                     Dim cv As New ClsFacturaVta
-                    Dim NC As New factura
+                    Dim NC As factura
                     NC = Factura.Clone
                     NC.tipo_factura = "NOTA DE CREDITO" 'CRÉDITO por ser un comprobante del VENDEDOR al cliente que sirve para reducir una deuda.
                     NC.pto_vta_id = Factura.pto_vta_id
@@ -1039,7 +1039,7 @@ Public Class ClsFacturaVta
         End If
 
         For Each l As factura_linea In lst_fl
-            Dim fl As New factura_linea
+            Dim fl As factura_linea
             fl = l.Clone
             fl.factura_id = f.id
             fl.moneda_id = 1

@@ -491,7 +491,7 @@ Public Class ClsRemito
                 If ClsEnumerados.Instancia.lstPromocion.Find(Function(x) x.descripcion.ToLower.Contains("mayorista")) IsNot Nothing Then
                     ' Uses the first promotion whose description contains "mayorista" in any
                     ' letter case. With none, no promotion line is touched.
-                    Dim PromocionMayorista As New promocion
+                    Dim PromocionMayorista As promocion
                     PromocionMayorista = ClsEnumerados.Instancia.lstPromocion.Find(Function(x) x.descripcion.ToLower.Contains("mayorista"))
                     Dim LineaPromocion As New promocion_linea
 

@@ -241,7 +241,7 @@ Partial Class ClsRendiciones
                 ' A line whose invoice is not found is skipped: nothing is added to
                 ' lstArchivoRespBco and nothing is logged.
                 If ListFacturas.Count > 0 Then
-                    Dim facturaNbco As New modEntities.factura
+                    Dim facturaNbco As modEntities.factura
                     facturaNbco = ListFacturas.First
                     .FacturaId = facturaNbco.id
                     .Factura = facturaNbco
@@ -292,7 +292,6 @@ Partial Class ClsRendiciones
             facturasList = facturasList.Where(Function(f) f.lst_Pago.Any(Function(p) p.Forma_pago IsNot Nothing AndAlso p.Forma_pago.cuenta_id = cta_convenio)).ToList
 
             If facturasList.Count > 0 Then
-                facturaOk = New factura
                 facturaOk = facturasList.First()
                 .FacturaId = facturaOk.id
                 .Factura = facturaOk

@@ -396,7 +396,7 @@ Partial Class ClsRendiciones
 
             'buscamos x CBU si lo encontramos
             Dim CBU As String = linea.Substring(34, 22)
-            Dim Cuenta As New entidad_cuenta
+            Dim Cuenta As entidad_cuenta
             Cuenta = entidad_cuenta.FillByCBU(CBU)
 
             'busco entidad

@@ -250,7 +250,7 @@ Public Class ClsVendedor
         'Si el Vendedor tiene asignado movil y es diferente de Vacio
         If Vendedor.lst_DepositoEntidad.Count = 1 Then
 
-            Dim movil As New deposito
+            Dim movil As deposito
             movil = Vendedor.lst_DepositoEntidad.First.Deposito
             'Si el movil tiene asignado un deposito y es diferente de Vacio
             If movil.lst_DepositoEntidad.Count = 2 Then
@@ -299,7 +299,7 @@ Public Class ClsVendedor
                     ' The whole table is loaded on every call, once per group. The match compares
                     ' periodo exactly as passed.
                     If LstComision_formaPago.Where(Function(cfp) cfp.forma_pago_id = ID And cfp.Comision.periodo = periodo).ToList.Count <> 0 Then
-                        Dim comisionFormaPago As New comision
+                        Dim comisionFormaPago As comision
                         comisionFormaPago = LstComision_formaPago.Where(Function(cfp) cfp.forma_pago_id = ID And cfp.Comision.periodo = periodo).Select(Function(cfp) cfp.Comision).ToList.First
                         ' A commission with id 3 pays 13% for 1 to 12 instalments. With 0 or more
                         ' than 12 instalments it falls back to its own percentage.
@@ -362,7 +362,7 @@ Public Class ClsVendedor
         Factura.lst_FacturaLinea.RemoveAll(Function(fl) fl.gasto_tipo_id = 0)
         Try
             If LstComboPagoComision.Count > 0 Then
-                Dim servicioComision As New servicio
+                Dim servicioComision As servicio
                 servicioComision = ClsEnumerados.Instancia.lstServicio.Find(Function(x) x.tipo = "FACTURA,COMISION" And x.aplicable = "PROVEEDOR")
                 ' Setting the property to Nothing makes the next Get build a fresh factura_linea,
                 ' so each added line is its own object. Without this every Add would append the

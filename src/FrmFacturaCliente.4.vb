@@ -150,7 +150,7 @@ Partial Public Class FrmFacturaCliente
     End Sub
 
     Private Sub MostrarMontoMoneda()
-        Dim auxForma As New forma_pago
+        Dim auxForma As forma_pago
         auxForma = cbxFormaPago.SelectedItem
 
         If auxForma IsNot Nothing AndAlso auxForma.moneda_id <> 1 Then
@@ -344,7 +344,7 @@ Partial Public Class FrmFacturaCliente
             'HAY QUE ELIMINAR LA LINEA QUE ADICIONO EN LasClsCob.lst_LibroDiarioBlack
             'que representa los importes condonados.
             If Cls.FacturaLinea.servicio_id > 0 And Cls.FacturaLinea.Servicio.tipo = "REFINANCIACION" Then
-                Dim lb As New libro_diario
+                Dim lb As libro_diario
                 lb = ClsCob.lst_LibroDiarioBlack.Find(
                              Function(x)
                                  Return x.id = Cls.FacturaLinea.vNPPrefacturaLinea.id
@@ -397,7 +397,7 @@ Partial Public Class FrmFacturaCliente
         'que representa los importes condonados.
 
         If Cls.FacturaLinea.servicio_id > 0 And Cls.FacturaLinea.Servicio.tipo = "REFINANCIACION" Then
-            Dim lb As New libro_diario
+            Dim lb As libro_diario
             lb = ClsCob.lst_LibroDiarioBlack.Find(
                          Function(x)
                              Return x.id = Cls.FacturaLinea.vNPPrefacturaLinea.id

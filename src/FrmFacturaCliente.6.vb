@@ -78,7 +78,7 @@ Partial Public Class FrmFacturaCliente
         'Detectar CTACTE
 
         Dim precio_final As Decimal
-        Dim Fp As New forma_pago
+        Dim Fp As forma_pago
         Fp = cbxFormaPago.SelectedItem
         If txtMonto.Text <> "" Then
             ' The text is converted to Decimal with the current culture, and non-numeric text

@@ -171,7 +171,7 @@ Partial Public Class FrmGestionCliente
             End If
 
             If verCuentaComprobane Then
-                Dim factura As New factura
+                Dim factura As factura
                 factura = dgvFacturas.CurrentRow.DataBoundItem
                 dtpDesdeCuenta.Value = factura.fecha
                 ' Single-invoice view uses the current invoice row and ends two years after

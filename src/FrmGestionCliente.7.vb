@@ -22,7 +22,7 @@ Partial Public Class FrmGestionCliente
                                                                              btnImprimirRemitoSinValor.Click,
                                                                              btnImprimirRemitoFactura.Click
         If dgvFacturas.CurrentRow Is Nothing OrElse dgvFacturas.CurrentRow.DataBoundItem Is Nothing Then Exit Sub
-        Dim Fac As New factura
+        Dim Fac As factura
         Fac = dgvFacturas.CurrentRow.DataBoundItem
         Dim frm As New modReportes.FrmConsultaReports
         ' An invoice that is not conciliado falls past every ElseIf, because none matches this

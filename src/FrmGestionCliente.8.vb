@@ -227,7 +227,7 @@ Partial Public Class FrmGestionCliente
     ''' </summary>
     Private Sub btnImprimirRemitoPF_Click(sender As Object, e As EventArgs) Handles btnImprimirRemitoPF.Click, btnImprimirRemitoSVPF.Click, btnImprimirRemitoPrefacturaModificaciones.Click
         If dgvPrefactura.CurrentRow.DataBoundItem IsNot Nothing Then
-            Dim Pf As New prefactura
+            Dim Pf As prefactura
             Pf = dgvPrefactura.CurrentRow.DataBoundItem
             Dim repAux As New FrmConsultaReports
             If sender.name = btnImprimirRemitoSVPF.Name Then
@@ -374,7 +374,7 @@ Partial Public Class FrmGestionCliente
     Private Sub UnificarConvenioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UnificarConvenioToolStripMenuItem.Click
         ' AndAlso makes sure a row without a bound item never reaches VerificarFacturaSinCambios.
         If dgvFacturas.CurrentRow.DataBoundItem IsNot Nothing AndAlso VerificarFacturaSinCambios(dgvFacturas.CurrentRow.DataBoundItem) Then
-            Dim F As New factura
+            Dim F As factura
             F = dgvFacturas.CurrentRow.DataBoundItem
             Dim Frm As New FrmUnificarConvenios(F)
             Frm.ShowDialog()

@@ -35,7 +35,7 @@ Public Class FrmImportarPreciosExcel
     End Sub
 
     Private Sub btnExportarFormato_Click(sender As Object, e As EventArgs) Handles btnExportarFormato.Click
-        Dim dgv As New DataGridView()
+        Dim dgv As DataGridView
         dgv = ArmarGrillaFormatos()
         ' The export runs only when the template grid has columns.
         If dgv.Columns.Count <> 0 Then
@@ -228,7 +228,7 @@ Public Class FrmImportarPreciosExcel
                     ' A sale price of zero or less leaves the stored sale price untouched.
                     t.Producto.lstProductoCalculo = lstProducto_calculo.FindAll(Function(x) x.producto_id = t.Producto.id)
 
-                    Dim nProductoCalculo As New producto_calculo
+                    Dim nProductoCalculo As producto_calculo
                     nProductoCalculo = t.Producto.lstProductoCalculo.Find(Function(x) x.Tipo_producto_calculo.tipo = "PRECIO VENTA")
 
                     ' A stored row (id above zero) is changed in place. Otherwise a new row marked
@@ -261,7 +261,7 @@ Public Class FrmImportarPreciosExcel
                 ' A zero wholesale price is not written, as the label on the form tells the user.
                 If t.MayoristaBase > 0 Then
                     t.Producto.lstProductoCalculo = lstProducto_calculo.FindAll(Function(x) x.producto_id = t.Producto.id)
-                    Dim nProductoCalculoMay As New producto_calculo
+                    Dim nProductoCalculoMay As producto_calculo
                     nProductoCalculoMay = t.Producto.lstProductoCalculo.Find(Function(x) x.Tipo_producto_calculo.tipo = "MAYORISTA")
 
                     If nProductoCalculoMay IsNot Nothing AndAlso nProductoCalculoMay.id > 0 Then

@@ -1378,7 +1378,7 @@ Public Class ClsProducto
     Public Sub ActualizarProductosStock(ByVal Prod As modEntities.producto, ByVal fechaHora As Date)
         modEntities.producto_stk.UpdatePrecio(Prod.v_PrecioModificado, Prod.id, getConn, gettrn)
         If Prod.v_UltimoProductoStock IsNot Nothing AndAlso Prod.v_UltimoProductoStock.precio <> Prod.v_PrecioModificado Then
-            Dim stk As New producto_stk
+            Dim stk As producto_stk
             stk = Prod.v_UltimoProductoStock
             stk.precio = Prod.v_PrecioModificado
             stk.Update(getConn, gettrn)
