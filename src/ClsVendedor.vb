@@ -338,14 +338,14 @@ Public Class ClsVendedor
     Public Sub AltaVendedorProveedor(Entidad As entidad)
         IniciarTrn()
         Try
-            Dim frm As New modEntidad.ClsEntidades
-            frm.Entidad = Entidad
-            frm.Proveedor.EstadoFila = "N"
-            frm.Proveedor.razon_social = Entidad.ApeyNom
+            Dim entidades As New modEntidad.ClsEntidades
+            entidades.Entidad = Entidad
+            entidades.Proveedor.EstadoFila = "N"
+            entidades.Proveedor.razon_social = Entidad.ApeyNom
             ' legajo is the document number without dots, e.g. "12.345.678" becomes "12345678".
-            frm.Proveedor.legajo = Entidad.nro_documento.ToString.Replace(".", "")
-            frm.UpdateProveedor()
-            Entidad.lst_Proveedor.Add(frm.Proveedor)
+            entidades.Proveedor.legajo = Entidad.nro_documento.ToString.Replace(".", "")
+            entidades.UpdateProveedor()
+            Entidad.lst_Proveedor.Add(entidades.Proveedor)
             gettrn.Commit()
         Catch ex As Exception
             gettrn.Rollback()
@@ -413,11 +413,11 @@ Public Class ClsVendedor
             Fcc.Factura = Factura
             Fcc.PersistirFacturaCompra(False, 0, Nothing, False, 1)
             Factura = Fcc.Factura
-            Dim frm As New ClsPagosProveedores
+            Dim pagos As New ClsPagosProveedores
             ' Accounts payable due up to a year from today are loaded, so the new invoice's entry
             ' is included.
-            frm.FillCuentasApagar(Vendedor.Entidad.lst_Proveedor.First, FechaHoy.AddYears(1))
-            frm.lstLibroDiarioSeleccionados = frm.lstLibroDiario.FindAll(Function(x) x.comprobante = Factura.nro_factura)
+            pagos.FillCuentasApagar(Vendedor.Entidad.lst_Proveedor.First, FechaHoy.AddYears(1))
+            pagos.lstLibroDiarioSeleccionados = pagos.lstLibroDiario.FindAll(Function(x) x.comprobante = Factura.nro_factura)
             ' Paying more than the invoice books the excess as a supplier advance. Example:
             ' invoice 1000 and payment 1200 give an advance of 200.
             If totalPago > Factura.v_TotalFactura Then
@@ -438,23 +438,23 @@ Public Class ClsVendedor
                     .conciliado = True
                 End With
 
-                frm.lstLibroDiarioSeleccionados.Add(AnticipoChilli)
+                pagos.lstLibroDiarioSeleccionados.Add(AnticipoChilli)
 
             ElseIf totalPago < Factura.v_TotalFactura Then
                 ' A partial payment lowers haber on the first selected entry to the amount
                 ' actually paid.
-                frm.lstLibroDiarioSeleccionados.First.haber = totalPago
+                pagos.lstLibroDiarioSeleccionados.First.haber = totalPago
             End If
 
-            With frm.OrdenPago
+            With pagos.OrdenPago
                 .proveedor_id = Vendedor.Entidad.lst_Proveedor.First.id
                 .Proveedor = Vendedor.Entidad.lst_Proveedor.First
-                .nro_orden = FuncUtiles.CerosAIzq(frm.OrdenPago.ReturnLastNro(), 8, 0, True)
+                .nro_orden = FuncUtiles.CerosAIzq(pagos.OrdenPago.ReturnLastNro(), 8, 0, True)
                 .fechahora = FechaHoy
             End With
 
-            frm.PresistirOrdenPago(False)
-            OrdenPago = frm.OrdenPago
+            pagos.PresistirOrdenPago(False)
+            OrdenPago = pagos.OrdenPago
 
             gettrn.Commit()
         Catch ex As Exception
