@@ -35,6 +35,10 @@ Public Class FrmInventarioDeposito
             DibujarLinea(p)
         Next
         DibujarAgregarProducto()
+        ActualizarTotales()
+    End Sub
+    ''' <summary>The product count and the system and counted totals, after the rows change.</summary>
+    Private Sub ActualizarTotales()
         lblCantProd.Text = "Productos: " & Cls.InventarioDeposito.lst_InventarioDepositoProducto.Count
         NUD_ValueChanged(Nothing, Nothing)
         lblTotSistema.Text = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sum(Function(x) x.sistema).ToString
@@ -266,9 +270,7 @@ Public Class FrmInventarioDeposito
                     DibujarLinea(Cls.InventarioDepositoProducto)
                     ' Keeps the add button just under the new last row.
                     DirectCast(sender, Button).Top = topFila - 5
-                    lblTotSistema.Text = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sum(Function(x) x.sistema).ToString
-                    NUD_ValueChanged(Nothing, Nothing)
-                    lblCantProd.Text = "Productos: " & Cls.InventarioDeposito.lst_InventarioDepositoProducto.Count
+                    ActualizarTotales()
                 End If
             End With
         End If
@@ -278,9 +280,7 @@ Public Class FrmInventarioDeposito
         If Cls.InventarioDepositoProducto.producto_id > 0 Then
             Cls.InventarioDeposito.lst_InventarioDepositoProducto.Remove(Cls.InventarioDepositoProducto)
             BorrarLinea(Cls.InventarioDepositoProducto)
-            lblTotSistema.Text = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Sum(Function(x) x.sistema).ToString
-            NUD_ValueChanged(Nothing, Nothing)
-            lblCantProd.Text = "Productos: " & Cls.InventarioDeposito.lst_InventarioDepositoProducto.Count
+            ActualizarTotales()
         End If
     End Sub
     Private Sub btnConfirmar_Click(sender As Object, e As EventArgs) Handles btnConfirmar.Click
@@ -346,8 +346,8 @@ Public Class FrmInventarioDeposito
                 If c.GetType Is GetType(NumericUpDown) Then
                     If CType(c.Tag, inventario_deposito_producto).producto_id = Cls.InventarioDeposito.lst_InventarioDepositoProducto.Find(Function(x) x.Producto.cod_bar = txtCodigo.Text).producto_id And c.Name.ToLower.Contains("fisico") Then
                         With CType(c, NumericUpDown)
-                            ' This fires NUD_ValueChanged, which refreshes the total. Going past
-                            ' 1000 throws.
+                            ' This fires NUD_ValueChanged, which refreshes the total. The count
+                            ' stops at the box's maximum of 1000.
                             If .Value < .Maximum Then .Value += 1
                         End With
                     End If
