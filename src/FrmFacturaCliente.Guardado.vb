@@ -90,7 +90,8 @@ Partial Public Class FrmFacturaCliente
                             ' Takes the first point of sale tied to the invoice type named exactly
                             ' FC. If no such type exists, no point of sale is found and the check
                             ' below reports it.
-                            Dim v_ptoVtaObj As pto_vta = ClsEnumerados.Instancia.lstPtoVta.Find(Function(r) ClsEnumerados.Instancia.lstTipoFactura.Where(Function(x) x.nombre.Equals("FC")).Take(1).Any(Function(x) r.tipo_factura_id.Equals(x.id)))
+                            Dim v_tipoFC As tipo_factura = ClsEnumerados.Instancia.lstTipoFactura.Find(Function(x) x.nombre.Equals("FC"))
+                            Dim v_ptoVtaObj As pto_vta = If(v_tipoFC Is Nothing, Nothing, ClsEnumerados.Instancia.lstPtoVta.Find(Function(r) r.tipo_factura_id.Equals(v_tipoFC.id)))
                             If v_ptoVtaObj IsNot Nothing AndAlso v_ptoVtaObj.id > 0 Then
                                 Cls.Factura.pto_vta_id = v_ptoVtaObj.id
                             Else
