@@ -421,8 +421,8 @@ Public Class ClsRemito
                 Dim precioActualizado As Decimal = r_linea.Producto_Stk.vPrecioActualizado
                 Dim costo As Decimal = r_linea.Producto_Stk.costo
                 ' Margin as a percentage over cost: precio 150 and costo 100 give 100 * (1.5 - 1)
-                ' = 50. A costo of 0 makes the Decimal division throw DivideByZeroException.
-                Dim utilidad As Decimal = 100 * ((precio / costo) - 1)
+                ' = 50. A costo of 0 has no margin over it, so it gives 0.
+                Dim utilidad As Decimal = If(costo = 0, 0, 100 * ((precio / costo) - 1))
 
                 'PROPAGO EL PRECIO ACTUAL A TODOS LOS DEL MISMO PRODUCTO
                 For Each PS In producto_stk.FillListToActualizarPrecio(0, "", ClsVariablesSesion.Instancia.getConn, r_linea.Producto_Stk.producto_id)
