@@ -139,24 +139,25 @@ Public Class ClsVendedor
 
         If periodo.ToUpper = "SEMANAL" Then
 
-            ' Each invoice line is joined to every payment of its invoice, then grouped by payment
-            ' method and instalment count. Combo lines are left out here and paid through
+            ' Each invoice line is joined to every payment of its invoice, each taking the line by
+            ' that payment's share of the invoice's payments, then grouped by payment method and
+            ' instalment count. Combo lines are left out here and paid through
             ' LstComboPagoComision instead. Example: lines of 1200 including a 200 refinancing,
             ' paid by one method in 6 instalments, give totalFpago 1200, totalRefinanciado 200,
             ' totalAComisionar 1000.
             LstFormaPagoComision = LstFacturasVendedor.Join(lstPagosFacturasVendedor,
                                                  Function(f) f.id,
                                                  Function(p) p.factura_id,
-                                                 Function(f, p) New With {f, p}).Join(lstFacturaLineaVendedor,
+                                                 Function(f, p) New With {f, p, .parte = If(p.importe = 0, 0D, p.importe / lstPagosFacturasVendedor.Where(Function(x) x.factura_id = f.id).Sum(Function(x) x.importe))}).Join(lstFacturaLineaVendedor,
                                                                                       Function(a) a.f.id,
                                                                                       Function(fl) fl.factura_id,
-                                                                                      Function(a, fl) New With {a.f, a.p, fl}).Where(Function(a) Not a.fl.Producto_stk.v_EsCombo).GroupBy(Function(a) New With {Key a.p.forma_pago_id, Key a.p.PagoCtaCte.cuotas},
+                                                                                      Function(a, fl) New With {a.f, a.p, a.parte, fl}).Where(Function(a) Not a.fl.Producto_stk.v_EsCombo).GroupBy(Function(a) New With {Key a.p.forma_pago_id, Key a.p.PagoCtaCte.cuotas},
                                                  Function(k, lst) New With {.forma_pago_id = k.forma_pago_id, .cuotas = k.cuotas, .Group = lst}).Select(Function(a) New With {
                                                                                                                                    .forma_pago_id = a.Group.First.p.forma_pago_id,
                                                                                                                                    .cantidadCuotas = a.Group.First.p.PagoCtaCte.cuotas,
                                                                                                                                    .NombreFormaPago = a.Group.First.p.NombreFormaPago & " (" & a.Group.First.p.PagoCtaCte.cuotas & " cuotas)",
-                                                                                                                                   .importe = a.Group.Sum(Function(x) (x.fl.cantidad * x.fl.precio) - x.fl.bonificacion),
-                                                                                                                                   .refinanciado = a.Group.Where(Function(g) g.fl.Servicio.tipo = "REFINANCIACION").Sum(Function(g) (g.fl.cantidad * g.fl.precio) - g.fl.bonificacion)
+                                                                                                                                   .importe = a.Group.Sum(Function(x) ((x.fl.cantidad * x.fl.precio) - x.fl.bonificacion) * x.parte),
+                                                                                                                                   .refinanciado = a.Group.Where(Function(g) g.fl.Servicio.tipo = "REFINANCIACION").Sum(Function(g) ((g.fl.cantidad * g.fl.precio) - g.fl.bonificacion) * g.parte)
                                                                                                                                }).Select(Function(item)
                                                                                                                                Return New PagoComsision With {
                                                                                                                                    .ID = item.forma_pago_id,
@@ -176,15 +177,15 @@ Public Class ClsVendedor
             LstFormaPagoComision = LstFacturasVendedor.Join(lstPagosFacturasVendedor,
                                                  Function(f) f.id,
                                                  Function(p) p.factura_id,
-                                                 Function(f, p) New With {f, p}).Join(lstFacturaLineaVendedor,
+                                                 Function(f, p) New With {f, p, .parte = If(p.importe = 0, 0D, p.importe / lstPagosFacturasVendedor.Where(Function(x) x.factura_id = f.id).Sum(Function(x) x.importe))}).Join(lstFacturaLineaVendedor,
                                                                                       Function(a) a.f.id,
                                                                                       Function(fl) fl.factura_id,
-                                                                                      Function(a, fl) New With {a.f, a.p, fl}).GroupBy(Function(a) New With {Key a.p.forma_pago_id, Key a.p.PagoCtaCte.cuotas},
+                                                                                      Function(a, fl) New With {a.f, a.p, a.parte, fl}).GroupBy(Function(a) New With {Key a.p.forma_pago_id, Key a.p.PagoCtaCte.cuotas},
                                                  Function(k, lst) New With {.forma_pago_id = k.forma_pago_id, .cuotas = k.cuotas, .Group = lst}).Select(Function(a) New With {
                                                                                                                            .forma_pago_id = a.Group.First.p.forma_pago_id,
                                                                                                                            .NombreFormaPago = a.Group.First.p.NombreFormaPago & " (" & a.Group.First.p.PagoCtaCte.cuotas & " cuotas)",
-                                                                                                                           .importe = a.Group.Sum(Function(x) (x.fl.cantidad * x.fl.precio) - x.fl.bonificacion),
-                                                                                                                           .refinanciado = a.Group.Where(Function(g) g.fl.Servicio.tipo = "REFINANCIACION").Sum(Function(g) (g.fl.cantidad * g.fl.precio) - g.fl.bonificacion)
+                                                                                                                           .importe = a.Group.Sum(Function(x) ((x.fl.cantidad * x.fl.precio) - x.fl.bonificacion) * x.parte),
+                                                                                                                           .refinanciado = a.Group.Where(Function(g) g.fl.Servicio.tipo = "REFINANCIACION").Sum(Function(g) ((g.fl.cantidad * g.fl.precio) - g.fl.bonificacion) * g.parte)
                                                                                                                        }).Select(Function(item)
                                                                                                                        Return New PagoComsision With {
                                                                                                                            .ID = item.forma_pago_id,

@@ -199,6 +199,16 @@ Public Class VendedoresTests
         ' Short of the monthly threshold nothing is paid.
         cls.CargarListasPagoComision(Semana, Semana.AddDays(6), moreno, "MENSUAL")
         Assert.All(cls.LstFormaPagoComision, Sub(x) Assert.Equal(0D, x.comisionImporte))
+        ' An invoice of 10000 paid 4000 in cash and 6000 by NBCH in 6: each method takes its share of the lines.
+        BD.Escalar("INSERT INTO factura (id, nro_factura, tipo, fecha, entidad_id, usuario_id, sucursal_id) VALUES (8091, '0001-00008091', 'B', '2026-10-15', 8101, 8002, 1);" &
+                   " INSERT INTO factura_linea (factura_id, producto_id, producto_stk_id, servicio_id, descripcion, cantidad, precio) VALUES (8091, 8001, 8001, 0, 'HELADERA', 1, 10000);" &
+                   " INSERT INTO pago (id, factura_id, forma_pago_id, importe) VALUES (8091, 8091, 1, 4000), (8092, 8091, 11410003, 6000); INSERT INTO pago_ctacte (pago_id, cuotas) VALUES (8091, 0), (8092, 6)")
+        Try
+            cls.CargarListasPagoComision(New Date(2026, 10, 1), New Date(2026, 10, 31), moreno, "MENSUAL")
+            Assert.Equal({"EFECTIVO (0 cuotas):4000", "NBCH (6 cuotas):6000"}, cls.LstFormaPagoComision.Select(Function(x) x.descripcion & ":" & N(x.totalFpago)))
+        Finally
+            BD.Escalar("DELETE FROM pago_ctacte WHERE pago_id IN (8091, 8092); DELETE FROM pago WHERE factura_id = 8091; DELETE FROM factura_linea WHERE factura_id = 8091; DELETE FROM factura WHERE id = 8091")
+        End Try
     End Sub
 
     <Fact>
