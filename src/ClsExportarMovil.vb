@@ -128,8 +128,8 @@ Public Class ClsExportarMovil : Inherits ClsMain
             Dim unaFactura As modEntities.factura
             unaFactura = lstFactura.Find(Function(f) f.id = lu.factura_id)
             ' A zero balance means the invoice is fully paid, so its sale is marked for removal
-            ' from the app instead of being compared.
-            If unaFactura.VSaldoFacturaClienteCtaCte = 0 Then
+            ' from the app instead of being compared; so is a sale whose invoice is gone.
+            If unaFactura Is Nothing OrElse unaFactura.VSaldoFacturaClienteCtaCte = 0 Then
                 lu.EstadoFila = "D"c
             Else
                 CompararVentaFactura(lu, unaFactura)

@@ -181,12 +181,13 @@ Public Class ExportarMovilTests
             Exportar(cls)
             Assert.Equal("1|R10 FONDOS INSUFICIENTES", EnMovil("SELECT CONCAT_WS('|', cuota, rpta_banco) FROM venta WHERE factura_id = @p0", Factura(debe)))
 
-            ' Paid off: the sale leaves the app.
+            ' Paid off, or its invoice gone: the sale leaves the app.
             Cobrar(debe, ClsMain.FechaHoy, 2, 3)
+            EnMovil("INSERT INTO venta (factura_id, cliente_id) VALUES (999999999, @p0)", debe)
             cls = Buscar()
-            Assert.Equal("D", cls.lstVentaMovil.Single(Function(v) v.factura_id = Factura(debe)).EstadoFila)
+            Assert.Equal({"D", "D"}, cls.lstVentaMovil.Where(Function(v) v.factura_id = Factura(debe) OrElse v.factura_id = 999999999).Select(Function(v) CStr(v.EstadoFila)))
             Exportar(cls)
-            Assert.Equal(0L, CLng(EnMovil("SELECT COUNT(*) FROM venta WHERE factura_id = @p0", Factura(debe))))
+            Assert.Equal(0L, CLng(EnMovil("SELECT COUNT(*) FROM venta WHERE factura_id IN (@p0, 999999999)", Factura(debe))))
         Finally
             Borrar(debe, pagado)
         End Try
