@@ -268,7 +268,7 @@ Public Class ClsPromocion
             ' is never empty here.
             list_rubro_id = list_rubro_id.Remove(list_rubro_id.Length - 1, 1)
 
-            lst.AddRange(promocion_linea.FillListByRubro(getConn, list_rubro_id))
+            lst.AddRange(promocion_linea.FillListByRubro(getConn, list_rubro_id, vigente, entidad_id, fecha, fechadesde, fechahasta))
         End If
 
         ' Lines from both queries are merged and then ordered by descripcion and then tipo.

@@ -120,11 +120,14 @@ Namespace Global.modEntities
                                                       conn, producto_id, entidad_id, vigente, fecha, desde.Date, hasta.Date)
         End Function
 
-        ''' <summary>The lines in force today on those categories ("12,5,1").</summary>
-        Public Shared Function FillListByRubro(conn As MySqlConnection, rubros As String) As List(Of promocion_linea)
-            Dim ids = rubros.Split(","c).Select(Function(r) CObj(CInt(r))).ToList
-            Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND CURDATE() BETWEEN p.fecha_inicio AND p.fecha_fin AND l.producto_id = 0 AND l.rubro_id IN (" &
-                                                      String.Join(", ", ids.Select(Function(x, i) "@p" & i)) & ") ORDER BY l.orden, l.id", conn, ids.ToArray)
+        ''' <summary>The lines on those categories ("12,5,1"), with the same filters as FillListByParameters.</summary>
+        Public Shared Function FillListByRubro(conn As MySqlConnection, rubros As String, vigente As Boolean, entidad_id As Integer, fecha As Boolean,
+                                               desde As Date, hasta As Date) As List(Of promocion_linea)
+            Dim valores As New List(Of Object) From {entidad_id, vigente, fecha, desde.Date, hasta.Date}
+            valores.AddRange(rubros.Split(","c).Select(Function(r) CObj(CInt(r))))
+            Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND (l.entidad_id = 0 OR l.entidad_id = @p0) AND (NOT @p1 OR CURDATE() BETWEEN p.fecha_inicio AND p.fecha_fin)" &
+                                                      " AND (NOT @p2 OR (p.fecha_inicio <= @p4 AND p.fecha_fin >= @p3)) AND l.producto_id = 0 AND l.rubro_id IN (" &
+                                                      String.Join(", ", valores.Skip(5).Select(Function(x, i) "@p" & (i + 5))) & ") ORDER BY l.orden, l.id", conn, valores.ToArray)
         End Function
 
         Private Const DE_LA_EMPRESA As String = "SELECT pl.* FROM promocion_linea pl JOIN promocion p ON p.id = pl.promocion_id WHERE pl.producto_id = @p0 AND p.empresa_id IN (0, @p1) AND (@p2 = 0 OR p.id = @p2) ORDER BY pl.id"

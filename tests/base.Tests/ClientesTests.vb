@@ -88,10 +88,14 @@ Public Class ClientesTests
 
     <Fact>
     Public Sub DlgPromocionDevuelveLaLineaElegidaEnTag()
+        ' On the product's category too: a line for one client only, and one of the expired promotion.
+        BD.Escalar("INSERT INTO promocion_linea (id, promocion_id, producto_id, rubro_id, entidad_id, descripcion, tipo, descuento) VALUES " &
+                   "(12091, 12001, 0, 12001, 12001, '7% MAYORISTA EN LIBROS', 'PORCENTAJE', 7), (12092, 12003, 0, 12001, 0, '15% LIBROS VENCIDO', 'PORCENTAJE', 15)")
         Using dlg As New DlgPromocion(12001, 1000D), d As New Dialogos()
             dlg.Show()
-            ' The product's own line and the one on its category, not the expired one.
+            ' The product's own line and the one on its category, not the expired ones nor the client's.
             Dim filas = dlg.dgvPromociones.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, promocion_linea)).ToList
+            BD.Escalar("DELETE FROM promocion_linea WHERE id IN (12091, 12092)")
             Assert.Equal({"10% LIBRO DE COCINA", "5% EN LIBROS"}, filas.Select(Function(x) x.descripcion))
             Assert.Equal("PROMO LIBROS", dlg.dgvPromociones.Rows(1).Cells("Descripcion").Value)
             dlg.dgvPromociones.CurrentCell = dlg.dgvPromociones.Rows(1).Cells(0)
