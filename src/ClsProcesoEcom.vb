@@ -40,7 +40,7 @@ Class ClsProcesoEcom
         fd.Filter = "Archivos soportados|*.txt;*.txt;"
         fd.FileName = ""
         If fd.ShowDialog() = DialogResult.OK Then
-            Dim objReader As StreamReader = New StreamReader(fd.FileName, System.Text.Encoding.Default)
+            Using objReader As StreamReader = New StreamReader(fd.FileName, System.Text.Encoding.Default)
             Dim linea As String = ""
             Dim sLine As String = My.Computer.FileSystem.ReadAllText(fd.FileName)
             Progress.Minimum = 0
@@ -80,6 +80,7 @@ Class ClsProcesoEcom
                 End If
                 linea = objReader.ReadLine()
             End While
+            End Using
             Dim lstAsociados As New List(Of cliente)
             lstAsociados = cliente.FillListByClienteDnis(lstArchivoEcom.Select(Function(ae) ae.documento).Distinct.ToList, getConn)
             For Each ae In lstArchivoEcom
@@ -98,7 +99,7 @@ Class ClsProcesoEcom
         fd.Filter = "Archivos soportados|*.txt;*.txt;"
         fd.FileName = ""
         If fd.ShowDialog() = DialogResult.OK Then
-            Dim objReader As StreamReader = New StreamReader(fd.FileName, System.Text.Encoding.Default)
+            Using objReader As StreamReader = New StreamReader(fd.FileName, System.Text.Encoding.Default)
             Dim linea As String = ""
             Dim sLine As String = My.Computer.FileSystem.ReadAllText(fd.FileName)
             Progress.Minimum = 0
@@ -130,6 +131,7 @@ Class ClsProcesoEcom
                 End If
                 linea = objReader.ReadLine()
             End While
+            End Using
             Dim lstAsociados As New List(Of cliente)
             lstAsociados = cliente.FillListByClienteDnis(lstArchivoEcom.Select(Function(ae) ae.documento).Distinct.ToList, getConn)
             For Each ae In lstArchivoEcom

@@ -38,6 +38,9 @@ Public Class ProcesoEcomTests
             Assert.Contains(dlg.Mensajes, Function(m) m.StartsWith("Error Importar: Error en la importación"))
             Assert.True(frm.Visible)
             Assert.False(frm.btnProcesar.Enabled)
+            ' Both files were let go: the bad one can be corrected while the screen is open.
+            File.WriteAllText(Path.Combine(carpeta, "bien.txt"), linea("31000998"))
+            File.WriteAllText(Path.Combine(carpeta, "mal.txt"), linea("31000999"))
         End Using
     End Sub
 
