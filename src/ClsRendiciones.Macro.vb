@@ -234,7 +234,7 @@ Partial Class ClsRendiciones
 
                 .CuentaConvenio = parametro.GetValor("CTA_CONVENIO_BCO_PATAGONIA", "11410020", "CUENTA CONVENIO BCO PATAGONIA PARA CTA CTE")
 
-                .CuentaCredito = parametro.GetValor("CTA_CREDITO_BCONACION", "11210020", "CUENTA CREDITO BCO PATAGONIA PARA LA RENDICION")
+                .CuentaCredito = parametro.GetValor("CTA_CREDITO_BCO_PATAGONIA", "11210020", "CUENTA CREDITO BCO PATAGONIA PARA LA RENDICION")
 
                 .DescripcionConvenio = "BCO PATAGONIA"
                 ' The amount field has two implied decimals, e.g. "0000012345" becomes 123.45.

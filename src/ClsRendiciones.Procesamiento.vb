@@ -277,7 +277,7 @@ Partial Friend Class ClsRendiciones
                 End If
 
                 .CuentaConvenio = parametro.GetValor("CTA_CONVENIO_BCO_SUPERVILLE", "11410036", "CUENTA CONVENIO BCO PATAGONIA PARA CTA CTE")
-                .CuentaCredito = parametro.GetValor("CTA_CREDITO_BCONACION", "11210020", "CUENTA CREDITO BCO PATAGONIA PARA LA RENDICION")
+                .CuentaCredito = parametro.GetValor("CTA_CREDITO_BCO_SUPERVILLE", "11210020", "CUENTA CREDITO BCO SUPERVILLE PARA LA RENDICION")
 
                 .DescripcionConvenio = "BCO SUPERVILLE"
                 ' The amount is 10 digits in cents, so "0000012345" becomes 123.45.

@@ -97,7 +97,8 @@ Partial Class ClsRendiciones
                         '####### IMPORTACION DE ARCHIVOS BANCO NACION ############
                         '########################################################
                         'DEBITO DIRECTO INTELIGENTE...EL ARCHIVO DE VUELTA
-                        If elExt.ToLower.Contains(".txt") OrElse elExt.ToLower.Contains(".rendi") AndAlso elNombre.Substring(0, 5).ToUpper <> "DCURU" Then
+                        ' A pagpa or rev .txt file is left to the MACRO branch below.
+                        If elExt.ToLower.Contains(".txt") AndAlso Not (elNombre.ToLower.StartsWith("pagpa") OrElse elNombre.ToLower.StartsWith("rev")) OrElse elExt.ToLower.Contains(".rendi") AndAlso elNombre.Substring(0, 5).ToUpper <> "DCURU" Then
                             ' The CUIT is padded to 11 characters and used in the parameter keys,
                             ' so each company has its own Banco Corrientes prefixes. The fallback
                             ' prefixes passed here are "D" or "R" plus the padded CUIT.
@@ -377,11 +378,11 @@ Partial Class ClsRendiciones
                                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Try
 
-                        ElseIf elExt.Contains(".lis") OrElse elExt.Contains(".txt") Then
+                        ElseIf elExt.Contains(".lis") OrElse elExt.ToLower.Contains(".txt") Then
 
                             ' The name prefixes are compared ignoring case: pagpa goes to the
                             ' MACRO collection import, rev goes to the reversion import. The
-                            ' extension test here is case-sensitive.
+                            ' .lis extension test here is case-sensitive.
                             If elNombre.Substring(0, 5).ToLower = "pagpa" OrElse elNombre.Substring(0, 3).ToLower = "rev" Then
 
                                 ' The whole file is loaded into memory, because both importers

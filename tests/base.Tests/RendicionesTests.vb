@@ -60,6 +60,26 @@ Public Class RendicionesTests
     End Sub
 
     <Fact>
+    Public Sub UnaCobranzaMacroEnTxtYUnaRespuestaPatagoniaSeLeenConSusCuentas()
+        ' As a Banco Nacion settlement leaves it: its own credit account.
+        BD.Escalar("INSERT INTO parametro (nombre, valor) VALUES ('CTA_CREDITO_BCONACION', '11210003') ON DUPLICATE KEY UPDATE valor = '11210003'")
+        Dim ruta = Rendicion.Carpeta("rend_macro_pata")
+        ' Macro: the DNI, the amount moved and the amount applied in cents, and P (paid).
+        File.WriteAllLines(Path.Combine(ruta, "pagpa1210.txt"), {New String(" "c, 21) & "20111222".PadRight(28) & "00000150000" & New String(" "c, 7) & "285000012345678" &
+                                                                 New String(" "c, 5) & "P" & New String(" "c, 20) & "00000150000"})
+        ' Patagonia: a detail line of invoice 16 (member 10) for 3000, accepted (R00) on 10/12/2026.
+        File.WriteAllLines(Path.Combine(ruta, "ORI10121.246"), {"D" & New String(" "c, 33) & "10".PadRight(55) & "16".PadLeft(15, "0"c) & "0000300000" & New String(" "c, 37) & "R00" &
+                                                                New String(" "c, 18) & "10122026"})
+        Using frm As New FrmRendiciones, dlg As New Dialogos("rend_macro_pata")
+            frm.Show()
+            frm.btnSeleArchivo.PerformClick()
+            Dim lst = Filas(frm)
+            Assert.Equal("SI|11410028|11210028|1500", String.Join("|", lst.Where(Function(x) x.NombreArchivo.EndsWith(".txt")).Select(Function(x) x.Confirmado & "|" & x.CuentaConvenio & "|" & x.CuentaCredito & "|" & x.Importe.ToString("0"))))
+            Assert.Equal("SI|11410020|11210020|3000", String.Join("|", lst.Where(Function(x) x.NombreArchivo.EndsWith(".246")).Select(Function(x) x.Confirmado & "|" & x.CuentaConvenio & "|" & x.CuentaCredito & "|" & x.Importe.ToString("0"))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConfirmarAsientaLaLiquidacionYRenombraLosArchivos()
         Dim ruta = CarpetaConRespuestas("rend_confirmar")
         Dim procesosAntes = CInt(BD.Escalar("SELECT COUNT(*) FROM proceso WHERE operacion = 'LIQUIDACION BANCARIA'"))
