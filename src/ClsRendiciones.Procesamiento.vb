@@ -53,11 +53,12 @@ Partial Friend Class ClsRendiciones
 
                                         Cuotas = libro_diario.FillListByCuotasCliente(ClsVariablesSesion.Instancia.getConn, archRespDist.Entidad.id, Nothing, False, archRespDist.Factura.nro_factura, ClsEnumerados.Instancia.lst_Sucursal)
 
-                                        ' Only unpaid (no Fecha_pago), not yet invoiced
-                                        ' current-account lines of this convenio's payment form
-                                        ' qualify. CInt fails if the convenio account is not
+                                        ' Only unpaid (no Fecha_pago) current-account lines on
+                                        ' this convenio's account that no other invoice billed
+                                        ' qualify: their factura_id is 0 or the sale they come
+                                        ' from. CInt fails if the convenio account is not
                                         ' numeric.
-                                        Cuotas = Cuotas.FindAll(Function(ln) ln.Fecha_pago Is Nothing AndAlso ln.factura_id = 0 AndAlso ln.cuenta_id = ln.cuenta.cta_cte AndAlso ln.forma_pago_id = CInt(strCuentaConvenio))
+                                        Cuotas = Cuotas.FindAll(Function(ln) ln.Fecha_pago Is Nothing AndAlso (ln.factura_id = 0 OrElse ClsDatos.PorId(Of factura)("factura", ln.factura_id).nro_factura = ln.comprobante) AndAlso ln.cuenta_id = ln.cuenta.cta_cte AndAlso ln.cuenta_id = CInt(strCuentaConvenio))
 
                                         If Cuotas.Count > 0 Then
                                             For Each dCuota As libro_diario In Cuotas

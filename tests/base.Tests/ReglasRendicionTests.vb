@@ -26,6 +26,51 @@ Public Class ReglasRendicionTests
     End Sub
 
     <Fact>
+    Public Sub LasCuotasDelConvenioSeCobranAunqueSuFormaDePagoNoTengaElNumeroDeLaCuenta()
+        ' A payment method on the NBCH account whose id is not the account's number.
+        BD.Escalar("INSERT INTO forma_pago (id, nombre, tipo, cuenta_id) VALUES (9301, 'NBCH CUOTAS', 'CTA CTE', 11410003)")
+        Dim id = BD.ClienteConCuotas("32000333", 11410003, 2, 1000D)
+        Try
+            BD.Escalar("UPDATE libro_diario SET forma_pago_id = 9301 WHERE entidad_id = @p0; UPDATE pago p JOIN factura f ON f.id = p.factura_id SET p.forma_pago_id = 9301 WHERE f.entidad_id = @p0", id)
+            File.WriteAllLines(Path.Combine(Rendicion.Carpeta("rend_forma_pago"), "nbch.txt"), {LineaNbch("32000333", 150000, New Date(2026, 12, 10), "P")})
+            ' sure? yes; done; export now? no.
+            Procesar("rend_forma_pago", DialogResult.Yes, DialogResult.OK, DialogResult.No)
+            ' 1500 pays the first instalment and half the second, with no credit balance.
+            Assert.Equal("1:1000.00,2:500.00", BD.Escalar("SELECT GROUP_CONCAT(cuota, ':', haber ORDER BY id) FROM libro_diario WHERE entidad_id = @p0 AND haber > 0", id))
+        Finally
+            BD.Escalar("DELETE FROM forma_pago WHERE id = 9301")
+            modEntities.ClsEnumerados.Instancia = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LasCuotasDeUnaVentaDelProgramaSeCobranConLaLiquidacion()
+        ' A member's sale of 2000 on NBCH in two instalments, posted by the program.
+        Dim id = CInt(BD.Escalar("INSERT INTO entidad (apellido, nombre, nro_documento) VALUES ('SOCIO', '32000555', '32000555'); SELECT LAST_INSERT_ID()"))
+        BD.Escalar("INSERT INTO cliente (entidad_id) VALUES (@p0)", id)
+        Dim cls As New ClsFacturaVta
+        With cls.Factura
+            .tipo_factura = "VENTA"
+            .tipo = "B"
+            .entidad_id = id
+            .sucursal_id = 1
+            .pto_vta_id = 12001
+            .nro_factura = "0002-" & CStr(.ReturnLastNro(1, "B", False, 12001)).PadLeft(8, "0"c)
+            .lst_FacturaLinea.Add(New modEntities.factura_linea With {.producto_id = 12002, .cantidad = 1, .precio = 2000, .descripcion = "NOVELA POLICIAL"})
+            Dim p As New modEntities.pago With {.forma_pago_id = 11410003, .importe = 2000}
+            p.PagoCtaCte.cuotas = 2
+            p.PagoCtaCte.vencimiento = New Date(2026, 11, 10)
+            .lst_Pago.Add(p)
+        End With
+        VentasTests.EnTransaccion(cls, Sub() cls.PersistirFacturaVenta(False, False))
+        File.WriteAllLines(Path.Combine(Rendicion.Carpeta("rend_venta"), "nbch.txt"), {LineaNbch("32000555", 150000, New Date(2026, 12, 10), "P")})
+        ' sure? yes; done; export now? no.
+        Procesar("rend_venta", DialogResult.Yes, DialogResult.OK, DialogResult.No)
+        ' 1500 pays the first instalment and half the second.
+        Assert.Equal("1:1000.00,2:500.00", BD.Escalar("SELECT GROUP_CONCAT(cuota, ':', haber ORDER BY id) FROM libro_diario WHERE entidad_id = @p0 AND cuenta_id = 11410003 AND haber > 0", id))
+    End Sub
+
+    <Fact>
     Public Sub UnaReversionDevuelveElCobroYSinCobroQuedaRegistrada()
         Dim id = BD.ClienteConCuotas("33000333", 11410028, 2, 800D)
         Dim factura = CInt(BD.Escalar("SELECT id FROM factura WHERE entidad_id = @p0", id))
