@@ -106,6 +106,9 @@ Namespace Global.modEntities
         End Property
 
         Private Const SqlLineas As String = "SELECT l.* FROM promocion_linea l JOIN promocion p ON p.id = l.promocion_id WHERE NOT p.baja"
+        ' The client (@p1), in force today (@p2), and within the dates (@p3, from @p4 to @p5).
+        Private Const FiltrosLineas As String = " AND (l.entidad_id = 0 OR l.entidad_id = @p1)" &
+                                                " AND (NOT @p2 OR CURDATE() BETWEEN p.fecha_inicio AND p.fecha_fin) AND (NOT @p3 OR (p.fecha_inicio <= @p5 AND p.fecha_fin >= @p4))"
 
         ''' <summary>
         ''' The lines of the product (0: those of no product) and of the client (0: those of no
@@ -115,19 +118,17 @@ Namespace Global.modEntities
         ''' </summary>
         Public Shared Function FillListByParameters(conn As MySqlConnection, vigente As Boolean, producto_id As Integer, entidad_id As Integer, fecha As Boolean,
                                                     desde As Date, hasta As Date) As List(Of promocion_linea)
-            Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND l.producto_id = @p0 AND (@p0 > 0 OR l.rubro_id = 0) AND (l.entidad_id = 0 OR l.entidad_id = @p1)" &
-                                                      " AND (NOT @p2 OR CURDATE() BETWEEN p.fecha_inicio AND p.fecha_fin) AND (NOT @p3 OR (p.fecha_inicio <= @p5 AND p.fecha_fin >= @p4)) ORDER BY l.orden, l.id",
+            Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND l.producto_id = @p0 AND (@p0 > 0 OR l.rubro_id = 0)" & FiltrosLineas & " ORDER BY l.orden, l.id",
                                                       conn, producto_id, entidad_id, vigente, fecha, desde.Date, hasta.Date)
         End Function
 
         ''' <summary>The lines on those categories ("12,5,1"), with the same filters as FillListByParameters.</summary>
         Public Shared Function FillListByRubro(conn As MySqlConnection, rubros As String, vigente As Boolean, entidad_id As Integer, fecha As Boolean,
                                                desde As Date, hasta As Date) As List(Of promocion_linea)
-            Dim valores As New List(Of Object) From {entidad_id, vigente, fecha, desde.Date, hasta.Date}
+            Dim valores As New List(Of Object) From {0, entidad_id, vigente, fecha, desde.Date, hasta.Date}
             valores.AddRange(rubros.Split(","c).Select(Function(r) CObj(CInt(r))))
-            Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND (l.entidad_id = 0 OR l.entidad_id = @p0) AND (NOT @p1 OR CURDATE() BETWEEN p.fecha_inicio AND p.fecha_fin)" &
-                                                      " AND (NOT @p2 OR (p.fecha_inicio <= @p4 AND p.fecha_fin >= @p3)) AND l.producto_id = 0 AND l.rubro_id IN (" &
-                                                      String.Join(", ", valores.Skip(5).Select(Function(x, i) "@p" & (i + 5))) & ") ORDER BY l.orden, l.id", conn, valores.ToArray)
+            Return ClsDatos.Lista(Of promocion_linea)(SqlLineas & " AND l.producto_id = @p0" & FiltrosLineas & " AND l.rubro_id IN (" &
+                                                      String.Join(", ", valores.Skip(6).Select(Function(x, i) "@p" & (i + 6))) & ") ORDER BY l.orden, l.id", conn, valores.ToArray)
         End Function
 
         Private Const DE_LA_EMPRESA As String = "SELECT pl.* FROM promocion_linea pl JOIN promocion p ON p.id = pl.promocion_id WHERE pl.producto_id = @p0 AND p.empresa_id IN (0, @p1) AND (@p2 = 0 OR p.id = @p2) ORDER BY pl.id"
