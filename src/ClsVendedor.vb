@@ -125,6 +125,8 @@ Public Class ClsVendedor
         lstPagosFacturasVendedor = pago.FillListByFacturaIds(LstFacturasVendedor.Select(Function(f) f.id).Distinct.ToList, ClsVariablesSesion.Instancia.getConn)
         lstFacturaLineaVendedor = factura_linea.FillListByFacturaIDS(LstFacturasVendedor.Select(Function(f) f.id).Distinct.ToList, ClsVariablesSesion.Instancia.getConn)
 
+        ' What the payments of each invoice add up to, for each payment's share of its invoice.
+        Dim pagadoPorFactura = lstPagosFacturasVendedor.GroupBy(Function(p) p.factura_id).ToDictionary(Function(g) g.Key, Function(g) g.Sum(Function(p) p.importe))
         Dim ImporteRefinanciaciones As Decimal = lstFacturaLineaVendedor.FindAll(Function(x) x.Servicio.tipo = "REFINANCIACION").Sum(Function(x) (x.cantidad * x.precio) - x.bonificacion)
 
         InfoParaMostrar.PasoCorte = pasaCorte(periodo, desde, hasta, Vendedor, lstFacturaLineaVendedor)
@@ -148,7 +150,7 @@ Public Class ClsVendedor
             LstFormaPagoComision = LstFacturasVendedor.Join(lstPagosFacturasVendedor,
                                                  Function(f) f.id,
                                                  Function(p) p.factura_id,
-                                                 Function(f, p) New With {f, p, .parte = If(p.importe = 0, 0D, p.importe / lstPagosFacturasVendedor.Where(Function(x) x.factura_id = f.id).Sum(Function(x) x.importe))}).Join(lstFacturaLineaVendedor,
+                                                 Function(f, p) New With {f, p, .parte = If(p.importe = 0, 0D, p.importe / pagadoPorFactura(f.id))}).Join(lstFacturaLineaVendedor,
                                                                                       Function(a) a.f.id,
                                                                                       Function(fl) fl.factura_id,
                                                                                       Function(a, fl) New With {a.f, a.p, a.parte, fl}).Where(Function(a) Not a.fl.Producto_stk.v_EsCombo).GroupBy(Function(a) New With {Key a.p.forma_pago_id, Key a.p.PagoCtaCte.cuotas},
@@ -177,7 +179,7 @@ Public Class ClsVendedor
             LstFormaPagoComision = LstFacturasVendedor.Join(lstPagosFacturasVendedor,
                                                  Function(f) f.id,
                                                  Function(p) p.factura_id,
-                                                 Function(f, p) New With {f, p, .parte = If(p.importe = 0, 0D, p.importe / lstPagosFacturasVendedor.Where(Function(x) x.factura_id = f.id).Sum(Function(x) x.importe))}).Join(lstFacturaLineaVendedor,
+                                                 Function(f, p) New With {f, p, .parte = If(p.importe = 0, 0D, p.importe / pagadoPorFactura(f.id))}).Join(lstFacturaLineaVendedor,
                                                                                       Function(a) a.f.id,
                                                                                       Function(fl) fl.factura_id,
                                                                                       Function(a, fl) New With {a.f, a.p, a.parte, fl}).GroupBy(Function(a) New With {Key a.p.forma_pago_id, Key a.p.PagoCtaCte.cuotas},
